@@ -1,0 +1,51 @@
+Partial Class MainWindow
+    Inherits Midarel.SFC.BaseWindow
+
+    Friend WithEvents CreateButton As PSC.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents TopMenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents TopToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents CreateLabel As PSC.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents ChangeLabel As PSC.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents ChangeButton As PSC.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents HistoryGroupBox As PSC.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ExitToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistorySheet As Midarel.SFC.UI.Forms.Control.SettingSheet
+    Friend WithEvents FileNewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileOpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileRecentUseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTemplateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTemplateTSC0ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTemplateCMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTemplateWBCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTemplateBACToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolHistoryDeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequencyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequency50HzToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequency60HzToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpVersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolHistoryDeleteSelectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolHistoryDeleteAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UploadToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileUploadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolInitializationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolTemplateTSC1ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolTemplateSeemasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolImportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolImportTSC0ToolStripMenuItem As ToolStripMenuItem
+End Class
