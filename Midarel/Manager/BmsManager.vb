@@ -1,0 +1,36 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Midarel.Entity
+Imports PSC.Framework.Util
+
+Namespace Manager
+
+    ''' <summary>
+    ''' プログラムと一緒に配布する Bms.xml（システム種別ごとの既定値）を読む。
+    ''' </summary>
+    Public Class BmsManager
+
+        Private Const FileName As String = "Bms.xml"
+
+        ''' <summary>
+        ''' Bms.xml の Bms 要素を順に読む。Option 子要素は Options に入る。
+        ''' </summary>
+        Public Function Read() As BmsCollection
+            Dim collection As New BmsCollection
+            Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
+            For Each element As XElement In document.Root.Elements("Bms")
+                Dim entity As New BmsEntity
+                entity.SystemType = CType([Enum].Parse(GetType(SystemTypes), element.Attribute("SystemType").Value), SystemTypes)
+                entity.DefaultIpAddress = CStr(element.Attribute("DefaultIpAddress"))
+                entity.Options = New KeyValueCollection
+                For Each optionElement As XElement In element.Elements("Option")
+                    entity.Options.Add(New KeyValueEntity With {.Key = CStr(optionElement.Attribute("Key")), .Value = CStr(optionElement.Attribute("Value"))})
+                Next
+                collection.Items.Add(entity)
+            Next
+            Return collection
+        End Function
+
+    End Class
+
+End Namespace
