@@ -5,7 +5,7 @@ Option Strict On
 Imports System.Collections.Generic
 Imports System.Globalization
 
-Namespace GrapeCity.Win.ElTabelleSheet.Editors
+Namespace Global.GrapeCity.Win.ElTabelleSheet.Editors
 
     ''' <summary>Base of the cell editors.</summary>
     Public MustInherit Class CellEditor

@@ -5,7 +5,7 @@ Option Strict On
 Imports System.Collections.Generic
 Imports GrapeCity.Win.ElTabelleSheet.Editors
 
-Namespace GrapeCity.Win.ElTabelleSheet
+Namespace Global.GrapeCity.Win.ElTabelleSheet
 
     Friend Class CellData
         Public Value As Object

@@ -7,7 +7,7 @@ Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports GrapeCity.Win.ElTabelleSheet.Editors
 
-Namespace GrapeCity.Win.ElTabelleSheet
+Namespace Global.GrapeCity.Win.ElTabelleSheet
 
     Public Class Sheet
         Inherits Control
@@ -43,6 +43,10 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Private _editCombo As ComboBox
         Private _editPosition As Position = Position.Empty
         Private _ending As Boolean
+        Private _dropDownPending As Boolean
+
+        ''' <summary>Whether a combo cell's list drops down as its editor opens.</summary>
+        Protected Property DropDownOnEdit As Boolean
 
         Public Event ValueChanging(ByVal sender As Object, ByVal e As ValueChangingEventArgs)
         Public Event ValueChanged(ByVal sender As Object, ByVal e As ValueChangedEventArgs)
@@ -619,6 +623,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                     combo.Items.Add(item)
                 Next
                 combo.SelectedItem = ce.FindItem(value)
+                _dropDownPending = DropDownOnEdit
                 If ce.Editable AndAlso combo.SelectedItem Is Nothing Then combo.Text = editor.Format(value)
                 AddHandler combo.SelectedIndexChanged, AddressOf EditorTextChanged
                 AddHandler combo.TextChanged, AddressOf EditorTextChanged
@@ -645,6 +650,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Controls.Add(box)
             box.Focus()
             If _editBox IsNot Nothing Then _editBox.SelectionStart = _editBox.TextLength
+            If _editCombo IsNot Nothing AndAlso _dropDownPending Then _editCombo.DroppedDown = True
+            _dropDownPending = False
             Invalidate()
         End Sub
 

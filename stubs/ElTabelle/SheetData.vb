@@ -15,7 +15,7 @@ Imports System.ComponentModel
 Imports System.Globalization
 Imports GrapeCity.Win.ElTabelleSheet.Editors
 
-Namespace GrapeCity.Win.ElTabelleSheet
+Namespace Global.GrapeCity.Win.ElTabelleSheet
 
     <TypeConverter(GetType(SheetDataConverter))>
     <Serializable()>

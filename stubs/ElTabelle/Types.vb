@@ -2,7 +2,7 @@
 ' event arguments, with the members the SFC callers use.
 Option Strict On
 
-Namespace GrapeCity.Win.ElTabelleSheet
+Namespace Global.GrapeCity.Win.ElTabelleSheet
 
     ''' <summary>A cell position (column, row). Empty when either index is below 0.</summary>
     Public Structure Position

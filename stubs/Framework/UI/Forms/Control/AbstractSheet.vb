@@ -4,7 +4,7 @@ Option Strict On
 
 Imports GrapeCity.Win.ElTabelleSheet
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public MustInherit Class AbstractSheet
         Inherits Sheet

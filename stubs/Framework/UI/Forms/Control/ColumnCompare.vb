@@ -5,7 +5,7 @@ Option Strict On
 Imports System.Collections
 Imports System.Globalization
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     ''' <summary>Compares two cell values: empty first, numbers by value, dates by time, other values by their text.</summary>
     Public Class ColumnCompare

@@ -5,7 +5,7 @@ Option Strict On
 Imports System.Collections
 Imports GrapeCity.Win.ElTabelleSheet
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class DragDropRangeItem
         Implements IComparer
