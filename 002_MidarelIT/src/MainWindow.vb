@@ -788,7 +788,7 @@ Public Class MainWindow
             If key IsNot Nothing Then
                 ' M401 is the only message formatted with an argument: a title built from M3 and
                 ' the texts shown in the system and model combo boxes.
-                If id = Midarel.Collections.MessageID.M401 Then
+                If id = MessageID.M401 Then
                     Dim title As String = MessageManager.GetMessage(MessageID.M3, TargetSystemComboBox.Text, TargetSystemModelComboBox.Text)
                     messages.Add(DirectCast(key, String), MessageManager.GetMessage(id, title))
                 Else

@@ -7,6 +7,7 @@ Public Enum MessageID
   <PSC.Framework.Attribute.Value(Nothing)> M001 = 1
   <PSC.Framework.Attribute.Value(Nothing)> M002 = 2
   <PSC.Framework.Attribute.Value(Nothing)> M003 = 3
+  <PSC.Framework.Attribute.Value(Nothing)> M3 = 3
 
   <PSC.Framework.Attribute.Value(Nothing)> M101 = 101
   <PSC.Framework.Attribute.Value(Nothing)> M102 = 102
