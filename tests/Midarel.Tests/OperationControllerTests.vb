@@ -1,0 +1,228 @@
+Imports System.Configuration
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Threading
+Imports Midarel
+Imports Midarel.Entity
+Imports Midarel.IT.Controller
+Imports PSC.Framework.Net.Scripts
+
+''' <summary>
+''' MidarelIT's OperationController against the controller stand-in on 127.0.0.1 (port: app
+''' setting ControllerPort of the tests) with a temporary data folder.
+''' </summary>
+<TestFixture>
+Public Class OperationControllerTests
+
+    Private _folder As String
+    Private _data As String
+    Private _device As ControllerDevice.ControllerServer
+
+    <SetUp>
+    Public Sub SetUp()
+        _folder = Path.Combine(Path.GetTempPath(), "octest" & Guid.NewGuid().ToString("N"))
+        _data = Path.Combine(_folder, "device")
+        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")))
+        _device.Start()
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        _device.Close()
+        Directory.Delete(_folder, True)
+    End Sub
+
+    Private Sub PutFile(ByVal name As String, ByVal text As String)
+        Dim target As String = Path.Combine(_data, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(target))
+        File.WriteAllText(target, text)
+    End Sub
+
+    Private Function DeviceFile(ByVal name As String) As String
+        Dim target As String = Path.Combine(_data, name)
+        Return If(File.Exists(target), File.ReadAllText(target), Nothing)
+    End Function
+
+    Private Function NewServer(ByVal operation As OperationTypes, ByVal groups As TruncateGroup) As ServerEntity
+        Dim server As New ServerEntity("127.0.0.1")
+        server.Address = "127.0.0.1"
+        server.Operation = operation
+        server.TruncateGroup = groups
+        server.BackupDirectory = String.Empty
+        Return server
+    End Function
+
+    Private Function MakeZip(ByVal name As String, ByVal entry As String, ByVal text As String) As String
+        Dim folder As String = Path.Combine(_folder, "local")
+        Directory.CreateDirectory(folder)
+        Using archive As ZipArchive = ZipFile.Open(Path.Combine(folder, name), ZipArchiveMode.Create)
+            Using writer As New StreamWriter(archive.CreateEntry(entry).Open())
+                writer.Write(text)
+            End Using
+        End Using
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Runs begin and waits for the last state (Completed or Failed); returns every state event.
+    ''' </summary>
+    Private Function Run(ByVal begin As Action(Of OperationController, ServerEntity), ByVal server As ServerEntity,
+                         Optional ByVal prepare As Action(Of OperationController) = Nothing) As List(Of ProcessStateChangedEventArgs)
+        Dim states As New List(Of ProcessStateChangedEventArgs)
+        Dim finished As New ManualResetEvent(False)
+        Dim operation As New OperationController()
+        operation.Messages = New Dictionary(Of String, String) From {{"Connect", "connecting"}, {"Complete", "done"}}
+        AddHandler operation.ProcessStateChanged, Sub(sender, e)
+                                                      states.Add(e)
+                                                      If e.State = ProcessState.Completed OrElse e.State = ProcessState.Failed Then finished.Set()
+                                                  End Sub
+        If prepare IsNot Nothing Then prepare(operation)
+        begin(operation, server)
+        Assert.That(finished.WaitOne(30000), "the operation did not end")
+        Return states
+    End Function
+
+    Private Shared Function FailedAction(ByVal states As List(Of ProcessStateChangedEventArgs)) As String
+        Dim last As ProcessStateChangedEventArgs = states.Last()
+        Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
+        Assert.That(last.Exception, [Is].InstanceOf(Of ScriptException))
+        Return DirectCast(last.Exception, ScriptException).Action.Identifier
+    End Function
+
+    <Test>
+    Public Sub Setting_DeletesOnlyTheGroupsAsked()
+        PutFile("groups/Setting/system.dat", "s")
+        PutFile("groups/Layout/floor.png", "l")
+        PutFile("groups/Alarm/alarm.log", "a")
+
+        Dim states = Run(Sub(o, s) o.BeginSetting(s), NewServer(OperationTypes.Setting, TruncateGroup.Setting Or TruncateGroup.Layout))
+
+        Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
+        Assert.That(DeviceFile("groups/Setting/system.dat"), [Is].Null)
+        Assert.That(DeviceFile("groups/Layout/floor.png"), [Is].Null)
+        Assert.That(DeviceFile("groups/Alarm/alarm.log"), [Is].EqualTo("a"))
+    End Sub
+
+    <Test>
+    Public Sub Initialize_DeletesGroupsAndTakesLanguage()
+        PutFile("groups/Groups/g.dat", "g")
+        Dim server = NewServer(OperationTypes.Initialize, TruncateGroup.Groups)
+        server.Language = "ja"
+
+        Run(Sub(o, s) o.BeginInitialize(s), server)
+
+        Assert.That(DeviceFile("groups/Groups/g.dat"), [Is].Null)
+        Assert.That(DeviceFile("language.txt"), [Is].EqualTo("ja"))
+    End Sub
+
+    <Test>
+    Public Sub Backup_ThenRestore_PutsTheDataBack()
+        PutFile("versions.txt", "ROM=1.0")
+        PutFile("groups/Script/main.scr", "one")
+        Dim backup As ServerEntity = NewServer(OperationTypes.Backup, CType(0, TruncateGroup))
+        backup.BackupDirectory = Path.Combine(_folder, "bk")
+        Dim sizes As Long = 0, traffic As Long = 0
+        Run(Sub(o, s) o.BeginBackup(s), backup,
+            Sub(o) AddHandler o.StatusChanged, Sub(sender, e)
+                                                   Dim device As ServerEntity = CType(e.Device, ServerEntity)
+                                                   If e.EventType = 20 Then sizes += CLng(device.GetParameter("size"))
+                                                   If e.EventType = 21 Then traffic += CLng(device.GetParameter("traffic"))
+                                               End Sub)
+        Dim zipPath As String = Path.Combine(_folder, "bk", "backup.zip")
+        Assert.That(sizes, [Is].EqualTo(New FileInfo(zipPath).Length))
+        Assert.That(traffic, [Is].EqualTo(sizes))
+        Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
+            Assert.That(archive.GetEntry("backup.txt"), [Is].Not.Null)
+        End Using
+
+        PutFile("groups/Script/main.scr", "two")
+        Dim restore As ServerEntity = NewServer(OperationTypes.Restore, TruncateGroup.Script)
+        restore.RestoreDirectory = Path.Combine(_folder, "bk")
+        Dim states = Run(Sub(o, s) o.BeginRestore(s), restore)
+
+        Assert.That(states.Any(Function(x) x.State = ProcessState.Restoring AndAlso x.Message = "backup.zip"))
+        Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
+        Assert.That(DeviceFile("groups/Script/main.scr"), [Is].EqualTo("one"))
+    End Sub
+
+    <Test>
+    Public Sub Restore_OfAnotherRomVersion_IsRefusedAtConfirmRestoreVersion()
+        PutFile("versions.txt", "ROM=2.0")
+        PutFile("groups/Script/main.scr", "now")
+        Dim server = NewServer(OperationTypes.Restore, TruncateGroup.Script)
+        server.RestoreDirectory = MakeZip("backup.zip", "backup.txt", "ROM=1.0")
+
+        Dim states = Run(Sub(o, s) o.BeginRestore(s), server)
+
+        Assert.That(FailedAction(states), [Is].EqualTo("confirm_restore_version"))
+        Assert.That(DeviceFile("groups/Script/main.scr"), [Is].EqualTo("now"))
+    End Sub
+
+    <Test>
+    Public Sub Upgrade_ReportsOldAndNewVersions()
+        PutFile("versions.txt", "ROM=1.9" & vbLf & "WEB=2.0")
+        Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
+        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.10" & vbLf & "WEB=2.0")
+
+        Dim states = Run(Sub(o, s) o.BeginUpdate(s), server)
+
+        Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
+        Dim upgrades = CType(server.GetParameter("Upgrades"), Dictionary(Of String, String()))
+        Assert.That(upgrades("ROM"), [Is].EqualTo({"1.9", "1.10"}))
+        Assert.That(DeviceFile("versions.txt"), Does.Contain("ROM=1.10"))
+    End Sub
+
+    <Test>
+    Public Sub Upgrade_ToAnOlderRom_IsRefusedAtConfirmRomVersion()
+        PutFile("versions.txt", "ROM=2.0")
+        Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
+        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.0")
+
+        Assert.That(FailedAction(Run(Sub(o, s) o.BeginUpdate(s), server)), [Is].EqualTo("confirm_rom_version"))
+        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=2.0"))
+    End Sub
+
+    ''' <summary>
+    ''' As ProgressDialog does when the same-version question is answered No.
+    ''' </summary>
+    <Test>
+    Public Sub Cancel_AtCheckUpgradeVersion_EndsCanceledThenFailed()
+        PutFile("versions.txt", "ROM=1.0")
+        Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
+        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.1")
+        Dim ran As New List(Of String)
+
+        Dim states = Run(Sub(o, s) o.BeginUpdate(s), server,
+                         Sub(o)
+                             AddHandler o.ActionExecuting, Sub(sender, e) e.Cancel = (e.Action.Identifier = "check_upgrade_version")
+                             AddHandler o.ActionExecution, Sub(sender, e) ran.Add(e.Action.Identifier)
+                         End Sub)
+
+        Assert.That(states.Select(Function(x) x.State).Skip(states.Count - 2), [Is].EqualTo({ProcessState.Canceled, ProcessState.Failed}))
+        Assert.That(ran, Does.Not.Contain("check_upgrade_version").And.Not.Contain("upgrade"))
+        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=1.0"))
+    End Sub
+
+    <Test>
+    Public Sub Download_WritesTheControllersFiles()
+        PutFile("download/point.csv", "p")
+        Dim server = NewServer(OperationTypes.Download, CType(0, TruncateGroup))
+        server.BackupDirectory = Path.Combine(_folder, "dl")
+
+        Run(Sub(o, s) o.BeginDownload(s), server)
+
+        Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(_folder, "dl", "download.zip"))
+            Assert.That(archive.GetEntry("point.csv"), [Is].Not.Null)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub NoControllerAtTheAddress_FailsAtConnect()
+        _device.Close()
+        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")) + 1)
+        _device.Start()
+
+        Assert.That(FailedAction(Run(Sub(o, s) o.BeginTruncate(s), NewServer(OperationTypes.Truncate, TruncateGroup.Alarm))), [Is].EqualTo("connect"))
+    End Sub
+
+End Class
