@@ -35,12 +35,12 @@ Public Class OperationControllerTests
     Private Sub PutFile(ByVal name As String, ByVal text As String)
         Dim target As String = Path.Combine(_data, name)
         Directory.CreateDirectory(Path.GetDirectoryName(target))
-        File.WriteAllText(target, text)
+        IO.File.WriteAllText(target, text)
     End Sub
 
     Private Function DeviceFile(ByVal name As String) As String
         Dim target As String = Path.Combine(_data, name)
-        Return If(File.Exists(target), File.ReadAllText(target), Nothing)
+        Return If(IO.File.Exists(target), IO.File.ReadAllText(target), Nothing)
     End Function
 
     Private Function NewServer(ByVal operation As OperationTypes, ByVal groups As TruncateGroup) As ServerEntity
