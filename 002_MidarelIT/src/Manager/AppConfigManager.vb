@@ -51,7 +51,6 @@ Namespace Manager
                 settings(CultureKey).Value = _selectedCultureName
             End If
             config.Save(ConfigurationSaveMode.Modified)
-            ConfigurationManager.RefreshSection("appSettings")
         End Sub
 
     End Class

@@ -1,0 +1,162 @@
+Imports System.Configuration
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Reflection
+Imports System.Threading
+Imports Midarel.Entity
+Imports Midarel.IT
+Imports Midarel.IT.Measurement
+
+''' <summary>
+''' MidarelIT のダイアログ: 警告、復元・アップグレードのフォルダ確認、進捗（残り時間、キャンセル）、言語の保存。
+''' </summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class ITDialogTests
+
+    Private _folder As String
+
+    <SetUp>
+    Public Sub SetUp()
+        _folder = Path.Combine(Path.GetTempPath(), "ittest" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(_folder)
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        Directory.Delete(_folder, True)
+    End Sub
+
+    Private Sub MakeZip(ByVal name As String, ByVal entry As String)
+        Using archive As ZipArchive = ZipFile.Open(Path.Combine(_folder, name), ZipArchiveMode.Create)
+            archive.CreateEntry(entry)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' CheckFolder の例外メッセージ。通れば Nothing。
+    ''' </summary>
+    Private Function CheckFolderMessage(ByVal dialog As Form, ByVal folder As String) As String
+        Try
+            dialog.GetType().GetMethod("CheckFolder", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {folder})
+            Return Nothing
+        Catch ex As TargetInvocationException
+            Assert.That(ex.InnerException, [Is].TypeOf(Of ApplicationException))
+            Return ex.InnerException.Message
+        End Try
+    End Function
+
+    <Test>
+    Public Sub WarningDialog_ShowsMessageNoText_AndOkFollowsTheConfirmation()
+        Using dialog As New WarningDialog()
+            dialog.MessageNo = 104
+            dialog.Show()
+            Dim confirm As CheckBox = DirectCast(dialog.Controls.Find("MessageCheckBox", True).Single(), CheckBox)
+            Dim ok As Button = DirectCast(dialog.Controls.Find("WarningOkButton", True).Single(), Button)
+            Assert.That(dialog.MessageRichTextBox.Text, [Is].EqualTo(dialog.MessageManager.GetMessage(104)).And.Not.Empty)
+            Assert.That(ok.Enabled, [Is].False)
+            confirm.Checked = True
+            Assert.That(ok.Enabled, [Is].True)
+            confirm.Checked = False
+            Assert.That(ok.Enabled, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub RestoreFolder_NeedsBackupZipWithBackupTxt()
+        Using dialog As New RestoreConfirmDialog()
+            Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(601)))
+            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
+            MakeZip("backup.zip", "other.txt")
+            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
+            IO.File.Delete(Path.Combine(_folder, "backup.zip"))
+            MakeZip("backup.zip", "backup.txt")
+            Assert.That(CheckFolderMessage(dialog, _folder), [Is].Null)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub RestoreTrend_NeedsEveryListedFileWithItsSize()
+        Directory.CreateDirectory(Path.Combine(_folder, "trend"))
+        IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "12345")
+        IO.File.WriteAllText(Path.Combine(_folder, "trend.txt"), "trend/t1.dat" & vbTab & "5" & vbCrLf)
+        Using dialog As New RestoreConfirmDialog()
+            Dim hasTrendFile As MethodInfo = GetType(RestoreConfirmDialog).GetMethod("HasTrendFile", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Assert.That(hasTrendFile.Invoke(dialog, New Object() {_folder}), [Is].True)
+            IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "1234")
+            Assert.That(hasTrendFile.Invoke(dialog, New Object() {_folder}), [Is].False)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub UpgradeFolder_NeedsVersionupZipWithVersionTxt()
+        Using dialog As New UpgradeConfirmDialog()
+            Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(701)))
+            MakeZip("versionup.zip", "backup.txt")
+            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(702)))
+            IO.File.Delete(Path.Combine(_folder, "versionup.zip"))
+            MakeZip("versionup.zip", "version.txt")
+            Assert.That(CheckFolderMessage(dialog, _folder), [Is].Null)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub RemainingWatch_EstimatesFromTheShareDone()
+        Dim watch As New RemainingWatch(10000.0)
+        watch.Start()
+        watch.WholeValue = 1000D
+        Assert.That(watch.EstimatedMilliseconds, [Is].EqualTo(-1))
+        Thread.Sleep(200)
+        watch.Value = 500D
+        ' 半分に約 200 ms かかったので残りも約 200 ms
+        Assert.That(watch.EstimatedMilliseconds, [Is].InRange(150, 1000))
+        watch.Value = 1000D
+        Assert.That(watch.EstimatedMilliseconds, [Is].EqualTo(0))
+        watch.Stop()
+    End Sub
+
+    <Test>
+    Public Sub ProgressDialog_CancelTakesEffectAtTheNextAction_AndTransfersFeedTheWatch()
+        Using dialog As New ProgressDialog()
+            Dim server As New ServerEntity("127.0.0.1")
+            dialog.Server = server
+            dialog.Show()
+            server.SetParameter("size", 100)
+            dialog.StatusChanged(Me, New StatusChangedEventArgs(20, server, Nothing))
+            server.SetParameter("traffic", 40)
+            dialog.StatusChanged(Me, New StatusChangedEventArgs(21, server, Nothing))
+            Dim watch As RemainingWatch = DirectCast(GetType(ProgressDialog).GetField("_remainingWatch", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), RemainingWatch)
+            Assert.That(watch.WholeValue, [Is].EqualTo(100D))
+            Assert.That(watch.Value, [Is].EqualTo(40D))
+
+            Dim action As New PSC.Framework.Net.Scripts.ActionEntity("delete", "truncate", "")
+            Dim before As New Midarel.Net.Scripts.ActionCancelEventArgs(action)
+            dialog.ActionExecuting(Me, before)
+            Assert.That(before.Cancel, [Is].False)
+            dialog.CancelActionButton.PerformClick()
+            Assert.That(dialog.CancelActionButton.Enabled, [Is].False)
+            Dim after As New Midarel.Net.Scripts.ActionCancelEventArgs(action)
+            dialog.ActionExecuting(Me, after)
+            Assert.That(after.Cancel, [Is].True)
+            dialog.Close()
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LanguageChoice_IsWrittenAtCloseForTheNextStart()
+        Dim manager As New Midarel.IT.Manager.AppConfigManager("en")
+        Assert.That(manager.CheckCultureName("en"), [Is].True)
+        Assert.That(manager.CheckCultureName("ja"), [Is].False)
+        manager.ChangeAppConfig()
+        Try
+            ' 次回の起動で読まれる構成ファイルの値
+            Dim map As New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}
+            Dim config As System.Configuration.Configuration = ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None)
+            Assert.That(config.AppSettings.Settings("Culture").Value, [Is].EqualTo("ja"))
+        Finally
+            Dim back As New Midarel.IT.Manager.AppConfigManager("ja")
+            back.CheckCultureName("en")
+            back.ChangeAppConfig()
+        End Try
+    End Sub
+
+End Class
