@@ -1,6 +1,6 @@
 ' Stand-in for the maker's framework: PSC.Framework.Attribute.ValueAttribute
 ' (a value attached to an enum member, read back with GetValueAttribute).
-Namespace PSC.Framework.Attribute
+Namespace Global.PSC.Framework.Attribute
 
     ''' <summary>列挙体のメンバーに値を付加する属性</summary>
     <AttributeUsage(AttributeTargets.Field, AllowMultiple:=False)>

@@ -3,7 +3,7 @@
 Imports System.IO
 Imports System.Xml.Serialization
 
-Namespace PSC.Framework.Serialization
+Namespace Global.PSC.Framework.Serialization
 
     Public Class XmlFileSerializer(Of T)
 

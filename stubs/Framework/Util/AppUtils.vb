@@ -3,7 +3,7 @@
 Imports System.Configuration
 Imports System.IO
 
-Namespace PSC.Framework.Util
+Namespace Global.PSC.Framework.Util
 
     Public NotInheritable Class AppUtils
 

@@ -1,5 +1,5 @@
 ' Stand-in for the maker's framework: PSC.Framework.Util.NumberUtils.
-Namespace PSC.Framework.Util
+Namespace Global.PSC.Framework.Util
 
     Public NotInheritable Class NumberUtils
 

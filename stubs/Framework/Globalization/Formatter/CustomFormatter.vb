@@ -1,6 +1,6 @@
 ' Stand-in for the maker's framework: PSC.Framework.Globalization.Formatter.CustomFormatter
 ' (the format a Basic* control shows its Value in).
-Namespace PSC.Framework.Globalization.Formatter
+Namespace Global.PSC.Framework.Globalization.Formatter
 
     Public Class CustomFormatter
 

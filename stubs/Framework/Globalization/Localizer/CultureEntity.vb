@@ -12,7 +12,7 @@
 Imports System.Collections.Generic
 Imports System.Xml.Serialization
 
-Namespace PSC.Framework.Globalization.Localizer
+Namespace Global.PSC.Framework.Globalization.Localizer
 
     Public Class CultureEntity
 

@@ -2,7 +2,7 @@
 ' (one localized item of a list control: the value the code reads and the text the user sees).
 Imports System.Xml.Serialization
 
-Namespace PSC.Framework.Globalization.Localizer
+Namespace Global.PSC.Framework.Globalization.Localizer
 
     Public Class ResourceItem
 

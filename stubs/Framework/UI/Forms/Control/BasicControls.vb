@@ -1,7 +1,7 @@
 ' Stand-in for the maker's framework: the PSC.Framework.UI.Forms.Control.Basic* controls
 ' that only carry the standard Windows Forms behaviour (button, check box, combo box, group box,
 ' panel, progress bar, radio button, status bar, tab control).
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicButton
         Inherits Button

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports PSC.Framework.Globalization.Localizer
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicForm
         Inherits Form

@@ -3,7 +3,7 @@
 Imports System.ComponentModel
 Imports PSC.Framework.Globalization.Formatter
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicLabel
         Inherits Label

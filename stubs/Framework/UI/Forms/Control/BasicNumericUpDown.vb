@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Imports System.Text.RegularExpressions
 Imports PSC.Framework.Globalization.Formatter
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicNumericUpDown
         Inherits NumericUpDown

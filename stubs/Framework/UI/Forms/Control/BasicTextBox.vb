@@ -4,7 +4,7 @@
 Imports System.ComponentModel
 Imports PSC.Framework.Globalization.Formatter
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicTextBox
         Inherits TextBox

@@ -3,7 +3,7 @@
 Imports System.Collections.Generic
 Imports PSC.Framework.Globalization.Localizer
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class ControlManager
 

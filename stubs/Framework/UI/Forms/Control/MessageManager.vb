@@ -7,7 +7,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports System.Xml
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class MessageManager
         Inherits Component

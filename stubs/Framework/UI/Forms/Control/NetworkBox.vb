@@ -2,7 +2,7 @@
 ' (an IPv4 address entry: four number fields separated by dots, FieldChanged as a field changes).
 Imports System.ComponentModel
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class NetworkBox
         Inherits UserControl

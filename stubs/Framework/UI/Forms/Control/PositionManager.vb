@@ -2,7 +2,7 @@
 ' (a window's position and size kept in the user's data folder between runs).
 Imports System.IO
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class PositionManager
 

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Threading
 
-Namespace PSC.Framework.UI.Forms.Control
+Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class SplashForm
         Inherits Form
