@@ -4,7 +4,7 @@
 '   language.txt          the controller's language (set by initialize)
 '   groups\<Group>\...    the data groups (Script, Web, Alarm, ... as the programs name them);
 '                         groups\DeleteControllerBackup holds the backups the controller keeps
-'   upload\               files received (backup.zip to restore, versionup.zip to upgrade)
+'   upload\               files received (backup.zip and trend.zip to restore, versionup.zip to upgrade)
 '   download\, searchlog\ files served by download
 Imports System.IO
 Imports System.IO.Compression
@@ -15,6 +15,11 @@ Imports System.Threading
 Public Class ControllerServer
 
     Private Const BackupGroup As String = "DeleteControllerBackup"
+    Private Shared ReadOnly TrendGroups As String() = {"Trend1", "Trend2"}
+    ''' <summary>
+    ''' Groups a backup.zip leaves out.
+    ''' </summary>
+    Private Shared ReadOnly SeparateGroups As String() = {BackupGroup, "Trend1", "Trend2"}
     Private _listener As HttpListener
     Private _thread As Thread
 
@@ -88,7 +93,7 @@ Public Class ControllerServer
                 Case "initialize"
                     reply = Initialize(request)
                 Case "backup"
-                    reply = Backup()
+                    reply = If(request = "trend", BackupTrend(), Backup())
                 Case "upload"
                     If segments.Length <> 2 OrElse Not IsName(Uri.UnescapeDataString(segments(1)).Replace(".", "")) Then
                         Throw New ArgumentException("upload needs a file name")
@@ -191,8 +196,8 @@ Public Class ControllerServer
     End Function
 
     ''' <summary>
-    ''' A zip of every group but the controller's own backups, with backup.txt holding the
-    ''' installed versions. The controller keeps a copy among its backups.
+    ''' A zip of every group but the trend data and the controller's own backups, with
+    ''' backup.txt holding the installed versions. The controller keeps a copy among its backups.
     ''' </summary>
     Private Function Backup() As Byte()
         Dim versions As IEnumerable(Of String) = ReadVersions().Select(Function(x) x.Key & "=" & x.Value)
@@ -201,6 +206,31 @@ Public Class ControllerServer
         Directory.CreateDirectory(keep)
         File.WriteAllBytes(Path.Combine(keep, "backup.zip"), zip)
         Return zip
+    End Function
+
+    ''' <summary>
+    ''' The trend data, kept out of backup.zip: its files under their group (Trend1/..., Trend2/...)
+    ''' and trend.txt listing each with its size (name, tab, size).
+    ''' </summary>
+    Private Function BackupTrend() As Byte()
+        Using buffer As New MemoryStream()
+            Using archive As New ZipArchive(buffer, ZipArchiveMode.Create, True)
+                Dim list As New List(Of String)
+                For Each group As String In TrendGroups
+                    Dim folder As String = Path.Combine(GroupsFolder, group)
+                    If Not Directory.Exists(folder) Then Continue For
+                    For Each filePath As String In Directory.GetFiles(folder, "*", SearchOption.AllDirectories)
+                        Dim name As String = filePath.Substring(GroupsFolder.Length + 1).Replace(Path.DirectorySeparatorChar, "/"c)
+                        archive.CreateEntryFromFile(filePath, name)
+                        list.Add(name & vbTab & New FileInfo(filePath).Length)
+                    Next
+                Next
+                Using writer As New StreamWriter(archive.CreateEntry("trend.txt").Open(), New UTF8Encoding(False))
+                    writer.Write(String.Join(vbCrLf, list))
+                End Using
+            End Using
+            Return buffer.ToArray()
+        End Using
     End Function
 
     Private Function ZipFolder(ByVal folder As String, ByVal backupText As IEnumerable(Of String)) As Byte()
@@ -214,7 +244,7 @@ Public Class ControllerServer
                 If Directory.Exists(folder) Then
                     For Each filePath As String In Directory.GetFiles(folder, "*", SearchOption.AllDirectories)
                         Dim name As String = filePath.Substring(folder.Length + 1).Replace(Path.DirectorySeparatorChar, "/"c)
-                        If backupText IsNot Nothing AndAlso name.StartsWith(BackupGroup & "/") Then Continue For
+                        If backupText IsNot Nothing AndAlso SeparateGroups.Any(Function(g) name.StartsWith(g & "/")) Then Continue For
                         Using entry As Stream = archive.CreateEntry(name).Open(), source As FileStream = File.OpenRead(filePath)
                             source.CopyTo(entry)
                         End Using
@@ -263,13 +293,14 @@ Public Class ControllerServer
     End Function
 
     ''' <summary>
-    ''' Puts back each group named from the backup received: the group is emptied, then its
-    ''' files in the backup are written. Answers Group=number of files restored.
+    ''' Puts back each group named from the files received (backup.zip, and trend.zip for the
+    ''' trend groups): the group is emptied, then its files are written. Answers Group=number
+    ''' of files restored.
     ''' </summary>
     Private Function Restore(ByVal request As String) As List(Of String)
         Dim result As New List(Of String)
-        Using archive As ZipArchive = OpenUploaded("backup.zip")
-            For Each group As String In ParseGroups(request)
+        For Each group As String In ParseGroups(request)
+            Using archive As ZipArchive = OpenUploaded(If(TrendGroups.Contains(group), "trend.zip", "backup.zip"))
                 Truncate(group)
                 Dim count As Integer = 0
                 For Each entry As ZipArchiveEntry In archive.Entries.Where(Function(x) x.FullName.StartsWith(group & "/") AndAlso x.Name.Length > 0)
@@ -279,8 +310,8 @@ Public Class ControllerServer
                     count += 1
                 Next
                 result.Add(group & "=" & count)
-            Next
-        End Using
+            End Using
+        Next
         Return result
     End Function
 

@@ -119,30 +119,34 @@ Public Class OperationControllerTests
     Public Sub Backup_ThenRestore_PutsTheDataBack()
         PutFile("versions.txt", "ROM=1.0")
         PutFile("groups/Script/main.scr", "one")
+        PutFile("groups/Trend1/day.trd", "t1")
         Dim backup As ServerEntity = NewServer(OperationTypes.Backup, CType(0, TruncateGroup))
         backup.BackupDirectory = Path.Combine(_folder, "bk")
-        Dim sizes As Long = 0, traffic As Long = 0
+        Dim sizes As New List(Of Long), traffic As Long = 0
         Run(Sub(o, s) o.BeginBackup(s), backup,
             Sub(o) AddHandler o.StatusChanged, Sub(sender, e)
                                                    Dim device As ServerEntity = CType(e.Device, ServerEntity)
-                                                   If e.EventType = 20 Then sizes += CLng(device.GetParameter("size"))
+                                                   If e.EventType = 20 Then sizes.Add(CLng(device.GetParameter("size")))
                                                    If e.EventType = 21 Then traffic += CLng(device.GetParameter("traffic"))
                                                End Sub)
         Dim zipPath As String = Path.Combine(_folder, "bk", "backup.zip")
-        Assert.That(sizes, [Is].EqualTo(New FileInfo(zipPath).Length))
-        Assert.That(traffic, [Is].EqualTo(sizes))
+        Assert.That(sizes(0), [Is].EqualTo(New FileInfo(zipPath).Length))
+        Assert.That(traffic, [Is].EqualTo(sizes.Sum()))
         Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
             Assert.That(archive.GetEntry("backup.txt"), [Is].Not.Null)
         End Using
+        Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "bk", "trend.txt")), [Is].EqualTo("Trend1/day.trd" & vbTab & "2"))
 
         PutFile("groups/Script/main.scr", "two")
-        Dim restore As ServerEntity = NewServer(OperationTypes.Restore, TruncateGroup.Script)
+        PutFile("groups/Trend1/day.trd", "t2")
+        Dim restore As ServerEntity = NewServer(OperationTypes.Restore, TruncateGroup.Script Or TruncateGroup.Trend1 Or TruncateGroup.Trend2)
         restore.RestoreDirectory = Path.Combine(_folder, "bk")
         Dim states = Run(Sub(o, s) o.BeginRestore(s), restore)
 
         Assert.That(states.Any(Function(x) x.State = ProcessState.Restoring AndAlso x.Message = "backup.zip"))
         Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
         Assert.That(DeviceFile("groups/Script/main.scr"), [Is].EqualTo("one"))
+        Assert.That(DeviceFile("groups/Trend1/day.trd"), [Is].EqualTo("t1"))
     End Sub
 
     <Test>

@@ -1,7 +1,9 @@
 Imports System.IO
+Imports System.IO.Compression
 Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports Midarel.Entity
+Imports Midarel.File
 Imports Midarel.Net.Scripts
 Imports PSC.Framework.Net.Scripts
 Imports PSC.Framework.UI.Forms.Control
@@ -92,7 +94,7 @@ Namespace Controller
                 Dim committed As Boolean = False
                 For index As Integer = 0 To script.Count - 1
                     Dim action As ActionEntity = script(index)
-                    If Not String.IsNullOrEmpty(action.Condition) AndAlso String.IsNullOrEmpty(GetValue(action.Condition, server)) Then
+                    If Not IsWanted(action.Condition, server) Then
                         Continue For
                     End If
                     If action.Commit AndAlso Not committed Then
@@ -141,20 +143,67 @@ Namespace Controller
             Dim sendPath As String = ResolvePath(action.Send, server)
             Dim receivePath As String = ResolvePath(action.Receive, server)
             If sendPath IsNot Nothing OrElse receivePath IsNot Nothing Then
-                Dim name As String = Path.GetFileName(If(sendPath, receivePath))
+                Dim name As String = If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath))
                 Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Restoring, name, Nothing)))
             End If
+            If action.Pack Then
+                sendPath = PackFiles(sendPath)
+            End If
 
-            Return client.Execute(action, request, sendPath, receivePath,
-                                  Sub(size As Long)
-                                      server.SetParameter("size", size)
-                                      OnStatusChanged(20, server)
-                                  End Sub,
-                                  Sub(traffic As Long)
-                                      server.SetParameter("traffic", traffic)
-                                      OnStatusChanged(21, server)
-                                  End Sub)
+            Try
+                Dim reply As String = client.Execute(action, request, sendPath, receivePath,
+                                                     Sub(size As Long)
+                                                         server.SetParameter("size", size)
+                                                         OnStatusChanged(20, server)
+                                                     End Sub,
+                                                     Sub(traffic As Long)
+                                                         server.SetParameter("traffic", traffic)
+                                                         OnStatusChanged(21, server)
+                                                     End Sub)
+                If action.Extract Then
+                    ExtractFiles(receivePath)
+                End If
+                Return reply
+            Finally
+                If action.Pack Then System.IO.File.Delete(sendPath)
+            End Try
         End Function
+
+        ''' <summary>
+        ''' The files a list names (trend.txt: name, tab, size per line, names relative to the
+        ''' list's folder with "/"), packed under those names into a temporary zip.
+        ''' </summary>
+        Private Shared Function PackFiles(ByVal listPath As String) As String
+            Dim folder As String = Path.GetDirectoryName(listPath)
+            Dim logs As New LogCollection
+            Using stream As New LogStream(listPath, SystemTypes.OV)
+                stream.Read(logs)
+            End Using
+
+            Dim zipPath As String = Path.GetTempFileName()
+            System.IO.File.Delete(zipPath)
+            Using archive As ZipArchive = ZipFile.Open(zipPath, ZipArchiveMode.Create)
+                For Each log As LogEntity In logs
+                    archive.CreateEntryFromFile(Path.Combine(folder, log.FileName.Replace("/"c, Path.DirectorySeparatorChar)), log.FileName)
+                Next
+            End Using
+            Return zipPath
+        End Function
+
+        ''' <summary>
+        ''' Unpacks a zip received into its folder (over files of the same name) and removes it.
+        ''' </summary>
+        Private Shared Sub ExtractFiles(ByVal zipPath As String)
+            Dim folder As String = Path.GetDirectoryName(zipPath)
+            Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
+                For Each entry As ZipArchiveEntry In archive.Entries
+                    Dim target As String = Path.Combine(folder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
+                    Directory.CreateDirectory(Path.GetDirectoryName(target))
+                    entry.ExtractToFile(target, True)
+                Next
+            End Using
+            System.IO.File.Delete(zipPath)
+        End Sub
 
         ''' <summary>
         ''' The upgrade's reply: KEY=old,new per line.
@@ -178,6 +227,18 @@ Namespace Controller
         Private Shared Function Resolve(ByVal text As String, ByVal server As ServerEntity) As String
             If String.IsNullOrEmpty(text) Then Return text
             Return Regex.Replace(text, "\{(\w+)\}", Function(m As Match) GetValue(m.Groups(1).Value, server))
+        End Function
+
+        ''' <summary>
+        ''' An action runs when its condition is empty, names a group the server's TruncateGroup
+        ''' holds, or names a value that is set.
+        ''' </summary>
+        Private Shared Function IsWanted(ByVal condition As String, ByVal server As ServerEntity) As Boolean
+            If String.IsNullOrEmpty(condition) Then Return True
+            If [Enum].IsDefined(GetType(TruncateGroup), condition) Then
+                Return server.TruncateGroup.HasFlag(CType([Enum].Parse(GetType(TruncateGroup), condition), TruncateGroup))
+            End If
+            Return Not String.IsNullOrEmpty(GetValue(condition, server))
         End Function
 
         Private Shared Function ResolvePath(ByVal text As String, ByVal server As ServerEntity) As String

@@ -24,6 +24,8 @@ Namespace Net.Scripts
                 action.Receive = CStr(element.Attribute("Receive"))
                 action.Condition = CStr(element.Attribute("Condition"))
                 action.Commit = (CStr(element.Attribute("Commit")) = "true")
+                action.Pack = (CStr(element.Attribute("Pack")) = "true")
+                action.Extract = (CStr(element.Attribute("Extract")) = "true")
                 actions.Add(action)
             Next
             Return actions

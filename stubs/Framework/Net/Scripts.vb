@@ -4,9 +4,9 @@
 Namespace PSC.Framework.Net.Scripts
 
     ''' <summary>
-    ''' One action of a script: Identifier names the step, Service the controller service it goes
-    ''' to, Request what is sent. Message is the key of the progress text, File a local file sent
-    ''' (Send) or written from the reply (Receive), Condition a ServerEntity value that must be set.
+    ''' ''' One action of a script: Identifier names the step, Service the controller service it goes
+    ''' to, Request what is sent. Message is the key of the progress text, Send a local file sent,
+    ''' Receive the local file the reply is written to, Condition what must be set for it to run.
     ''' </summary>
     Public Class ActionEntity
 
@@ -23,6 +23,14 @@ Namespace PSC.Framework.Net.Scripts
         Public Property Send As String
         Public Property Receive As String
         Public Property Condition As String
+        ''' <summary>
+        ''' Send is a list of files (name, tab, size per line); the files are sent in one zip.
+        ''' </summary>
+        Public Property Pack As Boolean
+        ''' <summary>
+        ''' The zip received is unpacked into its folder.
+        ''' </summary>
+        Public Property Extract As Boolean
         ''' <summary>
         ''' From this action on the script can no longer be cancelled.
         ''' </summary>
