@@ -608,6 +608,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             If Not IsEditable(_active.Column, _active.Row) Then Return
             Dim editor As CellEditor = EditorAt(_active.Column, _active.Row)
             If TypeOf editor Is CheckBoxEditor Then Return
+            _dragging = False
             Dim enter As New EnterEditEventArgs(_active)
             OnEnterEdit(enter)
             If enter.Cancel Then Return
@@ -1022,20 +1023,20 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                         _dragging = True
                     End If
                 Case SheetArea.ColumnHeader
-                    _columnHeaders.OnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
-                    OnColumnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
                     If RowList.Count > 0 Then
                         SelectBlock(New Range(hit.LeftColumn, 0, hit.LeftColumn, RowList.Count - 1), False)
                         OnBlockSelected(New BlockSelectedEventArgs(GetBlocks()(0)))
                     End If
+                    _columnHeaders.OnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
+                    OnColumnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
                 Case SheetArea.RowHeader
-                    _rowHeaders.OnHeaderClick(New ClickEventArgs(-1, hit.TopRow))
                     If ColumnList.Count > 0 Then
                         Dim top As Integer = hit.TopRow
                         If (ModifierKeys And Keys.Shift) = Keys.Shift AndAlso Not _anchor.IsEmpty Then top = _anchor.Row Else _anchor = New Position(0, hit.TopRow)
                         SelectBlock(New Range(0, top, ColumnList.Count - 1, hit.TopRow) With {.IsRows = True}, (ModifierKeys And Keys.Control) = Keys.Control)
                         OnBlockSelected(New BlockSelectedEventArgs(GetBlocks()(_blocks.Count - 1)))
                     End If
+                    _rowHeaders.OnHeaderClick(New ClickEventArgs(-1, hit.TopRow))
                 Case SheetArea.CornerHeader
                     _cornerHeaders.OnHeaderClick(New ClickEventArgs(-1, -1))
             End Select
@@ -1043,6 +1044,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
+            If e.Button <> MouseButtons.Left Then _dragging = False
             If Not _dragging OrElse _anchor.IsEmpty Then Return
             Dim hit As Range = Nothing
             If HitTest(e.Location, hit) = SheetArea.Cell Then

@@ -7,14 +7,14 @@ Imports System.Globalization
 
 Namespace Global.PSC.Framework.UI.Forms.Control
 
-    ''' <summary>Compares two cell values: empty first, numbers by value, dates by time, other values by their text.</summary>
+    ''' <summary>Compares two cell values: numbers by value, dates by time, other values by their text; empty cells last.</summary>
     Public Class ColumnCompare
         Implements IComparer
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim xEmpty As Boolean = x Is Nothing OrElse x Is DBNull.Value OrElse TypeOf x Is String AndAlso CStr(x).Length = 0
             Dim yEmpty As Boolean = y Is Nothing OrElse y Is DBNull.Value OrElse TypeOf y Is String AndAlso CStr(y).Length = 0
-            If xEmpty OrElse yEmpty Then Return If(xEmpty, 0, 1) - If(yEmpty, 0, 1)
+            If xEmpty OrElse yEmpty Then Return If(xEmpty, 1, 0) - If(yEmpty, 1, 0)
             Dim dx, dy As Double
             If Double.TryParse(Convert.ToString(x, CultureInfo.InvariantCulture), NumberStyles.Any, CultureInfo.InvariantCulture, dx) AndAlso
                Double.TryParse(Convert.ToString(y, CultureInfo.InvariantCulture), NumberStyles.Any, CultureInfo.InvariantCulture, dy) Then
