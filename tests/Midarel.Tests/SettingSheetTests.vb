@@ -105,6 +105,20 @@ Public Class SettingSheetTests
     End Sub
 
     <Test>
+    Public Sub SheetSettingOfTheSystemGivesByteLimitAndWidth()
+        Dim setting As New Midarel.SFC.Entity.SheetSetting()
+        setting.SheetInputCollection.Add(New Midarel.SFC.Entity.SheetInput With {.FormName = "ZoneForm", .ControlName = "shtZoneNameSetting", .Column = 1, .LimitInputByte = 10})
+        setting.SheetInputCollection.Add(New Midarel.SFC.Entity.SheetInput With {.FormName = "ZoneForm", .ControlName = "shtZoneNameSetting", .Column = 1, .SystemType = Midarel.SystemTypes.Sentry, .LimitInputByte = 6})
+        setting.SheetSizeCollection.Add(New Midarel.SFC.Entity.SheetSize With {.FormName = "ZoneForm", .ControlName = "shtZoneNameSetting", .Column = 1, .Width = 150})
+        _form.Name = "ZoneForm"
+        _sheet.SystemType = Midarel.SystemTypes.Sentry
+        _sheet.SheetSetting = setting
+        Assert.AreEqual(6, CType(_sheet.Columns(1).Editor, Editors.TextEditor).MaxLength)
+        Assert.AreEqual(150, _sheet.Columns(1).Width)
+        Assert.IsNull(setting.GetInputLimit("ZoneForm", "shtZoneNameSetting", 2, Nothing, Nothing))
+    End Sub
+
+    <Test>
     Public Sub ErrorTextOfAnyRowIsReported()
         Assert.IsFalse(_sheet.HasErrorText)
         _sheet.Rows(2).ErrorText = "wrong"

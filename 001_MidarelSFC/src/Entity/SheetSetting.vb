@@ -17,8 +17,8 @@ Namespace Entity
         ''' <summary>
         ''' 入力制限を取得する
         ''' The input limit for a control (a sheet cell when column/row are given). An entry for
-        ''' the system type comes before a general one (SystemType Nothing); a missing entry gives
-        ''' a limit of 0 (no limit).
+        ''' the system type comes before a general one (SystemType Nothing); Nothing when there is
+        ''' no entry.
         ''' </summary>
         Public Function GetInputLimit(ByVal formName As String, ByVal controlName As String, ByVal column As Integer?, ByVal row As Integer?, ByVal systemType As SystemTypes?) As SheetInput
             Dim found As SheetInput = Nothing
@@ -31,7 +31,6 @@ Namespace Entity
                     found = input
                 End If
             Next
-            If found Is Nothing Then found = New SheetInput() With {.FormName = formName, .ControlName = controlName, .Column = column, .Row = row}
             Return found
         End Function
 

@@ -284,8 +284,8 @@ Namespace UI.Forms.Control
             For column As Integer = 0 To Me.MaxColumns - 1
                 Dim editor As Editors.TextEditor = TryCast(Me.Columns(column).Editor, Editors.TextEditor)
                 If editor Is Nothing Then Continue For
-                Dim limit As Integer = _sheetSetting.GetInputLimit(form.Name, Me.Name, column, Nothing, Me.SystemType).LimitInputByte
-                If limit > 0 Then editor.MaxLength = limit
+                Dim limit As Entity.SheetInput = _sheetSetting.GetInputLimit(form.Name, Me.Name, column, Nothing, Me.SystemType)
+                If limit IsNot Nothing Then editor.MaxLength = limit.LimitInputByte
             Next
         End Sub
 
