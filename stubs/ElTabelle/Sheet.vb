@@ -71,12 +71,15 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             _rowHeaderWidths.Add(40)
             _vScroll.Dock = DockStyle.Right
             _hScroll.Dock = DockStyle.Bottom
+            ' The scroll bars count shown rows and columns only.
             AddHandler _vScroll.ValueChanged, Sub(s, a)
-                                                  _firstRow = _vScroll.Value
+                                                  Dim shown As List(Of Integer) = ShownRows()
+                                                  If _vScroll.Value < shown.Count Then _firstRow = shown(_vScroll.Value)
                                                   Invalidate()
                                               End Sub
             AddHandler _hScroll.ValueChanged, Sub(s, a)
-                                                  _firstColumn = _hScroll.Value
+                                                  Dim shown As List(Of Integer) = ShownColumns()
+                                                  If _hScroll.Value < shown.Count Then _firstColumn = shown(_hScroll.Value)
                                                   Invalidate()
                                               End Sub
             Controls.Add(_vScroll)
@@ -816,15 +819,37 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Private Sub UpdateScrollBars()
             If RowList Is Nothing Then Return
-            _vScroll.Maximum = Math.Max(0, RowList.Count - 1)
+            Dim rows As List(Of Integer) = ShownRows()
+            _vScroll.Maximum = Math.Max(0, rows.Count - 1)
             _vScroll.LargeChange = 1
             _vScroll.Visible = RowList.Count > 0 AndAlso RowTop(RowList.Count - 1) + RowList(RowList.Count - 1).Height > ClientSize.Height - _hScroll.Height OrElse _firstRow > 0
-            If _vScroll.Value <> _firstRow AndAlso _firstRow <= _vScroll.Maximum Then _vScroll.Value = _firstRow
-            _hScroll.Maximum = Math.Max(0, ColumnList.Count - 1)
+            Dim rowValue As Integer = rows.FindIndex(Function(r) r >= _firstRow)
+            If rowValue >= 0 AndAlso _vScroll.Value <> rowValue Then _vScroll.Value = rowValue
+            Dim columns As List(Of Integer) = ShownColumns()
+            _hScroll.Maximum = Math.Max(0, columns.Count - 1)
             _hScroll.LargeChange = 1
             _hScroll.Visible = ColumnList.Count > 0 AndAlso ColumnLeft(ColumnList.Count - 1) + ColumnList(ColumnList.Count - 1).Width > ClientSize.Width - _vScroll.Width OrElse _firstColumn > 0
-            If _hScroll.Value <> _firstColumn AndAlso _firstColumn <= _hScroll.Maximum Then _hScroll.Value = _firstColumn
+            Dim columnValue As Integer = columns.FindIndex(Function(c) c >= _firstColumn)
+            If columnValue >= 0 AndAlso _hScroll.Value <> columnValue Then _hScroll.Value = columnValue
         End Sub
+
+        Private Function ShownRows() As List(Of Integer)
+            Dim list As New List(Of Integer)
+            For r As Integer = 0 To RowList.Count - 1
+                If Not RowList(r).Hidden Then list.Add(r)
+            Next
+            Return list
+        End Function
+
+        Private Function ShownColumns() As List(Of Integer)
+            Dim list As New List(Of Integer)
+            For c As Integer = 0 To ColumnList.Count - 1
+                If Not ColumnList(c).Hidden Then list.Add(c)
+            Next
+            Return list
+        End Function
+
+
 
         ''' <summary>Which area a point is over; range gets the cell (or header) under it.</summary>
         Public Function HitTest(ByVal point As Point, ByRef range As Range) As SheetArea
@@ -1082,7 +1107,11 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            _firstRow = Math.Max(0, Math.Min(RowList.Count - 1, _firstRow - Math.Sign(e.Delta) * 3))
+            Dim shown As List(Of Integer) = ShownRows()
+            If shown.Count = 0 Then Return
+            Dim index As Integer = shown.FindIndex(Function(r) r >= _firstRow)
+            If index < 0 Then index = shown.Count - 1
+            _firstRow = shown(Math.Max(0, Math.Min(shown.Count - 1, index - Math.Sign(e.Delta) * 3)))
             Refresh2()
         End Sub
 
