@@ -259,7 +259,8 @@ Public Class ControllerServer
     ''' The checks before a restore or an upgrade, on the file received:
     ''' restore: the backup's ROM must be the installed ROM; restore_exe: so must every other
     ''' version in it; rom: the package's ROM must not be older than the installed one;
-    ''' upgrade: nor any other version in it; check: at least one version must differ.
+    ''' upgrade: nor any other version in it (answers "same" when one of them is installed
+    ''' already); check: at least one version must differ.
     ''' A refusal answers 409 with the reason.
     ''' </summary>
     Private Function Confirm(ByVal request As String) As String
@@ -281,6 +282,9 @@ Public Class ControllerServer
                         Throw New RefusedException(String.Format("{0} {1} is older than installed {2}", item.Key, item.Value, installed(item.Key)))
                     End If
                 Next
+                If request = "upgrade" AndAlso package.Any(Function(x) installed.ContainsKey(x.Key) AndAlso CompareVersion(x.Value, installed(x.Key)) = 0) Then
+                    Return "same"
+                End If
             Case "check"
                 Dim package As Dictionary(Of String, String) = ReadUploadedVersions("versionup.zip", "version.txt")
                 If package.All(Function(x) installed.ContainsKey(x.Key) AndAlso CompareVersion(x.Value, installed(x.Key)) = 0) Then

@@ -164,15 +164,19 @@ Public Class OperationControllerTests
 
     <Test>
     Public Sub Upgrade_ReportsOldAndNewVersions()
-        PutFile("versions.txt", "ROM=1.9" & vbLf & "WEB=2.0")
+        PutFile("versions.txt", "ROM=1.9")
         Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
         server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.10" & vbLf & "WEB=2.0")
+        Dim ran As New List(Of String)
 
-        Dim states = Run(Sub(o, s) o.BeginUpdate(s), server)
+        Dim states = Run(Sub(o, s) o.BeginUpdate(s), server, Sub(o) AddHandler o.ActionExecution, Sub(sender, e) ran.Add(e.Action.Identifier))
 
         Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
+        ' Nothing of the package is installed yet, so the same-version check is left out.
+        Assert.That(ran, Does.Not.Contain("check_upgrade_version"))
         Dim upgrades = CType(server.GetParameter("Upgrades"), Dictionary(Of String, String()))
         Assert.That(upgrades("ROM"), [Is].EqualTo({"1.9", "1.10"}))
+        Assert.That(upgrades("WEB"), [Is].EqualTo({"", "2.0"}))
         Assert.That(DeviceFile("versions.txt"), Does.Contain("ROM=1.10"))
     End Sub
 
@@ -191,9 +195,9 @@ Public Class OperationControllerTests
     ''' </summary>
     <Test>
     Public Sub Cancel_AtCheckUpgradeVersion_EndsCanceledThenFailed()
-        PutFile("versions.txt", "ROM=1.0")
+        PutFile("versions.txt", "ROM=1.0" & vbLf & "WEB=2.0")
         Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
-        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.1")
+        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.1" & vbLf & "WEB=2.0")
         Dim ran As New List(Of String)
 
         Dim states = Run(Sub(o, s) o.BeginUpdate(s), server,
@@ -204,7 +208,7 @@ Public Class OperationControllerTests
 
         Assert.That(states.Select(Function(x) x.State).Skip(states.Count - 2), [Is].EqualTo({ProcessState.Canceled, ProcessState.Failed}))
         Assert.That(ran, Does.Not.Contain("check_upgrade_version").And.Not.Contain("upgrade"))
-        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=1.0"))
+        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=1.0" & vbLf & "WEB=2.0"))
     End Sub
 
     <Test>

@@ -92,9 +92,10 @@ Namespace Controller
 
                 OnStatusChanged(18, server)
                 Dim committed As Boolean = False
+                Dim replies As New Dictionary(Of String, String)
                 For index As Integer = 0 To script.Count - 1
                     Dim action As ActionEntity = script(index)
-                    If Not IsWanted(action.Condition, server) Then
+                    If Not IsWanted(action.Condition, server, replies) Then
                         Continue For
                     End If
                     If action.Commit AndAlso Not committed Then
@@ -121,6 +122,7 @@ Namespace Controller
                         Throw
                     End Try
                     Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
+                    replies(action.Identifier) = reply.Trim()
 
                     If action.Service = "upgrade" Then
                         server.SetParameter("Upgrades", ReadUpgrades(reply))
@@ -230,11 +232,17 @@ Namespace Controller
         End Function
 
         ''' <summary>
-        ''' An action runs when its condition is empty, names a group the server's TruncateGroup
-        ''' holds, or names a value that is set.
+        ''' An action runs when its condition is empty, is identifier=reply of an earlier action
+        ''' that answered so, names a group the server's TruncateGroup holds, or names a value
+        ''' that is set.
         ''' </summary>
-        Private Shared Function IsWanted(ByVal condition As String, ByVal server As ServerEntity) As Boolean
+        Private Shared Function IsWanted(ByVal condition As String, ByVal server As ServerEntity, ByVal replies As Dictionary(Of String, String)) As Boolean
             If String.IsNullOrEmpty(condition) Then Return True
+            If condition.Contains("=") Then
+                Dim parts As String() = condition.Split("="c)
+                Dim reply As String = Nothing
+                Return replies.TryGetValue(parts(0), reply) AndAlso reply = parts(1)
+            End If
             If [Enum].IsDefined(GetType(TruncateGroup), condition) Then
                 Return server.TruncateGroup.HasFlag(CType([Enum].Parse(GetType(TruncateGroup), condition), TruncateGroup))
             End If
