@@ -18,7 +18,7 @@ Public Class SplashWindow
     ''' <summary>ロード時に呼び出されます。</summary>
     Protected Overrides Sub OnCreateControl()
         MyBase.OnCreateControl()
-        Dim path As String = String.Format("{0}\image\splash.png", PSC.Framework.Util.AppUtils.GetAppPath())
+        Dim path As String = System.IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "image", "splash.png")
         ' A missing image file keeps the default background and raises no error.
         If System.IO.File.Exists(path) Then
             MyBase.BackgroundImage = System.Drawing.Image.FromFile(path)
