@@ -71,12 +71,15 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             _rowHeaderWidths.Add(40)
             _vScroll.Dock = DockStyle.Right
             _hScroll.Dock = DockStyle.Bottom
+            ' The scroll bars count shown rows and columns only.
             AddHandler _vScroll.ValueChanged, Sub(s, a)
-                                                  _firstRow = _vScroll.Value
+                                                  Dim shown As List(Of Integer) = ShownRows()
+                                                  If _vScroll.Value < shown.Count Then _firstRow = shown(_vScroll.Value)
                                                   Invalidate()
                                               End Sub
             AddHandler _hScroll.ValueChanged, Sub(s, a)
-                                                  _firstColumn = _hScroll.Value
+                                                  Dim shown As List(Of Integer) = ShownColumns()
+                                                  If _hScroll.Value < shown.Count Then _firstColumn = shown(_hScroll.Value)
                                                   Invalidate()
                                               End Sub
             Controls.Add(_vScroll)
@@ -608,6 +611,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             If Not IsEditable(_active.Column, _active.Row) Then Return
             Dim editor As CellEditor = EditorAt(_active.Column, _active.Row)
             If TypeOf editor Is CheckBoxEditor Then Return
+            _dragging = False
             Dim enter As New EnterEditEventArgs(_active)
             OnEnterEdit(enter)
             If enter.Cancel Then Return
@@ -815,15 +819,37 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Private Sub UpdateScrollBars()
             If RowList Is Nothing Then Return
-            _vScroll.Maximum = Math.Max(0, RowList.Count - 1)
+            Dim rows As List(Of Integer) = ShownRows()
+            _vScroll.Maximum = Math.Max(0, rows.Count - 1)
             _vScroll.LargeChange = 1
             _vScroll.Visible = RowList.Count > 0 AndAlso RowTop(RowList.Count - 1) + RowList(RowList.Count - 1).Height > ClientSize.Height - _hScroll.Height OrElse _firstRow > 0
-            If _vScroll.Value <> _firstRow AndAlso _firstRow <= _vScroll.Maximum Then _vScroll.Value = _firstRow
-            _hScroll.Maximum = Math.Max(0, ColumnList.Count - 1)
+            Dim rowValue As Integer = rows.FindIndex(Function(r) r >= _firstRow)
+            If rowValue >= 0 AndAlso _vScroll.Value <> rowValue Then _vScroll.Value = rowValue
+            Dim columns As List(Of Integer) = ShownColumns()
+            _hScroll.Maximum = Math.Max(0, columns.Count - 1)
             _hScroll.LargeChange = 1
             _hScroll.Visible = ColumnList.Count > 0 AndAlso ColumnLeft(ColumnList.Count - 1) + ColumnList(ColumnList.Count - 1).Width > ClientSize.Width - _vScroll.Width OrElse _firstColumn > 0
-            If _hScroll.Value <> _firstColumn AndAlso _firstColumn <= _hScroll.Maximum Then _hScroll.Value = _firstColumn
+            Dim columnValue As Integer = columns.FindIndex(Function(c) c >= _firstColumn)
+            If columnValue >= 0 AndAlso _hScroll.Value <> columnValue Then _hScroll.Value = columnValue
         End Sub
+
+        Private Function ShownRows() As List(Of Integer)
+            Dim list As New List(Of Integer)
+            For r As Integer = 0 To RowList.Count - 1
+                If Not RowList(r).Hidden Then list.Add(r)
+            Next
+            Return list
+        End Function
+
+        Private Function ShownColumns() As List(Of Integer)
+            Dim list As New List(Of Integer)
+            For c As Integer = 0 To ColumnList.Count - 1
+                If Not ColumnList(c).Hidden Then list.Add(c)
+            Next
+            Return list
+        End Function
+
+
 
         ''' <summary>Which area a point is over; range gets the cell (or header) under it.</summary>
         Public Function HitTest(ByVal point As Point, ByRef range As Range) As SheetArea
@@ -1022,20 +1048,20 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                         _dragging = True
                     End If
                 Case SheetArea.ColumnHeader
-                    _columnHeaders.OnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
-                    OnColumnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
                     If RowList.Count > 0 Then
                         SelectBlock(New Range(hit.LeftColumn, 0, hit.LeftColumn, RowList.Count - 1), False)
                         OnBlockSelected(New BlockSelectedEventArgs(GetBlocks()(0)))
                     End If
+                    _columnHeaders.OnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
+                    OnColumnHeaderClick(New ClickEventArgs(hit.LeftColumn, hit.TopRow))
                 Case SheetArea.RowHeader
-                    _rowHeaders.OnHeaderClick(New ClickEventArgs(-1, hit.TopRow))
                     If ColumnList.Count > 0 Then
                         Dim top As Integer = hit.TopRow
                         If (ModifierKeys And Keys.Shift) = Keys.Shift AndAlso Not _anchor.IsEmpty Then top = _anchor.Row Else _anchor = New Position(0, hit.TopRow)
                         SelectBlock(New Range(0, top, ColumnList.Count - 1, hit.TopRow) With {.IsRows = True}, (ModifierKeys And Keys.Control) = Keys.Control)
                         OnBlockSelected(New BlockSelectedEventArgs(GetBlocks()(_blocks.Count - 1)))
                     End If
+                    _rowHeaders.OnHeaderClick(New ClickEventArgs(-1, hit.TopRow))
                 Case SheetArea.CornerHeader
                     _cornerHeaders.OnHeaderClick(New ClickEventArgs(-1, -1))
             End Select
@@ -1043,6 +1069,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
+            If e.Button <> MouseButtons.Left Then _dragging = False
             If Not _dragging OrElse _anchor.IsEmpty Then Return
             Dim hit As Range = Nothing
             If HitTest(e.Location, hit) = SheetArea.Cell Then
@@ -1080,7 +1107,11 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            _firstRow = Math.Max(0, Math.Min(RowList.Count - 1, _firstRow - Math.Sign(e.Delta) * 3))
+            Dim shown As List(Of Integer) = ShownRows()
+            If shown.Count = 0 Then Return
+            Dim index As Integer = shown.FindIndex(Function(r) r >= _firstRow)
+            If index < 0 Then index = shown.Count - 1
+            _firstRow = shown(Math.Max(0, Math.Min(shown.Count - 1, index - Math.Sign(e.Delta) * 3)))
             Refresh2()
         End Sub
 
