@@ -13,7 +13,7 @@ Partial Public Class SplashWindow
         MyBase.OnCreateControl()
 
         ' The image is optional. Without the file, no background image is set.
-        Dim splashFilePath As String = String.Format("{0}\image\splash.png", AppUtils.GetAppPath)
+        Dim splashFilePath As String = System.IO.Path.Combine(AppUtils.GetAppPath, "image", "splash.png")
         If System.IO.File.Exists(splashFilePath) Then
             Me.BackgroundImage = Image.FromFile(splashFilePath)
         End If
