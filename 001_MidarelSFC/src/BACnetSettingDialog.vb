@@ -1,4 +1,4 @@
-Imports VALRIVIA.Framework
+Imports PSC.Framework
 
 Imports Midarel.SFC.UI.Forms.Control
 Imports Midarel.SFC.Sheets

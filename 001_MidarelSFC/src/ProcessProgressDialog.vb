@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 Imports Midarel.Common
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.Control
 
 Public Class ProcessProgressDialog
     Inherits SettingFileCreationSoftware.UI.BaseWindow

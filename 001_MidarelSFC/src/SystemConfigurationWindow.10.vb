@@ -1,9 +1,9 @@
 Option Strict On
 Imports Midarel.SFC.Appearance
 Imports GrapeCity.Win.ElTabelleSheet
-Imports VALRIVIA.Framework
-Imports VALRIVIA.Framework.Common
-Imports VALRIVIA.Framework.UI.Forms
+Imports PSC.Framework
+Imports PSC.Framework.Common
+Imports PSC.Framework.UI.Forms
 Imports Midarel.Entity
 Imports Midarel.SFC.I18N
 Imports Midarel.SFC.Sheets

@@ -1,9 +1,9 @@
 Imports System.ComponentModel
 Imports GrapeCity.Win.ElTabelleSheet
-Imports VALRIVIA.Framework
-Imports VALRIVIA.Framework.UI.Forms.Control
-Imports VALRIVIA.Framework.UI.Forms.ElTabelle
-Imports VALRIVIA.Framework.Util
+Imports PSC.Framework
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.ElTabelle
+Imports PSC.Framework.Util
 Imports Midarel.Entity
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.UI.Forms.Control

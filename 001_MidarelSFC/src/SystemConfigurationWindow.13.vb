@@ -1,5 +1,5 @@
 Imports Midarel.Entity
-Imports VALRIVIA.Framework.Attribute
+Imports PSC.Framework.Attribute
 
 Partial Public Class SystemConfigurationWindow
     Inherits BaseWindow

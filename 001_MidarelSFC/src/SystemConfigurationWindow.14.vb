@@ -1,7 +1,7 @@
 #Region " Imports "
 
-Imports VALRIVIA.Framework.UI
-Imports valriviaEntity = VALRIVIA.Framework.Entity
+Imports PSC.Framework.UI
+Imports valriviaEntity = PSC.Framework.Entity
 Imports Entity = Midarel.Entity
 Imports GrapeCity.Win.ElTabelleSheet.Extenders
 Imports GrapeCity.Win.ElTabelleSheet

@@ -1,7 +1,7 @@
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.Checker
 Imports Midarel.SFC.Utility
-Imports VALRIVIA.Framework.UI.Forms
+Imports PSC.Framework.UI.Forms
 Imports Midarel.Entity
 Imports Midarel.SFC.Reports
 Imports GrapeCity.Win.ElTabelleSheet

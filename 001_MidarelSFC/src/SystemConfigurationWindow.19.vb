@@ -1,4 +1,4 @@
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.Control
 Imports Midarel.Entity
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.Utility

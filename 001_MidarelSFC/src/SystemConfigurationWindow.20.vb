@@ -4,8 +4,8 @@ Imports Midarel.SFC.Entity
 Imports Midarel.SFC.Manager
 Imports Midarel.SFC.Utility
 Imports Midarel.SFC.Utility.Converter
-Imports VALRIVIA.Framework.UI.Forms.Control
-Imports VALRIVIA.Framework.UI.Forms.ElTabelle.V41
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.ElTabelle.V41
 
 Imports GrapeCity.Win.ElTabelleSheet
 

@@ -1,5 +1,5 @@
-Imports VALRIVIA.Framework.Common
-Imports VALRIVIA.Framework.UI.Forms
+Imports PSC.Framework.Common
+Imports PSC.Framework.UI.Forms
 Imports Midarel.SFC.Common
 
 Partial Public Class SystemConfigurationWindow

@@ -1,10 +1,10 @@
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.Control
 Imports GrapeCity.Win.ElTabelleSheet
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.Utility
 Imports Midarel.SFC.UI.Forms.Control
 Imports Midarel.Entity
-Imports VALRIVIA.Framework.Globalization.Localizer
+Imports PSC.Framework.Globalization.Localizer
 Imports Midarel.SFC.Table
 Imports Midarel.SFC.UI.Forms.Control.Demand
 

@@ -3,10 +3,10 @@
 Imports System.Text
 Imports GrapeCity.Win.ElTabelleSheet
 Imports GrapeCity.Win.ElTabelleSheet.Editors
-Imports VALRIVIA.Framework
-Imports VALRIVIA.Framework.Collections
-Imports VALRIVIA.Framework.UI.Forms.Control
-Imports VALRIVIA.Framework.Util
+Imports PSC.Framework
+Imports PSC.Framework.Collections
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Util
 Imports Midarel.Common.Util
 Imports Midarel.Components.Network.DataItem.Common
 Imports Midarel.Components.Network.DataItem.HullData

@@ -1,6 +1,6 @@
 Imports GrapeCity.Win.ElTabelleSheet
-Imports VALRIVIA.Framework.Collections
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.Collections
+Imports PSC.Framework.UI.Forms.Control
 Imports Midarel.Entity
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.UI.Forms.Control

@@ -1,5 +1,5 @@
-Imports VALRIVIA.Framework.Common.Runtime.Cryptography
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.Common.Runtime.Cryptography
+Imports PSC.Framework.UI.Forms.Control
 Imports Midarel.SFC.Entity
 Imports Midarel.Entity
 Imports Midarel.SFC.Common

@@ -1,9 +1,9 @@
-Imports VALRIVIA.Framework.Util
+Imports PSC.Framework.Util
 Imports Midarel.Common.Util.ParsingUtils
 Imports Midarel.SFC.Utility
 Imports Midarel.SFC.Sheets
-Imports VALRIVIA.Framework.UI.Forms
-Imports VALRIVIA.Framework.Common
+Imports PSC.Framework.UI.Forms
+Imports PSC.Framework.Common
 Imports Midarel.SFC.Common
 Imports Midarel.Common
 Imports Midarel.Entity

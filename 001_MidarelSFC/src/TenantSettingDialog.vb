@@ -1,4 +1,4 @@
-Imports VALRIVIA.Framework.Common.Collection
+Imports PSC.Framework.Common.Collection
 
 ''' <summary>請求先名称設定を行うダイアログクラス</summary>
 Public Class TenantSettingDialog

@@ -1,6 +1,6 @@
-Imports VALRIVIA.Framework.Globalization
-Imports VALRIVIA.Framework.UI.Forms.Control
-Imports VALRIVIA.Framework.Net.Scripts
+Imports PSC.Framework.Globalization
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Net.Scripts
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class UploadWindow

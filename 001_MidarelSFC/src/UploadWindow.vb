@@ -1,14 +1,14 @@
 Option Strict On
 
-Imports VALRIVIA.Framework.Globalization
-Imports VALRIVIA.Framework.UI.Forms.Control
-Imports VALRIVIA.Framework.Net.Sockets
-Imports VALRIVIA.Framework.Security.Cryptography
-Imports VALRIVIA.Framework.Util
+Imports PSC.Framework.Globalization
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Net.Sockets
+Imports PSC.Framework.Security.Cryptography
+Imports PSC.Framework.Util
 Imports System.Net
 Imports System.Net.NetworkInformation
 Imports System.ComponentModel
-Imports VALRIVIA.Framework.Net.Scripts
+Imports PSC.Framework.Net.Scripts
 
 ''' <summary>
 ''' アップロードウィンドウを表すクラスです.

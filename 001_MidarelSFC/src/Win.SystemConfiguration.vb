@@ -1,7 +1,7 @@
-Imports VALRIVIA.Framework.UI.Forms
-Imports VALRIVIA.Framework.Common.Table
+Imports PSC.Framework.UI.Forms
+Imports PSC.Framework.Common.Table
 Imports VALRIVIA.SFC.Data
-Imports VALRIVIA.Framework.UI.Forms.Control
+Imports PSC.Framework.UI.Forms.Control
 
 Partial Public Class SystemConfigurationWindow
     Inherits BaseWindow
