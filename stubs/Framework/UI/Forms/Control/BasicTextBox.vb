@@ -24,7 +24,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             End Set
         End Property
 
-        ''' <summary>既定値。作成時と、空のままフォーカスを離れた時の Text になります。</summary>
+        ''' <summary>既定値。Text が空の時に設定すると Text になります。</summary>
         Public Property DefaultValue() As String
             Get
                 Return _defaultValue
@@ -88,13 +88,6 @@ Namespace Global.PSC.Framework.UI.Forms.Control
                 End If
             End If
             MyBase.OnKeyPress(e)
-        End Sub
-
-        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-            If String.IsNullOrEmpty(Me.Text) AndAlso Not String.IsNullOrEmpty(_defaultValue) Then
-                Me.Text = _defaultValue
-            End If
-            MyBase.OnLeave(e)
         End Sub
 
         Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
