@@ -7,6 +7,15 @@ Namespace Entity
 
         Public Property SystemType As SystemTypes
 
+        Public Property ServerType As ServerTypes
+
+        Public Property CountryType As CountryTypes
+
+        ''' <summary>
+        ''' 設定ファイルの拡張子（点なし）。
+        ''' </summary>
+        Public Property FileExtension As String
+
         Public Property DefaultIpAddress As String
 
         Public Property Options As KeyValueCollection

@@ -15,6 +15,11 @@ Namespace Entity
         ''' </summary>
         Public Property Size As Long
 
+        ''' <summary>
+        ''' ファイルの最終更新日時。
+        ''' </summary>
+        Public Property LastWriteDate As Date
+
     End Class
 
 End Namespace

@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Collections.ObjectModel
 
 Namespace Entity
@@ -7,6 +8,13 @@ Namespace Entity
     ''' </summary>
     Public Class CorrespondenceModelCollection
         Inherits Collection(Of CorrespondenceModel)
+
+        ''' <summary>
+        ''' 一覧の機種（コンボの DataSource）。
+        ''' </summary>
+        Public Function ToList() As List(Of CorrespondenceModel)
+            Return New List(Of CorrespondenceModel)(Me)
+        End Function
 
         ''' <summary>
         ''' 既定の機種を返す。既定が無ければ Nothing。

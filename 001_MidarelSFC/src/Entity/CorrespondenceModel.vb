@@ -16,6 +16,18 @@ Namespace Entity
         ''' </summary>
         Public Property IsDefault As Boolean
 
+        ''' <summary>機種の接続先のサーバ種別</summary>
+        Public Property TargetServerType As ServerTypes = ServerTypes.None
+
+        ''' <summary>アップロード定義の更新番号</summary>
+        Public Property Update As Integer
+
+        Public Property DefaultSetting As New CorrespondenceModelDefaultSetting()
+
+        Public Overrides Function ToString() As String
+            Return Me.ModelName
+        End Function
+
     End Class
 
 End Namespace

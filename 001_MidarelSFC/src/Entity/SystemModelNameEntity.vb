@@ -1,9 +1,14 @@
+Imports System.Collections.Generic
+
 Namespace Entity
 
     ''' <summary>
     ''' 対応機種表の全体（全システム種別の機種）。
     ''' </summary>
     Public Class SystemModelNameEntity
+
+        ''' <summary>仕向け地</summary>
+        Public Property CountryType As CountryTypes = CountryTypes.Japan
 
         Private ReadOnly _models As New List(Of CorrespondenceModel)
 
@@ -24,6 +29,13 @@ Namespace Entity
                 End If
             Next
             Return collection
+        End Function
+
+        ''' <summary>
+        ''' システム種別と番号の機種。無ければ Nothing。
+        ''' </summary>
+        Public Function GetCorrespondenceModel(ByVal systemType As SystemTypes, ByVal no As Integer) As CorrespondenceModel
+            Return _models.Find(Function(model) model.SystemType = systemType AndAlso model.No = no)
         End Function
 
     End Class

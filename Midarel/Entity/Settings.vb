@@ -1,0 +1,106 @@
+Imports System.Collections.Generic
+
+Namespace Entity
+
+    ''' <summary>
+    ''' 設定ファイルの内容（システム、サーバとインターフェース、室外機、ゾーンと室内機、ゾーン名称、
+    ''' 階層、請求先、メール...）。SettingManager が読み書きする。
+    ''' </summary>
+    <Serializable()>
+    Public Class Settings
+
+        ''' <summary>ゲートウェイの最大数（ServerSettings は 1 ～ GatewayCount を使う）</summary>
+        Public Const MaxGateway As Integer = 8
+        ''' <summary>IO キットの最大数</summary>
+        Public Const MaxIOKit As Integer = 4
+
+#Region "機種"
+        Public Property SystemType As SystemTypes = SystemTypes.None
+        Public Property ServerType As ServerTypes = ServerTypes.None
+        ''' <summary>機種モデルの番号（CorrespondenceModel.No）</summary>
+        Public Property SystemModelNo As Integer
+        Public Property CountryType As CountryTypes = CountryTypes.Japan
+        ''' <summary>電源周波数（物件の情報）</summary>
+        Public Property Frequency As Integer
+        ''' <summary>顧客名（物件の情報）</summary>
+        Public Property Customer As String = String.Empty
+#End Region
+
+        Public Property SystemSetting As New SystemSetting()
+        Public Property OptionSetting As New OptionSetting()
+        Public Property BACnetSetting As New BACnetSetting()
+        Public Property TccLinkSetting As New TccLinkSetting()
+        Public Property MailSetting As New MailSettingEntity()
+
+#Region "サーバとインターフェース"
+        ''' <summary>サーバ（0 はメイン、1 ～ MaxGateway はゲートウェイ）</summary>
+        Public Property ServerSettings As ServerSetting() = CreateServers(MaxGateway + 1, 0, "Server")
+        ''' <summary>ゲートウェイ変換部</summary>
+        Public Property GatawayServerSettings As ServerSetting() = CreateServers(MaxGateway, 1, "Gateway")
+        ''' <summary>インテリジェントサーバ（0 ～ MaxGateway）</summary>
+        Public Property IntelligentServerSettings As ServerSetting() = CreateServers(MaxGateway + 1, 0, "Server")
+        ''' <summary>Web 変換部</summary>
+        Public Property WebServerSetting As New ServerSetting(0, "Web")
+        ''' <summary>コントローラ</summary>
+        Public Property ControllerSetting As New ServerSetting(0, "Controller")
+        ''' <summary>準拠機種のコントローラ</summary>
+        Public Property CompliantSetting As New ServerSetting(0, "Controller")
+        Public Property ControllerBuildInSetting As New ControllerBuildInSetting()
+        Public Property IOKitSettings As IOKitInterface() = CreateIOKits()
+#End Region
+
+        Public Property OutdoorSettings As New OutdoorSettingCollection()
+
+        ''' <summary>ゾーンの木の根（建物）</summary>
+        Public Property ZoneSetting As New ZoneComposite()
+        Public Property ZoneNameSetting As New ZoneNameSetting()
+        Public Property LevelSetting As New LevelSetting()
+        Public Property DemandCollection As New DemandCollection()
+        Public Property DigitalIOEquipmentSettings As New List(Of DigitalIOEquipmentSetting)
+
+        ''' <summary>アップロードで送った追加ファイル</summary>
+        Public Property Logs As New List(Of String)
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' システム種別の新しい設定（内蔵 IO はその種別の既定）。
+        ''' </summary>
+        Public Sub New(ByVal systemType As SystemTypes)
+            Me.SystemType = systemType
+            Me.ControllerBuildInSetting = New ControllerBuildInSetting(systemType)
+        End Sub
+
+        Public Function Clone() As Settings
+            Return EntityCloner.Clone(Me)
+        End Function
+
+        ''' <summary>
+        ''' チャンネルの番号（室内機・接点機器の *Channel の値）。インターフェースの種類、サーバ、
+        ''' インターフェース、チャンネルの位置（それぞれ 0 から 99）から一意に決まり、0 にはならない。
+        ''' 例: (0, 1, 2, Dio) は 2000102 + 1 = 2000103。
+        ''' </summary>
+        Public Function GetInterfaceUniqueNo(ByVal serverIndex As Integer, ByVal interfaceIndex As Integer, ByVal channelIndex As Integer, ByVal [function] As IFFunctions) As Integer
+            Return ((CInt([function]) * 100 + serverIndex) * 100 + interfaceIndex) * 100 + channelIndex + 1
+        End Function
+
+        Private Shared Function CreateServers(ByVal count As Integer, ByVal firstNo As Integer, ByVal name As String) As ServerSetting()
+            Dim servers(count - 1) As ServerSetting
+            For i As Integer = 0 To count - 1
+                servers(i) = New ServerSetting(firstNo + i, String.Format("{0}{1}", name, firstNo + i))
+            Next
+            Return servers
+        End Function
+
+        Private Shared Function CreateIOKits() As IOKitInterface()
+            Dim kits(MaxIOKit - 1) As IOKitInterface
+            For i As Integer = 0 To MaxIOKit - 1
+                kits(i) = New IOKitInterface(ServerSetting.ChannelCount) With {.InterfaceNo = i + 1}
+            Next
+            Return kits
+        End Function
+
+    End Class
+
+End Namespace

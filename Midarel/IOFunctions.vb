@@ -1,0 +1,20 @@
+''' <summary>
+''' チャンネル（接点）の機能。
+''' </summary>
+Public Enum IOFunctions
+    None = 0
+    NotUsed = 0
+    Pulse = 1
+    Demand = 2
+    FireAlarm = 3
+    DC = 4
+    Line = 5
+    Address = 6
+    TestRun = 7
+    SystemOperation = 8
+    Schedule = 9
+    IndoorUnit = 10
+    CombinedExternalDevice = 11
+    FaultSignalOutput = 12
+    System_Alarm_Output = 13
+End Enum
