@@ -6,8 +6,6 @@ Imports Midarel.SFC.Utility
 Partial Public Class SystemConfigurationWindow
     Inherits BaseWindow
 
-    Public Property SystemDefault As Midarel.SFC.Entity.SystemModelDefault
-    Public Property Settings As Midarel.Entity.Settings
 
     ''' <summary>
     ''' チラーリモコン連動内容のチェックを行います。

@@ -11,16 +11,6 @@ Partial Public Class SystemConfigurationWindow
     ''' ツールを実行しているかどうか
     ''' </summary>
     Private _isRun As Boolean = False
-    ''' <summary>
-    ''' 設定ファイルがフルパス(ファイル名を含む)
-    ''' </summary>
-    Public Property FilePath() As String = String.Empty
-
-    ''' <summary>
-    ''' 全て見せるかどうかを保持する
-    ''' </summary>
-    Public Property IsSecretMode As Boolean = False
-
 
     ''' <summary>
     ''' 室内機データ変更されたかを保持する

@@ -5,11 +5,6 @@ Partial Public Class SystemConfigurationWindow
 
     '運転中フラグ
     '室内设定变更标示
-    '''<summary>设定内容记录类</summary>
-    Public Property Settings As Entity.Settings
-
-    Public Property IsEdited As Boolean
-
 #Region "室内机sheet"
 
     ''' <summary>

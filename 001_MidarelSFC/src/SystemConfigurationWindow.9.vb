@@ -20,22 +20,6 @@ Partial Public Class SystemConfigurationWindow
 
 #Region "プロパティ"
 
-    ''' <summary>
-    ''' 設定情報を取得または設定します。
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Public Property Settings As Settings
-
-    ''' <summary>
-    ''' 設定を変更したことを表すフラグを取得または設定します。
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Public Property IsEdited As Boolean
-
 #End Region
 
 #Region "イベント処理(タブコントローラ)"
