@@ -1,0 +1,124 @@
+Imports System.IO
+Imports System.Xml.Linq
+
+''' <summary>
+''' 機種エディタ画面
+''' 機種モデル対応表（CorrespondenceModelManager が読む XML）の機種を 1 行ずつ、属性を列にして編集します。
+''' 保存すると対応表を読み直し、パラメータの機種モデル対応表を置き換えます。
+''' </summary>
+''' <remarks></remarks>
+Partial Public Class ModelEditorMainWindow
+    Inherits BaseWindow
+
+#Region " 定数 "
+    ''' <summary>対応表の 1 機種の要素名</summary>
+    Private Const ModelElementName As String = "Model"
+#End Region
+
+#Region " フィールド "
+    ''' <summary>編集中の対応表</summary>
+    Private _document As XDocument
+    ''' <summary>対応表のファイル</summary>
+    Private _filePath As String
+#End Region
+
+    Public Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+    End Sub
+
+#Region " イベントハンドラ "
+    ''' <summary>
+    ''' 保存ボタンクリック時処理
+    ''' </summary>
+    Private Sub SaveActionButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveActionButton.Click
+        Try
+            Save()
+            MessageManager.Show(3, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As ApplicationException
+            ShowApplicationException(ex)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 閉じるボタンクリック時処理
+    ''' </summary>
+    Private Sub CloseActionButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseActionButton.Click
+        Me.Close()
+    End Sub
+#End Region
+
+#Region " 機能 "
+    ''' <summary>
+    ''' 初期化（対応表を読み込んで一覧に展開）
+    ''' </summary>
+    Protected Overrides Sub Initialize()
+        MyBase.Initialize()
+
+        _filePath = Manager.CorrespondenceModelManager.FilePath
+        _document = XDocument.Load(_filePath)
+
+        '全ての機種の属性を列にする（最初に現れた順）
+        Me.ModelGridView.Columns.Clear()
+        For Each element As XElement In _document.Root.Elements(ModelElementName)
+            For Each attribute As XAttribute In element.Attributes()
+                Dim name As String = attribute.Name.LocalName
+                If Not Me.ModelGridView.Columns.Contains(name) Then
+                    Me.ModelGridView.Columns.Add(name, name)
+                End If
+            Next
+        Next
+
+        Me.ModelGridView.Rows.Clear()
+        For Each element As XElement In _document.Root.Elements(ModelElementName)
+            Dim index As Integer = Me.ModelGridView.Rows.Add()
+            For Each attribute As XAttribute In element.Attributes()
+                Me.ModelGridView.Rows(index).Cells(attribute.Name.LocalName).Value = attribute.Value
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' 一覧の内容で対応表を書き換え、読み直します。
+    ''' 読み直せない内容（システム種別の誤りなど）なら元の対応表に戻し、メッセージ 1901 を返します。
+    ''' </summary>
+    Public Sub Save()
+        Me.ModelGridView.EndEdit()
+
+        Dim models As New List(Of XElement)
+        For Each row As DataGridViewRow In Me.ModelGridView.Rows
+            If row.IsNewRow Then
+                Continue For
+            End If
+            Dim element As New XElement(ModelElementName)
+            For Each column As DataGridViewColumn In Me.ModelGridView.Columns
+                '空欄の属性は書かない
+                Dim value As String = Convert.ToString(row.Cells(column.Index).Value)
+                If Not String.IsNullOrEmpty(value) Then
+                    element.SetAttributeValue(column.Name, value.Trim())
+                End If
+            Next
+            models.Add(element)
+        Next
+
+        '機種の要素だけを入れ替える（コメントなどは残す）
+        Dim original As String = File.ReadAllText(_filePath)
+        _document.Root.Elements(ModelElementName).Remove()
+        _document.Root.Add(models)
+        _document.Save(_filePath)
+
+        Try
+            Parameter.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
+        Catch ex As Exception
+            File.WriteAllText(_filePath, original)
+            _document = XDocument.Parse(original)
+            Throw New ApplicationException(MessageManager.GetMessage(1901, ex.Message), ex)
+        End Try
+    End Sub
+#End Region
+
+End Class
