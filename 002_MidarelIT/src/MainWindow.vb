@@ -33,7 +33,7 @@ Public Class MainWindow
     Private _targetSystem As SystemTypes = -1
     Private _targetServer As ServerTypes = 0
     Private _systemModelList As SystemModelNameEntity
-    Private _appConfigManager As Manager.AppConfigManager
+    Private _appConfigManager As SFC.Manager.AppConfigManager
 
 #Region "メニュー"
     Private Sub FileExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileExitToolStripMenuItem.Click
@@ -615,7 +615,7 @@ Public Class MainWindow
 
     Protected Overrides Sub Initialize()
         MyBase.Initialize()
-        Dim reader As New Manager.CorrespondenceModelManager()
+        Dim reader As New SFC.Manager.CorrespondenceModelManager()
         _systemModelList = reader.Read()
 
         ' Raises ProcessingRadioButton_CheckedChanged, which disables the delete group.
@@ -655,7 +655,7 @@ Public Class MainWindow
 
         Next
 
-        _appConfigManager = New Manager.AppConfigManager(Me.CultureEntity.Name)
+        _appConfigManager = New SFC.Manager.AppConfigManager(Me.CultureEntity.Name)
         For Each item As ToolStripMenuItem In ToolLanguageToolStripMenuItem.DropDownItems
             If item.Tag.Equals(Me.CultureEntity.Name) Then
                 item.Checked = True
@@ -898,7 +898,7 @@ Public Class MainWindow
     ''' </summary>
     Private Function GetSystemDefaultOfSelectedModel() As SystemModelDefault
         Dim model As CorrespondenceModel = CType(TargetSystemModelComboBox.SelectedValue, CorrespondenceModel)
-        Dim defaultManager As New Manager.SystemModelDefaultManager()
+        Dim defaultManager As New SFC.Manager.SystemModelDefaultManager()
         Dim result As SystemModelDefault = defaultManager.GetSystemModelDefault(model.SystemType, model.No, True)
         Return result
 

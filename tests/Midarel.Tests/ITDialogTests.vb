@@ -151,7 +151,7 @@ Public Class ITDialogTests
 
     <Test>
     Public Sub LanguageChoice_IsWrittenAtCloseForTheNextStart()
-        Dim manager As New Midarel.IT.Manager.AppConfigManager("en")
+        Dim manager As New Midarel.SFC.Manager.AppConfigManager("en")
         Assert.That(manager.CheckCultureName("en"), [Is].True)
         Assert.That(manager.CheckCultureName("ja"), [Is].False)
         manager.ChangeAppConfig()
@@ -161,7 +161,7 @@ Public Class ITDialogTests
             Dim config As System.Configuration.Configuration = ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None)
             Assert.That(config.AppSettings.Settings("Culture").Value, [Is].EqualTo("ja"))
         Finally
-            Dim back As New Midarel.IT.Manager.AppConfigManager("ja")
+            Dim back As New Midarel.SFC.Manager.AppConfigManager("ja")
             back.CheckCultureName("en")
             back.ChangeAppConfig()
         End Try
