@@ -4,7 +4,7 @@ Imports Midarel.Common
 Imports PSC.Framework.UI.Forms.Control
 
 Public Class ProcessProgressDialog
-    Inherits SettingFileCreationSoftware.UI.BaseWindow
+    Inherits BaseWindow
 
     Private _processing As Boolean = False
 

@@ -6,6 +6,10 @@
 '                         groups\DeleteControllerBackup holds the backups the controller keeps
 '   upload\               files received (backup.zip and trend.zip to restore, versionup.zip to upgrade)
 '   download\, searchlog\ files served by download
+'   groups\Setting\...    the setting MidarelSFC uploaded (its package as sent), with setting.txt
+'                         (DefNo, File, Outline) and history\<DefNo>\ for settings kept when a
+'                         new one did not overwrite them
+'   pulse.txt             the pulse meters: number, tab, name, tab, pulse count per line
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
@@ -108,10 +112,21 @@ Public Class ControllerServer
                 Case "upgrade"
                     reply = Text(Upgrade(request))
                 Case "download"
-                    If request <> "download" AndAlso request <> "searchlog" Then
+                    If request = "setting" Then
+                        reply = ZipSetting()
+                    ElseIf request = "download" OrElse request = "searchlog" Then
+                        reply = ZipFolder(Path.Combine(DataFolder, request), Nothing)
+                    Else
                         Throw New ArgumentException("unknown download " & request)
                     End If
-                    reply = ZipFolder(Path.Combine(DataFolder, request), Nothing)
+                Case "setting"
+                    reply = Text(If(request = "info", SettingInfo().Select(Function(x) x.Key & "=" & x.Value), ApplySetting(request)))
+                Case "pulse"
+                    Dim pulsePath As String = Path.Combine(DataFolder, "pulse.txt")
+                    If Not File.Exists(pulsePath) Then
+                        Throw New RefusedException("no pulse meter")
+                    End If
+                    reply = File.ReadAllBytes(pulsePath)
                 Case Else
                     status = 404
                     reply = Text({"unknown service " & service})
@@ -250,6 +265,85 @@ Public Class ControllerServer
                         End Using
                     Next
                 End If
+            End Using
+            Return buffer.ToArray()
+        End Using
+    End Function
+
+    Private ReadOnly Property SettingFolder As String
+        Get
+            Return Path.Combine(GroupsFolder, "Setting")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The setting held: DefNo (0 when none), File (the settings file, "" when none), Outline.
+    ''' </summary>
+    Private Function SettingInfo() As Dictionary(Of String, String)
+        Dim info As New Dictionary(Of String, String) From {{"DefNo", "0"}, {"File", String.Empty}, {"Outline", String.Empty}}
+        Dim infoPath As String = Path.Combine(SettingFolder, "setting.txt")
+        If File.Exists(infoPath) Then
+            For Each item As KeyValuePair(Of String, String) In ParseVersions(File.ReadAllText(infoPath))
+                info(item.Key) = item.Value
+            Next
+        End If
+        Return info
+    End Function
+
+    ''' <summary>
+    ''' "apply;DefNo;Overwrite;Language;File;Outline": takes the package received (setting.zip)
+    ''' as the setting. Without Overwrite the setting held is kept under history\<its DefNo>.
+    ''' A language given becomes the controller's. Answers DefNo= and Files= (entries taken).
+    ''' </summary>
+    Private Function ApplySetting(ByVal request As String) As List(Of String)
+        Dim parts As String() = request.Split({";"c}, 6)
+        If parts.Length <> 6 OrElse parts(0) <> "apply" OrElse Not IsName(parts(1)) Then
+            Throw New ArgumentException("bad setting request")
+        End If
+        Dim overwrite As Boolean = Boolean.Parse(parts(2))
+        Dim count As Integer = 0
+        Using archive As ZipArchive = OpenUploaded("setting.zip")
+            Directory.CreateDirectory(SettingFolder)
+            Dim held As String = SettingInfo()("DefNo")
+            Dim history As String = Path.Combine(SettingFolder, "history")
+            For Each entry As String In Directory.GetFileSystemEntries(SettingFolder).Where(Function(x) x <> history)
+                If Not overwrite AndAlso held <> "0" Then
+                    Dim target As String = Path.Combine(history, held, Path.GetFileName(entry))
+                    Directory.CreateDirectory(Path.GetDirectoryName(target))
+                    If Directory.Exists(entry) Then Directory.Move(entry, target) Else File.Move(entry, target)
+                ElseIf Directory.Exists(entry) Then
+                    Directory.Delete(entry, True)
+                Else
+                    File.Delete(entry)
+                End If
+            Next
+            For Each entry As ZipArchiveEntry In archive.Entries.Where(Function(x) x.Name.Length > 0)
+                Dim target As String = Path.Combine(SettingFolder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
+                Directory.CreateDirectory(Path.GetDirectoryName(target))
+                entry.ExtractToFile(target, True)
+                count += 1
+            Next
+            File.WriteAllLines(Path.Combine(SettingFolder, "setting.txt"), {"DefNo=" & parts(1), "File=" & parts(4), "Outline=" & parts(5).Replace(vbCr, " ").Replace(vbLf, " ")})
+            If parts(3).Length > 0 Then File.WriteAllText(Path.Combine(DataFolder, "language.txt"), parts(3))
+        End Using
+        File.Delete(Path.Combine(UploadFolder, "setting.zip"))
+        Return New List(Of String) From {"DefNo=" & parts(1), "Files=" & count}
+    End Function
+
+    ''' <summary>
+    ''' The setting held as it was sent (without setting.txt and the history).
+    ''' </summary>
+    Private Function ZipSetting() As Byte()
+        If Not File.Exists(Path.Combine(SettingFolder, "setting.txt")) Then
+            Throw New RefusedException("no setting")
+        End If
+        Using buffer As New MemoryStream()
+            Using archive As New ZipArchive(buffer, ZipArchiveMode.Create, True)
+                For Each filePath As String In Directory.GetFiles(SettingFolder, "*", SearchOption.AllDirectories)
+                    Dim name As String = filePath.Substring(SettingFolder.Length + 1).Replace(Path.DirectorySeparatorChar, "/"c)
+                    If name = "setting.txt" OrElse name.StartsWith("history/") Then Continue For
+                    archive.CreateEntryFromFile(filePath, name)
+                Next
             End Using
             Return buffer.ToArray()
         End Using

@@ -1,0 +1,361 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports Midarel.Controller
+Imports Midarel.Entity
+Imports Midarel.Net.Scripts
+Imports Midarel.SFC.Entity
+Imports PSC.Framework.Net.Scripts
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Util
+
+Namespace Controller
+
+    ''' <summary>
+    ''' コントローラとの通信（アップロード、設定ダウンロード、パルスダウンロード）。
+    ''' Runs the operation's action script (Scripts\SettingTransfer.xml, one Script per
+    ''' operation) in the background, action by action, against server.Address on the port of app
+    ''' setting ControllerPort. The events are raised on the thread of SynchronizingObject.
+    ''' </summary>
+    Public Class OperationController
+
+        Private Const ScriptFileName As String = "SettingTransfer.xml"
+        ''' <summary>
+        ''' 送信する定義ファイルを入れるフォルダ名（パッケージ内・ダウンロード先）
+        ''' </summary>
+        Private Const DefFolderName As String = "def"
+
+        ''' <summary>
+        ''' Progress texts by key (an action's Message names its key).
+        ''' </summary>
+        Public Property Messages As Dictionary(Of String, String)
+        Public Property SynchronizingObject As System.ComponentModel.ISynchronizeInvoke
+
+        Public Event ProcessStateChanged As EventHandler(Of ProcessStateChangedEventArgs)
+        Public Event ProgressChanged As EventHandler(Of ProgressChangedEventArgs)
+        ''' <summary>
+        ''' CommandEventTypes (upload, pulse) or CommandReceiveState (setting download).
+        ''' </summary>
+        Public Event StatusChanged As EventHandler(Of StatusChangedEventArgs)
+        Public Event ActionExecution As EventHandler(Of ActionExecutionEventArgs)
+
+#Region " Operations "
+
+        ''' <summary>
+        ''' アップロード: the settings file (parameter SettingFilePath), the files of the folder
+        ''' and the additional files (parameter AdditionalFiles) go in one package. State: the
+        ''' overwrite flag, the settings file, 0, the outline.
+        ''' </summary>
+        Public Sub BeginUpload(ByVal folder As String, ByVal server As ServerEntity)
+            Dim values As Dictionary(Of String, String) = UploadValues(folder, server)
+            values("Overwrite") = Convert.ToString(server.State(0))
+            values("Outline") = Convert.ToString(server.State(3))
+            Begin("Upload", folder, server, values, TryCast(server.GetParameter("AdditionalFiles"), List(Of FileInfo)))
+        End Sub
+
+        ''' <summary>
+        ''' BACnet 系のアップロード. State: the additional files, whether the setting part is skipped
+        ''' (TruncateGroup tells the controller what to delete first).
+        ''' </summary>
+        Public Sub BeginUploadBACnet(ByVal folder As String, ByVal server As ServerEntity)
+            Dim values As Dictionary(Of String, String) = UploadValues(folder, server)
+            values("Overwrite") = Boolean.TrueString
+            values("Outline") = String.Empty
+            Begin("Upload", folder, server, values, TryCast(server.State(0), List(Of FileInfo)))
+        End Sub
+
+        ''' <summary>
+        ''' 設定ダウンロード: the controller's setting is unpacked into folder; then
+        ''' StatusChanged(ReceiveFinishedLoadSetting) with the parameters SettingFileInfo and
+        ''' DefFolderName set, or ReceivedError.
+        ''' </summary>
+        Public Sub BeginSettingDownload(ByVal folder As String, ByVal server As ServerEntity)
+            Begin("SettingDownload", folder, server, NewValues(folder, server), Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' パルスダウンロード: each meter's reading is added to the list of server.State(1); then
+        ''' StatusChanged(Pulse), or Error.
+        ''' </summary>
+        Public Sub BeginPulseDownload(ByVal folder As String, ByVal server As ServerEntity)
+            Begin("PulseDownload", folder, server, NewValues(folder, server), Nothing)
+        End Sub
+
+        Private Sub Begin(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity,
+                          ByVal values As Dictionary(Of String, String), ByVal additionalFiles As List(Of FileInfo))
+            Dim worker As New Thread(Sub() Run(scriptName, folder, server, values, additionalFiles))
+            worker.IsBackground = True
+            worker.Start()
+        End Sub
+
+        Private Shared Function NewValues(ByVal folder As String, ByVal server As ServerEntity) As Dictionary(Of String, String)
+            Return New Dictionary(Of String, String) From {
+                {"Folder", folder},
+                {"TruncateGroup", If(server.TruncateGroup = 0, String.Empty, server.TruncateGroup.ToString())},
+                {"Language", If(server.Language, String.Empty)}}
+        End Function
+
+        Private Shared Function UploadValues(ByVal folder As String, ByVal server As ServerEntity) As Dictionary(Of String, String)
+            Dim values As Dictionary(Of String, String) = NewValues(folder, server)
+            Dim settingPath As String = Convert.ToString(server.GetParameter("SettingFilePath"))
+            values("SettingFile") = If(System.IO.File.Exists(settingPath), Path.GetFileName(settingPath), String.Empty)
+            Return values
+        End Function
+
+#End Region
+
+        Private Sub Run(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity,
+                        ByVal values As Dictionary(Of String, String), ByVal additionalFiles As List(Of FileInfo))
+            Dim package As String = Nothing
+            Try
+                Dim appFolder As String = Path.GetDirectoryName(GetType(OperationController).Assembly.Location)
+                Dim script As List(Of ActionEntity) = ScriptFile.Read(Path.Combine(appFolder, "Scripts", ScriptFileName), scriptName)
+                Dim client As New ActionClient(server.Address, Integer.Parse(AppUtils.GetAppSetting("ControllerPort")))
+
+                Dim replies As New Dictionary(Of String, String)
+                For index As Integer = 0 To script.Count - 1
+                    Dim action As ActionEntity = script(index)
+                    If Not IsWanted(action.Condition, values, replies) Then
+                        Continue For
+                    End If
+                    Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(index * 100 \ script.Count, GetMessage(action.Message))))
+
+                    If action.Pack Then
+                        package = PackSetting(folder, server, additionalFiles)
+                        values("Package") = package
+                    End If
+
+                    Dim reply As String
+                    Try
+                        reply = Execute(client, action, values)
+                    Catch ex As Exception
+                        Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, ex)))
+                        Throw
+                    End Try
+                    Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
+                    replies(action.Identifier) = reply.Trim()
+
+                    If action.Identifier = "setting_info" Then
+                        ' コントローラの設定: 定義番号 (DefNo) と設定ファイル名 (File)
+                        Dim info As Dictionary(Of String, String) = ReadValues(reply)
+                        values("DefNo") = info("DefNo")
+                        values("File") = info("File")
+                        ' 送る設定の定義番号: コントローラの番号の次
+                        values("NewDefNo") = (Integer.Parse(info("DefNo")) + 1).ToString()
+                    End If
+                Next
+
+                Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(100, GetMessage("Complete"))))
+                Finish(scriptName, folder, server, values)
+            Catch ex As Exception
+                Fail(scriptName, server, ex)
+            Finally
+                If package IsNot Nothing Then System.IO.File.Delete(package)
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' The end of each operation that went through.
+        ''' </summary>
+        Private Sub Finish(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity, ByVal values As Dictionary(Of String, String))
+            Select Case scriptName
+                Case "Upload"
+                    ' 新しい定義番号を DefNo ファイルの .$$$ に書き、ウィンドウが置き換える
+                    WriteDefNo(folder, values("NewDefNo"), ".$$$")
+                    OnStatusChanged(CommandEventTypes.UploadFinished, server, Nothing)
+                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Completed, GetMessage("Complete"), Nothing)))
+                Case "SettingDownload"
+                    If String.IsNullOrEmpty(values("File")) Then
+                        Throw New InvalidOperationException(GetMessage("CannotFoundFile"))
+                    End If
+                    WriteDefNo(folder, values("DefNo"), Nothing)
+                    server.SetParameter("SettingFileInfo", values("File"))
+                    server.SetParameter("DefFolderName", DefFolderName)
+                    OnStatusChanged(CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)
+                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
+                Case "PulseDownload"
+                    ReadPulse(Path.Combine(folder, "pulse.txt"), CType(server.State(1), List(Of PulseCheckEntity)))
+                    OnStatusChanged(CommandEventTypes.Pulse, server, Nothing)
+                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
+            End Select
+        End Sub
+
+        Private Sub Fail(ByVal scriptName As String, ByVal server As ServerEntity, ByVal ex As Exception)
+            Select Case scriptName
+                Case "Upload"
+                    OnStatusChanged(CommandEventTypes.UploadFailed, server, ex)
+                Case "SettingDownload"
+                    OnStatusChanged(CommandReceiveState.ReceivedError, server, ex)
+                Case "PulseDownload"
+                    OnStatusChanged(CommandEventTypes.Error, server, ex)
+            End Select
+            Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Failed, ex.Message, ex)))
+        End Sub
+
+        ''' <summary>
+        ''' Sends one action. A file sent or received is announced with its name (Started).
+        ''' </summary>
+        Private Function Execute(ByVal client As ActionClient, ByVal action As ActionEntity, ByVal values As Dictionary(Of String, String)) As String
+            Dim request As String = Resolve(action.Request, values)
+            Dim sendPath As String = ResolvePath(action.Send, values)
+            Dim receivePath As String = ResolvePath(action.Receive, values)
+            If sendPath IsNot Nothing OrElse receivePath IsNot Nothing Then
+                Dim name As String = If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath))
+                Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Started, name, Nothing)))
+            End If
+
+            Dim reply As String = client.Execute(action, request, sendPath, receivePath, Sub(size As Long)
+                                                                                         End Sub, Sub(traffic As Long)
+                                                                                                  End Sub)
+            If action.Extract Then
+                ExtractFiles(receivePath)
+            End If
+            Return reply
+        End Function
+
+#Region " Files "
+
+        ''' <summary>
+        ''' The upload package, a temporary zip: the settings file at its root, the files of the
+        ''' folder (but the DefNo file and its .$$$ copy) and the additional files under "def/".
+        ''' </summary>
+        Private Shared Function PackSetting(ByVal folder As String, ByVal server As ServerEntity, ByVal additionalFiles As List(Of FileInfo)) As String
+            Dim defNo As String = AppUtils.GetAppSetting("DefNo")
+            Dim settingPath As String = Convert.ToString(server.GetParameter("SettingFilePath"))
+            Dim files As New List(Of String)
+            For Each filePath As String In Directory.GetFiles(folder)
+                Dim name As String = Path.GetFileName(filePath)
+                If name.Equals(defNo, StringComparison.OrdinalIgnoreCase) OrElse Path.GetExtension(name) = ".$$$" Then Continue For
+                If filePath.Equals(settingPath, StringComparison.OrdinalIgnoreCase) Then Continue For
+                files.Add(filePath)
+            Next
+            If additionalFiles IsNot Nothing Then
+                files.AddRange(additionalFiles.Select(Function(x) x.FullName).Where(Function(x) Not files.Contains(x)))
+            End If
+
+            Dim zipPath As String = Path.GetTempFileName()
+            System.IO.File.Delete(zipPath)
+            Using archive As ZipArchive = ZipFile.Open(zipPath, ZipArchiveMode.Create)
+                If System.IO.File.Exists(settingPath) Then
+                    archive.CreateEntryFromFile(settingPath, Path.GetFileName(settingPath))
+                End If
+                For Each filePath As String In files
+                    archive.CreateEntryFromFile(filePath, DefFolderName & "/" & Path.GetFileName(filePath))
+                Next
+            End Using
+            Return zipPath
+        End Function
+
+        ''' <summary>
+        ''' Unpacks a zip received into its folder (over files of the same name) and removes it.
+        ''' </summary>
+        Private Shared Sub ExtractFiles(ByVal zipPath As String)
+            Dim folder As String = Path.GetDirectoryName(zipPath)
+            Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
+                For Each entry As ZipArchiveEntry In archive.Entries.Where(Function(x) x.Name.Length > 0)
+                    Dim target As String = Path.Combine(folder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
+                    Directory.CreateDirectory(Path.GetDirectoryName(target))
+                    entry.ExtractToFile(target, True)
+                Next
+            End Using
+            System.IO.File.Delete(zipPath)
+        End Sub
+
+        ''' <summary>
+        ''' 定義番号ファイル (app setting DefNo) in folder, with another extension when given.
+        ''' </summary>
+        Private Shared Sub WriteDefNo(ByVal folder As String, ByVal number As String, ByVal extension As String)
+            Dim name As String = AppUtils.GetAppSetting("DefNo")
+            If extension IsNot Nothing Then name = Path.ChangeExtension(name, extension)
+            System.IO.File.WriteAllText(Path.Combine(folder, name), number)
+        End Sub
+
+        ''' <summary>
+        ''' The meters' readings (number, tab, name, tab, pulse count per line), one entity each,
+        ''' all of this poll's time.
+        ''' </summary>
+        Private Shared Sub ReadPulse(ByVal filePath As String, ByVal list As List(Of PulseCheckEntity))
+            Dim readTime As DateTime = DateTime.Now
+            For Each line As String In System.IO.File.ReadAllLines(filePath).Where(Function(x) x.Length > 0)
+                Dim fields As String() = line.Split(ControlChars.Tab)
+                list.Add(New PulseCheckEntity() With {.ReadTime = readTime, .MeterNo = Integer.Parse(fields(0)), .MeterName = fields(1), .Count = Long.Parse(fields(2))})
+            Next
+            System.IO.File.Delete(filePath)
+        End Sub
+
+        ''' <summary>
+        ''' KEY=value lines.
+        ''' </summary>
+        Private Shared Function ReadValues(ByVal reply As String) As Dictionary(Of String, String)
+            Dim result As New Dictionary(Of String, String)
+            For Each line As String In reply.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                Dim index As Integer = line.IndexOf("="c)
+                If index > 0 Then result(line.Substring(0, index)) = line.Substring(index + 1)
+            Next
+            Return result
+        End Function
+
+#End Region
+
+#Region " Script values "
+
+        ''' <summary>
+        ''' Replaces each {Name} of a script text by the operation's value of that name.
+        ''' </summary>
+        Private Shared Function Resolve(ByVal text As String, ByVal values As Dictionary(Of String, String)) As String
+            If String.IsNullOrEmpty(text) Then Return text
+            Return Regex.Replace(text, "\{(\w+)\}", Function(m As Match) values(m.Groups(1).Value))
+        End Function
+
+        Private Shared Function ResolvePath(ByVal text As String, ByVal values As Dictionary(Of String, String)) As String
+            If String.IsNullOrEmpty(text) Then Return Nothing
+            Return Resolve(text, values).Replace("/"c, Path.DirectorySeparatorChar)
+        End Function
+
+        ''' <summary>
+        ''' An action runs when its condition is empty, is identifier=reply of an earlier action
+        ''' that answered so, or names a value that is set.
+        ''' </summary>
+        Private Shared Function IsWanted(ByVal condition As String, ByVal values As Dictionary(Of String, String), ByVal replies As Dictionary(Of String, String)) As Boolean
+            If String.IsNullOrEmpty(condition) Then Return True
+            Dim reply As String = Nothing
+            If condition.Contains("=") Then
+                Dim parts As String() = condition.Split("="c)
+                Return replies.TryGetValue(parts(0), reply) AndAlso reply = parts(1)
+            End If
+            Return values.TryGetValue(condition, reply) AndAlso Not String.IsNullOrEmpty(reply)
+        End Function
+
+        Private Function GetMessage(ByVal key As String) As String
+            Dim text As String = Nothing
+            If key IsNot Nothing AndAlso Messages IsNot Nothing Then
+                Messages.TryGetValue(key, text)
+            End If
+            Return text
+        End Function
+
+#End Region
+
+#Region " Events "
+
+        Private Sub OnStatusChanged(ByVal eventType As Integer, ByVal server As ServerEntity, ByVal ex As Exception)
+            Raise(Sub() RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(eventType, server, ex)))
+        End Sub
+
+        ''' <summary>
+        ''' Raises on the SynchronizingObject's thread and waits.
+        ''' </summary>
+        Private Sub Raise(ByVal raiser As Action)
+            If SynchronizingObject IsNot Nothing AndAlso SynchronizingObject.InvokeRequired Then
+                SynchronizingObject.Invoke(raiser, Nothing)
+            Else
+                raiser()
+            End If
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace

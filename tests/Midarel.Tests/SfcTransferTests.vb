@@ -1,0 +1,140 @@
+Imports System.Configuration
+Imports System.IO
+Imports System.Threading
+Imports Midarel
+Imports Midarel.Controller
+Imports Midarel.Entity
+Imports Midarel.SFC.Controller
+Imports Midarel.SFC.Entity
+
+''' <summary>
+''' MidarelSFC's talks with the controller: upload, setting download, pulse download
+''' (OperationController) and the address search, against the controller stand-in on 127.0.0.1.
+''' </summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SfcTransferTests
+
+    Private _folder As String
+    Private _data As String
+    Private _device As ControllerDevice.ControllerServer
+
+    <SetUp>
+    Public Sub SetUp()
+        _folder = Path.Combine(Path.GetTempPath(), "sfcnet" & Guid.NewGuid().ToString("N"))
+        _data = Path.Combine(_folder, "device")
+        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")))
+        _device.Start()
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        _device.Close()
+        Directory.Delete(_folder, True)
+    End Sub
+
+    Private Function PutFile(ByVal name As String, ByVal text As String) As String
+        Dim target As String = Path.Combine(_folder, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(target))
+        IO.File.WriteAllText(target, text)
+        Return target
+    End Function
+
+    Private Shared Function NewServer() As ServerEntity
+        Return New ServerEntity() With {.Address = "127.0.0.1", .SystemType = CType(1, SystemTypes), .ServerType = CType(0, ServerTypes)}
+    End Function
+
+    ''' <summary>
+    ''' Runs begin and waits for the last state; returns the StatusChanged event types in order.
+    ''' </summary>
+    Private Shared Function Run(ByVal begin As Action(Of OperationController), ByRef last As ProcessStateChangedEventArgs) As List(Of Integer)
+        Dim events As New List(Of Integer)
+        Dim finished As New ManualResetEvent(False)
+        Dim final As ProcessStateChangedEventArgs = Nothing
+        Dim operation As New OperationController()
+        AddHandler operation.StatusChanged, Sub(sender, e) events.Add(e.EventType)
+        AddHandler operation.ProcessStateChanged, Sub(sender, e)
+                                                      If e.State = ProcessState.Completed OrElse e.State = ProcessState.Failed Then
+                                                          final = e
+                                                          finished.Set()
+                                                      End If
+                                                  End Sub
+        begin(operation)
+        Assert.That(finished.WaitOne(30000), "the operation did not end")
+        last = final
+        Return events
+    End Function
+
+    <Test>
+    Public Sub Upload_ThenSettingDownload_GivesTheSettingBack()
+        Dim settingPath As String = PutFile("work/plant.sfc", "setting")
+        PutFile("out/zone.def", "zones")
+        PutFile("out/Def.dat", "1")
+        Dim upload As ServerEntity = NewServer()
+        upload.State = New Object() {True, settingPath, 0, "first"}
+        upload.SetParameter("SettingFilePath", settingPath)
+        Dim last As ProcessStateChangedEventArgs = Nothing
+
+        Dim events = Run(Sub(o) o.BeginUpload(Path.Combine(_folder, "out"), upload), last)
+
+        Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
+        Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.UploadFinished)}))
+        ' コントローラの定義番号 0 の次
+        Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "out", "Def.$$$")), [Is].EqualTo("1"))
+
+        Dim download As ServerEntity = NewServer()
+        Dim folder As String = Path.Combine(_folder, "down")
+        Directory.CreateDirectory(folder)
+        events = Run(Sub(o) o.BeginSettingDownload(folder, download), last)
+
+        Assert.That(events, [Is].EqualTo({CInt(CommandReceiveState.ReceiveFinishedLoadSetting)}))
+        Assert.That(download.GetParameter("SettingFileInfo"), [Is].EqualTo("plant.sfc"))
+        Assert.That(IO.File.ReadAllText(Path.Combine(folder, "plant.sfc")), [Is].EqualTo("setting"))
+        Assert.That(IO.File.ReadAllText(Path.Combine(folder, CStr(download.GetParameter("DefFolderName")), "zone.def")), [Is].EqualTo("zones"))
+        Assert.That(Directory.GetFiles(Path.Combine(folder, "def")).Length, [Is].EqualTo(1), "the DefNo file is not sent")
+        Assert.That(IO.File.ReadAllText(Path.Combine(folder, "Def.dat")), [Is].EqualTo("1"))
+    End Sub
+
+    <Test>
+    Public Sub SettingDownload_WithoutSetting_IsReceivedError()
+        Dim last As ProcessStateChangedEventArgs = Nothing
+        Dim events = Run(Sub(o) o.BeginSettingDownload(_folder, NewServer()), last)
+
+        Assert.That(events, [Is].EqualTo({CInt(CommandReceiveState.ReceivedError)}))
+        Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
+    End Sub
+
+    <Test>
+    Public Sub PulseDownload_AddsOneReadingPerMeter()
+        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200" & vbLf & "2" & vbTab & "Sub" & vbTab & "35")
+        Dim list As New List(Of PulseCheckEntity)
+        Dim server As ServerEntity = NewServer()
+        server.State = New Object() {False, list, _folder}
+        Dim last As ProcessStateChangedEventArgs = Nothing
+
+        Dim events = Run(Sub(o) o.BeginPulseDownload(_folder, server), last)
+
+        Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.Pulse)}))
+        Assert.That(list.Select(Function(x) x.MeterName & "=" & x.Count), [Is].EqualTo({"Main=1200", "Sub=35"}))
+    End Sub
+
+    <Test>
+    Public Sub AddressSearchDialog_ShowsTheAddressTheDeviceAnswers()
+        Dim responder As New ControllerDevice.SearchResponder(Integer.Parse(ConfigurationManager.AppSettings("SearchPort")))
+        responder.Start()
+        Try
+            Using dialog As New SFC.AddressSearchDialog()
+                dialog.Show()
+                Dim button As Button = dialog.Controls.OfType(Of Button)().First(Function(x) x.Name = "DeviceSearchButton")
+                button.PerformClick()
+                Dim timeout As DateTime = DateTime.Now.AddSeconds(10)
+                Do While Not dialog.Enabled AndAlso DateTime.Now < timeout
+                    Application.DoEvents()
+                Loop
+                Assert.That(dialog.Controls.Find("IpAddressNetworkBox", False)(0).Text, [Is].EqualTo("127.0.0.1"))
+            End Using
+        Finally
+            responder.Close()
+        End Try
+    End Sub
+
+End Class
