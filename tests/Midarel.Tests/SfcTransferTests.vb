@@ -80,6 +80,7 @@ Public Class SfcTransferTests
         Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.UploadFinished)}))
         ' コントローラの定義番号 0 の次
         Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "out", "Def.$$$")), [Is].EqualTo("1"))
+        Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "setting.txt")), Does.Contain("Outline=first"))
 
         Dim download As ServerEntity = NewServer()
         Dim folder As String = Path.Combine(_folder, "down")
