@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class LevelSettingDialog
-    Inherits Midarel.SFC.BaseForm.BaseWindow
+    Inherits Midarel.SFC.BaseWindow
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

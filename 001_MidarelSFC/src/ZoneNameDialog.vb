@@ -17,7 +17,7 @@ Public Class ZoneNameDialog
 
 #Region "Member Variables"
 
-    Dim _settings As Entity.Settings
+    Dim _settings As Midarel.Entity.Settings
 
 #End Region
 
@@ -26,11 +26,11 @@ Public Class ZoneNameDialog
     ''' データです。
     ''' </summary>
     <System.ComponentModel.Browsable(False)> _
-    Public Property Settings As Entity.Settings
+    Public Property Settings As Midarel.Entity.Settings
         Get
             Return _settings
         End Get
-        Set(ByVal value As Entity.Settings)
+        Set(ByVal value As Midarel.Entity.Settings)
             _settings = value
         End Set
     End Property
