@@ -66,7 +66,7 @@ Partial Public Class SystemConfigurationWindow
                 Case Me.tabSetting.SelectedTab.Equals(Me.OtherTabPage)
                     '■その他タブ
                     Me._isRun = True
-                    Dim sheet As New Midarel.SFC.Sheets.CustomSheets(Me.shtCustom, Me.Settings, Midarel.SFC.Entity.Parameter.EquipmentEntity)
+                    Dim sheet As New Midarel.SFC.Sheets.CustomSheets(Me.shtCustom, Me.Settings, Me.Parameter.EquipmentEntity)
                     sheet.SetValue()
                     Me._isRun = False
 
