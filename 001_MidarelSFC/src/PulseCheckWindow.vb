@@ -341,7 +341,7 @@ Public Class PulseCheckWindow
         e.Result = resultPing
     End Sub
 
-    Private Sub PingBackgroundWorker_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles PingBackgroundWorker.ProgressChanged
+    Private Sub PingBackgroundWorker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles PingBackgroundWorker.ProgressChanged
 
     End Sub
 
