@@ -2,10 +2,9 @@ Namespace Controller
 
     ''' <summary>
     ''' MidarelSFC の OperationController が StatusChanged で知らせるイベントの種類（EventType）。
-    ''' Pulse: the pulse download put a reading into the list of server.State(1); Error: it
-    ''' failed (Exception). UploadFailed (18) and UploadFinished (20): an upload ended, with the
-    ''' definition number of the controller written beside the DefNo file as a ".$$$" copy on
-    ''' success, which the window puts in place.
+    ''' Pulse: the pulse download put its readings into the list of server.State(1); Error: it
+    ''' failed (Exception). UploadFailed (18) and UploadFinished (20): an upload ended (the
+    ''' window then settles a ".$$$" copy of the definition file, app setting DefNo).
     ''' </summary>
     Public Enum CommandEventTypes
         Pulse = 1

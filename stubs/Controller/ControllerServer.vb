@@ -291,20 +291,22 @@ Public Class ControllerServer
     End Function
 
     ''' <summary>
-    ''' "apply;DefNo;Overwrite;Language;File;Outline": takes the package received (setting.zip)
-    ''' as the setting. Without Overwrite the setting held is kept under history\<its DefNo>.
-    ''' A language given becomes the controller's. Answers DefNo= and Files= (entries taken).
+    ''' "apply;Overwrite;Language;File;Outline": takes the package received (setting.zip) as
+    ''' the setting, numbered one after the setting held (DefNo). Without Overwrite the setting
+    ''' held is kept under history\<its DefNo>. A language given becomes the controller's.
+    ''' Answers DefNo= and Files= (entries taken).
     ''' </summary>
     Private Function ApplySetting(ByVal request As String) As List(Of String)
-        Dim parts As String() = request.Split({";"c}, 6)
-        If parts.Length <> 6 OrElse parts(0) <> "apply" OrElse Not IsName(parts(1)) Then
+        Dim parts As String() = request.Split({";"c}, 5)
+        If parts.Length <> 5 OrElse parts(0) <> "apply" Then
             Throw New ArgumentException("bad setting request")
         End If
-        Dim overwrite As Boolean = Boolean.Parse(parts(2))
+        Dim overwrite As Boolean = Boolean.Parse(parts(1))
         Dim count As Integer = 0
+        Dim held As String = SettingInfo()("DefNo")
+        Dim number As String = (Integer.Parse(held) + 1).ToString()
         Using archive As ZipArchive = OpenUploaded("setting.zip")
             Directory.CreateDirectory(SettingFolder)
-            Dim held As String = SettingInfo()("DefNo")
             Dim history As String = Path.Combine(SettingFolder, "history")
             For Each entry As String In Directory.GetFileSystemEntries(SettingFolder).Where(Function(x) x <> history)
                 If Not overwrite AndAlso held <> "0" Then
@@ -323,11 +325,11 @@ Public Class ControllerServer
                 entry.ExtractToFile(target, True)
                 count += 1
             Next
-            File.WriteAllLines(Path.Combine(SettingFolder, "setting.txt"), {"DefNo=" & parts(1), "File=" & parts(4), "Outline=" & parts(5).Replace(vbCr, " ").Replace(vbLf, " ")})
-            If parts(3).Length > 0 Then File.WriteAllText(Path.Combine(DataFolder, "language.txt"), parts(3))
+            File.WriteAllLines(Path.Combine(SettingFolder, "setting.txt"), {"DefNo=" & number, "File=" & parts(3), "Outline=" & parts(4).Replace(vbCr, " ").Replace(vbLf, " ")})
+            If parts(2).Length > 0 Then File.WriteAllText(Path.Combine(DataFolder, "language.txt"), parts(2))
         End Using
         File.Delete(Path.Combine(UploadFolder, "setting.zip"))
-        Return New List(Of String) From {"DefNo=" & parts(1), "Files=" & count}
+        Return New List(Of String) From {"DefNo=" & number, "Files=" & count}
     End Function
 
     ''' <summary>

@@ -68,7 +68,8 @@ Public Class SfcTransferTests
     Public Sub Upload_ThenSettingDownload_GivesTheSettingBack()
         Dim settingPath As String = PutFile("work/plant.sfc", "setting")
         PutFile("out/zone.def", "zones")
-        PutFile("out/Def.dat", "1")
+        PutFile("out/Def.dat", "definition")
+        PutFile("out/Def.$$$", "copy")
         Dim upload As ServerEntity = NewServer()
         upload.State = New Object() {True, settingPath, 0, "first"}
         upload.SetParameter("SettingFilePath", settingPath)
@@ -78,8 +79,6 @@ Public Class SfcTransferTests
 
         Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
         Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.UploadFinished)}))
-        ' コントローラの定義番号 0 の次
-        Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "out", "Def.$$$")), [Is].EqualTo("1"))
         Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "setting.txt")), Does.Contain("Outline=first"))
 
         Dim download As ServerEntity = NewServer()
@@ -91,8 +90,7 @@ Public Class SfcTransferTests
         Assert.That(download.GetParameter("SettingFileInfo"), [Is].EqualTo("plant.sfc"))
         Assert.That(IO.File.ReadAllText(Path.Combine(folder, "plant.sfc")), [Is].EqualTo("setting"))
         Assert.That(IO.File.ReadAllText(Path.Combine(folder, CStr(download.GetParameter("DefFolderName")), "zone.def")), [Is].EqualTo("zones"))
-        Assert.That(Directory.GetFiles(Path.Combine(folder, "def")).Length, [Is].EqualTo(1), "the DefNo file is not sent")
-        Assert.That(IO.File.ReadAllText(Path.Combine(folder, "Def.dat")), [Is].EqualTo("1"))
+        Assert.That(Directory.GetFiles(Path.Combine(folder, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EquivalentTo({"zone.def", "Def.dat"}), "a .$$$ copy is not sent")
     End Sub
 
     <Test>

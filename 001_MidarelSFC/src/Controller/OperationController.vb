@@ -137,12 +137,8 @@ Namespace Controller
                     replies(action.Identifier) = reply.Trim()
 
                     If action.Identifier = "setting_info" Then
-                        ' コントローラの設定: 定義番号 (DefNo) と設定ファイル名 (File)
-                        Dim info As Dictionary(Of String, String) = ReadValues(reply)
-                        values("DefNo") = info("DefNo")
-                        values("File") = info("File")
-                        ' 送る設定の定義番号: コントローラの番号の次
-                        values("NewDefNo") = (Integer.Parse(info("DefNo")) + 1).ToString()
+                        ' コントローラの設定ファイル名
+                        values("File") = ReadValues(reply)("File")
                     End If
                 Next
 
@@ -161,15 +157,12 @@ Namespace Controller
         Private Sub Finish(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity, ByVal values As Dictionary(Of String, String))
             Select Case scriptName
                 Case "Upload"
-                    ' 新しい定義番号を DefNo ファイルの .$$$ に書き、ウィンドウが置き換える
-                    WriteDefNo(folder, values("NewDefNo"), ".$$$")
                     OnStatusChanged(CommandEventTypes.UploadFinished, server, Nothing)
                     Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Completed, GetMessage("Complete"), Nothing)))
                 Case "SettingDownload"
                     If String.IsNullOrEmpty(values("File")) Then
                         Throw New InvalidOperationException(GetMessage("CannotFoundFile"))
                     End If
-                    WriteDefNo(folder, values("DefNo"), Nothing)
                     server.SetParameter("SettingFileInfo", values("File"))
                     server.SetParameter("DefFolderName", DefFolderName)
                     OnStatusChanged(CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)
@@ -218,15 +211,14 @@ Namespace Controller
 
         ''' <summary>
         ''' The upload package, a temporary zip: the settings file at its root, the files of the
-        ''' folder (but the DefNo file and its .$$$ copy) and the additional files under "def/".
+        ''' folder (the definition files, but a ".$$$" copy) and the additional files under "def/".
         ''' </summary>
         Private Shared Function PackSetting(ByVal folder As String, ByVal server As ServerEntity, ByVal additionalFiles As List(Of FileInfo)) As String
-            Dim defNo As String = AppUtils.GetAppSetting("DefNo")
             Dim settingPath As String = Convert.ToString(server.GetParameter("SettingFilePath"))
             Dim files As New List(Of String)
             For Each filePath As String In Directory.GetFiles(folder)
                 Dim name As String = Path.GetFileName(filePath)
-                If name.Equals(defNo, StringComparison.OrdinalIgnoreCase) OrElse Path.GetExtension(name) = ".$$$" Then Continue For
+                If Path.GetExtension(name) = ".$$$" Then Continue For
                 If filePath.Equals(settingPath, StringComparison.OrdinalIgnoreCase) Then Continue For
                 files.Add(filePath)
             Next
@@ -260,15 +252,6 @@ Namespace Controller
                 Next
             End Using
             System.IO.File.Delete(zipPath)
-        End Sub
-
-        ''' <summary>
-        ''' 定義番号ファイル (app setting DefNo) in folder, with another extension when given.
-        ''' </summary>
-        Private Shared Sub WriteDefNo(ByVal folder As String, ByVal number As String, ByVal extension As String)
-            Dim name As String = AppUtils.GetAppSetting("DefNo")
-            If extension IsNot Nothing Then name = Path.ChangeExtension(name, extension)
-            System.IO.File.WriteAllText(Path.Combine(folder, name), number)
         End Sub
 
         ''' <summary>
