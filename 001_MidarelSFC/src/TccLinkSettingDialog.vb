@@ -56,11 +56,11 @@ Public Class TccLinkSettingDialog
             If Convert.ToBoolean(row.Cells(EnabledColumn.Index).Value) Then
                 If Not isValid Then
                     ChildGridView.CurrentCell = row.Cells(AddressColumn.Index)
-                    Throw New ApplicationException(MessageManager.GetMessage(2101, row.Cells(NoColumn.Index).Value, MaxAddress))
+                    Throw New ApplicationException(MessageManager.GetMessage(2111, row.Cells(NoColumn.Index).Value, MaxAddress))
                 End If
                 If used.Contains(address) Then
                     ChildGridView.CurrentCell = row.Cells(AddressColumn.Index)
-                    Throw New ApplicationException(MessageManager.GetMessage(2102, address))
+                    Throw New ApplicationException(MessageManager.GetMessage(2112, address))
                 End If
                 used.Add(address)
             ElseIf Not isValid Then
