@@ -156,7 +156,7 @@ Public Class UploadWindow
                 Exit Sub
             End If
 
-            Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, False)
+            Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, False)
             ' A settings file whose model default is unknown or whose CountryType differs is
             ' rejected with message 111. Finally still refreshes the Upload button.
             If modelDefault Is Nothing OrElse modelDefault.CountryType <> setting.CountryType Then
@@ -210,9 +210,9 @@ Public Class UploadWindow
             If Not TypeOf Me.TargetSystemComboBox.SelectedValue Is Int32 Then
                 filter = MessageManager.GetMessage(SFC.MessageID.SystemTypeNotFound)
             Else
-                Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
+                Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
 
-                Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+                Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
 
                 Dim extensions As New List(Of String)
                 ' Only the model's single extension is offered, for example "*.abc" joined with
@@ -288,11 +288,11 @@ Public Class UploadWindow
 
     Private Sub TargetSystemModelComboBox_SelectedValueChanged(sender As Object, e As EventArgs) Handles TargetSystemModelComboBox.SelectedValueChanged
         Try
-            If Not (TypeOf Me.TargetSystemModelComboBox.SelectedValue Is Midarel.Entity.CorrespondenceModel) OrElse _isInitialize Then
+            If Not (TypeOf Me.TargetSystemModelComboBox.SelectedValue Is SFC.Entity.CorrespondenceModel) OrElse _isInitialize Then
                 Exit Sub
             End If
 
-            Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
+            Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
             Me.SelectedServer = model.TargetServerType
 
             Me.ChangeSystemType()
@@ -517,8 +517,8 @@ Public Class UploadWindow
 
         Try
             Using dialog As New OpenFileDialog()
-                Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-                Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+                Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+                Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
                 dialog.Filter = MessageManager.GetMessage(MessageID.OpenAdditionalFileFilter, modelDefault.AdditionalUploadFileExtensions)
                 dialog.Multiselect = True
                 If dialog.ShowDialog(Me) <> DialogResult.OK Then
@@ -596,9 +596,9 @@ Public Class UploadWindow
             End If
         Next
 
-        Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
+        Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
         Dim server As New Midarel.Entity.ServerEntity() With {.Address = Me.IpAddressNetworkBox.Text, .SystemType = model.SystemType, .ServerType = model.TargetServerType}
-        Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+        Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
         server.SetParameter("SystemDefault", modelDefault)
 
         Using dialog As New UploadProgressDialog()
@@ -733,23 +733,23 @@ Public Class UploadWindow
                 ' otherwise.
                 Me.IpAddressNetworkBox.Enabled = Me.IsSecretMode OrElse Me.SelectedServer = CType(12, ServerTypes)
                 Me.StatusMessageLabel.Visible = False
-                Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-                Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+                Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+                Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
                 Me.IpAddressNetworkBox.Text = If(Me.SelectedServer = CType(12, ServerTypes), modelDefault.DefaultAddress(1), modelDefault.DefaultAddress(0))
             Case CType(34, SystemTypes), CType(35, SystemTypes)
                 Me.IpAddressNetworkBox.Enabled = Me.IsSecretMode
                 Me.StatusMessageLabel.Visible = False
-                Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-                Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+                Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+                Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
                 Me.IpAddressNetworkBox.Text = modelDefault.DefaultAddress(0)
             Case Else
                 Me.IpAddressNetworkBox.Enabled = True
                 Me.StatusMessageLabel.Visible = True
         End Select
 
-        If TypeOf Me.TargetSystemModelComboBox.SelectedValue Is Midarel.Entity.CorrespondenceModel Then
-            Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-            Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+        If TypeOf Me.TargetSystemModelComboBox.SelectedValue Is SFC.Entity.CorrespondenceModel Then
+            Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+            Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
             Me.FileAddButton.Enabled = modelDefault.IsUploadableAdditionalFile(Me.IsSecretMode)
             Me.FileSaveCheckBox.Enabled = modelDefault.AllowSelectingOverwrite
         Else
@@ -790,7 +790,7 @@ Public Class UploadWindow
         Return Nothing
     End Function
 
-    Private Function GetMatchProcess(model As Midarel.Entity.CorrespondenceModel) As SFC.Entity.ProcessEntity
+    Private Function GetMatchProcess(model As SFC.Entity.CorrespondenceModel) As SFC.Entity.ProcessEntity
         Dim uploaderEntity As SFC.Entity.UploaderEntity = GetUploader(model.SystemType, model.TargetServerType, model.Update)
         If uploaderEntity Is Nothing Then
             Return Nothing
@@ -840,7 +840,7 @@ Public Class UploadWindow
                 ' removed. In that case the model default address is shown, and it is changed only
                 ' in the in-memory setting, not written back.
                 If String.IsNullOrEmpty(setting.ServerSettings(0).IPAddress.Replace(".", String.Empty)) Then
-                    Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, True)
+                    Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, True)
                     setting.ServerSettings(0).IPAddress = modelDefault.DefaultAddress(0)
                 End If
                 ' Server 12 takes its IP from the second server setting, while subnet and gateway
@@ -850,7 +850,7 @@ Public Class UploadWindow
                 Me.GatewayNetworkBox.Text = setting.ServerSettings(0).DefaultGateway
             Case CType(34, SystemTypes), CType(35, SystemTypes)
                 If String.IsNullOrEmpty(setting.ServerSettings(0).IPAddress.Replace(".", String.Empty)) Then
-                    Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, True)
+                    Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(setting.SystemType, setting.SystemModelNo, True)
                     setting.ServerSettings(0).IPAddress = modelDefault.DefaultAddress(0)
                 End If
                 Me.IpAddressNetworkBox.Text = setting.ServerSettings(0).IPAddress
@@ -861,14 +861,14 @@ Public Class UploadWindow
 
     Private Sub SetFileList()
         Try
-            If Not (TypeOf Me.TargetSystemModelComboBox.SelectedValue Is Midarel.Entity.CorrespondenceModel) OrElse Not Me.FileListSheet.Redraw Then
+            If Not (TypeOf Me.TargetSystemModelComboBox.SelectedValue Is SFC.Entity.CorrespondenceModel) OrElse Not Me.FileListSheet.Redraw Then
                 Exit Sub
             End If
 
             Me.FileListSheet.BeginOperation()
             Me.FileListSheet.MaxRows = 0
 
-            Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
+            Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
             Dim processEntity As SFC.Entity.ProcessEntity = GetMatchProcess(model)
             ' Returning here leaves the sheet empty, but _allExists keeps its previous value.
             ' Finally still runs EndOperation.
@@ -945,7 +945,7 @@ Public Class UploadWindow
                 Next
             End If
 
-            Dim modelDefault As Midarel.Entity.SystemModelDefault = GetSystemDefault(model, True)
+            Dim modelDefault As SFC.Entity.SystemModelDefault = GetSystemDefault(model, True)
             ' Only extra files the model accepts are redrawn. Others stay in _addFileList without
             ' a row and are still passed on by Execute.
             For Each info As IO.FileInfo In _addFileList.FindAll(Function(target) modelDefault.IsAppendableFiles(target.FullName))
@@ -1014,8 +1014,8 @@ Public Class UploadWindow
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(logPath))
             End If
 
-            Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-            Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+            Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+            Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
             Using stream As New Midarel.File.LogStream(logPath, modelDefault.GetTemplateFullPath())
                 stream.Write(logs)
             End Using
@@ -1028,8 +1028,8 @@ Public Class UploadWindow
             Return String.Empty
         End If
 
-        Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
-        Dim modelDefault As Midarel.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
+        Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
+        Dim modelDefault As SFC.Entity.SystemModelDefault = (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, True)
         Dim defSettingManager As New SFC.Manager.DefSettingManager()
         defSettingManager.Load(modelDefault.GetTemplateFullPath())
         Return defSettingManager.GetAddressFromInterface(Me.FileFolderTextBox.Text)
@@ -1040,7 +1040,7 @@ Public Class UploadWindow
     End Sub
 
     Private Sub ChangeModelName(isSetDefault As Boolean)
-        Dim models As Midarel.Entity.CorrespondenceModelCollection = Parameter.SystemModelNameEntity.GetCorrespondenceModelCollection(Me.SelectedSystem)
+        Dim models As SFC.Entity.CorrespondenceModelCollection = Parameter.SystemModelNameEntity.GetCorrespondenceModelCollection(Me.SelectedSystem)
         Me.TargetSystemModelComboBox.DataSource = models.ToList()
         Me.TargetSystemModelComboBox.DisplayMember = "ModelName"
         ' The model combo is enabled only when there is more than one model, and only then is a
@@ -1052,7 +1052,7 @@ Public Class UploadWindow
     End Sub
 
     Private Sub SetModelName(systemType As SystemTypes, modelNo As Int32)
-        Dim model As Midarel.Entity.CorrespondenceModel = Parameter.SystemModelNameEntity.GetCorrespondenceModel(systemType, modelNo)
+        Dim model As SFC.Entity.CorrespondenceModel = Parameter.SystemModelNameEntity.GetCorrespondenceModel(systemType, modelNo)
         SetModelName(model)
     End Sub
 
@@ -1060,9 +1060,9 @@ Public Class UploadWindow
     ''' Models are matched by No alone. Nothing, or a number missing from the list, leaves the
     ''' selection unchanged.
     ''' </summary>
-    Private Sub SetModelName(setModel As Midarel.Entity.CorrespondenceModel)
+    Private Sub SetModelName(setModel As SFC.Entity.CorrespondenceModel)
         If setModel IsNot Nothing Then
-            Dim models As List(Of Midarel.Entity.CorrespondenceModel) = CType(Me.TargetSystemModelComboBox.DataSource, List(Of Midarel.Entity.CorrespondenceModel))
+            Dim models As List(Of SFC.Entity.CorrespondenceModel) = CType(Me.TargetSystemModelComboBox.DataSource, List(Of SFC.Entity.CorrespondenceModel))
             For i As Int32 = 0 To models.Count - 1
                 If models(i).No = setModel.No Then
                     Me.TargetSystemModelComboBox.SelectedIndex = i
@@ -1073,7 +1073,7 @@ Public Class UploadWindow
     End Sub
 
     Private Function GetInvalidFileAsAdditional(selectedAdditionalFiles As String()) As String()
-        Dim model As Midarel.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, Midarel.Entity.CorrespondenceModel)
+        Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
         Dim uploaderEntity As SFC.Entity.UploaderEntity = GetUploader(model.SystemType, model.TargetServerType, model.Update)
         ' With no uploader entry, or no process of type 6 below, an empty array is returned, so
         ' every selected file is accepted as an additional file.
@@ -1112,11 +1112,11 @@ Public Class UploadWindow
         Return (New SFC.Manager.SettingManager()).Read(Me.DataFileTextBox.Text)
     End Function
 
-    Private Function GetSystemDefault(model As Midarel.Entity.CorrespondenceModel, Optional throwException As Boolean = True) As Midarel.Entity.SystemModelDefault
+    Private Function GetSystemDefault(model As SFC.Entity.CorrespondenceModel, Optional throwException As Boolean = True) As SFC.Entity.SystemModelDefault
         Return (New SFC.Manager.SystemModelDefaultManager()).GetSystemModelDefault(model.SystemType, model.No, throwException)
     End Function
 
-    Private Function GetMatchOrders(processEntity As SFC.Entity.ProcessEntity, model As Midarel.Entity.CorrespondenceModel) As Midarel.Entity.OrderEntity()
+    Private Function GetMatchOrders(processEntity As SFC.Entity.ProcessEntity, model As SFC.Entity.CorrespondenceModel) As Midarel.Entity.OrderEntity()
         ' False keeps a missing model default from throwing while orders are matched.
         Return processEntity.GetMatchOrders(GetSettings(), GetSystemDefault(model, False))
     End Function
