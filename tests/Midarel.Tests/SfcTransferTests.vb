@@ -2,7 +2,6 @@ Imports System.Configuration
 Imports System.IO
 Imports System.Threading
 Imports Midarel
-Imports Midarel.Controller
 Imports Midarel.Entity
 Imports Midarel.SFC.Controller
 Imports Midarel.SFC.Entity
@@ -78,7 +77,7 @@ Public Class SfcTransferTests
         Dim events = Run(Sub(o) o.BeginUpload(Path.Combine(_folder, "out"), upload), last)
 
         Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
-        Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.UploadFinished)}))
+        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.UploadFinished)}))
         Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "setting.txt")), Does.Contain("Outline=first"))
 
         Dim download As ServerEntity = NewServer()
@@ -86,7 +85,7 @@ Public Class SfcTransferTests
         Directory.CreateDirectory(folder)
         events = Run(Sub(o) o.BeginSettingDownload(folder, download), last)
 
-        Assert.That(events, [Is].EqualTo({CInt(CommandReceiveState.ReceiveFinishedLoadSetting)}))
+        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting)}))
         Assert.That(download.GetParameter("SettingFileInfo"), [Is].EqualTo("plant.sfc"))
         Assert.That(IO.File.ReadAllText(Path.Combine(folder, "plant.sfc")), [Is].EqualTo("setting"))
         Assert.That(IO.File.ReadAllText(Path.Combine(folder, CStr(download.GetParameter("DefFolderName")), "zone.def")), [Is].EqualTo("zones"))
@@ -98,7 +97,7 @@ Public Class SfcTransferTests
         Dim last As ProcessStateChangedEventArgs = Nothing
         Dim events = Run(Sub(o) o.BeginSettingDownload(_folder, NewServer()), last)
 
-        Assert.That(events, [Is].EqualTo({CInt(CommandReceiveState.ReceivedError)}))
+        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceivedError)}))
         Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
     End Sub
 
@@ -112,7 +111,7 @@ Public Class SfcTransferTests
 
         Dim events = Run(Sub(o) o.BeginPulseDownload(_folder, server), last)
 
-        Assert.That(events, [Is].EqualTo({CInt(CommandEventTypes.Pulse)}))
+        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.Pulse)}))
         Assert.That(list.Select(Function(x) x.MeterName & "=" & x.Count), [Is].EqualTo({"Main=1200", "Sub=35"}))
     End Sub
 

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.IO.Compression
 Imports System.Text.RegularExpressions
 Imports System.Threading
-Imports Midarel.Controller
 Imports Midarel.Entity
 Imports Midarel.Net.Scripts
 Imports Midarel.SFC.Entity
@@ -157,7 +156,7 @@ Namespace Controller
         Private Sub Finish(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity, ByVal values As Dictionary(Of String, String))
             Select Case scriptName
                 Case "Upload"
-                    OnStatusChanged(CommandEventTypes.UploadFinished, server, Nothing)
+                    OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.UploadFinished, server, Nothing)
                     Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Completed, GetMessage("Complete"), Nothing)))
                 Case "SettingDownload"
                     If String.IsNullOrEmpty(values("File")) Then
@@ -165,11 +164,11 @@ Namespace Controller
                     End If
                     server.SetParameter("SettingFileInfo", values("File"))
                     server.SetParameter("DefFolderName", DefFolderName)
-                    OnStatusChanged(CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)
+                    OnStatusChanged(Global.Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)
                     Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
                 Case "PulseDownload"
                     ReadPulse(Path.Combine(folder, "pulse.txt"), CType(server.State(1), List(Of PulseCheckEntity)))
-                    OnStatusChanged(CommandEventTypes.Pulse, server, Nothing)
+                    OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.Pulse, server, Nothing)
                     Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
             End Select
         End Sub
@@ -177,11 +176,11 @@ Namespace Controller
         Private Sub Fail(ByVal scriptName As String, ByVal server As ServerEntity, ByVal ex As Exception)
             Select Case scriptName
                 Case "Upload"
-                    OnStatusChanged(CommandEventTypes.UploadFailed, server, ex)
+                    OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.UploadFailed, server, ex)
                 Case "SettingDownload"
-                    OnStatusChanged(CommandReceiveState.ReceivedError, server, ex)
+                    OnStatusChanged(Global.Midarel.Controller.CommandReceiveState.ReceivedError, server, ex)
                 Case "PulseDownload"
-                    OnStatusChanged(CommandEventTypes.Error, server, ex)
+                    OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.Error, server, ex)
             End Select
             Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Failed, ex.Message, ex)))
         End Sub
