@@ -1,21 +1,31 @@
 Namespace Entity
 
     ''' <summary>
-    ''' パルス確認の 1 件（1 チャンネルの 1 回の計数）。
+    ''' パルスチェックの読み取り値 1 件。
+    ''' One reading of one pulse meter in the pulse check: OperationController adds one per meter
+    ''' at each poll to the list PulseCheckWindow passes (server.State(1)).
     ''' </summary>
     Public Class PulseCheckEntity
 
-        ''' <summary>チャンネルの番号</summary>
-        Public Property No As Integer
+        ''' <summary>
+        ''' 読み取り日時
+        ''' </summary>
+        Public Property ReadTime As DateTime
 
-        ''' <summary>チャンネルの表示名</summary>
-        Public Property Name As String = String.Empty
+        ''' <summary>
+        ''' メーター番号
+        ''' </summary>
+        Public Property MeterNo As Integer
 
-        ''' <summary>パルスの計数</summary>
-        Public Property PulseCount As Long
+        ''' <summary>
+        ''' メーター名称
+        ''' </summary>
+        Public Property MeterName As String
 
-        ''' <summary>計数した日時</summary>
-        Public Property CheckTime As Date
+        ''' <summary>
+        ''' 積算パルス数
+        ''' </summary>
+        Public Property Count As Long
 
     End Class
 
