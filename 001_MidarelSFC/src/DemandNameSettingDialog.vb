@@ -9,7 +9,7 @@ Public Class DemandNameSettingDialog
     ''' <summary>
     ''' システムデフォルト
     ''' </summary>
-    Private _systemDefault As Midarel.Entity.SystemModelDefault
+    Private _systemDefault As SystemModelDefault
     Private _isEdited As Boolean = False
 
 #End Region
@@ -19,11 +19,11 @@ Public Class DemandNameSettingDialog
     ''' <summary>
     ''' システムデフォルトプロパティ
     ''' </summary>
-    Public Property SystemDefault() As Midarel.Entity.SystemModelDefault
+    Public Property SystemDefault() As SystemModelDefault
         Get
             Return _systemDefault
         End Get
-        Set(ByVal value As Midarel.Entity.SystemModelDefault)
+        Set(ByVal value As SystemModelDefault)
             _systemDefault = value
         End Set
     End Property

@@ -222,7 +222,7 @@ Public Partial Class IndoorModelSelectDialog
     Protected Overrides Sub Initialize()
         MyBase.Initialize()
         Dim systemModelDefault As Manager.SystemModelDefaultManager = New Manager.SystemModelDefaultManager()
-        Dim defaultEntity As Midarel.Entity.SystemModelDefault = systemModelDefault.GetSystemModelDefault(Me.SystemType, Me.SystemModelNo, True)
+        Dim defaultEntity As SystemModelDefault = systemModelDefault.GetSystemModelDefault(Me.SystemType, Me.SystemModelNo, True)
         ' This is the default sub-type when UnitType does not name one: SMMS-i if the system
         ' can connect it, otherwise SMMS-e.
         If defaultEntity.ConnectableIndoorUnit.Contains(UnitTypes.SMMS_i) Then

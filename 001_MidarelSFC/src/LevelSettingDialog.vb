@@ -8,7 +8,7 @@ Public Class LevelSettingDialog
 
 #Region "メンバ変数"
     ''' <summary>システムデフォルト</summary>
-    Private _systemDefault As Midarel.Entity.SystemModelDefault
+    Private _systemDefault As SFC.Entity.SystemModelDefault
 
     ''' <summary>データベース設定</summary>
     Private _settings As Midarel.Entity.Settings
@@ -32,11 +32,11 @@ Public Class LevelSettingDialog
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property SystemDefault() As Midarel.Entity.SystemModelDefault
+    Public Property SystemDefault() As SFC.Entity.SystemModelDefault
         Get
             Return Me._systemDefault
         End Get
-        Set(ByVal value As Midarel.Entity.SystemModelDefault)
+        Set(ByVal value As SFC.Entity.SystemModelDefault)
             Me._systemDefault = value
         End Set
     End Property

@@ -11,7 +11,7 @@ Imports Midarel.SFC.UI.Forms
 Public Class MailSettingDialog
     Inherits BaseWindow
 
-    Dim _systemDefault As Midarel.Entity.SystemModelDefault
+    Dim _systemDefault As SFC.Entity.SystemModelDefault
     Dim _settings As Midarel.Entity.Settings
     Dim _isEdited As Boolean
     Dim _mailSettingControl As Control.AbstractMailSettingControl
@@ -21,11 +21,11 @@ Public Class MailSettingDialog
     ''' </summary>
     ''' <value></value>
     ''' <remarks></remarks>
-    Public Property SystemDefault() As Midarel.Entity.SystemModelDefault
+    Public Property SystemDefault() As SFC.Entity.SystemModelDefault
         Get
             SystemDefault = _systemDefault
         End Get
-        Set(ByVal value As Midarel.Entity.SystemModelDefault)
+        Set(ByVal value As SFC.Entity.SystemModelDefault)
             _systemDefault = value
         End Set
     End Property

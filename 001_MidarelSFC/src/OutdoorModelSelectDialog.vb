@@ -222,7 +222,7 @@ Public Class OutdoorModelSelectDialog
     ''' レイアウトを設定します。
     ''' </summary>
     ''' <param name="systemDefault">デフォル情報</param>
-    Private Sub InitializeLayout(ByVal systemDefault As Midarel.Entity.SystemModelDefault)
+    Private Sub InitializeLayout(ByVal systemDefault As SystemModelDefault)
 
         'シンプルモデルの場合
         If systemDefault.ConnectableOutdoorUnit.Contains(UnitTypes.SMMS_e) OrElse
@@ -263,7 +263,7 @@ Public Class OutdoorModelSelectDialog
     ''' etcボタンの式別を設定します。
     ''' </summary>
     ''' <param name="systemDefault">デフォル情報</param>
-    Private Sub InitializeEtcButton(ByVal systemDefault As Midarel.Entity.SystemModelDefault)
+    Private Sub InitializeEtcButton(ByVal systemDefault As SystemModelDefault)
         Dim types As UnitTypes = UnitTypes.None
         For Each unitType In systemDefault.ConnectableOutdoorUnit
             types = types Or unitType

@@ -18,7 +18,7 @@ Partial Public Class SystemConfigurationWindow
 
     ''' <summary>システムデフォルト情報</summary>
     ''' <remarks></remarks>
-    Public Property SystemDefault As Midarel.Entity.SystemModelDefault
+    Public Property SystemDefault As Entity.SystemModelDefault
 
     ''' <summary>
     ''' ファイルパス

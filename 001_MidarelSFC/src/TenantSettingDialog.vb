@@ -4,7 +4,7 @@ Imports PSC.Framework.Common.Collection
 Public Class TenantSettingDialog
     Inherits BaseWindow
 
-    Private _systemDefault As Midarel.Entity.SystemModelDefault
+    Private _systemDefault As Entity.SystemModelDefault
     Private _masterSettings As Midarel.Entity.Settings
     Private _editSettings As Midarel.Entity.Settings
     Private _isEdited As Boolean = False
@@ -14,11 +14,11 @@ Public Class TenantSettingDialog
 #Region "公開プロパティ"
 
     ''' <summary>初期システム設定を取得または設定します。</summary>
-    Public Property SystemDefault() As Midarel.Entity.SystemModelDefault
+    Public Property SystemDefault() As Entity.SystemModelDefault
         Get
             Return _systemDefault
         End Get
-        Set(ByVal value As Midarel.Entity.SystemModelDefault)
+        Set(ByVal value As Entity.SystemModelDefault)
             _systemDefault = value
         End Set
     End Property

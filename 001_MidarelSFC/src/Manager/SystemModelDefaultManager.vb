@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Xml.Linq
 Imports Midarel.Entity
+Imports Midarel.SFC.Entity
 Imports PSC.Framework.Util
 
 Namespace Manager

@@ -23,7 +23,7 @@ Namespace UI.Forms.Control
         ''' <summary>設定が変更された時</summary>
         Public Event Edited As EventHandler
 
-        Public Property SystemDefault As Midarel.Entity.SystemModelDefault
+        Public Property SystemDefault As Midarel.SFC.Entity.SystemModelDefault
 
         Public Property Settings As Midarel.Entity.Settings
 
