@@ -55,7 +55,7 @@ Partial Public Class EngineerFileMainWindow
                 If dialog.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                     Exit Sub
                 End If
-                File.WriteAllText(dialog.FileName, MakeText(), Encoding.UTF8)
+                System.IO.File.WriteAllText(dialog.FileName, MakeText(), Encoding.UTF8)
             End Using
             MessageManager.Show(3, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception

@@ -700,7 +700,7 @@ Partial Public Class MainWindow
 
                 ' History entries can point to files that have since been moved or deleted. Those
                 ' are reported as message 101 instead of failing inside Read.
-                If Not File.Exists(history.FilePath) Then
+                If Not IO.File.Exists(history.FilePath) Then
 
                     Throw New ApplicationException(MyBase.MessageManager.GetMessage(101))
 
@@ -760,7 +760,7 @@ Partial Public Class MainWindow
 
             For index As Integer = 0 To fileNames.Length - 1
 
-                If Not File.Exists(fileNames(index)) Then Exit Sub
+                If Not IO.File.Exists(fileNames(index)) Then Exit Sub
                 ' List.Contains compares case-sensitively, so the extension must match the stored
                 ' BMS extension exactly, for example ".xlsx" but not ".XLSX".
                 If Not Me.fileExtensions.Contains(Path.GetExtension(fileNames(index))) Then Exit Sub
@@ -814,7 +814,7 @@ Partial Public Class MainWindow
         Me.HistorySheet.SheetSetting = Me.SheetSetting
         Me.HistorySheet.MessageManager = MyBase.MessageManager
 
-        If Not File.Exists(Path.Combine(AppUtils.GetAppPath, AppUtils.GetAppSetting("Initializer"))) Then
+        If Not IO.File.Exists(Path.Combine(AppUtils.GetAppPath, AppUtils.GetAppSetting("Initializer"))) Then
 
             Me.ToolInitializationToolStripMenuItem.Enabled = False
 

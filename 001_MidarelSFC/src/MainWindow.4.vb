@@ -130,7 +130,7 @@ Partial Public Class MainWindow
             Dim manager As New SystemModelDefaultManager()
             Dim modelDefault As SystemModelDefault = manager.GetDefaultWithUpdateNo(systemType, serverType, updateNo, True)
             ' Overwrite is allowed because the save dialog has already confirmed the target path.
-            File.Copy(modelDefault.GetAddressFullPath(), dialog.FileName, True)
+            IO.File.Copy(modelDefault.GetAddressFullPath(), dialog.FileName, True)
         End Using
 
         ' Shown only after a completed copy; a cancelled dialog returns before reaching this.

@@ -106,7 +106,7 @@ Partial Public Class ModelEditorMainWindow
         Next
 
         '機種の要素だけを入れ替える（コメントなどは残す）
-        Dim original As String = File.ReadAllText(_filePath)
+        Dim original As String = System.IO.File.ReadAllText(_filePath)
         _document.Root.Elements(ModelElementName).Remove()
         _document.Root.Add(models)
         _document.Save(_filePath)
@@ -114,7 +114,7 @@ Partial Public Class ModelEditorMainWindow
         Try
             Parameter.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
         Catch ex As Exception
-            File.WriteAllText(_filePath, original)
+            System.IO.File.WriteAllText(_filePath, original)
             _document = XDocument.Parse(original)
             Throw New ApplicationException(MessageManager.GetMessage(1901, ex.Message), ex)
         End Try
