@@ -29,7 +29,7 @@ Namespace Entity
         Public Property SystemSetting As New SystemSetting()
         Public Property OptionSetting As New OptionSetting()
         Public Property BACnetSetting As New BACnetSetting()
-        Public Property TccLinkSetting As New TccLinkSetting()
+        Public Property TccLinkSetting As New TccLinkSetting(GroupSettingType.Normal)
         Public Property MailSetting As New MailSettingEntity()
 
 #Region "サーバとインターフェース"

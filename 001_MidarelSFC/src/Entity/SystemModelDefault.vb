@@ -154,7 +154,7 @@ Namespace Entity
         ''' 128 グループ設定の方式の既定のタッチコントローラ連携設定。
         ''' </summary>
         Public Function GetTccLinkSetting(ByVal groupSetting As GroupSettingType) As TccLinkSetting
-            Return New TccLinkSetting With {.GroupSetting = groupSetting}
+            Return New TccLinkSetting(groupSetting)
         End Function
 
         ''' <summary>
