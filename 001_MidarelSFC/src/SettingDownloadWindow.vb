@@ -494,7 +494,7 @@ Public Class SettingDownloadWindow
 
     Private Sub SetModelName(ByVal systemType As SystemTypes, ByVal modelNo As Integer)
         ' 変換する
-        Dim model As CorrespondenceModel = SFC.Parameter.SystemModelNameEntity.GetCorrespondenceModel(systemType, modelNo)
+        Dim model As CorrespondenceModel = Parameter.SystemModelNameEntity.GetCorrespondenceModel(systemType, modelNo)
         Me.SetModelName(model)
     End Sub
 
@@ -517,7 +517,7 @@ Public Class SettingDownloadWindow
     ''' </summary>
     Private Function GetTargetModelNo() As CorrespondenceModelCollection
         Dim systemType As SystemTypes = DirectCast(Me.TargetSystemComboBox.SelectedValue, SystemTypes)
-        Dim allModels As CorrespondenceModelCollection = SFC.Parameter.SystemModelNameEntity.GetCorrespondenceModelCollection(systemType)
+        Dim allModels As CorrespondenceModelCollection = Parameter.SystemModelNameEntity.GetCorrespondenceModelCollection(systemType)
         Dim listTmp As New CorrespondenceModelCollection()
 
         ' Leaves out the SetupMenu server for Setup and the scaling servers for ControlPanel;

@@ -657,13 +657,13 @@ Public Class UploadWindow
                 OutputLogs()
                 server.State = New Object() {_addFileList, isSkip}
                 server.Name = server.Address
-                server.TruncateGroup = 1024
+                server.TruncateGroup = CType(1024, TruncateGroup)
                 server.SetParameter("IsSecretMode", Me.IsSecretMode)
                 Select Case Me.SelectedServer
                     Case CType(6, ServerTypes), CType(9, ServerTypes), CType(11, ServerTypes), CType(12, ServerTypes), CType(14, ServerTypes)
                         ' TruncateGroup starts at 1024 and drops to 1 for these servers unless
                         ' isSkip is set.
-                        server.TruncateGroup = If(isSkip, 1024, 1)
+                        server.TruncateGroup = CType(If(isSkip, 1024, 1), TruncateGroup)
                         server.SetParameter("SettingFilePath", Me.DataFileTextBox.Text)
                         ' For server 12 the name is the address read from the template definition
                         ' for the chosen folder. Other servers keep the address as the name.
@@ -683,15 +683,15 @@ Public Class UploadWindow
                     Case CType(0, SystemTypes), CType(1, SystemTypes), CType(2, SystemTypes)
                         If Me.SelectedServer = CType(10, ServerTypes) Then
                             server.Language = CultureEntity.Name
-                            server.TruncateGroup = 1024
+                            server.TruncateGroup = CType(1024, TruncateGroup)
                         End If
                     Case CType(3, SystemTypes)
                         server.Language = CultureEntity.Name
-                        server.TruncateGroup = 1024
+                        server.TruncateGroup = CType(1024, TruncateGroup)
                     Case CType(12, SystemTypes), CType(13, SystemTypes)
-                        server.TruncateGroup = 1024
+                        server.TruncateGroup = CType(1024, TruncateGroup)
                     Case CType(35, SystemTypes)
-                        server.TruncateGroup = 1024
+                        server.TruncateGroup = CType(1024, TruncateGroup)
                 End Select
 
                 If Me.SelectedSystem = CType(34, SystemTypes) OrElse Me.SelectedSystem = CType(35, SystemTypes) Then
@@ -1094,7 +1094,7 @@ Public Class UploadWindow
                 ' SetFileList passes the same name to Directory.GetFiles as a wildcard pattern.
                 ' IsMatch finds a match anywhere in the file name unless the pattern is anchored,
                 ' and an unescaped "." matches any character.
-                If order.ObjectType = CType(0, ObjectTypes) AndAlso New Text.RegularExpressions.Regex(order.Name, Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.CultureInvariant).IsMatch(IO.Path.GetFileName(filePath)) Then
+                If order.ObjectType = CType(0, ObjectTypes) AndAlso New Text.RegularExpressions.Regex(order.Name, System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.CultureInvariant).IsMatch(IO.Path.GetFileName(filePath)) Then
                     isMatch = True
                     Exit For
                 End If
