@@ -45,6 +45,13 @@ Partial Public Class SystemConfigurationWindow
             Call New SystemSheets(shtSystem, Settings).SetValue()
             Call New BuiltInIOSheets(BuiltInIoChannelSheet, Settings).SetValue()
             ChangeServerVisible()
+            'インターフェース設定（ゲートウェイの選択が無い機種も選択中のゲートウェイで表示する）
+            Dim dioSheet As New DigitalIOSheets(shtInterfaceSettingDio, Settings)
+            dioSheet.SetValue(_selectedGatawayNo)
+            dioSheet.SetHeader(_selectedGatawayNo)
+            Dim pulseSheet As New PulseSheets(shtInterfaceSettingPulse, Settings)
+            pulseSheet.SetValue(_selectedGatawayNo)
+            pulseSheet.SetHeader(_selectedGatawayNo)
             ChangeInterfaceVisible()
             ChangeChannelItem()
             Call New OutdoorSheets(shtOutdoor, Settings).SetValue()
