@@ -14,6 +14,16 @@ Namespace Entity
 
         Public Property SmtpServer As New SmtpServerEntity()
 
+        ''' <summary>送信時の認証</summary>
+        Public Property AuthenticationType As MailAuthenticationTypes = MailAuthenticationTypes.None
+
+        ''' <summary>POP before SMTP の POP サーバ</summary>
+        Public Property PopServer As New PopServerEntity()
+
+        Public Property AccountID As String = String.Empty
+
+        Public Property Password As String = String.Empty
+
     End Class
 
 End Namespace

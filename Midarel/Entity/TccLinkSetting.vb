@@ -8,6 +8,9 @@ Namespace Entity
 
         Public Property GroupSetting As GroupSettingType
 
+        ''' <summary>子機（使用するか、アドレス）</summary>
+        Public Property Children As New List(Of TccLinkChildEntity)
+
     End Class
 
 End Namespace

@@ -154,7 +154,12 @@ Namespace Entity
         ''' 128 グループ設定の方式の既定のタッチコントローラ連携設定。
         ''' </summary>
         Public Function GetTccLinkSetting(ByVal groupSetting As GroupSettingType) As TccLinkSetting
-            Return New TccLinkSetting With {.GroupSetting = groupSetting}
+            Dim setting As New TccLinkSetting With {.GroupSetting = groupSetting}
+            ' 128 グループは 64 グループずつ 2 台の子機に分ける
+            For no As Integer = 1 To If(groupSetting = GroupSettingType.Group128, 2, 1)
+                setting.Children.Add(New TccLinkChildEntity With {.No = no, .Enabled = True, .Address = no})
+            Next
+            Return setting
         End Function
 
         ''' <summary>

@@ -22,11 +22,11 @@ Namespace UI.Forms.Control
         End Sub
 
         ''' <summary>一覧の順は MailAuthenticationTypes の値の順です。</summary>
-        Protected Overrides Property Authentication As Midarel.Entity.MailAuthenticationTypes
+        Protected Overrides Property Authentication As MailAuthenticationTypes
             Get
-                Return CType(AuthenticationComboBox.SelectedIndex, Midarel.Entity.MailAuthenticationTypes)
+                Return CType(AuthenticationComboBox.SelectedIndex, MailAuthenticationTypes)
             End Get
-            Set(ByVal value As Midarel.Entity.MailAuthenticationTypes)
+            Set(ByVal value As MailAuthenticationTypes)
                 AuthenticationComboBox.SelectedIndex = CInt(value)
             End Set
         End Property
