@@ -1,7 +1,7 @@
 Namespace Entity
 
     ''' <summary>
-    ''' メールの設定（宛先、件名、本文、SMTP サーバ）。
+    ''' メールの設定（宛先、件名、本文、SMTP サーバ、認証）。
     ''' </summary>
     <Serializable()>
     Public Class MailSettingEntity
@@ -14,10 +14,8 @@ Namespace Entity
 
         Public Property SmtpServer As New SmtpServerEntity()
 
-        ''' <summary>送信時の認証</summary>
         Public Property AuthenticationType As MailAuthenticationTypes = MailAuthenticationTypes.None
 
-        ''' <summary>POP before SMTP の POP サーバ</summary>
         Public Property PopServer As New PopServerEntity()
 
         Public Property AccountID As String = String.Empty

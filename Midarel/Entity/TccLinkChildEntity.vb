@@ -1,7 +1,7 @@
 Namespace Entity
 
     ''' <summary>
-    ''' タッチコントローラ連携の子機。
+    ''' TCC-LINK の子機（使うかどうかとアドレス 1 ～ 64）。
     ''' </summary>
     <Serializable()>
     Public Class TccLinkChildEntity
