@@ -1,29 +1,31 @@
 Imports System.IO
 Imports System.Xml.Linq
-Imports Midarel.Entity
 Imports PSC.Framework.Util
 
 Namespace Manager
 
     ''' <summary>
     ''' プログラムと一緒に配布する CorrespondenceModel.xml（システム種別と機種の対応表）を読む。
+    ''' Model 要素の Name が機種名、Default="true" がそのシステム種別で最初に選ぶ機種、
+    ''' ほかの属性と子要素は同じ名前のプロパティに入る（例：TargetServerType、Update、DefaultSetting）。
+    ''' ルートの属性は対応表全体のプロパティ（例：CountryType）。
     ''' </summary>
     Public Class CorrespondenceModelManager
 
         Private Const FileName As String = "CorrespondenceModel.xml"
 
-        Public Function Read() As SystemModelNameEntity
-            Dim entity As New SystemModelNameEntity
+        Public Function Read() As Entity.SystemModelNameEntity
+            Dim table As New Entity.SystemModelNameEntity
             Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
+            SystemModelDefaultManager.ReadProperties(New XElement(document.Root.Name, document.Root.Attributes()), table)
             For Each element As XElement In document.Root.Elements("Model")
-                Dim model As New CorrespondenceModel
-                model.SystemType = CType([Enum].Parse(GetType(SystemTypes), element.Attribute("SystemType").Value), SystemTypes)
-                model.No = CInt(element.Attribute("No"))
+                Dim model As New Entity.CorrespondenceModel
+                SystemModelDefaultManager.ReadProperties(element, model)
                 model.ModelName = CStr(element.Attribute("Name"))
                 model.IsDefault = If(CType(element.Attribute("Default"), Boolean?), False)
-                entity.Models.Add(model)
+                table.Models.Add(model)
             Next
-            Return entity
+            Return table
         End Function
 
     End Class
