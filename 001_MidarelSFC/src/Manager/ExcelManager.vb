@@ -128,11 +128,11 @@ Namespace Manager
         End Sub
 
         ''' <summary>
-        ''' テンプレートの入力シートの名前（定義・パルス確認のシートを除く）
+        ''' テンプレート出力するファイル（設定値定義シート）の入力シートの名前（定義・パルス確認のシートを除く）
         ''' </summary>
         Private Function GetInputSheetNames() As List(Of String)
             Dim names As New List(Of String)
-            Using stream As New FileStream(_systemDefault.GetTemplateFullPath(), FileMode.Open, FileAccess.Read)
+            Using stream As New FileStream(_systemDefault.GetAddressFullPath(), FileMode.Open, FileAccess.Read)
                 Dim template As New HSSFWorkbook(stream)
                 For i As Integer = 0 To template.NumberOfSheets - 1
                     Dim name As String = template.GetSheetName(i)

@@ -1,6 +1,7 @@
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
+Imports System.Linq
 Imports System.Reflection
 Imports System.Xml.Linq
 Imports PSC.Framework.Util
@@ -68,6 +69,18 @@ Namespace Manager
             For Each child As XElement In element.Elements()
                 Dim info As PropertyInfo = target.GetType().GetProperty(child.Name.LocalName)
                 If info Is Nothing Then Continue For
+                If info.PropertyType.IsArray Then
+                    ' 配列は子要素の値から作り直す
+                    Dim elementType As Type = info.PropertyType.GetElementType()
+                    Dim items As Array = Array.CreateInstance(elementType, child.Elements().Count())
+                    Dim index As Integer = 0
+                    For Each itemElement As XElement In child.Elements()
+                        items.SetValue(ToValue(itemElement.Value, elementType), index)
+                        index += 1
+                    Next
+                    info.SetValue(target, items, Nothing)
+                    Continue For
+                End If
                 Dim value As Object = info.GetValue(target, Nothing)
                 If value Is Nothing Then
                     value = Activator.CreateInstance(info.PropertyType)
@@ -77,7 +90,7 @@ Namespace Manager
                 If list IsNot Nothing Then
                     Dim itemType As Type = GetItemType(list.GetType())
                     For Each itemElement As XElement In child.Elements()
-                        If itemElement.HasAttributes Then
+                        If itemElement.HasAttributes OrElse itemElement.HasElements Then
                             Dim item As Object = Activator.CreateInstance(itemType)
                             ReadProperties(itemElement, item)
                             list.Add(item)
