@@ -1,0 +1,239 @@
+Imports System.IO
+Imports System.Threading
+Imports Midarel.Entity
+Imports Midarel.SFC.Manager
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports PSC.Framework.Util
+
+''' <summary>
+''' MidarelSFC's managers: the settings file, definition files, template import, conversion,
+''' model tables and the files written for the pulse check and the BNIF USB memory.
+''' </summary>
+<TestFixture>
+Public Class SfcManagerTests
+
+    Private _folder As String
+
+    <SetUp>
+    Public Sub SetUp()
+        _folder = Path.Combine(Path.GetTempPath(), "sfc-manager-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(_folder)
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        Directory.Delete(_folder, True)
+    End Sub
+
+    ''' <summary>A CM settings with a building name, a gateway address, an outdoor unit and an indoor unit in a zone.</summary>
+    Private Shared Function MakeSettings() As Settings
+        Dim settings As New Settings(SystemTypes.CM)
+        settings.SystemModelNo = 1
+        settings.SystemSetting.BuildingName = "Main building"
+        settings.GatawayServerSettings(0).IPAddress = "192.168.1.20"
+        settings.OutdoorSettings.Add(New OutdoorSetting With {.No = 1, .LineAddress = 3, .UnitName = "OU-1"})
+        Dim zone As New ZoneComposite With {.Name = "1F"}
+        zone.Children.Add(New IndoorSetting With {.No = 1, .LineAddress = 3, .UnitName = "Room 101"})
+        settings.ZoneSetting.Children.Add(zone)
+        Return settings
+    End Function
+
+    Private Shared Function FirstIndoor(ByVal settings As Settings) As IndoorSetting
+        Return settings.ZoneSetting.GetIndoorList()(0)
+    End Function
+
+    <Test>
+    Public Sub SettingFile_WriteThenRead_KeepsTheSettings_AndAnotherFileReadsAsNothing()
+        Dim path As String = IO.Path.Combine(_folder, "a.msf")
+        Dim manager As New SettingManager()
+        manager.Write(path, MakeSettings())
+
+        Dim read As Settings = manager.Read(path)
+        Assert.That(read.SystemType, [Is].EqualTo(SystemTypes.CM))
+        Assert.That(read.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+        Assert.That(read.OutdoorSettings(0).UnitName, [Is].EqualTo("OU-1"))
+        Assert.That(FirstIndoor(read).UnitName, [Is].EqualTo("Room 101"))
+
+        Dim other As String = IO.Path.Combine(_folder, "b.msf")
+        IO.File.WriteAllText(other, "<Parameter />")
+        Assert.That(manager.Read(other), [Is].Null)
+    End Sub
+
+    <Test>
+    Public Sub DefinitionFiles_OutputThenReadBack_RestoreTheValues_AndGiveTheInterfaceAddress()
+        Dim settings As Settings = MakeSettings()
+        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.CM, 1, True)
+        Dim output As AbstractFileManager = New FileManagerFactory().GetFileManager(modelDefault, settings, New EquipmentEntity())
+        output.OutputVersion = New SFC.Entity.OutputVersionEntity With {.FilePath = "a.msf", .SystemName = "CM"}
+        output.OutputFiles(_folder)
+        StringAssert.Contains("SystemName=CM", IO.File.ReadAllText(Path.Combine(_folder, AbstractFileManager.VersionFileName)))
+
+        Dim downloaded As New Settings(SystemTypes.CM)
+        Call New ReadDefFileManager(downloaded).ReadDefFileSetting(_folder)
+        Assert.That(downloaded.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+        Assert.That(downloaded.OutdoorSettings(0).LineAddress, [Is].EqualTo(3))
+        Assert.That(FirstIndoor(downloaded).UnitName, [Is].EqualTo("Room 101"))
+
+        Dim definition As New DefSettingManager()
+        definition.Load(modelDefault.GetTemplateFullPath())
+        Assert.That(definition.GetAddressFromInterface(_folder), [Is].EqualTo("192.168.1.20"))
+    End Sub
+
+    ''' <summary>Fills a copy of the CM template output like a user and imports it.</summary>
+    <Test>
+    Public Sub TemplateImport_ReadsTheFilledSheets_AndAMissingSheetFails()
+        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True)
+        Dim filled As String = Path.Combine(_folder, "filled.xls")
+        Dim book As HSSFWorkbook
+        Using stream As New FileStream(modelDefault.GetAddressFullPath(), FileMode.Open, FileAccess.Read)
+            book = New HSSFWorkbook(stream)
+        End Using
+        book.GetSheet("System").GetRow(1).GetCell(1).SetCellValue("Imported building")
+        Dim outdoor As IRow = book.GetSheet("OutdoorSettings").CreateRow(1)
+        outdoor.CreateCell(0).SetCellValue(1)
+        outdoor.CreateCell(3).SetCellValue(7)
+        outdoor.CreateCell(7).SetCellValue("OU-7")
+        Dim indoor As IRow = book.GetSheet("ZoneSetting.Children").CreateRow(1)
+        indoor.CreateCell(0).SetCellValue("Midarel.Entity.IndoorSetting, Midarel")
+        indoor.CreateCell(8).SetCellValue("Hall")
+        Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
+            book.Write(stream, True)
+        End Using
+
+        Dim manager As ExcelManager = New ExcelManagerFactory().GetExcelManager(New PSC.Framework.UI.Forms.Control.MessageManager(), modelDefault, New SFC.Entity.Parameter())
+        Assert.That(Import(manager, filled).State, [Is].EqualTo(ProcessState.Complete))
+        Dim settings As Settings = manager.GetSettings
+        Assert.That(settings.SystemType, [Is].EqualTo(SystemTypes.CM))
+        Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Imported building"))
+        Assert.That(settings.OutdoorSettings(0).LineAddress, [Is].EqualTo(7))
+        Assert.That(settings.OutdoorSettings(0).UnitName, [Is].EqualTo("OU-7"))
+        Assert.That(FirstIndoor(settings).UnitName, [Is].EqualTo("Hall"))
+
+        book.RemoveSheetAt(book.GetSheetIndex("OutdoorSettings"))
+        Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
+            book.Write(stream, True)
+        End Using
+        Dim failed As ProcessStateChangedEventArgs = Import(manager, filled)
+        Assert.That(failed.State, [Is].EqualTo(ProcessState.Fault))
+        StringAssert.Contains("OutdoorSettings", failed.Message)
+        Assert.That(manager.GetSettings, [Is].Null)
+    End Sub
+
+    Private Shared Function Import(ByVal manager As ExcelManager, ByVal path As String) As ProcessStateChangedEventArgs
+        Dim result As ProcessStateChangedEventArgs = Nothing
+        Dim done As New ManualResetEvent(False)
+        Dim handler As ExcelManager.ProcessStateChangedEventHandler = Sub(sender, e)
+                                                                           result = e
+                                                                           done.Set()
+                                                                       End Sub
+        AddHandler manager.ProcessStateChanged, handler
+        manager.BeginImportTemplate(path)
+        Assert.That(done.WaitOne(10000), [Is].True)
+        RemoveHandler manager.ProcessStateChanged, handler
+        Return result
+    End Function
+
+    <Test>
+    Public Sub Convert_WritesTheDestinationModel_KeepingTheValues()
+        Dim source As String = Path.Combine(_folder, "cm1.msf")
+        Dim destination As String = Path.Combine(_folder, "cm2.msf")
+        Call New SettingManager().Write(source, MakeSettings())
+        Dim models As SFC.Entity.SystemModelNameEntity = New CorrespondenceModelManager().Read()
+
+        Call New SFC.Controller.ConvertController(New SFC.Entity.Parameter()).Convert(source, models.GetCorrespondenceModel(SystemTypes.CM, 1), destination, models.GetCorrespondenceModel(SystemTypes.CM, 2))
+
+        Dim converted As Settings = New SettingManager().Read(destination)
+        Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
+        Assert.That(converted.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+        Assert.That(FirstIndoor(converted).UnitName, [Is].EqualTo("Room 101"))
+        Assert.Throws(Of ArgumentException)(Sub() Call New SFC.Controller.ConvertController(Nothing).Convert(destination, models.GetCorrespondenceModel(SystemTypes.CM, 1), source, models.GetCorrespondenceModel(SystemTypes.CM, 2)))
+    End Sub
+
+    <Test>
+    Public Sub ModelTables_FindTheModelByServerTypeAndNumber()
+        Dim manager As New SystemModelDefaultManager()
+        Assert.That(manager.GetDefaultWithUpdateNo(SystemTypes.TSC1, ServerTypes.TypeCT, 0, True).No, [Is].EqualTo(2))
+        Dim bacnet As SFC.Entity.SystemModelDefault = manager.GetSystemModelDefault(SystemTypes.BACnet, 1, True)
+        Assert.That(bacnet.ServerType, [Is].EqualTo(ServerTypes.BACnetMCS))
+        Assert.That(bacnet.Options.GetKeyValueEntity("DefaultModelNo").Value, [Is].EqualTo("1"))
+        Assert.That(manager.GetSystemModelDefault(SystemTypes.BACnet, 9, False), [Is].Null)
+        Assert.That(SFC.Utility.SettingUtility.GetSystemModelNo(SystemTypes.BACnet, SFC.Utility.SettingUtility.GetBACnetServerType(2), True), [Is].EqualTo(2))
+        Assert.That(New Midarel.Manager.BmsManager().GetBmsEntity(SystemTypes.TSC1, ServerTypes.TypeCT).FileExtension, [Is].EqualTo("msf"))
+    End Sub
+
+    <Test>
+    Public Sub Equipment_ComesFromTheAdditionalModelListWhenItMatches()
+        Assert.That(New EquipmentManager().GetModel(60, "Korea").GetIndoorCapacity(1, 2).Name, [Is].EqualTo("MMU-AP0091-6"))
+        Assert.Throws(Of ApplicationException)(Sub() Call New EquipmentManager().GetModel(60, "Europe"))
+
+        Dim chosen As String = Path.Combine(_folder, "models.xml")
+        Dim updater As New UpdateSettingFileManager()
+        IO.File.WriteAllText(chosen, "<ModelList Program=""OtherProgram"" Frequency=""60"" Customer=""Europe"" />")
+        Assert.That(updater.CheckTargetModelListFile(chosen), [Is].False)
+        IO.File.WriteAllText(chosen, "<ModelList Program=""MidarelSFC"" Frequency=""60"" Customer=""Europe""><EquipmentEntity><Indoor><IndoorModel><No>1</No><Name>Added</Name></IndoorModel></Indoor></EquipmentEntity></ModelList>")
+        Assert.That(updater.CheckTargetModelListFile(chosen), [Is].True)
+        Try
+            updater.UpdateModelListFile(chosen)
+            Dim manager As New EquipmentManager()
+            Assert.That(manager.HasAdditionalModel AndAlso manager.AdditionalFrequency = 60 AndAlso manager.AdditionalCustomer = "Europe", [Is].True)
+            Assert.That(manager.GetModel(60, "Europe").GetIndoorModel(1).Name, [Is].EqualTo("Added"))
+        Finally
+            IO.File.Delete(UpdateSettingFileManager.GetModelListPath())
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub Addresses_FollowTheNetworkRules()
+        Assert.That(SFC.Utility.StringUtility.CheckValidSubnetMask("255.255.255.0"), [Is].True)
+        Assert.That(SFC.Utility.StringUtility.CheckValidSubnetMask("255.0.255.0"), [Is].False)
+        Assert.That(SFC.Utility.StringUtility.CheckValidDefaultGateway("192.168.1.20", "255.255.255.0", "192.168.1.1"), [Is].True)
+        Assert.That(SFC.Utility.StringUtility.CheckValidDefaultGateway("192.168.1.20", "255.255.255.0", "192.168.2.1"), [Is].False)
+        Assert.That(SFC.Utility.StringUtility.CheckValidDefaultGateway("192.168.1.20", "255.255.255.0", "192.168.1.255"), [Is].False)
+        Assert.That(SFC.Utility.StringUtility.CheckPrivateSegmentAddress("172.20.0.1"), [Is].True)
+        Assert.That(SFC.Utility.StringUtility.CheckValidIpAddress("10.0.0.256"), [Is].False)
+        Assert.That(SFC.Utility.StringUtility.DecrementString("A010"), [Is].EqualTo("A009"))
+    End Sub
+
+    <Test>
+    Public Sub PulseCheckFile_KeepsTheHistory_AndTheLastValueOfEachMeter()
+        Dim path As String = IO.Path.Combine(_folder, "pulse.xls")
+        Dim template As String = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.CM, 1, True).GetTemplateFullPath()
+        Dim list As New List(Of SFC.Entity.PulseCheckEntity)
+        list.Add(New SFC.Entity.PulseCheckEntity With {.MeterNo = 1, .MeterName = "M1", .Count = 10})
+        list.Add(New SFC.Entity.PulseCheckEntity With {.MeterNo = 2, .MeterName = "M2", .Count = 5})
+        Dim manager As New PulseCheckFileManager(path, False, DateTime.Now)
+        manager.Load(template)
+        manager.WritePulseHistory(list)
+        manager.Close()
+        list.Add(New SFC.Entity.PulseCheckEntity With {.MeterNo = 1, .MeterName = "M1", .Count = 14})
+        manager = New PulseCheckFileManager(path, True, DateTime.Now)
+        manager.Load(template)
+        manager.WritePulseResult(list)
+        manager.Close()
+
+        Using stream As New FileStream(path, FileMode.Open, FileAccess.Read)
+            Dim book As New HSSFWorkbook(stream)
+            Assert.That(book.GetSheet(PulseCheckFileManager.HistorySheetName).LastRowNum, [Is].EqualTo(3))
+            Dim result As ISheet = book.GetSheet(PulseCheckFileManager.ResultSheetName)
+            Assert.That(result.LastRowNum, [Is].EqualTo(3))
+            Assert.That(result.GetRow(2).GetCell(3).NumericCellValue, [Is].EqualTo(14))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub BnifUsb_UploadFilesReplaceTheDownloadRequest()
+        Dim settings As Settings = MakeSettings()
+        Dim manager As New BnifUsbDataManager(settings, New EquipmentEntity())
+        manager.OutputDownloadFiles(_folder)
+        Dim root As String = Path.Combine(_folder, BnifUsbDataManager.RootFolderName)
+        Assert.That(IO.File.Exists(Path.Combine(root, BnifUsbDataManager.DownloadFileName)), [Is].True)
+
+        manager.OutputUploadFiles(_folder, UsbOutputTypes.All)
+        Dim upload As String = Path.Combine(root, BnifUsbDataManager.UploadFolderName)
+        Assert.That(IO.File.Exists(Path.Combine(root, BnifUsbDataManager.DownloadFileName)), [Is].False)
+        Assert.That(IO.File.Exists(Path.Combine(upload, AppUtils.GetAppSetting("DefNo"))), [Is].True)
+        Assert.That(New SettingManager().Read(Path.Combine(upload, BnifUsbDataManager.SettingFileName)).SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+    End Sub
+
+End Class
