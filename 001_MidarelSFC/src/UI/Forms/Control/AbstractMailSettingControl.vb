@@ -49,7 +49,7 @@ Namespace UI.Forms.Control
         End Sub
 
         ''' <summary>選択されている認証方式</summary>
-        Protected MustOverride Property Authentication As MailAuthenticationTypes
+        Protected MustOverride Property Authentication As Midarel.Entity.MailAuthenticationTypes
 
         ''' <summary>1 行（ラベルとコントロール）を追加します。</summary>
         Protected Sub AddRow(ByVal caption As String, ByVal control As System.Windows.Forms.Control)
@@ -85,10 +85,10 @@ Namespace UI.Forms.Control
 
         ''' <summary>認証方式に合わせて入力欄の有効・無効を切り替えます。</summary>
         Protected Sub ChangeEnabled()
-            Dim pop As Boolean = (Authentication = MailAuthenticationTypes.PopBeforeSmtp)
+            Dim pop As Boolean = (Authentication = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp)
             PopIpAddressTextBox.Enabled = pop
             PopPortNumberNumericUpDown.Enabled = pop
-            AccountTextBox.Enabled = (Authentication <> MailAuthenticationTypes.None)
+            AccountTextBox.Enabled = (Authentication <> Midarel.Entity.MailAuthenticationTypes.None)
             PasswordTextBox.Enabled = AccountTextBox.Enabled
         End Sub
 
@@ -96,10 +96,10 @@ Namespace UI.Forms.Control
         ''' 入力チェック。誤りは入力欄にフォーカスして ApplicationException にします。
         ''' </summary>
         Public Sub Check()
-            If Authentication = MailAuthenticationTypes.None Then
+            If Authentication = Midarel.Entity.MailAuthenticationTypes.None Then
                 Return
             End If
-            If Authentication = MailAuthenticationTypes.PopBeforeSmtp Then
+            If Authentication = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp Then
                 Dim address As System.Net.IPAddress = Nothing
                 If Not System.Net.IPAddress.TryParse(PopIpAddressTextBox.Text, address) Then
                     PopIpAddressTextBox.Focus()

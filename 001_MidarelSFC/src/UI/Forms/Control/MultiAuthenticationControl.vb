@@ -21,12 +21,12 @@ Namespace UI.Forms.Control
                                                                     End Sub
         End Sub
 
-        ''' <summary>一覧の順は MailAuthenticationTypes の値の順です。</summary>
-        Protected Overrides Property Authentication As MailAuthenticationTypes
+        ''' <summary>一覧の順は Midarel.Entity.MailAuthenticationTypes の値の順です。</summary>
+        Protected Overrides Property Authentication As Midarel.Entity.MailAuthenticationTypes
             Get
-                Return CType(AuthenticationComboBox.SelectedIndex, MailAuthenticationTypes)
+                Return CType(AuthenticationComboBox.SelectedIndex, Midarel.Entity.MailAuthenticationTypes)
             End Get
-            Set(ByVal value As MailAuthenticationTypes)
+            Set(ByVal value As Midarel.Entity.MailAuthenticationTypes)
                 AuthenticationComboBox.SelectedIndex = CInt(value)
             End Set
         End Property

@@ -18,12 +18,12 @@ Namespace UI.Forms.Control
                                                              End Sub
         End Sub
 
-        Protected Overrides Property Authentication As MailAuthenticationTypes
+        Protected Overrides Property Authentication As Midarel.Entity.MailAuthenticationTypes
             Get
-                Return If(PopBeforeSmtpCheckBox.Checked, MailAuthenticationTypes.PopBeforeSmtp, MailAuthenticationTypes.None)
+                Return If(PopBeforeSmtpCheckBox.Checked, Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp, Midarel.Entity.MailAuthenticationTypes.None)
             End Get
-            Set(ByVal value As MailAuthenticationTypes)
-                PopBeforeSmtpCheckBox.Checked = (value = MailAuthenticationTypes.PopBeforeSmtp)
+            Set(ByVal value As Midarel.Entity.MailAuthenticationTypes)
+                PopBeforeSmtpCheckBox.Checked = (value = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp)
             End Set
         End Property
 
