@@ -1,0 +1,191 @@
+Imports System.Collections.Generic
+Imports GrapeCity.Win.ElTabelleSheet
+Imports GrapeCity.Win.ElTabelleSheet.Editors
+Imports Midarel.SFC.UI.Forms.Control
+
+Namespace Sheets
+
+    ''' <summary>
+    ''' シート操作の基底クラス
+    ''' Each XxxSheets class moves values between the settings and one SettingSheet: SetValue
+    ''' writes the settings into the rows (each row's Tag holds its entity), the other members
+    ''' add, remove and check rows. The window writes edited cells back into the Tag entity.
+    ''' </summary>
+    Public MustInherit Class AbstractSheets
+
+        Protected ReadOnly Sheet As SettingSheet
+        Protected ReadOnly Settings As Midarel.Entity.Settings
+
+        Protected Sub New(ByVal sheet As SettingSheet, ByVal settings As Midarel.Entity.Settings)
+            Me.Sheet = sheet
+            Me.Settings = settings
+        End Sub
+
+#Region " Messages "
+
+        Protected Function GetMessage(ByVal id As Integer, ByVal ParamArray args() As Object) As String
+            If Me.Sheet.MessageManager Is Nothing Then Return id.ToString()
+            Return Me.Sheet.MessageManager.GetMessage(id, args)
+        End Function
+
+        ''' <summary>入力不足例外 (the window shows message id with the cell's captions)</summary>
+        Protected Function Inadequate(ByVal messageID As Integer, ByVal column As Integer, ByVal row As Integer) As InadequateInputException
+            Return New InadequateInputException(messageID, Me.Sheet, column, row)
+        End Function
+
+        ''' <summary>入力不足例外 (a message of its own)</summary>
+        Protected Function Inadequate(ByVal message As String, ByVal column As Integer, ByVal row As Integer) As InadequateInputException
+            Return New InadequateInputException(message, Me.Sheet, column, row)
+        End Function
+
+#End Region
+
+#Region " Rows "
+
+        ''' <summary>
+        ''' 行を設定する
+        ''' One row per item: the item goes into the row's Tag and write fills its cells. The
+        ''' change events do not run (the cells are written directly).
+        ''' </summary>
+        Protected Sub ShowRows(Of T)(ByVal items As IEnumerable(Of T), ByVal write As Action(Of Integer, T))
+            Dim list As New List(Of T)(items)
+            Dim active As Position = Me.Sheet.ActivePosition
+            Me.Sheet.BeginOperation()
+            Try
+                Me.Sheet.MaxRows = list.Count
+                For row As Integer = 0 To list.Count - 1
+                    Me.Sheet.Rows(row).Tag = list(row)
+                    write(row, list(row))
+                Next
+                If list.Count > 0 AndAlso active.Row >= 0 AndAlso active.Row < list.Count Then
+                    Me.Sheet.ActivePosition = active
+                End If
+            Finally
+                Me.Sheet.EndOperation()
+            End Try
+        End Sub
+
+        ''' <summary>Writes a cell without raising the change events.</summary>
+        Protected Sub Put(ByVal column As Integer, ByVal row As Integer, ByVal value As Object)
+            If column >= Me.Sheet.MaxColumns Then Return
+            If value IsNot Nothing AndAlso value.GetType().IsEnum Then value = Convert.ToInt32(value)
+            Me.Sheet(column, row).Value = value
+        End Sub
+
+        ''' <summary>The Tag entities of the sheet's rows, in row order.</summary>
+        Protected Function RowItems(Of T As Class)() As List(Of T)
+            Dim list As New List(Of T)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                Dim item As T = TryCast(Me.Sheet.Rows(row).Tag, T)
+                If item IsNot Nothing Then list.Add(item)
+            Next
+            Return list
+        End Function
+
+        ''' <summary>
+        ''' 選択行
+        ''' The rows chosen for an operation: the selected whole rows, else the active cell's row.
+        ''' </summary>
+        Protected Function SelectedRowIndexes() As List(Of Integer)
+            Dim rows As New List(Of Integer)
+            For Each range As Range In Me.Sheet.GetSelectedRows()
+                For row As Integer = range.TopRow To range.BottomRow
+                    If row >= 0 AndAlso row < Me.Sheet.MaxRows AndAlso Not rows.Contains(row) Then rows.Add(row)
+                Next
+            Next
+            If rows.Count = 0 AndAlso Me.Sheet.MaxRows > 0 AndAlso Me.Sheet.ActivePosition.Row >= 0 AndAlso Me.Sheet.ActivePosition.Row < Me.Sheet.MaxRows Then
+                rows.Add(Me.Sheet.ActivePosition.Row)
+            End If
+            rows.Sort()
+            Return rows
+        End Function
+
+        ''' <summary>The Tag of the active row (Nothing when there is none).</summary>
+        Protected Function ActiveItem(Of T As Class)() As T
+            Dim row As Integer = Me.Sheet.ActivePosition.Row
+            If row < 0 OrElse row >= Me.Sheet.MaxRows Then Return Nothing
+            Return TryCast(Me.Sheet.Rows(row).Tag, T)
+        End Function
+
+        ''' <summary>Selects a row (after an add or a move) so the user sees it.</summary>
+        Protected Sub SelectRow(ByVal row As Integer)
+            If row < 0 OrElse row >= Me.Sheet.MaxRows Then Return
+            Me.Sheet.ActivePosition = New Position(Math.Max(0, Me.Sheet.ActivePosition.Column), row)
+        End Sub
+
+#End Region
+
+#Region " Editors "
+
+        ''' <summary>最大値を設定する (one cell)</summary>
+        Public Sub SetMaxValue(ByVal column As Integer, ByVal row As Integer, ByVal maxValue As Integer)
+            If column >= Me.Sheet.MaxColumns OrElse row >= Me.Sheet.MaxRows Then Return
+            Dim current As NumberEditor = TryCast(Me.Sheet(column, row).Editor, NumberEditor)
+            Dim editor As New NumberEditor()
+            If current IsNot Nothing Then
+                editor.MinValue = current.MinValue
+                editor.DecimalPlaces = current.DecimalPlaces
+            End If
+            editor.MaxValue = maxValue
+            Me.Sheet(column, row).Editor = editor
+        End Sub
+
+        ''' <summary>最大値を設定する (the whole column)</summary>
+        Public Sub SetMaxValue(ByVal column As Integer, ByVal maxValue As Integer)
+            If column >= Me.Sheet.MaxColumns Then Return
+            Dim editor As NumberEditor = TryCast(Me.Sheet.Columns(column).Editor, NumberEditor)
+            If editor Is Nothing Then
+                editor = New NumberEditor()
+                Me.Sheet.Columns(column).Editor = editor
+            End If
+            editor.MaxValue = maxValue
+        End Sub
+
+        ''' <summary>Gives a column a combo editor with these items (value, text).</summary>
+        Protected Sub SetComboItems(ByVal column As Integer, ByVal items As IEnumerable(Of ComboItem))
+            If column >= Me.Sheet.MaxColumns Then Return
+            Dim editor As New SuperiorComboEditor()
+            editor.Items.AddRange(items)
+            Me.Sheet.Columns(column).Editor = editor
+        End Sub
+
+        ''' <summary>Gives one cell a combo editor with these items.</summary>
+        Protected Sub SetComboItems(ByVal column As Integer, ByVal row As Integer, ByVal items As IEnumerable(Of ComboItem))
+            If column >= Me.Sheet.MaxColumns OrElse row >= Me.Sheet.MaxRows Then Return
+            Dim editor As New SuperiorComboEditor()
+            editor.Items.AddRange(items)
+            Me.Sheet(column, row).Editor = editor
+        End Sub
+
+#End Region
+
+#Region " Text "
+
+        ''' <summary>UTF-8 のバイト数</summary>
+        Protected Shared Function ByteCount(ByVal text As String) As Integer
+            If text Is Nothing Then Return 0
+            Return System.Text.Encoding.UTF8.GetByteCount(text)
+        End Function
+
+        ''' <summary>The byte limit of a text column (0: none).</summary>
+        Protected Function TextLimit(ByVal column As Integer) As Integer
+            Dim editor As TextEditor = TryCast(Me.Sheet.Columns(column).Editor, TextEditor)
+            If editor Is Nothing Then Return 0
+            Return editor.MaxLength
+        End Function
+
+        ''' <summary>
+        ''' Whether text, counted up count times (the copies of a multi-copy), still fits the
+        ''' column's byte limit.
+        ''' </summary>
+        Protected Function IncrementFits(ByVal column As Integer, ByVal text As String) As Boolean
+            Dim limit As Integer = TextLimit(column)
+            If String.IsNullOrEmpty(text) OrElse limit <= 0 Then Return True
+            Return ByteCount(Midarel.Common.Util.StringUtils.IncrementString(text)) <= limit
+        End Function
+
+#End Region
+
+    End Class
+
+End Namespace
