@@ -1,0 +1,213 @@
+Imports System.Collections.Generic
+Imports Midarel.Entity
+Imports Midarel.SFC.UI.Forms.Control
+
+Namespace Sheets
+
+    ''' <summary>
+    ''' デジタルIO設定シート
+    ''' shtInterfaceSettingDio: the channels of the chosen gateway's digital I/O interfaces,
+    ''' each row's Tag its Channel. Columns: 0 I/O function, 1 logic input, 2 general input.
+    ''' Row header column 0 names the interface, column 1 the channel (…IN / …OUT: the first
+    ''' half of an interface's channels are inputs), column 3 the channel's number over all
+    ''' interfaces.
+    ''' </summary>
+    Public Class DigitalIOSheets
+        Inherits AbstractSheets
+
+        Public Sub New(ByVal sheet As SettingSheet, ByVal settings As Midarel.Entity.Settings)
+            MyBase.New(sheet, settings)
+        End Sub
+
+        ''' <summary>The server the gateway number names (Nothing when there is none).</summary>
+        Friend Shared Function GatewayServer(ByVal settings As Midarel.Entity.Settings, ByVal gatewayNo As Integer) As ServerSetting
+            If gatewayNo < 0 OrElse gatewayNo >= settings.ServerSettings.Count Then Return Nothing
+            Return settings.ServerSettings(gatewayNo)
+        End Function
+
+        Public Sub BeginSheetUpdate()
+            Me.Sheet.BeginOperation()
+        End Sub
+
+        Public Sub EndSheetUpdate()
+            Me.Sheet.EndOperation()
+        End Sub
+
+        ''' <summary>値を設定する — the channels of the gateway's digital interfaces.</summary>
+        Public Sub SetValue(ByVal gatewayNo As Integer)
+            Dim channels As New List(Of Channel)
+            Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
+            If server IsNot Nothing Then
+                For Each relay As RelayInterface In server.DigitalIOInterface
+                    channels.AddRange(relay.Channels)
+                Next
+            End If
+            ShowRows(Of Channel)(channels, AddressOf WriteRow)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeEnableColumns(row, DirectCast(Me.Sheet.Rows(row).Tag, Channel).IOFunction)
+            Next
+        End Sub
+
+        Private Sub WriteRow(ByVal row As Integer, ByVal channel As Channel)
+            Put(0, row, channel.IOFunction)
+            Put(1, row, channel.SignalLogic)
+            Put(2, row, channel.GeneralSignal)
+        End Sub
+
+        ''' <summary>見出し設定 — interface, channel (IN/OUT) and running number captions.</summary>
+        Public Sub SetHeader(ByVal gatewayNo As Integer)
+            Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
+            If server Is Nothing Then Return
+            Dim row As Integer = 0
+            Dim no As Integer = 0
+            Dim relayNo As Integer = 0
+            For Each relay As RelayInterface In server.DigitalIOInterface
+                relayNo += 1
+                Dim count As Integer = relay.Channels.Count
+                For index As Integer = 0 To count - 1
+                    If row >= Me.Sheet.MaxRows Then Return
+                    no += 1
+                    Me.Sheet.RowHeaders(0, row).Caption = "DIO" & relayNo.ToString()
+                    Me.Sheet.RowHeaders(1, row).Caption = (index Mod Math.Max(1, count \ 2) + 1).ToString() & If(index < count \ 2, " IN", " OUT")
+                    Me.Sheet.RowHeaders(3, row).Caption = no.ToString()
+                    row += 1
+                Next
+            Next
+        End Sub
+
+        ''' <summary>接点名設定 — a row shows its channel's display name in header column 2.</summary>
+        Public Sub SetName()
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
+                If channel IsNot Nothing Then Me.Sheet.RowHeaders(2, row).Caption = channel.DisplayName
+            Next
+        End Sub
+
+        ''' <summary>インターフェースの表示 — rows beyond the gateway's DIO count are hidden.</summary>
+        Public Sub ChangeInterfaceHidden(ByVal gatewayNo As Integer)
+            Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
+            Dim shown As Integer = 0
+            If server IsNot Nothing Then
+                Dim relayIndex As Integer = 0
+                For Each relay As RelayInterface In server.DigitalIOInterface
+                    If relayIndex < server.DigitalIOCount Then shown += relay.Channels.Count
+                    relayIndex += 1
+                Next
+            End If
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                Me.Sheet.Rows(row).Hidden = row >= shown
+            Next
+        End Sub
+
+        ''' <summary>The channels of every shown row with a function.</summary>
+        Private Iterator Function RowChannels() As IEnumerable(Of KeyValuePair(Of Integer, Channel))
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
+                If channel IsNot Nothing Then Yield New KeyValuePair(Of Integer, Channel)(row, channel)
+            Next
+        End Function
+
+        ''' <summary>Whether some channel already outputs the fault signal.</summary>
+        Public Function CheckFaultSignalOutput() As Boolean
+            Return CountFunction(IOFunctions.FaultSignalOutput) > 0
+        End Function
+
+        ''' <summary>Whether some channel already outputs the system alarm.</summary>
+        Public Function CheckSystemAlarmOutput() As Boolean
+            Return CountFunction(IOFunctions.SystemAlarmOutput) > 0
+        End Function
+
+        Private Function CountFunction(ByVal ioFunction As IOFunctions) As Integer
+            Dim count As Integer = 0
+            For Each server As ServerSetting In Me.Settings.ServerSettings
+                For Each relay As RelayInterface In server.DigitalIOInterface
+                    For Each channel As Channel In relay.Channels
+                        If channel.IOFunction = ioFunction Then count += 1
+                    Next
+                Next
+            Next
+            Return count
+        End Function
+
+        ''' <summary>
+        ''' 機能の使用チェック — whether the row's channel, with this function, is used by an
+        ''' indoor unit or equipment (its loss then needs confirmation).
+        ''' </summary>
+        Public Function CheckUsedIoFunction(ByVal row As Integer, ByVal ioFunction As IOFunctions) As Boolean
+            Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
+            If channel Is Nothing OrElse ioFunction = IOFunctions.None Then Return False
+            For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
+                If indoor.ControlLink Is channel Then Return True
+            Next
+            Return False
+        End Function
+
+        ''' <summary>Whether the row's neighbour (the pair channel) already holds a combined external device.</summary>
+        Public Function CheckCombineExternalDevice(ByVal row As Integer) As Boolean
+            Dim pair As Integer = PairRow(row)
+            If pair < 0 Then Return False
+            Return DirectCast(Me.Sheet.Rows(pair).Tag, Channel).IOFunction <> IOFunctions.None
+        End Function
+
+        ''' <summary>
+        ''' 複合外部機器 — a combined external device takes two channels: the pair channel is
+        ''' set to it (on) or cleared (off) and locked while combined.
+        ''' </summary>
+        Public Sub ChangeCombineExternalDevice(ByVal row As Integer, ByVal combine As Boolean)
+            Dim pair As Integer = PairRow(row)
+            If pair < 0 Then Return
+            Dim channel As Channel = DirectCast(Me.Sheet.Rows(pair).Tag, Channel)
+            channel.IOFunction = If(combine, IOFunctions.CombinedExternalDevice, IOFunctions.None)
+            Put(0, pair, channel.IOFunction)
+            Me.Sheet(0, pair).Enabled = Not combine
+        End Sub
+
+        ''' <summary>The row of the channel paired with a row's (the next one; the previous for an odd row).</summary>
+        Private Function PairRow(ByVal row As Integer) As Integer
+            Dim pair As Integer = If(row Mod 2 = 0, row + 1, row - 1)
+            If pair < 0 OrElse pair >= Me.Sheet.MaxRows OrElse Not TypeOf Me.Sheet.Rows(pair).Tag Is Channel Then Return -1
+            Return pair
+        End Function
+
+        ''' <summary>Logic and general input are enabled only while the channel has a function.</summary>
+        Public Sub ChangeEnableColumns(ByVal row As Integer, ByVal ioFunction As IOFunctions)
+            Dim used As Boolean = (ioFunction <> IOFunctions.None)
+            Me.Sheet(1, row).Enabled = used
+            Me.Sheet(2, row).Enabled = used
+        End Sub
+
+        ''' <summary>Whether the row is a built-in I/O input row that has a pulse counterpart (header column 3 holds its number).</summary>
+        Public Function CheckBuiltInIOInputRowTsc128(ByVal row As Integer) As Boolean
+            Dim caption As String = Me.Sheet.RowHeaders(1, row).Caption
+            Dim no As Integer
+            Return caption IsNot Nothing AndAlso caption.EndsWith(" IN", StringComparison.Ordinal) AndAlso Integer.TryParse(Me.Sheet.RowHeaders(3, row).Caption, no)
+        End Function
+
+        ''' <summary>The row whose number (header column 3) is pulseNo is enabled or disabled.</summary>
+        Public Sub ChangeBuildInIOEnable(ByVal enable As Boolean, ByVal pulseNo As Integer)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                If Me.Sheet.RowHeaders(3, row).Caption = pulseNo.ToString() Then Me.Sheet.Rows(row).Enabled = enable
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' 連動機能の重複チェック — two channels may not carry the same interlock function with
+        ''' the same general signal (message 3007).
+        ''' </summary>
+        Public Sub CheckSameControlLinkFunction()
+            Dim seen As New HashSet(Of String)
+            For Each server As ServerSetting In Me.Settings.ServerSettings
+                For Each relay As RelayInterface In server.DigitalIOInterface
+                    For Each channel As Channel In relay.Channels
+                        If channel.IOFunction = IOFunctions.None OrElse String.IsNullOrEmpty(channel.GeneralSignal) Then Continue For
+                        If Not seen.Add(CInt(channel.IOFunction).ToString() & "/" & channel.GeneralSignal) Then
+                            Throw New ApplicationException(GetMessage(3007, channel.GeneralSignal))
+                        End If
+                    Next
+                Next
+            Next
+        End Sub
+
+    End Class
+
+End Namespace

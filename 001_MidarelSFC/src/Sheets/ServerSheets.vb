@@ -1,0 +1,155 @@
+Imports System.Collections.Generic
+Imports GrapeCity.Win.ElTabelleSheet
+Imports Midarel.Entity
+Imports Midarel.SFC.UI.Forms.Control
+Imports Midarel.SFC.Utility
+
+Namespace Sheets
+
+    ''' <summary>
+    ''' サーバー設定シート
+    ''' shtServerSetting: row 0 the web converter, rows 1-8 the gateway converters, rows 9 on
+    ''' the servers; each row's Tag is its ServerSetting. Columns: 0 name, 1 IP address,
+    ''' 2 subnet mask, 3 default gateway, 4 TCS-NET count, 5 DIO count, 6 Modbus (pulse) count.
+    ''' </summary>
+    Public Class ServerSheets
+        Inherits AbstractSheets
+
+        Private Const WebRow As Integer = 0
+        Private Const GatewayRow As Integer = 1
+        Private Const ServerRow As Integer = 9
+
+        Public Sub New(ByVal sheet As SettingSheet, ByVal settings As Midarel.Entity.Settings)
+            MyBase.New(sheet, settings)
+        End Sub
+
+        ''' <summary>Each shown row with its ServerSetting.</summary>
+        Private Function ServerRows() As List(Of KeyValuePair(Of Integer, ServerSetting))
+            Dim rows As New List(Of KeyValuePair(Of Integer, ServerSetting))
+            If Me.Settings.WebServerSetting IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(WebRow, Me.Settings.WebServerSetting))
+            If Me.Settings.GatawayServerSettings IsNot Nothing Then
+                For i As Integer = 0 To Math.Min(Me.Settings.GatawayServerSettings.Length, ServerRow - GatewayRow) - 1
+                    If Me.Settings.GatawayServerSettings(i) IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(GatewayRow + i, Me.Settings.GatawayServerSettings(i)))
+                Next
+            End If
+            For i As Integer = 0 To Me.Settings.ServerSettings.Count - 1
+                If ServerRow + i < Me.Sheet.MaxRows Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(ServerRow + i, Me.Settings.ServerSettings(i)))
+            Next
+            Return rows
+        End Function
+
+        ''' <summary>値を設定する</summary>
+        Public Sub SetValue()
+            Me.Sheet.BeginOperation()
+            Try
+                For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                    Me.Sheet.Rows(row).Tag = Nothing
+                Next
+                For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
+                    Dim server As ServerSetting = pair.Value
+                    Me.Sheet.Rows(pair.Key).Tag = server
+                    Put(0, pair.Key, server.Name)
+                    Put(1, pair.Key, server.IPAddress)
+                    Put(2, pair.Key, server.SubnetMask)
+                    Put(3, pair.Key, server.DefaultGateway)
+                    Put(4, pair.Key, server.TcsNetCount)
+                    Put(5, pair.Key, server.DigitalIOCount)
+                    Put(6, pair.Key, server.PulseCount)
+                Next
+            Finally
+                Me.Sheet.EndOperation()
+            End Try
+        End Sub
+
+        ''' <summary>項目設定 — only rows that hold a server show.</summary>
+        Public Sub ChangeSettingHidden()
+            Dim shown As New HashSet(Of Integer)
+            For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
+                shown.Add(pair.Key)
+            Next
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                Me.Sheet.Rows(row).Hidden = Not shown.Contains(row)
+            Next
+        End Sub
+
+        ''' <summary>見出し設定 — a server row's header is its master name (or its place: Server 1...).</summary>
+        Public Sub SetName()
+            For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
+                If Not String.IsNullOrEmpty(pair.Value.MasterName) Then Me.Sheet.RowHeaders(0, pair.Key).Caption = pair.Value.MasterName
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' IPアドレス設定 — the address cells show the servers' addresses; a server without a
+        ''' mask or gateway takes the web converter's.
+        ''' </summary>
+        Public Sub SetIPAddress()
+            Dim web As ServerSetting = Me.Settings.WebServerSetting
+            For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
+                Dim server As ServerSetting = pair.Value
+                If web IsNot Nothing AndAlso server IsNot web Then
+                    If String.IsNullOrEmpty(server.SubnetMask) Then server.SubnetMask = web.SubnetMask
+                    If String.IsNullOrEmpty(server.DefaultGateway) Then server.DefaultGateway = web.DefaultGateway
+                End If
+                Put(1, pair.Key, server.IPAddress)
+                Put(2, pair.Key, server.SubnetMask)
+                Put(3, pair.Key, server.DefaultGateway)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' IPアドレス変更 — typed text must be an address (IP, mask or gateway, as column
+        ''' names): else the change is refused with message 3004; an address is stored without
+        ''' leading zeros.
+        ''' </summary>
+        Public Sub SetChangedIpAddress(ByVal e As ValueChangingEventArgs, ByVal columnName As String, ByVal isEdited As Boolean)
+            SetChangedIpAddress(Me.Sheet, e, columnName, AddressOf GetMessage)
+        End Sub
+
+        Friend Shared Sub SetChangedIpAddress(ByVal sheet As SettingSheet, ByVal e As ValueChangingEventArgs, ByVal columnName As String, ByVal message As Func(Of Integer, Object(), String))
+            Dim text As String = If(e.Value Is Nothing, String.Empty, e.Value.ToString().Replace("_", String.Empty).Trim())
+            If text.Replace(".", String.Empty).Length = 0 Then Return
+            Dim valid As Boolean
+            If columnName.IndexOf("Mask", StringComparison.OrdinalIgnoreCase) >= 0 Then
+                valid = StringUtility.CheckValidSubnetMask(text)
+            Else
+                valid = StringUtility.CheckValidIpAddress(text)
+            End If
+            If Not valid Then
+                e.Cancel = True
+                Dim caption As String = sheet.ColumnHeaders(e.Position.Column, 0).Caption
+                Dim owner As Form = sheet.FindForm()
+                MessageBox.Show(owner, message(3004, New Object() {caption}), If(owner Is Nothing, String.Empty, owner.Text), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return
+            End If
+            Dim parts() As String = text.Split("."c)
+            For i As Integer = 0 To parts.Length - 1
+                parts(i) = Integer.Parse(parts(i)).ToString()
+            Next
+            e.Value = String.Join(".", parts)
+        End Sub
+
+        ''' <summary>
+        ''' 入力チェック — each shown server needs a name, a valid address and mask, and a
+        ''' gateway in its segment when one is given; addresses are unique.
+        ''' </summary>
+        Public Sub Check()
+            Dim addresses As New HashSet(Of String)
+            For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
+                Dim row As Integer = pair.Key
+                Dim server As ServerSetting = pair.Value
+                If Me.Sheet.Rows(row).Hidden Then Continue For
+                If String.IsNullOrEmpty(server.Name) OrElse server.Name.Trim().Length = 0 Then Throw Inadequate(238, 0, row)
+                If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(238, 1, row)
+                If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(238, 2, row)
+                If Not String.IsNullOrEmpty(server.DefaultGateway) AndAlso
+                   Not StringUtility.CheckValidDefaultGateway(server.IPAddress, server.SubnetMask, server.DefaultGateway) Then
+                    Throw Inadequate(238, 3, row)
+                End If
+                If Not addresses.Add(server.IPAddress) Then Throw Inadequate(3006, 1, row)
+            Next
+        End Sub
+
+    End Class
+
+End Namespace
