@@ -21,6 +21,11 @@ Namespace Sheets
             Me.Settings = settings
         End Sub
 
+        ''' <summary>A sheet that shows no settings (history, pulse readings).</summary>
+        Protected Sub New(ByVal sheet As SettingSheet)
+            Me.Sheet = sheet
+        End Sub
+
 #Region " Messages "
 
         Protected Function GetMessage(ByVal id As Integer, ByVal ParamArray args() As Object) As String
