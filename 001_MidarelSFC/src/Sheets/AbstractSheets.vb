@@ -164,6 +164,47 @@ Namespace Sheets
 
 #End Region
 
+#Region " Channels "
+
+        ''' <summary>
+        ''' The channels of every server's digital I/O (and pulse) interfaces, each with its
+        ''' unique number (the value the units' channel properties hold).
+        ''' </summary>
+        Protected Function AllChannels(ByVal withPulse As Boolean) As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
+            Dim list As New List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
+            For server As Integer = 0 To Me.Settings.ServerSettings.Count - 1
+                Dim setting As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(server)
+                Dim relays As New List(Of Midarel.Entity.RelayInterface)(setting.DigitalIOInterface)
+                If withPulse Then relays.AddRange(setting.PulseInterface)
+                For relay As Integer = 0 To relays.Count - 1
+                    Dim channels() As Midarel.Entity.Channel = relays(relay).Channels
+                    For channel As Integer = 0 To channels.Length - 1
+                        list.Add(New KeyValuePair(Of Integer, Midarel.Entity.Channel)(ChannelNo(server, relay, channel), channels(channel)))
+                    Next
+                Next
+            Next
+            Return list
+        End Function
+
+        ''' <summary>チャンネルの一意番号 ((server × 4 + interface) × 8 + channel + 1)</summary>
+        Protected Shared Function ChannelNo(ByVal server As Integer, ByVal relay As Integer, ByVal channel As Integer) As Integer
+            Return ((server * 4 + relay) * 8) + channel + 1
+        End Function
+
+        ''' <summary>The channels with a function as combo items (value: unique number; none first).</summary>
+        Protected Function ChannelItems(ByVal ioFunction As Midarel.Entity.IOFunctions, ByVal withPulse As Boolean) As List(Of ComboItem)
+            Dim items As New List(Of ComboItem)
+            items.Add(New ComboItem(0, String.Empty))
+            For Each pair As KeyValuePair(Of Integer, Midarel.Entity.Channel) In AllChannels(withPulse)
+                If pair.Value.IOFunction = ioFunction Then
+                    items.Add(New ComboItem(pair.Key, If(String.IsNullOrEmpty(pair.Value.Name), pair.Key.ToString(), pair.Value.Name)))
+                End If
+            Next
+            Return items
+        End Function
+
+#End Region
+
 #Region " Text "
 
         ''' <summary>UTF-8 のバイト数</summary>

@@ -194,14 +194,8 @@ Namespace Sheets
             If row < 0 OrElse row >= Me.Sheet.MaxRows Then Return
             Dim items As New List(Of ComboItem)
             items.Add(New ComboItem(0, String.Empty))
-            Dim no As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                For Each relay As RelayInterface In server.DigitalIOInterface
-                    For Each channel As Channel In relay.Channels
-                        no += 1
-                        If channel.IOFunction <> IOFunctions.None Then items.Add(New ComboItem(no, If(String.IsNullOrEmpty(channel.Name), no.ToString(), channel.Name)))
-                    Next
-                Next
+            For Each pair As KeyValuePair(Of Integer, Channel) In AllChannels(False)
+                If pair.Value.IOFunction <> IOFunctions.None Then items.Add(New ComboItem(pair.Key, If(String.IsNullOrEmpty(pair.Value.Name), pair.Key.ToString(), pair.Value.Name)))
             Next
             For Each column As Integer In ChannelColumns
                 SetComboItems(column, row, items)

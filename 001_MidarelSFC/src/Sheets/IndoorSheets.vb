@@ -347,35 +347,10 @@ Namespace Sheets
 
         ''' <summary>チャンネル項目 — columns 12, 13 and 19 of a row list the channels of their function.</summary>
         Public Sub ChangeChannelItem(ByVal row As Integer)
-            SetComboItems(12, row, ChannelItems(IOFunctions.DoorLock))
-            SetComboItems(13, row, ChannelItems(IOFunctions.FireAlarm))
-            SetComboItems(19, row, ChannelItems(IOFunctions.Pulse))
+            SetComboItems(12, row, ChannelItems(IOFunctions.DoorLock, False))
+            SetComboItems(13, row, ChannelItems(IOFunctions.FireAlarm, False))
+            SetComboItems(19, row, ChannelItems(IOFunctions.Pulse, True))
         End Sub
-
-        ''' <summary>
-        ''' The channels of every server's digital and pulse interfaces with a function, as
-        ''' items (value: the channel's unique number over all interfaces, 1 on).
-        ''' </summary>
-        Private Function ChannelItems(ByVal ioFunction As IOFunctions) As List(Of ComboItem)
-            Dim items As New List(Of ComboItem)
-            items.Add(New ComboItem(0, String.Empty))
-            Dim no As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                For Each relay As RelayInterface In server.DigitalIOInterface
-                    For Each channel As Channel In relay.Channels
-                        no += 1
-                        If channel.IOFunction = ioFunction Then items.Add(New ComboItem(no, If(String.IsNullOrEmpty(channel.Name), no.ToString(), channel.Name)))
-                    Next
-                Next
-                For Each relay As RelayInterface In server.PulseInterface
-                    For Each channel As Channel In relay.Channels
-                        no += 1
-                        If channel.IOFunction = ioFunction Then items.Add(New ComboItem(no, If(String.IsNullOrEmpty(channel.Name), no.ToString(), channel.Name)))
-                    Next
-                Next
-            Next
-            Return items
-        End Function
 
         ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)

@@ -240,7 +240,7 @@ Namespace Sheets
                     Throw Inadequate(238, 5, row)
                 End If
                 Dim key As String = String.Format("{0}/{1}/{2}", outdoor.Server, outdoor.InterfaceNo, outdoor.LineAddress)
-                If addresses.ContainsKey(key) Then Throw Inadequate(211, 2, row)
+                If addresses.ContainsKey(key) Then Throw Inadequate(3006, 2, row)
                 addresses(key) = row
             Next
         End Sub
@@ -357,18 +357,7 @@ Namespace Sheets
 
         ''' <summary>電力計チャンネル項目 — column 7 lists the power-meter pulse channels.</summary>
         Public Sub ChangePowerMeterChannelItem()
-            Dim items As New List(Of ComboItem)
-            items.Add(New ComboItem(0, String.Empty))
-            Dim no As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                For Each relay As RelayInterface In server.PulseInterface
-                    For Each channel As Channel In relay.Channels
-                        no += 1
-                        If channel.IOFunction = IOFunctions.Pulse Then items.Add(New ComboItem(no, If(String.IsNullOrEmpty(channel.Name), no.ToString(), channel.Name)))
-                    Next
-                Next
-            Next
-            SetComboItems(7, items)
+            SetComboItems(7, ChannelItems(IOFunctions.Pulse, True))
         End Sub
 
         ''' <summary>

@@ -130,8 +130,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — each shown server needs a name, a valid address and mask, and a
-        ''' gateway in its segment when one is given; addresses are unique.
+        ''' 入力チェック — each shown server needs a name (message 238), a valid address and
+        ''' mask and a gateway in its segment when one is given (3011); addresses are unique (3006).
         ''' </summary>
         Public Sub Check()
             Dim addresses As New HashSet(Of String)
@@ -140,11 +140,11 @@ Namespace Sheets
                 Dim server As ServerSetting = pair.Value
                 If Me.Sheet.Rows(row).Hidden Then Continue For
                 If String.IsNullOrEmpty(server.Name) OrElse server.Name.Trim().Length = 0 Then Throw Inadequate(238, 0, row)
-                If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(238, 1, row)
-                If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(238, 2, row)
+                If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(3011, 1, row)
+                If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(3011, 2, row)
                 If Not String.IsNullOrEmpty(server.DefaultGateway) AndAlso
                    Not StringUtility.CheckValidDefaultGateway(server.IPAddress, server.SubnetMask, server.DefaultGateway) Then
-                    Throw Inadequate(238, 3, row)
+                    Throw Inadequate(3011, 3, row)
                 End If
                 If Not addresses.Add(server.IPAddress) Then Throw Inadequate(3006, 1, row)
             Next

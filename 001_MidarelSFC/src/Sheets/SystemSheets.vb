@@ -92,8 +92,8 @@ Namespace Sheets
 #Region " Checks "
 
         ''' <summary>
-        ''' 入力チェック — the building name may not be blank and no shown number may lie
-        ''' outside its row's range (message 238 with the row's caption).
+        ''' 入力チェック — the building name may not be blank (message 238) and no shown
+        ''' number may lie outside its row's range (message 3011).
         ''' </summary>
         Public Sub Check()
             If String.IsNullOrEmpty(Me.Settings.SystemSetting.BuildingName) OrElse Me.Settings.SystemSetting.BuildingName.Trim().Length = 0 Then
@@ -105,7 +105,7 @@ Namespace Sheets
                 Dim value As Object = Me.Sheet(ValueColumn, row).Value
                 If editor Is Nothing OrElse value Is Nothing OrElse Not IsNumeric(value) Then Continue For
                 Dim number As Decimal = Convert.ToDecimal(value)
-                If number < editor.MinValue OrElse number > editor.MaxValue Then Throw Inadequate(238, ValueColumn, row)
+                If number < editor.MinValue OrElse number > editor.MaxValue Then Throw Inadequate(3011, ValueColumn, row)
             Next
         End Sub
 
