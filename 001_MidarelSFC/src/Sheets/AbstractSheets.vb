@@ -172,27 +172,71 @@ Namespace Sheets
         ''' </summary>
         Protected Function AllChannels(ByVal withPulse As Boolean) As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
             Dim list As New List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
-            For server As Integer = 0 To Me.Settings.ServerSettings.Count - 1
+            For server As Integer = 0 To Me.Settings.ServerSettings.Length - 1
                 Dim setting As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(server)
-                Dim relays As New List(Of Midarel.Entity.RelayInterface)(setting.DigitalIOInterface)
-                If withPulse Then relays.AddRange(setting.PulseInterface)
-                For relay As Integer = 0 To relays.Count - 1
-                    Dim channels() As Midarel.Entity.Channel = relays(relay).Channels
-                    For channel As Integer = 0 To channels.Length - 1
-                        list.Add(New KeyValuePair(Of Integer, Midarel.Entity.Channel)(ChannelNo(server, relay, channel), channels(channel)))
-                    Next
-                Next
+                AddChannels(list, server, setting.DigitalIOInterface, IFFunctions.Dio)
+                If withPulse Then AddChannels(list, server, setting.PulseInterface, IFFunctions.PulseKWH)
             Next
             Return list
         End Function
 
-        ''' <summary>チャンネルの一意番号 ((server × 4 + interface) × 8 + channel + 1)</summary>
-        Protected Shared Function ChannelNo(ByVal server As Integer, ByVal relay As Integer, ByVal channel As Integer) As Integer
-            Return ((server * 4 + relay) * 8) + channel + 1
+        Private Sub AddChannels(ByVal list As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel)), ByVal server As Integer, ByVal relays() As Midarel.Entity.RelayInterface, ByVal kind As IFFunctions)
+            For relay As Integer = 0 To relays.Length - 1
+                Dim channels() As Midarel.Entity.Channel = relays(relay).Channels
+                For channel As Integer = 0 To channels.Length - 1
+                    list.Add(New KeyValuePair(Of Integer, Midarel.Entity.Channel)(Me.Settings.GetInterfaceUniqueNo(server, relay, channel, kind), channels(channel)))
+                Next
+            Next
+        End Sub
+
+        ''' <summary>The unique number of a channel (0 when it is on no server's interface).</summary>
+        Protected Function ChannelNoOf(ByVal channel As Midarel.Entity.Channel) As Integer
+            For Each pair As KeyValuePair(Of Integer, Midarel.Entity.Channel) In AllChannels(True)
+                If pair.Value Is channel Then Return pair.Key
+            Next
+            Return 0
         End Function
 
+        ''' <summary>室内機・接点機器のチャンネル項目 (the properties that hold a channel's unique number)</summary>
+        Private Shared ReadOnly ChannelProperties() As String = {
+            "DoorLockChannel", "FireAlarmChannel", "DemandChannel", "PowerOutageChannel", "SecurityChannel",
+            "PrivatePowerGenerationChannel", "GeneralChannel", "PowerMeterChannel",
+            "DeviceOperationMonitoringChannel", "DeviceAlarmMonitoringChannel", "DeviceOperationOutputChannel",
+            "DeviceProhibitedHandOutputChannel", "InputStopChannel", "InputOperationChannel", "OutputAlarmChannel", "OutputOperationChannel"}
+
+        ''' <summary>Every indoor unit and digital I/O equipment.</summary>
+        Private Function ChannelUsers() As List(Of Object)
+            Dim users As New List(Of Object)
+            users.AddRange(Me.Settings.ZoneSetting.GetIndoorList())
+            users.AddRange(Me.Settings.DigitalIOEquipmentSettings)
+            Return users
+        End Function
+
+        ''' <summary>Whether an indoor unit or equipment refers to the channel number.</summary>
+        Protected Function IsChannelUsed(ByVal no As Integer) As Boolean
+            If no = 0 Then Return False
+            For Each user As Object In ChannelUsers()
+                For Each name As String In ChannelProperties
+                    Dim prop As System.Reflection.PropertyInfo = user.GetType().GetProperty(name)
+                    If prop IsNot Nothing AndAlso CInt(prop.GetValue(user, Nothing)) = no Then Return True
+                Next
+            Next
+            Return False
+        End Function
+
+        ''' <summary>The indoor units and equipment that refer to the channel number no longer do.</summary>
+        Protected Sub ClearChannel(ByVal no As Integer)
+            If no = 0 Then Return
+            For Each user As Object In ChannelUsers()
+                For Each name As String In ChannelProperties
+                    Dim prop As System.Reflection.PropertyInfo = user.GetType().GetProperty(name)
+                    If prop IsNot Nothing AndAlso CInt(prop.GetValue(user, Nothing)) = no Then prop.SetValue(user, 0, Nothing)
+                Next
+            Next
+        End Sub
+
         ''' <summary>The channels with a function as combo items (value: unique number; none first).</summary>
-        Protected Function ChannelItems(ByVal ioFunction As Midarel.Entity.IOFunctions, ByVal withPulse As Boolean) As List(Of ComboItem)
+        Protected Function ChannelItems(ByVal ioFunction As IOFunctions, ByVal withPulse As Boolean) As List(Of ComboItem)
             Dim items As New List(Of ComboItem)
             items.Add(New ComboItem(0, String.Empty))
             For Each pair As KeyValuePair(Of Integer, Midarel.Entity.Channel) In AllChannels(withPulse)

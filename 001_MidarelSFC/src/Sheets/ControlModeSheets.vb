@@ -11,7 +11,8 @@ Namespace Sheets
     ''' 制御モードシート
     ''' ControlModeSheet: one row per indoor unit (its Tag), the operation mode and set
     ''' temperatures its control link starts with. Columns: 0 unit name, 1-5 the modes (cool,
-    ''' heat, auto, dry, fan: one is checked), 6 cooling and 7 heating set temperature.
+    ''' heat, auto, dry, fan: one is checked, its number the mode's OperationMode), 6 the (cooling)
+    ''' set temperature, 7 the heating set temperature.
     ''' </summary>
     Public Class ControlModeSheets
         Inherits AbstractSheets
@@ -35,9 +36,9 @@ Namespace Sheets
             Dim mode As ControlModeEntity = indoor.ControlLink.Mode
             Put(0, row, indoor.UnitName)
             For column As Integer = FirstModeColumn To LastModeColumn
-                Put(column, row, CInt(mode.OperationMode) = column)
+                Put(column, row, mode.OperationMode = column)
             Next
-            Put(CoolColumn, row, mode.CoolSetTemperature)
+            Put(CoolColumn, row, mode.SetTemperature)
             Put(HeatColumn, row, mode.HeatSetTemperature)
         End Sub
 
@@ -51,7 +52,7 @@ Namespace Sheets
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(position.Row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
             If CheckBoxEditor.IsChecked(Me.Sheet(position.Column, position.Row).Value) Then
-                indoor.ControlLink.Mode.OperationMode = CType(position.Column, ControlOperationModes)
+                indoor.ControlLink.Mode.OperationMode = position.Column
             End If
             WriteRow(position.Row, indoor)
         End Sub
@@ -65,12 +66,12 @@ Namespace Sheets
             Select Case position.Column
                 Case FirstModeColumn To LastModeColumn
                     If CheckBoxEditor.IsChecked(value) Then
-                        mode.OperationMode = CType(position.Column, ControlOperationModes)
-                    ElseIf CInt(mode.OperationMode) = position.Column Then
-                        mode.OperationMode = ControlOperationModes.None
+                        mode.OperationMode = position.Column
+                    ElseIf mode.OperationMode = position.Column Then
+                        mode.OperationMode = 0
                     End If
                 Case CoolColumn
-                    mode.CoolSetTemperature = Convert.ToDouble(If(value, 0))
+                    mode.SetTemperature = Convert.ToDouble(If(value, 0))
                 Case HeatColumn
                     mode.HeatSetTemperature = Convert.ToDouble(If(value, 0))
             End Select

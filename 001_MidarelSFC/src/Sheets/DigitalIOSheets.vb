@@ -114,7 +114,7 @@ Namespace Sheets
 
         ''' <summary>Whether some channel already outputs the system alarm.</summary>
         Public Function CheckSystemAlarmOutput() As Boolean
-            Return CountFunction(IOFunctions.SystemAlarmOutput) > 0
+            Return CountFunction(IOFunctions.System_Alarm_Output) > 0
         End Function
 
         Private Function CountFunction(ByVal ioFunction As IOFunctions) As Integer
@@ -136,10 +136,7 @@ Namespace Sheets
         Public Function CheckUsedIoFunction(ByVal row As Integer, ByVal ioFunction As IOFunctions) As Boolean
             Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
             If channel Is Nothing OrElse ioFunction = IOFunctions.None Then Return False
-            For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
-                If indoor.ControlLink Is channel Then Return True
-            Next
-            Return False
+            Return IsChannelUsed(ChannelNoOf(channel))
         End Function
 
         ''' <summary>Whether the row's neighbour (the pair channel) already holds a combined external device.</summary>
@@ -191,17 +188,17 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 連動機能の重複チェック — two channels may not carry the same interlock function with
-        ''' the same general signal (message 3007).
+        ''' 連動出力の重複チェック — a server outputs the fault signal and the system alarm on
+        ''' one channel each at most (message 3007 with the function).
         ''' </summary>
         Public Sub CheckSameControlLinkFunction()
-            Dim seen As New HashSet(Of String)
             For Each server As ServerSetting In Me.Settings.ServerSettings
+                Dim seen As New HashSet(Of IOFunctions)
                 For Each relay As RelayInterface In server.DigitalIOInterface
                     For Each channel As Channel In relay.Channels
-                        If channel.IOFunction = IOFunctions.None OrElse String.IsNullOrEmpty(channel.GeneralSignal) Then Continue For
-                        If Not seen.Add(CInt(channel.IOFunction).ToString() & "/" & channel.GeneralSignal) Then
-                            Throw New ApplicationException(GetMessage(3007, channel.GeneralSignal))
+                        If channel.IOFunction <> IOFunctions.FaultSignalOutput AndAlso channel.IOFunction <> IOFunctions.System_Alarm_Output Then Continue For
+                        If Not seen.Add(channel.IOFunction) Then
+                            Throw New ApplicationException(GetMessage(3007, channel.IOFunction.ToString()))
                         End If
                     Next
                 Next

@@ -148,12 +148,26 @@ Namespace Sheets
             Dim parent As ZoneComposite = ParentOf(source)
             Dim name As String = source.UnitName
             For i As Integer = 1 To count
-                Dim copy As IndoorSetting = source.Clone()
+                Dim copy As New IndoorSetting()
+                copy.Server = source.Server
+                copy.InterfaceNo = source.InterfaceNo
+                copy.LineAddress = source.LineAddress
+                copy.ModelType = source.ModelType
+                copy.CapacityNo = source.CapacityNo
+                copy.UnitType = source.UnitType
+                copy.ModelNo = source.ModelNo
+                copy.ModelName = source.ModelName
+                copy.IsCustom = source.IsCustom
+                copy.IsMulti = source.IsMulti
+                copy.IsGeneric = source.IsGeneric
+                copy.FloorNo = source.FloorNo
+                copy.TenantNo = source.TenantNo
+                copy.AreaNo = source.AreaNo
+                copy.FileWrite = source.FileWrite
                 If Not String.IsNullOrEmpty(name) AndAlso Char.IsDigit(name(name.Length - 1)) Then
                     name = Midarel.Common.Util.StringUtils.IncrementString(name)
                 End If
                 copy.UnitName = name
-                copy.LocalSerialNo = 0
                 parent.Add(copy)
             Next
             NumberingModelID()
@@ -360,30 +374,32 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>DIO番地の変更 — units on a digital interface follow its new address.</summary>
+        ''' <summary>DIO番地の変更 — the rows list the channels again (their captions follow the interface).</summary>
         Public Sub ChangeDioAddress(ByVal relay As RelayInterface)
-            For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
-                If indoor.ControlLink IsNot Nothing AndAlso relay.Channels.Contains(indoor.ControlLink) Then indoor.InterfaceNo = relay.InterfaceNo
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeChannelItem(row)
             Next
+        End Sub
+
+        ''' <summary>DIOチャンネルの削除 — units that referred to a channel whose function went no longer do.</summary>
+        Public Sub DeleteDioIndoorSetting(ByVal channel As Channel)
+            ClearChannel(ChannelNoOf(channel))
             Refresh()
         End Sub
 
-        ''' <summary>DIO室内機の削除 — units linked to a channel that became another function leave their zones.</summary>
-        Public Sub DeleteDioIndoorSetting(ByVal channel As Channel)
-            For Each indoor As IndoorSetting In New List(Of IndoorSetting)(Me.Settings.ZoneSetting.GetIndoorList())
-                If indoor.ControlLink Is channel Then ParentOf(indoor).Remove(indoor)
-            Next
-            SetValue()
-        End Sub
-
-        ''' <summary>DIO室内機の設定 — a unit on a digital interface takes its channel's name.</summary>
+        ''' <summary>DIO室内機の設定 — a unit whose model changed lists the channels again and keeps only channels that still exist.</summary>
         Public Sub ChangeDioIndoorSetting(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
-            If indoor Is Nothing OrElse indoor.ControlLink Is Nothing Then Return
-            If String.IsNullOrEmpty(indoor.UnitName) Then
-                indoor.UnitName = indoor.ControlLink.Name
-                WriteRow(row, indoor)
-            End If
+            If indoor Is Nothing Then Return
+            Dim numbers As New HashSet(Of Integer)
+            For Each pair As KeyValuePair(Of Integer, Channel) In AllChannels(True)
+                If pair.Value.IOFunction <> IOFunctions.None Then numbers.Add(pair.Key)
+            Next
+            If Not numbers.Contains(indoor.DoorLockChannel) Then indoor.DoorLockChannel = 0
+            If Not numbers.Contains(indoor.FireAlarmChannel) Then indoor.FireAlarmChannel = 0
+            If Not numbers.Contains(indoor.PowerMeterChannel) Then indoor.PowerMeterChannel = 0
+            ChangeChannelItem(row)
+            WriteRow(row, indoor)
         End Sub
 
 #End Region
@@ -436,7 +452,7 @@ Namespace Sheets
 
         ''' <summary>入力範囲 — a Simple-mode system allows line addresses up to 31, others up to 28.</summary>
         Public Sub ChangeInputRange(ByVal row As Integer)
-            SetMaxValue(3, row, If(Me.Settings.SystemSetting.SimpleSettingMode, 31, 28))
+            SetMaxValue(3, row, If(Me.Settings.SystemSetting.SimpleSettingMode = Permissions.Enable, 31, 28))
         End Sub
 
         ''' <summary>汎用インターフェースの表示形式 — the cell shows a combo of the interfaces when on, a number otherwise.</summary>

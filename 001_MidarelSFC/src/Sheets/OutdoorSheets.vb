@@ -2,6 +2,7 @@ Imports System.Collections.Generic
 Imports GrapeCity.Win.ElTabelleSheet
 Imports GrapeCity.Win.ElTabelleSheet.Editors
 Imports Midarel.Entity
+Imports Midarel.SFC.Entity
 Imports Midarel.SFC.UI.Forms.Control
 
 Namespace Sheets
