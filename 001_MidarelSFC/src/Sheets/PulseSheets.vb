@@ -31,8 +31,8 @@ Namespace Sheets
         ''' <summary>The channel of an interface of the server (Nothing when there is none).</summary>
         Public Function GetChannel(ByVal server As ServerSetting, ByVal moduleNo As Integer, ByVal ioNo As Integer) As Channel
             If server Is Nothing OrElse moduleNo < 0 OrElse moduleNo >= server.PulseInterface.Length Then Return Nothing
-            Dim channels As List(Of Channel) = server.PulseInterface(moduleNo).Channels
-            If ioNo < 0 OrElse ioNo >= channels.Count Then Return Nothing
+            Dim channels() As Channel = server.PulseInterface(moduleNo).Channels
+            If ioNo < 0 OrElse ioNo >= channels.Length Then Return Nothing
             Return channels(ioNo)
         End Function
 
@@ -90,15 +90,13 @@ Namespace Sheets
 
         ''' <summary>Whether the row's channel is a power meter some unit uses.</summary>
         Public Function CheckUsedIoFunction(ByVal row As Integer, ByVal ioFunction As IOFunctions) As Boolean
-            If ioFunction <> IOFunctions.Pulse Then Return False
-            Dim no As Integer = row + 1
+            Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
+            If ioFunction <> IOFunctions.Pulse OrElse channel Is Nothing Then Return False
+            Dim no As Integer = ChannelNoOf(channel)
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
                 If outdoor.PowerMeterChannel = no Then Return True
             Next
-            For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
-                If indoor.PowerMeterChannel = no Then Return True
-            Next
-            Return False
+            Return IsChannelUsed(no)
         End Function
 
         ''' <summary>
