@@ -5,6 +5,7 @@ Imports System.Resources
 Imports System.Threading
 Imports GrapeCity.Win.ElTabelleSheet
 Imports Midarel.Entity
+Imports Midarel.SFC
 Imports Midarel.SFC.Sheets
 Imports Midarel.SFC.UI.Forms.Control
 
