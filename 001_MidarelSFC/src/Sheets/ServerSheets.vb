@@ -18,6 +18,8 @@ Namespace Sheets
         Private Const WebRow As Integer = 0
         Private Const GatewayRow As Integer = 1
         Private Const ServerRow As Integer = 9
+        ' 未設定のアドレス
+        Private Const NoAddress As String = "0.0.0.0"
 
         Public Sub New(ByVal sheet As SettingSheet, ByVal settings As Midarel.Entity.Settings)
             MyBase.New(sheet, settings)
@@ -131,7 +133,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' 入力チェック — each shown server needs a name (message 238), a valid address and
-        ''' mask and a gateway in its segment when one is given (3011); addresses are unique (3006).
+        ''' mask and a gateway in its segment when one is given (not 0.0.0.0) (3011); addresses are unique (3006).
         ''' </summary>
         Public Sub Check()
             Dim addresses As New HashSet(Of String)
@@ -142,7 +144,7 @@ Namespace Sheets
                 If String.IsNullOrEmpty(server.Name) OrElse server.Name.Trim().Length = 0 Then Throw Inadequate(238, 0, row)
                 If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(3011, 1, row)
                 If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(3011, 2, row)
-                If Not String.IsNullOrEmpty(server.DefaultGateway) AndAlso
+                If Not String.IsNullOrEmpty(server.DefaultGateway) AndAlso server.DefaultGateway <> NoAddress AndAlso
                    Not StringUtility.CheckValidDefaultGateway(server.IPAddress, server.SubnetMask, server.DefaultGateway) Then
                     Throw Inadequate(3011, 3, row)
                 End If
