@@ -236,4 +236,61 @@ Public Class SfcManagerTests
         Assert.That(New SettingManager().Read(Path.Combine(upload, BnifUsbDataManager.SettingFileName)).SystemSetting.BuildingName, [Is].EqualTo("Main building"))
     End Sub
 
+    <Test>
+    Public Sub ParameterAndModelList_KeepTheProjectAndListTheEquipment()
+        Dim manager As New ParameterManager()
+        Dim saved As SFC.Entity.Parameter = manager.Read()
+        Try
+            Dim param As New SFC.Entity.Parameter()
+            param.ProjectEntity.Frequency = 60
+            param.ProjectEntity.Customer = "Korea"
+            param.ProjectEntity.HistoryCollection.AddFileHistory(Path.Combine(_folder, "a.msf"), MakeSettings())
+            manager.Write(param)
+            Dim read As SFC.Entity.Parameter = manager.Read()
+            Assert.That(read.ProjectEntity.Customer, [Is].EqualTo("Korea"))
+            Assert.That(read.ProjectEntity.HistoryCollection.GetFileHistory(Path.Combine(_folder, "a.msf")), [Is].Not.Null)
+
+            read.EquipmentEntity = New EquipmentManager().GetModel(60, "Korea")
+            Dim list As String = Path.Combine(_folder, "models.xls")
+            Using modelList As New ModelListManager(Nothing, read)
+                modelList.MakeModelList(list)
+            End Using
+            Using stream As New FileStream(list, FileMode.Open, FileAccess.Read)
+                Dim book As New HSSFWorkbook(stream)
+                Assert.That(book.GetSheet("Indoor").LastRowNum, [Is].EqualTo(4))
+                Assert.That(book.GetSheet("Outdoor").GetRow(2).GetCell(4).StringCellValue, [Is].EqualTo("MMY-MAP0806-6,MMY-MAP0806-6"))
+            End Using
+        Finally
+            manager.Write(saved)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub ZoneNames_FollowTheGroupNames_AndLongNamesFailTheCheck()
+        Dim settings As Settings = MakeSettings()
+        settings.SystemSetting.Group128Name01 = "East"
+        Dim manager As New DefineManager()
+        manager.SetZoneName(settings, True)
+        Assert.That(settings.ZoneSetting.GetZoneList().Find(Function(zone) zone.Name.StartsWith("East")), [Is].Not.Null)
+        Assert.That(manager.CheckZoneName(settings), [Is].True)
+        settings.ZoneSetting.Children.Add(New ZoneComposite With {.Name = New String("x"c, DefineManager.MaxZoneNameBytes + 1)})
+        Assert.That(manager.CheckZoneName(settings), [Is].False)
+    End Sub
+
+    <Test>
+    Public Sub ControlMode_FollowsTheTemperatureUnit_AndFamiliesCountOnce()
+        Dim settings As Settings = MakeSettings()
+        Dim indoor As IndoorSetting = FirstIndoor(settings)
+        indoor.ControlLink.Mode = SFC.Utility.SettingUtility.InitializeControlModeEntity(indoor, TemperatureUnits.Celsius, ServerTypes.None)
+        settings.SystemSetting.TemperatureUnit = TemperatureUnits.Fahrenheit
+        SFC.Utility.SettingUtility.ChangeControlMode(settings, indoor)
+        Assert.That(indoor.ControlLink.Mode.SetTemperature, [Is].EqualTo(71.6))
+
+        Dim child As New IndoorSetting With {.No = 2, .IsParent = False}
+        settings.ZoneSetting.Children.Add(child)
+        Assert.That(SFC.Utility.SettingUtility.GetIndoorCount(settings, settings.ZoneSetting.GetIndoorList()), [Is].EqualTo(1))
+        SFC.Utility.SettingUtility.NumberingObjectSerialNo(settings, Nothing)
+        Assert.That(child.LocalSerialNo, [Is].EqualTo(3))
+    End Sub
+
 End Class
