@@ -14,9 +14,18 @@ Namespace Manager
 
         Private Const FileName As String = "CorrespondenceModel.xml"
 
+        ''' <summary>
+        ''' 対応表のパス（実行フォルダの CorrespondenceModel.xml）
+        ''' </summary>
+        Public Shared ReadOnly Property FilePath As String
+            Get
+                Return Path.Combine(AppUtils.GetAppPath, FileName)
+            End Get
+        End Property
+
         Public Function Read() As Entity.SystemModelNameEntity
             Dim table As New Entity.SystemModelNameEntity
-            Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
+            Dim document As XDocument = XDocument.Load(FilePath)
             SystemModelDefaultManager.ReadProperties(New XElement(document.Root.Name, document.Root.Attributes()), table)
             For Each element As XElement In document.Root.Elements("Model")
                 Dim model As New Entity.CorrespondenceModel
