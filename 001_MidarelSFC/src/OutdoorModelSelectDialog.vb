@@ -156,7 +156,7 @@ Public Class OutdoorModelSelectDialog
 
         'ラジオボタン初期化・ボタンがクリックされた時のイベントの設定
         Dim checkFlag As Boolean = False
-        For Each control In TargetPanelControls()
+        For Each control As System.Windows.Forms.Control In TargetPanelControls()
             If TypeOf control Is RadioButton Then
                 Dim button As RadioButton = DirectCast(control, RadioButton)
                 ' The handler is attached before Checked is set, so checking a button fills the
@@ -231,7 +231,7 @@ Public Class OutdoorModelSelectDialog
             ' TargetPanelControls returns a fresh list, so moving buttons to other panels does not
             ' disturb this loop. Buttons whose tag matches no case stay in the hidden
             ' pnlOutdoorUnit.
-            For Each control In TargetPanelControls()
+            For Each control As System.Windows.Forms.Control In TargetPanelControls()
                 If TypeOf (control) Is RadioButton Then
                     Dim button As RadioButton = TryCast(control, RadioButton)
                     Select Case DirectCast(button.Tag, UnitTypes)
@@ -269,7 +269,7 @@ Public Class OutdoorModelSelectDialog
             types = types Or unitType
         Next
 
-        For Each control In TargetPanelControls()
+        For Each control As System.Windows.Forms.Control In TargetPanelControls()
             If TypeOf (control) Is RadioButton Then
                 Dim [type] As UnitTypes = DirectCast((TryCast(control, RadioButton)).Tag, UnitTypes)
                 ' Clears this button's flags from the set. If connectable is A|B|C and the buttons

@@ -117,21 +117,21 @@ Public Class ZoneNameDialog
             Dim orgTopNode As TreeNode = Me.ZoneNameTreeView.TopNode
             ZoneNameTreeView.Nodes.Clear()
 
-            For Each floor As Entity.ZoneNameEntity In Me.Settings.ZoneNameSetting.FloorNames
+            For Each floor As Midarel.Entity.ZoneNameEntity In Me.Settings.ZoneNameSetting.FloorNames
                 Dim floorNode As New TreeNode
                 floorNode.Text = floor.Name
                 floorNode.Name = String.Format(FloorNodeName, floor.No)
                 ZoneNameTreeView.Nodes.Add(floorNode)
             Next
 
-            For Each indoor As Entity.IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList
+            For Each indoor As Midarel.Entity.IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList
                 Dim flNode As TreeNode = GetTreeNode(String.Format(FloorNodeName, indoor.FloorNo))
                 If flNode IsNot Nothing Then
                     ' Tenants are looked up only under this floor, so one tenant number on two
                     ' floors gets a separate node on each.
                     Dim tenantNode As TreeNode = GetTreeNode(String.Format(TenantNodeName, indoor.TenantNo), flNode)
                     If tenantNode Is Nothing Then
-                        Dim tenantEntity As Entity.ZoneNameEntity = Me.Settings.ZoneNameSetting.TenantNames.GetEntity(indoor.TenantNo)
+                        Dim tenantEntity As Midarel.Entity.ZoneNameEntity = Me.Settings.ZoneNameSetting.TenantNames.GetEntity(indoor.TenantNo)
                         ' An indoor unit whose tenant number has no name entry is dropped from the
                         ' tree, as is one with no area name entry or no matching floor node.
                         If tenantEntity Is Nothing Then
@@ -145,7 +145,7 @@ Public Class ZoneNameDialog
 
                     Dim areaNode As TreeNode = GetTreeNode(String.Format(AreaNodeName, indoor.AreaNo), tenantNode)
                     If areaNode Is Nothing Then
-                        Dim areaEntity As Entity.ZoneNameEntity = Me.Settings.ZoneNameSetting.AreaNames.GetEntity(indoor.AreaNo)
+                        Dim areaEntity As Midarel.Entity.ZoneNameEntity = Me.Settings.ZoneNameSetting.AreaNames.GetEntity(indoor.AreaNo)
                         If areaEntity Is Nothing Then
                             Continue For
                         End If
