@@ -156,7 +156,7 @@ Public Class OutdoorModelSelectDialog
 
         'ラジオボタン初期化・ボタンがクリックされた時のイベントの設定
         Dim checkFlag As Boolean = False
-        For Each control In TargetPanelControls()
+        For Each control As System.Windows.Forms.Control In TargetPanelControls()
             If TypeOf control Is RadioButton Then
                 Dim button As RadioButton = DirectCast(control, RadioButton)
                 ' The handler is attached before Checked is set, so checking a button fills the
@@ -222,7 +222,7 @@ Public Class OutdoorModelSelectDialog
     ''' レイアウトを設定します。
     ''' </summary>
     ''' <param name="systemDefault">デフォル情報</param>
-    Private Sub InitializeLayout(ByVal systemDefault As Midarel.Entity.SystemModelDefault)
+    Private Sub InitializeLayout(ByVal systemDefault As SystemModelDefault)
 
         'シンプルモデルの場合
         If systemDefault.ConnectableOutdoorUnit.Contains(UnitTypes.SMMS_e) OrElse
@@ -231,7 +231,7 @@ Public Class OutdoorModelSelectDialog
             ' TargetPanelControls returns a fresh list, so moving buttons to other panels does not
             ' disturb this loop. Buttons whose tag matches no case stay in the hidden
             ' pnlOutdoorUnit.
-            For Each control In TargetPanelControls()
+            For Each control As System.Windows.Forms.Control In TargetPanelControls()
                 If TypeOf (control) Is RadioButton Then
                     Dim button As RadioButton = TryCast(control, RadioButton)
                     Select Case DirectCast(button.Tag, UnitTypes)
@@ -263,13 +263,13 @@ Public Class OutdoorModelSelectDialog
     ''' etcボタンの式別を設定します。
     ''' </summary>
     ''' <param name="systemDefault">デフォル情報</param>
-    Private Sub InitializeEtcButton(ByVal systemDefault As Midarel.Entity.SystemModelDefault)
+    Private Sub InitializeEtcButton(ByVal systemDefault As SystemModelDefault)
         Dim types As UnitTypes = UnitTypes.None
         For Each unitType In systemDefault.ConnectableOutdoorUnit
             types = types Or unitType
         Next
 
-        For Each control In TargetPanelControls()
+        For Each control As System.Windows.Forms.Control In TargetPanelControls()
             If TypeOf (control) Is RadioButton Then
                 Dim [type] As UnitTypes = DirectCast((TryCast(control, RadioButton)).Tag, UnitTypes)
                 ' Clears this button's flags from the set. If connectable is A|B|C and the buttons
