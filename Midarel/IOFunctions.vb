@@ -17,4 +17,9 @@ Public Enum IOFunctions
     CombinedExternalDevice = 11
     FaultSignalOutput = 12
     System_Alarm_Output = 13
+    DoorLock = 14
+    PowerOutage = 15
+    Security = 16
+    PrivatePowerGeneration = 17
+    General = 18
 End Enum

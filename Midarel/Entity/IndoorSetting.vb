@@ -50,6 +50,8 @@ Namespace Entity
         Public Property PrivatePowerGenerationChannel As Integer
         Public Property GeneralChannel As Integer
         Public Property PowerMeterChannel As Integer
+        ''' <summary>デマンドのレベル（-1 は未設定）</summary>
+        Public Property DemandLevel As Integer = -1
 #End Region
 
 #Region "ゾーン名称の番号（ZoneNameEntity.No、0 は未設定）"

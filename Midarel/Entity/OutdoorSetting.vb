@@ -26,6 +26,8 @@ Namespace Entity
         ''' <summary>親機の No（親機は 0）</summary>
         Public Property ParentID As Integer
         Public Property PowerMeterChannel As Integer
+        ''' <summary>デマンドのレベル（-1 は未設定）</summary>
+        Public Property DemandLevel As Integer = -1
         Public Property FileWrite As Permissions = Permissions.Permission
         Public Property IsMulti As Boolean
         Public Property IsParent As Boolean = True

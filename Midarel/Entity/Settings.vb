@@ -58,6 +58,13 @@ Namespace Entity
         Public Property DemandCollection As New DemandCollection()
         Public Property DigitalIOEquipmentSettings As New List(Of DigitalIOEquipmentSetting)
 
+        ' 制御通信（連動、オブジェクト、優先度、通信パートナー、外部デバイス）
+        Public Property LinkControllers As New List(Of LinkControllerEntity)
+        Public Property ControlObjects As New List(Of ControlObjectEntity)
+        Public Property ControlPriorities As New List(Of ControlPriorityEntity)
+        Public Property CommunicationPartners As New List(Of CommunicationPartnerEntity)
+        Public Property ForeignDevices As New List(Of ForeignDeviceEntity)
+
         ''' <summary>アップロードで送った追加ファイル</summary>
         Public Property Logs As New List(Of String)
 
