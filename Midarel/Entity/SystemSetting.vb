@@ -73,6 +73,7 @@ Namespace Entity
         Public Property LoadControlMax As Integer
 
         ''' <summary>イベントの優先度（shtSystem の PriorityOfEvent の行）</summary>
+        <Xml.Serialization.XmlIgnore()>
         Public Property EventPriority As Integer
             Get
                 Return Me.PriorityOfEvent

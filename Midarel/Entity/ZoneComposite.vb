@@ -17,7 +17,7 @@ Namespace Entity
         Public Property Children As New List(Of ZoneComponent)
 
         ''' <summary>シートに出ないその他の室外機（種類ごと）。根のゾーンだけが使う。</summary>
-        Public Property OtherLists As List(Of OutdoorSetting)() = CreateOtherLists()
+        Public Property OtherLists As OtherOutdoorList() = CreateOtherLists()
 
         Public Sub New()
         End Sub
@@ -181,7 +181,7 @@ Namespace Entity
         ''' その他の室外機の一覧（番号 0 ～ 8）。
         ''' </summary>
         Public Function GetOtherList(ByVal index As Integer) As List(Of OutdoorSetting)
-            Return Me.OtherLists(index)
+            Return Me.OtherLists(index).Items
         End Function
 
         ''' <summary>
@@ -221,10 +221,10 @@ Namespace Entity
             Next
         End Sub
 
-        Private Shared Function CreateOtherLists() As List(Of OutdoorSetting)()
-            Dim lists(OtherListCount - 1) As List(Of OutdoorSetting)
+        Private Shared Function CreateOtherLists() As OtherOutdoorList()
+            Dim lists(OtherListCount - 1) As OtherOutdoorList
             For i As Integer = 0 To OtherListCount - 1
-                lists(i) = New List(Of OutdoorSetting)
+                lists(i) = New OtherOutdoorList()
             Next
             Return lists
         End Function
