@@ -181,7 +181,7 @@ Namespace Entity
         ''' その他の室外機の一覧（番号 0 ～ 8）。
         ''' </summary>
         Public Function GetOtherList(ByVal index As Integer) As List(Of OutdoorSetting)
-            Return Me.OtherLists(index).Items
+            Return Me.OtherLists(index).Outdoors
         End Function
 
         ''' <summary>
@@ -230,6 +230,14 @@ Namespace Entity
         End Function
 #End Region
 
+    End Class
+
+    ''' <summary>
+    ''' その他の室外機の一覧の 1 つ（設定ファイルの XML は配列の要素にリストを直接置けないので、クラスで包む）。
+    ''' </summary>
+    <Serializable()>
+    Public Class OtherOutdoorList
+        Public Property Outdoors As New List(Of OutdoorSetting)
     End Class
 
 End Namespace

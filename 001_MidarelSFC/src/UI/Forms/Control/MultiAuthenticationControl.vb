@@ -21,7 +21,7 @@ Namespace UI.Forms.Control
                                                                     End Sub
         End Sub
 
-        ''' <summary>一覧の順は MailAuthenticationTypes の値の順です。</summary>
+        ''' <summary>一覧の順は Midarel.Entity.MailAuthenticationTypes の値の順です。</summary>
         Protected Overrides Property Authentication As Midarel.Entity.MailAuthenticationTypes
             Get
                 Return CType(AuthenticationComboBox.SelectedIndex, Midarel.Entity.MailAuthenticationTypes)
