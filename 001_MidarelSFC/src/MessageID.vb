@@ -36,16 +36,16 @@ Public Enum MessageID
 #End Region
 
 #Region "設定画面"
-    ConfirmChange = 2201
-    ConfirmChangeInSimpleMode = 2202
-    Error_AlreadySettingIpAddress = 2203
-    Message_Saving = 2204
-    Message_Error_SameAddress = 2205
-    Message_FaultOutput = 2206
-    Info_BoundSystemAlarmOutput = 2207
-    Title_GeneralSignalOfServerList = 2208
+    ConfirmChange = 2301
+    ConfirmChangeInSimpleMode = 2302
+    Error_AlreadySettingIpAddress = 2303
+    Message_Saving = 2304
+    Message_Error_SameAddress = 2305
+    Message_FaultOutput = 2306
+    Info_BoundSystemAlarmOutput = 2307
+    Title_GeneralSignalOfServerList = 2308
     ''' <summary>名前の無いサーバの見出し（この値 + サーバ番号 0 ～ 8 の ID）</summary>
-    Title_TitleForServerTabPage = 2210
+    Title_TitleForServerTabPage = 2310
 #End Region
 
 End Enum

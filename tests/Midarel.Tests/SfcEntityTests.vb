@@ -205,6 +205,12 @@ Public Class SfcEntityTests
             If String.IsNullOrEmpty(manager.GetMessage(Midarel.SFC.MessageID.Title_TitleForServerTabPage + no)) Then missing.Add("Server " & no)
         Next
         Assert.That(missing, [Is].Empty)
+        ' One text per id: a second entry would silently replace the first.
+        Dim ids As New List(Of String)
+        For Each element As Xml.Linq.XElement In Xml.Linq.XDocument.Load(Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "Messages.xml")).Root.Elements("Message")
+            ids.Add(CStr(element.Attribute("Id")))
+        Next
+        Assert.That(ids, [Is].Unique)
     End Sub
 
 End Class
