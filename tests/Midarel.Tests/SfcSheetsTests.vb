@@ -112,7 +112,7 @@ Public Class SfcSheetsTests
         Assert.AreSame(sheet, ex.Sheets)
         Assert.AreEqual(2, ex.Column)
         Assert.AreSame(settings.ServerSettings(1), sheet.Rows(ex.Row).Tag)
-        Assert.AreEqual(3011, ex.MessageID)
+        Assert.AreEqual(3611, ex.MessageID)
     End Sub
 
     <Test>

@@ -72,14 +72,14 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 変更値のチェック — an address column takes only an address (message 3004).
+        ''' 変更値のチェック — an address column takes only an address (message 3604).
         ''' </summary>
         Public Sub CheckChangingValue(ByVal e As ValueChangingEventArgs)
             If Array.IndexOf(Me.AddressColumns, e.Position.Column) < 0 Then Return
             Dim text As String = If(e.Value Is Nothing, String.Empty, e.Value.ToString().Trim())
             If text.Length = 0 Then Return
             If Not StringUtility.CheckValidIpAddress(text) Then
-                Throw New ApplicationException(GetMessage(3004, Me.Sheet.ColumnHeaders(e.Position.Column, 0).Caption))
+                Throw New ApplicationException(GetMessage(3604, Me.Sheet.ColumnHeaders(e.Position.Column, 0).Caption))
             End If
         End Sub
 
@@ -94,14 +94,14 @@ Namespace Sheets
             e.Value = String.Join(".", parts)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 If row <> e.Position.Row AndAlso Me.Sheet.GetText(e.Position.Column, row) = CStr(e.Value) Then
-                    Throw New ApplicationException(GetMessage(3006, Me.Sheet.ColumnHeaders(e.Position.Column, 0).Caption, Me.Sheet.RowHeaders(0, e.Position.Row).Caption))
+                    Throw New ApplicationException(GetMessage(3606, Me.Sheet.ColumnHeaders(e.Position.Column, 0).Caption, Me.Sheet.RowHeaders(0, e.Position.Row).Caption))
                 End If
             Next
         End Sub
 
-        ''' <summary>追加チェック — the list has room (message 3008).</summary>
+        ''' <summary>追加チェック — the list has room (message 3608).</summary>
         Public Sub CheckAdd()
-            If Me.Items.Count >= Me.MaxCount Then Throw New ApplicationException(GetMessage(3008, Me.MaxCount))
+            If Me.Items.Count >= Me.MaxCount Then Throw New ApplicationException(GetMessage(3608, Me.MaxCount))
         End Sub
 
         ''' <summary>追加 — a new item at the end.</summary>
@@ -138,16 +138,16 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — every address cell holds a valid address (message 3011), none of
-        ''' them twice in a column (message 3006).
+        ''' 入力チェック — every address cell holds a valid address (message 3611), none of
+        ''' them twice in a column (message 3606).
         ''' </summary>
         Public Overridable Sub Check()
             For Each column As Integer In Me.AddressColumns
                 Dim seen As New HashSet(Of String)
                 For row As Integer = 0 To Me.Sheet.MaxRows - 1
                     Dim text As String = Me.Sheet.GetText(column, row)
-                    If Not StringUtility.CheckValidIpAddress(text) Then Throw Inadequate(3011, column, row)
-                    If Not seen.Add(text) Then Throw Inadequate(3006, column, row)
+                    If Not StringUtility.CheckValidIpAddress(text) Then Throw Inadequate(3611, column, row)
+                    If Not seen.Add(text) Then Throw Inadequate(3606, column, row)
                 Next
             Next
         End Sub

@@ -129,14 +129,14 @@ Namespace Sheets
 
         ''' <summary>
         ''' 入力チェック — every shown interface needs an address (message 238), unique on its
-        ''' server (message 3006).
+        ''' server (message 3606).
         ''' </summary>
         Public Sub Check()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim relay As RelayInterface = TryCast(Me.Sheet.Rows(row).Tag, RelayInterface)
                 If relay Is Nothing OrElse Me.Sheet.Rows(row).Hidden Then Continue For
                 If relay.InterfaceNo <= 0 Then Throw Inadequate(238, AddressColumn, row)
-                If CheckSameAddress(row, relay.InterfaceNo) Then Throw Inadequate(3006, AddressColumn, row)
+                If CheckSameAddress(row, relay.InterfaceNo) Then Throw Inadequate(3606, AddressColumn, row)
             Next
         End Sub
 

@@ -68,14 +68,14 @@ Namespace Sheets
 
         ''' <summary>
         ''' 変更値のチェック — a value that is not of the item's type is put back to the
-        ''' setting's (message 3010).
+        ''' setting's (message 3610).
         ''' </summary>
         Public Sub CheckChangedValue(ByVal e As ValueChangedEventArgs)
             Dim prop As PropertyInfo = TryCast(Me.Sheet.Rows(e.Position.Row).Tag, PropertyInfo)
             If prop Is Nothing Then Return
             If ConvertValue(prop, Me.Sheet(ValueColumn, e.Position.Row).Value, Nothing) Then Return
             Put(ValueColumn, e.Position.Row, prop.GetValue(Me.Settings.BACnetSetting, Nothing))
-            Throw New ApplicationException(GetMessage(3010, prop.Name))
+            Throw New ApplicationException(GetMessage(3610, prop.Name))
         End Sub
 
         Private Shared Function ConvertValue(ByVal prop As PropertyInfo, ByVal value As Object, ByRef result As Object) As Boolean

@@ -42,13 +42,13 @@ Namespace Sheets
             End Get
         End Property
 
-        ''' <summary>入力チェック — addresses as the base checks, and system numbers unique (message 3006).</summary>
+        ''' <summary>入力チェック — addresses as the base checks, and system numbers unique (message 3606).</summary>
         Public Overrides Sub Check()
             MyBase.Check()
             Dim seen As New HashSet(Of Integer)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim device As ForeignDeviceEntity = TryCast(Me.Sheet.Rows(row).Tag, ForeignDeviceEntity)
-                If device IsNot Nothing AndAlso Not seen.Add(device.SystemNo) Then Throw Inadequate(3006, 0, row)
+                If device IsNot Nothing AndAlso Not seen.Add(device.SystemNo) Then Throw Inadequate(3606, 0, row)
             Next
         End Sub
 

@@ -118,7 +118,7 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>入力チェック — a unit's channel must still have the sheet's function (message 3009).</summary>
+        ''' <summary>入力チェック — a unit's channel must still have the sheet's function (message 3609).</summary>
         Public Sub Check()
             Dim numbers As New HashSet(Of Integer)
             For Each pair As KeyValuePair(Of Integer, Channel) In FunctionChannels()
@@ -127,7 +127,7 @@ Namespace Sheets
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
                 If indoor IsNot Nothing AndAlso ChannelOf(indoor) <> 0 AndAlso Not numbers.Contains(ChannelOf(indoor)) Then
-                    Throw Inadequate(3009, 0, row)
+                    Throw Inadequate(3609, 0, row)
                 End If
             Next
         End Sub

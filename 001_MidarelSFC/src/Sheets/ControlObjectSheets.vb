@@ -49,14 +49,14 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — instance numbers are unique within an object type (message 3006).
+        ''' 入力チェック — instance numbers are unique within an object type (message 3606).
         ''' </summary>
         Public Overrides Sub Check()
             Dim seen As New HashSet(Of String)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim item As ControlObjectEntity = TryCast(Me.Sheet.Rows(row).Tag, ControlObjectEntity)
                 If item Is Nothing OrElse Not item.Use Then Continue For
-                If Not seen.Add(item.ObjectType & "/" & item.InstanceNo.ToString()) Then Throw Inadequate(3006, 1, row)
+                If Not seen.Add(item.ObjectType & "/" & item.InstanceNo.ToString()) Then Throw Inadequate(3606, 1, row)
             Next
         End Sub
 

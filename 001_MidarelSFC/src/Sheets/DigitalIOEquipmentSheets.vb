@@ -72,14 +72,14 @@ Namespace Sheets
             End Get
         End Property
 
-        ''' <summary>上限チェック (message 3008)</summary>
+        ''' <summary>上限チェック (message 3608)</summary>
         Public Sub CheckMaxDigitalIOEquipment()
-            If Me.Equipments.Count >= MaxDigitalIOEquipment Then Throw New ApplicationException(GetMessage(3008, MaxDigitalIOEquipment))
+            If Me.Equipments.Count >= MaxDigitalIOEquipment Then Throw New ApplicationException(GetMessage(3608, MaxDigitalIOEquipment))
         End Sub
 
         ''' <summary>複写チェック — an equipment must be chosen and the list have room.</summary>
         Public Sub CheckCopy()
-            If ActiveItem(Of DigitalIOEquipmentSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3001))
+            If ActiveItem(Of DigitalIOEquipmentSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
             CheckMaxDigitalIOEquipment()
         End Sub
 
@@ -136,8 +136,8 @@ Namespace Sheets
         ''' <summary>Throws when a multi-copy of the active equipment's name would pass the column's byte limit.</summary>
         Public Sub CheckIncrementStringLength(ByVal column As Integer)
             Dim source As DigitalIOEquipmentSetting = ActiveItem(Of DigitalIOEquipmentSetting)()
-            If source Is Nothing Then Throw New ApplicationException(GetMessage(3001))
-            If Not CheckIncrementStringLength(column, source.EquipmentName) Then Throw New ApplicationException(GetMessage(3002))
+            If source Is Nothing Then Throw New ApplicationException(GetMessage(3601))
+            If Not CheckIncrementStringLength(column, source.EquipmentName) Then Throw New ApplicationException(GetMessage(3602))
         End Sub
 
         ''' <summary>Whether the text counted up once still fits the column.</summary>

@@ -189,7 +189,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' 連動出力の重複チェック — a server outputs the fault signal and the system alarm on
-        ''' one channel each at most (message 3007 with the function).
+        ''' one channel each at most (message 3607 with the function).
         ''' </summary>
         Public Sub CheckSameControlLinkFunction()
             For Each server As ServerSetting In Me.Settings.ServerSettings
@@ -198,7 +198,7 @@ Namespace Sheets
                     For Each channel As Channel In relay.Channels
                         If channel.IOFunction <> IOFunctions.FaultSignalOutput AndAlso channel.IOFunction <> IOFunctions.System_Alarm_Output Then Continue For
                         If Not seen.Add(channel.IOFunction) Then
-                            Throw New ApplicationException(GetMessage(3007, channel.IOFunction.ToString()))
+                            Throw New ApplicationException(GetMessage(3607, channel.IOFunction.ToString()))
                         End If
                     Next
                 Next

@@ -135,7 +135,7 @@ Namespace Sheets
 
         ''' <summary>複写チェック — a unit must be chosen.</summary>
         Public Sub CheckCopy()
-            If ActiveItem(Of IndoorSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3001))
+            If ActiveItem(Of IndoorSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
         End Sub
 
         ''' <summary>
@@ -215,8 +215,8 @@ Namespace Sheets
         ''' <summary>Throws when a multi-copy of the active unit's name would pass the name column's byte limit.</summary>
         Public Sub CheckIncrementStringLength(ByVal kind As Const_CharacterMaxCount)
             Dim source As IndoorSetting = ActiveItem(Of IndoorSetting)()
-            If source Is Nothing Then Throw New ApplicationException(GetMessage(3001))
-            If Not CheckIncrementStringLength(kind, source.UnitName) Then Throw New ApplicationException(GetMessage(3002))
+            If source Is Nothing Then Throw New ApplicationException(GetMessage(3601))
+            If Not CheckIncrementStringLength(kind, source.UnitName) Then Throw New ApplicationException(GetMessage(3602))
         End Sub
 
         ''' <summary>Whether the text counted up once still fits the unit name column.</summary>

@@ -167,7 +167,7 @@ Namespace Sheets
         ''' </summary>
         Public Function CheckCopy(ByVal serverIndex As Integer) As String
             Dim source As OutdoorSetting = ActiveItem(Of OutdoorSetting)()
-            If source Is Nothing Then Throw New ApplicationException(GetMessage(3001))
+            If source Is Nothing Then Throw New ApplicationException(GetMessage(3601))
             CheckMaxOutdoor(serverIndex)
             Dim unitKind As String = GetMessage(272)
             Dim count As Integer = Me.Settings.OutdoorSettings.GetOutdoorListToInterface(source.Server, source.InterfaceNo).Count
@@ -181,21 +181,21 @@ Namespace Sheets
 
         ''' <summary>
         ''' 一グループのチェック — the rows to copy, delete or insert at must be chosen (a row
-        ''' that holds a unit), else message 3001.
+        ''' that holds a unit), else message 3601.
         ''' </summary>
         Public Sub CheckRangeInFamily()
             For Each row As Integer In SelectedRowIndexes()
                 If TypeOf Me.Sheet.Rows(row).Tag Is OutdoorSetting Then Return
             Next
-            Throw New ApplicationException(GetMessage(3001))
+            Throw New ApplicationException(GetMessage(3601))
         End Sub
 
-        ''' <summary>Throws when a multi-copy of the active unit's name would pass the column's byte limit (message 3002).</summary>
+        ''' <summary>Throws when a multi-copy of the active unit's name would pass the column's byte limit (message 3602).</summary>
         Public Sub CheckIncrementStringLength(ByVal kind As Const_CharacterMaxCount)
             Dim source As OutdoorSetting = ActiveItem(Of OutdoorSetting)()
             If source Is Nothing Then Return
             If Not CheckIncrementStringLength(kind, source.UnitName) Then
-                Throw New ApplicationException(GetMessage(3002))
+                Throw New ApplicationException(GetMessage(3602))
             End If
         End Sub
 
@@ -241,7 +241,7 @@ Namespace Sheets
                     Throw Inadequate(238, 5, row)
                 End If
                 Dim key As String = String.Format("{0}/{1}/{2}", outdoor.Server, outdoor.InterfaceNo, outdoor.LineAddress)
-                If addresses.ContainsKey(key) Then Throw Inadequate(3006, 2, row)
+                If addresses.ContainsKey(key) Then Throw Inadequate(3606, 2, row)
                 addresses(key) = row
             Next
         End Sub

@@ -101,7 +101,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' IPアドレス変更 — typed text must be an address (IP, mask or gateway, as column
-        ''' names): else the change is refused with message 3004; an address is stored without
+        ''' names): else the change is refused with message 3604; an address is stored without
         ''' leading zeros.
         ''' </summary>
         Public Sub SetChangedIpAddress(ByVal e As ValueChangingEventArgs, ByVal columnName As String, ByVal isEdited As Boolean)
@@ -121,7 +121,7 @@ Namespace Sheets
                 e.Cancel = True
                 Dim caption As String = sheet.ColumnHeaders(e.Position.Column, 0).Caption
                 Dim owner As Form = sheet.FindForm()
-                MessageBox.Show(owner, message(3004, New Object() {caption}), If(owner Is Nothing, String.Empty, owner.Text), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(owner, message(3604, New Object() {caption}), If(owner Is Nothing, String.Empty, owner.Text), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             Dim parts() As String = text.Split("."c)
@@ -133,7 +133,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' 入力チェック — each shown server needs a name (message 238), a valid address and
-        ''' mask and a gateway in its segment when one is given (not 0.0.0.0) (3011); addresses are unique (3006).
+        ''' mask and a gateway in its segment when one is given (not 0.0.0.0) (3611); addresses are unique (3606).
         ''' </summary>
         Public Sub Check()
             Dim addresses As New HashSet(Of String)
@@ -142,13 +142,13 @@ Namespace Sheets
                 Dim server As ServerSetting = pair.Value
                 If Me.Sheet.Rows(row).Hidden Then Continue For
                 If String.IsNullOrEmpty(server.Name) OrElse server.Name.Trim().Length = 0 Then Throw Inadequate(238, 0, row)
-                If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(3011, 1, row)
-                If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(3011, 2, row)
+                If Not StringUtility.CheckValidIpAddress(server.IPAddress) Then Throw Inadequate(3611, 1, row)
+                If Not StringUtility.CheckValidSubnetMask(server.SubnetMask) Then Throw Inadequate(3611, 2, row)
                 If Not String.IsNullOrEmpty(server.DefaultGateway) AndAlso server.DefaultGateway <> NoAddress AndAlso
                    Not StringUtility.CheckValidDefaultGateway(server.IPAddress, server.SubnetMask, server.DefaultGateway) Then
-                    Throw Inadequate(3011, 3, row)
+                    Throw Inadequate(3611, 3, row)
                 End If
-                If Not addresses.Add(server.IPAddress) Then Throw Inadequate(3006, 1, row)
+                If Not addresses.Add(server.IPAddress) Then Throw Inadequate(3606, 1, row)
             Next
         End Sub
 

@@ -93,7 +93,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' 入力チェック — the building name may not be blank (message 238) and no shown
-        ''' number may lie outside its row's range (message 3011).
+        ''' number may lie outside its row's range (message 3611).
         ''' </summary>
         Public Sub Check()
             If String.IsNullOrEmpty(Me.Settings.SystemSetting.BuildingName) OrElse Me.Settings.SystemSetting.BuildingName.Trim().Length = 0 Then
@@ -105,12 +105,12 @@ Namespace Sheets
                 Dim value As Object = Me.Sheet(ValueColumn, row).Value
                 If editor Is Nothing OrElse value Is Nothing OrElse Not IsNumeric(value) Then Continue For
                 Dim number As Decimal = Convert.ToDecimal(value)
-                If number < editor.MinValue OrElse number > editor.MaxValue Then Throw Inadequate(3011, ValueColumn, row)
+                If number < editor.MinValue OrElse number > editor.MaxValue Then Throw Inadequate(3611, ValueColumn, row)
             Next
         End Sub
 
         ''' <summary>
-        ''' 入力範囲チェック — a typed number outside its row's range is refused (message 3005
+        ''' 入力範囲チェック — a typed number outside its row's range is refused (message 3605
         ''' with the row caption and the range).
         ''' </summary>
         Public Sub CheckInputRange(ByVal e As ValueChangingEventArgs)
@@ -120,7 +120,7 @@ Namespace Sheets
             If number < editor.MinValue OrElse number > editor.MaxValue Then
                 e.Cancel = True
                 Dim caption As String = Me.Sheet.RowHeaders(0, e.Position.Row).Caption
-                MessageBox.Show(Me.Sheet.FindForm(), GetMessage(3005, caption, editor.MinValue, editor.MaxValue), If(Me.Sheet.FindForm() Is Nothing, String.Empty, Me.Sheet.FindForm().Text),
+                MessageBox.Show(Me.Sheet.FindForm(), GetMessage(3605, caption, editor.MinValue, editor.MaxValue), If(Me.Sheet.FindForm() Is Nothing, String.Empty, Me.Sheet.FindForm().Text),
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Sub

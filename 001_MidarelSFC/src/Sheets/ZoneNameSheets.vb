@@ -75,16 +75,16 @@ Namespace Sheets
             End Get
         End Property
 
-        ''' <summary>上限チェック — a list holds at most 255 names (message 3003 with the list's name).</summary>
+        ''' <summary>上限チェック — a list holds at most 255 names (message 3603 with the list's name).</summary>
         Public Sub CheckMaxZoneName(ByVal listName As String)
             If Me.Names.Count >= MaxZoneName Then
-                Throw New ApplicationException(GetMessage(3003, listName, MaxZoneName))
+                Throw New ApplicationException(GetMessage(3603, listName, MaxZoneName))
             End If
         End Sub
 
         ''' <summary>複写チェック — a name must be chosen and the list have room.</summary>
         Public Sub CheckCopy(ByVal listName As String)
-            If ActiveItem(Of ZoneNameEntity)() Is Nothing Then Throw New ApplicationException(GetMessage(3001))
+            If ActiveItem(Of ZoneNameEntity)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
             CheckMaxZoneName(listName)
         End Sub
 
@@ -183,8 +183,8 @@ Namespace Sheets
         ''' <summary>Throws when the active name counted up once passes the column's byte limit.</summary>
         Public Sub CheckIncrementStringLength(ByVal column As Integer)
             Dim source As ZoneNameEntity = ActiveItem(Of ZoneNameEntity)()
-            If source Is Nothing Then Throw New ApplicationException(GetMessage(3001))
-            If Not CheckStringLength(column, GetIncrementZoneName(source.Name)) Then Throw New ApplicationException(GetMessage(3002))
+            If source Is Nothing Then Throw New ApplicationException(GetMessage(3601))
+            If Not CheckStringLength(column, GetIncrementZoneName(source.Name)) Then Throw New ApplicationException(GetMessage(3602))
         End Sub
 
         ''' <summary>
