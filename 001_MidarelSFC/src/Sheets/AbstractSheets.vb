@@ -189,6 +189,26 @@ Namespace Sheets
             Next
         End Sub
 
+        ''' <summary>
+        ''' 使用するサーバーの数 — the first server, and with server integration one more for
+        ''' each integrated gateway.
+        ''' </summary>
+        Protected Function UsedServerCount() As Integer
+            Dim count As Integer = 1
+            If Me.Settings.SystemSetting.IntegrationServer <> Permissions.Prohibition Then count += Me.Settings.SystemSetting.GatewayCount
+            Return Math.Min(count, Me.Settings.ServerSettings.Length)
+        End Function
+
+        ''' <summary>The used servers as combo items (value: the server's No.; text: its name).</summary>
+        Protected Function ServerItems() As List(Of ComboItem)
+            Dim items As New List(Of ComboItem)
+            For index As Integer = 0 To UsedServerCount() - 1
+                Dim server As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(index)
+                items.Add(New ComboItem(server.No, If(String.IsNullOrEmpty(server.Name), (index + 1).ToString(), server.Name)))
+            Next
+            Return items
+        End Function
+
         ''' <summary>The unique number of a channel (0 when it is on no server's interface).</summary>
         Protected Function ChannelNoOf(ByVal channel As Midarel.Entity.Channel) As Integer
             For Each pair As KeyValuePair(Of Integer, Midarel.Entity.Channel) In AllChannels(True)

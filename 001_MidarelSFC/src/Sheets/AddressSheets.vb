@@ -6,8 +6,8 @@ Namespace Sheets
 
     ''' <summary>
     ''' インターフェースアドレスシート
-    ''' shtInterfaceAddress: one row per relay interface of the servers (TCS-NET, digital I/O,
-    ''' pulse, in that order), its Tag the RelayInterface, column 0 its address (0: none). Row
+    ''' shtInterfaceAddress: one row per relay interface of the used servers (TCS-NET, digital
+    ''' I/O, pulse, in that order), its Tag the RelayInterface, column 0 its address (0: none). Row
     ''' header column 0 names the server, column 1 the interface.
     ''' </summary>
     Public Class AddressSheets
@@ -19,24 +19,21 @@ Namespace Sheets
             MyBase.New(sheet, settings)
         End Sub
 
-        ''' <summary>Each relay interface with its server's index and its caption.</summary>
-        Private Iterator Function Interfaces() As IEnumerable(Of Tuple(Of Integer, RelayInterface, String))
-            For server As Integer = 0 To Me.Settings.ServerSettings.Count - 1
+        ''' <summary>
+        ''' Each relay interface of the used servers with its server's index, its caption and
+        ''' whether the server's counts include it.
+        ''' </summary>
+        Private Iterator Function Interfaces() As IEnumerable(Of Tuple(Of Integer, RelayInterface, String, Boolean))
+            For server As Integer = 0 To UsedServerCount() - 1
                 Dim setting As ServerSetting = Me.Settings.ServerSettings(server)
-                Dim no As Integer = 0
-                For Each relay As RelayInterface In setting.TcsNetInterface
-                    no += 1
-                    Yield Tuple.Create(server, relay, "TCS-NET " & no.ToString())
+                For i As Integer = 0 To setting.TcsNetInterface.Length - 1
+                    Yield Tuple.Create(server, setting.TcsNetInterface(i), "TCS-NET " & (i + 1).ToString(), i < setting.TcsNetCount)
                 Next
-                no = 0
-                For Each relay As RelayInterface In setting.DigitalIOInterface
-                    no += 1
-                    Yield Tuple.Create(server, relay, "DIO " & no.ToString())
+                For i As Integer = 0 To setting.DigitalIOInterface.Length - 1
+                    Yield Tuple.Create(server, setting.DigitalIOInterface(i), "DIO " & (i + 1).ToString(), i < setting.DigitalIOCount)
                 Next
-                no = 0
-                For Each relay As RelayInterface In setting.PulseInterface
-                    no += 1
-                    Yield Tuple.Create(server, relay, "Pulse " & no.ToString())
+                For i As Integer = 0 To setting.PulseInterface.Length - 1
+                    Yield Tuple.Create(server, setting.PulseInterface(i), "Pulse " & (i + 1).ToString(), i < setting.PulseCount)
                 Next
             Next
         End Function
@@ -46,7 +43,7 @@ Namespace Sheets
             Me.Sheet.BeginOperation()
             Try
                 Dim row As Integer = 0
-                For Each item As Tuple(Of Integer, RelayInterface, String) In Interfaces()
+                For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
                     If row >= Me.Sheet.MaxRows Then Me.Sheet.MaxRows = row + 1
                     Me.Sheet.Rows(row).Tag = item.Item2
                     Put(AddressColumn, row, item.Item2.InterfaceNo)
@@ -70,21 +67,23 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 中継器の表示 — rows without an interface are hidden; in secret mode every row with
-        ''' one shows, otherwise the pulse interfaces (addressed by the controller) are hidden.
+        ''' 中継器の表示 — only the interfaces the servers' counts include show; outside secret
+        ''' mode the pulse interfaces (addressed by the controller) are hidden as well.
         ''' </summary>
         Public Sub ChangeRelayHidden(ByVal isSecretMode As Boolean)
+            Dim shown As New HashSet(Of RelayInterface)
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
+                If item.Item4 AndAlso (isSecretMode OrElse Not item.Item3.StartsWith("Pulse", StringComparison.Ordinal)) Then shown.Add(item.Item2)
+            Next
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim relay As RelayInterface = TryCast(Me.Sheet.Rows(row).Tag, RelayInterface)
-                Dim caption As String = Me.Sheet.RowHeaders(1, row).Caption
-                Me.Sheet.Rows(row).Hidden = relay Is Nothing OrElse
-                    (Not isSecretMode AndAlso caption IsNot Nothing AndAlso caption.StartsWith("Pulse", StringComparison.Ordinal))
+                Me.Sheet.Rows(row).Hidden = relay Is Nothing OrElse Not shown.Contains(relay)
             Next
         End Sub
 
         ''' <summary>The server index of the row's interface (-1 for none).</summary>
         Private Function ServerOf(ByVal relay As RelayInterface) As Integer
-            For Each item As Tuple(Of Integer, RelayInterface, String) In Interfaces()
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
                 If item.Item2 Is relay Then Return item.Item1
             Next
             Return -1
@@ -95,22 +94,22 @@ Namespace Sheets
             Dim relay As RelayInterface = TryCast(Me.Sheet.Rows(row).Tag, RelayInterface)
             If relay Is Nothing OrElse address <= 0 Then Return False
             Dim server As Integer = ServerOf(relay)
-            For Each item As Tuple(Of Integer, RelayInterface, String) In Interfaces()
-                If item.Item1 = server AndAlso item.Item2 IsNot relay AndAlso item.Item2.InterfaceNo = address Then Return True
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
+                If item.Item1 = server AndAlso item.Item4 AndAlso item.Item2 IsNot relay AndAlso item.Item2.InterfaceNo = address Then Return True
             Next
             Return False
         End Function
 
         ''' <summary>
-        ''' 割り当て番号の採番 — interfaces without an address take the lowest free addresses
-        ''' of their server.
+        ''' 割り当て番号の採番 — counted interfaces without an address take the lowest free
+        ''' addresses of their server.
         ''' </summary>
         Public Sub NumberingAddressData()
             For server As Integer = 0 To Me.Settings.ServerSettings.Count - 1
                 Dim used As New HashSet(Of Integer)
                 Dim relays As New List(Of RelayInterface)
-                For Each item As Tuple(Of Integer, RelayInterface, String) In Interfaces()
-                    If item.Item1 <> server Then Continue For
+                For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
+                    If item.Item1 <> server OrElse Not item.Item4 Then Continue For
                     relays.Add(item.Item2)
                     If item.Item2.InterfaceNo > 0 Then used.Add(item.Item2.InterfaceNo)
                 Next

@@ -289,14 +289,7 @@ Namespace Sheets
 
         ''' <summary>サーバー項目 — column 0 lists the servers.</summary>
         Public Sub ChangeServerItem()
-            Dim items As New List(Of ComboItem)
-            Dim index As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                items.Add(New ComboItem(index, If(String.IsNullOrEmpty(server.Name), (index + 1).ToString(), server.Name)))
-                index += 1
-            Next
-            If items.Count = 0 Then items.Add(New ComboItem(0, "1"))
-            SetComboItems(0, items)
+            SetComboItems(0, ServerItems())
         End Sub
 
         ''' <summary>インターフェース項目 — column 1 of a row lists its server's interface numbers.</summary>

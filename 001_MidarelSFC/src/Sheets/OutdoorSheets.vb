@@ -140,15 +140,13 @@ Namespace Sheets
 #Region " Checks "
 
         ''' <summary>
-        ''' 最大台数 — the outdoor units the server's (or, for -1, every server's) TCS-NET lines
-        ''' take: 24 a line, at least one line, at most 512.
+        ''' 最大台数 — the outdoor units the server's (or, for -1, every used server's) TCS-NET
+        ''' lines take: 24 a line, at least one line, at most 512.
         ''' </summary>
         Public Function MaxParentUnit(ByVal serverIndex As Integer) As Integer
             Dim lines As Integer = 0
-            Dim index As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                If serverIndex < 0 OrElse serverIndex = index Then lines += Math.Max(1, server.TcsNetCount)
-                index += 1
+            For index As Integer = 0 To UsedServerCount() - 1
+                If serverIndex < 0 OrElse serverIndex = index Then lines += Math.Max(1, Me.Settings.ServerSettings(index).TcsNetCount)
             Next
             Return Math.Min(MaxOutdoorUnit, Math.Max(1, lines) * MaxUnitPerInterface)
         End Function
@@ -318,14 +316,7 @@ Namespace Sheets
 
         ''' <summary>サーバー項目 — column 0 lists the servers (value: index; text: name or No.).</summary>
         Public Sub ChangeServerItems()
-            Dim items As New List(Of ComboItem)
-            Dim index As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
-                items.Add(New ComboItem(index, If(String.IsNullOrEmpty(server.Name), (index + 1).ToString(), server.Name)))
-                index += 1
-            Next
-            If items.Count = 0 Then items.Add(New ComboItem(0, "1"))
-            SetComboItems(0, items)
+            SetComboItems(0, ServerItems())
         End Sub
 
         ''' <summary>インターフェース項目 — column 1 of a row lists the interface numbers of its server.</summary>

@@ -63,11 +63,18 @@ Namespace Sheets
             End Try
         End Sub
 
-        ''' <summary>項目設定 — only rows that hold a server show.</summary>
+        ''' <summary>
+        ''' 項目設定 — the web converter, the gateways the system setting counts and the
+        ''' servers in use show.
+        ''' </summary>
         Public Sub ChangeSettingHidden()
             Dim shown As New HashSet(Of Integer)
-            For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
-                shown.Add(pair.Key)
+            shown.Add(WebRow)
+            For i As Integer = 0 To Me.Settings.SystemSetting.GatewayCount - 1
+                shown.Add(GatewayRow + i)
+            Next
+            For i As Integer = 0 To UsedServerCount() - 1
+                shown.Add(ServerRow + i)
             Next
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Me.Sheet.Rows(row).Hidden = Not shown.Contains(row)
