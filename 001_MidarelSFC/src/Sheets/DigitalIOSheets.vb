@@ -9,8 +9,8 @@ Namespace Sheets
     ''' shtInterfaceSettingDio: the channels of the chosen gateway's digital I/O interfaces,
     ''' each row's Tag its Channel. Columns: 0 I/O function, 1 logic input, 2 general input.
     ''' Row header column 0 names the interface, column 1 the channel (…IN / …OUT: the first
-    ''' half of an interface's channels are inputs), column 3 the channel's number over all
-    ''' interfaces.
+    ''' half of an interface's channels are inputs), column 2 the channel's name, column 3 the
+    ''' row's running number.
     ''' </summary>
     Public Class DigitalIOSheets
         Inherits AbstractSheets
@@ -54,32 +54,47 @@ Namespace Sheets
             Put(2, row, channel.GeneralSignal)
         End Sub
 
+        ''' <summary>The caption of a channel of a digital interface: "1 IN" ... "5 OUT" (the first half are inputs).</summary>
+        Private Shared Function ChannelCaption(ByVal index As Integer, ByVal count As Integer) As String
+            Dim half As Integer = Math.Max(1, count \ 2)
+            Return (index Mod half + 1).ToString() & If(index < half, " IN", " OUT")
+        End Function
+
         ''' <summary>見出し設定 — interface, channel (IN/OUT) and running number captions.</summary>
         Public Sub SetHeader(ByVal gatewayNo As Integer)
             Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
             If server Is Nothing Then Return
             Dim row As Integer = 0
-            Dim no As Integer = 0
-            Dim relayNo As Integer = 0
-            For Each relay As RelayInterface In server.DigitalIOInterface
-                relayNo += 1
-                Dim count As Integer = relay.Channels.Count
+            For relayIndex As Integer = 0 To server.DigitalIOInterface.Length - 1
+                Dim count As Integer = server.DigitalIOInterface(relayIndex).Channels.Length
                 For index As Integer = 0 To count - 1
                     If row >= Me.Sheet.MaxRows Then Return
-                    no += 1
-                    Me.Sheet.RowHeaders(0, row).Caption = "DIO" & relayNo.ToString()
-                    Me.Sheet.RowHeaders(1, row).Caption = (index Mod Math.Max(1, count \ 2) + 1).ToString() & If(index < count \ 2, " IN", " OUT")
-                    Me.Sheet.RowHeaders(3, row).Caption = no.ToString()
+                    Me.Sheet.RowHeaders(0, row).Caption = "DIO" & (relayIndex + 1).ToString()
+                    Me.Sheet.RowHeaders(1, row).Caption = ChannelCaption(index, count)
+                    Me.Sheet.RowHeaders(3, row).Caption = (row + 1).ToString()
                     row += 1
                 Next
             Next
         End Sub
 
-        ''' <summary>接点名設定 — a row shows its channel's display name in header column 2.</summary>
+        ''' <summary>
+        ''' 接点名設定 — the digital channels of every server without a name are named after
+        ''' their place ("DIO1 5 OUT"); a row shows its channel's name in header column 2.
+        ''' </summary>
         Public Sub SetName()
+            For Each server As ServerSetting In Me.Settings.ServerSettings
+                For relayIndex As Integer = 0 To server.DigitalIOInterface.Length - 1
+                    Dim channels() As Channel = server.DigitalIOInterface(relayIndex).Channels
+                    For index As Integer = 0 To channels.Length - 1
+                        If String.IsNullOrEmpty(channels(index).Name) Then
+                            channels(index).Name = "DIO" & (relayIndex + 1).ToString() & " " & ChannelCaption(index, channels.Length)
+                        End If
+                    Next
+                Next
+            Next
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
-                If channel IsNot Nothing Then Me.Sheet.RowHeaders(2, row).Caption = channel.DisplayName
+                If channel IsNot Nothing Then Me.Sheet.RowHeaders(2, row).Caption = channel.Name
             Next
         End Sub
 
