@@ -59,12 +59,13 @@ Namespace Entity
         End Function
 
         ''' <summary>
-        ''' 既定は第 1 階層だけを使う。
+        ''' 既定は第 1 階層だけを使う。名前は室内機シートの階・テナント・エリアの列の見出しになる。
         ''' </summary>
         Private Shared Function CreateLevels() As LevelEntity()
+            Dim names As String() = {"Floor", "Tenant", "Area", "Level 4", "Level 5"}
             Dim levels(LevelCount - 1) As LevelEntity
             For i As Integer = 0 To LevelCount - 1
-                levels(i) = New LevelEntity With {.Use = (i = 0)}
+                levels(i) = New LevelEntity With {.Use = (i = 0), .Name = names(i)}
             Next
             Return levels
         End Function

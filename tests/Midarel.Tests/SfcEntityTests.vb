@@ -97,13 +97,13 @@ Public Class SfcEntityTests
         Dim level As New LevelSetting()
         Assert.That(level.EnableLevel, [Is].EqualTo(1))
         level.Levels(2).Use = True
-        level.Levels(2).Name = "Area"
+        level.Levels(2).Name = "Block"
         Assert.That(level.EnableLevel, [Is].EqualTo(2))
         Assert.That(level.EnableLevelCollection(1), [Is].SameAs(level.Items(2)))
 
         Dim copy As LevelSetting = level.Clone()
         copy.Levels(2).Name = "Changed"
-        Assert.That(level.Levels(2).Name, [Is].EqualTo("Area"))
+        Assert.That(level.Levels(2).Name, [Is].EqualTo("Block"))
     End Sub
 
     <Test>
@@ -146,6 +146,57 @@ Public Class SfcEntityTests
         Assert.That(read.SystemSetting.Contacts(1), [Is].EqualTo("tel"))
         Assert.That(read.DemandCollection.Demands(0).Name, [Is].EqualTo("Owner"))
         Assert.That(read.TccLinkSetting.Children.Count, [Is].EqualTo(8))
+    End Sub
+
+    ''' <summary>
+    ''' shtSystem's rows and shtIndoor's columns 14-18 are written by the member name of their
+    ''' enum (SystemConfigurationWindow.8/11): every row in those ranges needs its property.
+    ''' </summary>
+    <Test>
+    Public Sub RowsWrittenByNameHaveTheirProperties()
+        Dim rows As New List(Of Midarel.SFC.SystemSettingRows)
+        Dim ranges As Midarel.SFC.SystemSettingRows(,) = {
+            {Midarel.SFC.SystemSettingRows.Group128Name01, Midarel.SFC.SystemSettingRows.Group128Name08},
+            {Midarel.SFC.SystemSettingRows.WhetherAirPurifierAndIsCopy, Midarel.SFC.SystemSettingRows.WhetherRescueControl},
+            {Midarel.SFC.SystemSettingRows.TaskForForcePileOff, Midarel.SFC.SystemSettingRows.TaskForForcePileOn},
+            {Midarel.SFC.SystemSettingRows.PriorityOfFunctionLock, Midarel.SFC.SystemSettingRows.PriorityOfEmergencyInstruction},
+            {Midarel.SFC.SystemSettingRows.AllowControlSettingByCentralizedControl, Midarel.SFC.SystemSettingRows.WhetherTCPower},
+            {Midarel.SFC.SystemSettingRows.AllowForcePileOffControl + 1, Midarel.SFC.SystemSettingRows.ToEnergySavingControlForThe},
+            {Midarel.SFC.SystemSettingRows.AlarmEmission, Midarel.SFC.SystemSettingRows.AllowedChangeMode},
+            {Midarel.SFC.SystemSettingRows.InterfaceSettingOfDemandControl, Midarel.SFC.SystemSettingRows.ClockBreakWithNoTouchAutomaticallyInReleasingTimer},
+            {Midarel.SFC.SystemSettingRows.ExpansionObjectType, Midarel.SFC.SystemSettingRows.IntervalAroundTheTime}}
+        For i As Integer = 0 To ranges.GetLength(0) - 1
+            For row As Integer = ranges(i, 0) To ranges(i, 1)
+                rows.Add(CType(row, Midarel.SFC.SystemSettingRows))
+            Next
+        Next
+        rows.Add(Midarel.SFC.SystemSettingRows.LoadControlMax)
+        rows.Add(Midarel.SFC.SystemSettingRows.LoadControlAccumulationPeriod)
+        Dim settings As New Midarel.Entity.Settings()
+        For Each row As Midarel.SFC.SystemSettingRows In rows
+            Dim name As String = row.ToString()
+            Dim target As Object = settings.SystemSetting
+            If name.StartsWith("Group128Name") Then
+                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, "G")
+            ElseIf name = "InterfaceSettingOfDemandControl" OrElse name.StartsWith("ClockBreak") Then
+                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, True)
+            Else
+                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, 1)
+            End If
+        Next
+        For Each row As Midarel.SFC.SystemSettingRows In {Midarel.SFC.SystemSettingRows.Baudrate, Midarel.SFC.SystemSettingRows.DataLength, Midarel.SFC.SystemSettingRows.StopBit, Midarel.SFC.SystemSettingRows.Parity}
+            PSC.Framework.Util.ReflectionUtils.SetPropertyValue(row.ToString(), settings.BACnetSetting, 1)
+        Next
+        Dim indoor As New IndoorSetting()
+        For column As Integer = 14 To 18
+            PSC.Framework.Util.ReflectionUtils.SetPropertyValue(CType(column, Midarel.SFC.IndoorSettingColumns).ToString(), indoor, column)
+        Next
+
+        Assert.That(settings.SystemSetting.Group128Name08, [Is].EqualTo("G"))
+        Assert.That(settings.SystemSetting.EventPriority, [Is].EqualTo(1))
+        Assert.That(settings.SystemSetting.TaskForForcePileOn, [Is].EqualTo(ReturnMethod.Return))
+        Assert.That(settings.BACnetSetting.StopBit, [Is].EqualTo(1))
+        Assert.That(indoor.GeneralChannel, [Is].EqualTo(18))
     End Sub
 
     <Test>
