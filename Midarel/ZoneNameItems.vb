@@ -1,14 +1,17 @@
 ''' <summary>
-''' ゾーン名称の種類（cmbZoneName の SelectedIndex の順）。
+''' ゾーン名称の種類。値が設定画面の cmbZoneName の項目の位置（SelectedIndex）と同じ。
+''' 設定画面の各部分は同じ一覧を別の名前でも呼ぶ（室内機が番号で参照する階・エリア・テナントの
+''' 一覧を AirConditionerTable・ElectricityTally・GasTally、月報テナントを MonthlyReport、
+''' 売上算出用の番号を持つテナントを ManageName）。
 ''' </summary>
 Public Enum ZoneNameItems
     Floor = 0
-    Tenant = 1
-    Area = 2
-    MonthlyReportTenant = 3
-    ManageName = 4
-    MonthlyReport = 5
-    AirConditionerTable = 6
-    ElectricityTally = 7
-    GasTally = 8
+    AirConditionerTable = 0
+    Area = 1
+    ElectricityTally = 1
+    MonthlyReportTenant = 2
+    MonthlyReport = 2
+    Tenant = 3
+    GasTally = 3
+    ManageName = 3
 End Enum
