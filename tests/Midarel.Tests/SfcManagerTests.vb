@@ -294,3 +294,39 @@ Public Class SfcManagerTests
     End Sub
 
 End Class
+
+''' <summary>The input checks of the pulse tab, on the sheet as SystemConfigurationWindow's designer lays it out.</summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SfcCheckerTests
+
+    <Test>
+    Public Sub PulseCheck_RefusesAConstantOutOfRange_AndTheSameNameInAnyCase()
+        Using sheet As New SFC.UI.Forms.Control.SettingSheet() With {.Name = "shtInterfaceSettingPulse"}
+            Dim resources As New Resources.ResourceManager("Midarel.SFC.SystemConfigurationWindow", GetType(SFC.UI.Forms.Control.SettingSheet).Assembly)
+            sheet.Data = CType(resources.GetObject("shtInterfaceSettingPulse.Data"), GrapeCity.Win.ElTabelleSheet.SheetData)
+            sheet.MessageManager = New PSC.Framework.UI.Forms.Control.MessageManager()
+            sheet.MaxRows = 8
+            For row As Integer = 0 To 1
+                sheet.SetValue(0, row, CInt(IOFunctions.Pulse))
+                sheet.SetValue(1, row, 1.5)
+                sheet.SetValue(3, row, row + 1)
+            Next
+            sheet.SetValue(2, 0, "Meter")
+            sheet.SetValue(2, 1, "METER")
+            Dim checker As New SFC.Checker.PulseChecker(sheet, New Settings())
+
+            Dim duplicate As SFC.Sheets.InadequateInputException = Assert.Throws(Of SFC.Sheets.InadequateInputException)(Sub() checker.InputCheck())
+            Assert.That({duplicate.MessageID, duplicate.Column, duplicate.Row}, [Is].EqualTo({905, 2, 1}))
+
+            sheet.SetValue(2, 1, "Meter 2")
+            sheet.SetValue(1, 1, 120)
+            Dim range As SFC.Sheets.InadequateInputException = Assert.Throws(Of SFC.Sheets.InadequateInputException)(Sub() checker.InputCheck())
+            Assert.That(range.Column, [Is].EqualTo(1))
+            StringAssert.Contains("0.1 to 99.9", range.Message)
+
+            sheet.SetValue(1, 1, 99.9)
+            checker.InputCheck()
+        End Using
+    End Sub
+
+End Class
