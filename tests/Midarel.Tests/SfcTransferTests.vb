@@ -1,10 +1,12 @@
 Imports System.Configuration
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 Imports Midarel
 Imports Midarel.Entity
 Imports Midarel.SFC.Controller
 Imports Midarel.SFC.Entity
+Imports Midarel.SFC.Manager
 
 ''' <summary>
 ''' MidarelSFC's talks with the controller: upload, setting download, pulse download
@@ -113,6 +115,90 @@ Public Class SfcTransferTests
 
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.Pulse)}))
         Assert.That(list.Select(Function(x) x.MeterName & "=" & x.Count), [Is].EqualTo({"Main=1200", "Sub=35"}))
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Runs act while a timer closes every message box that opens and keeps its text.
+    ''' </summary>
+    Private Shared Function CloseMessages(ByVal act As Action) As List(Of String)
+        Dim messages As New List(Of String)
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToArray()
+                        messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                        box.Close()
+                    Next
+                End Sub
+            timer.Start()
+            act()
+        End Using
+        Return messages
+    End Function
+
+    ''' <summary>The program's parameter with the model table, as Startup makes it.</summary>
+    Private Shared Function NewParameter() As Parameter
+        Dim param As Parameter = New ParameterManager().Read()
+        param.SystemModelNameEntity = New CorrespondenceModelManager().Read()
+        Return param
+    End Function
+
+    <Test>
+    Public Sub UploadWindow_Upload_SendsTheSettingAndTheFolderToTheController()
+        Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_FX) With {.SystemModelNo = 1}
+        settings.ControllerSetting.IPAddress = "127.0.0.1"
+        Dim settingPath As String = Path.Combine(_folder, "plant.msf")
+        Directory.CreateDirectory(_folder)
+        Call New SettingManager().Write(settingPath, settings)
+        PutFile("out/Def.dat", "definition")
+        PutFile("out/Version.txt", "version")
+        Dim messages As List(Of String)
+
+        Using window As New SFC.UploadWindow() With {.Parameter = NewParameter(), .SelectedSystem = SystemTypes.Picoss_FX, .SelectedModelNo = 1, .SelectedFile = settingPath}
+            window.Show()
+            Find(Of TextBox)(window, "FileFolderTextBox").Text = Path.Combine(_folder, "out")
+            Dim upload As Button = Find(Of Button)(window, "UploadButton")
+            Assert.That(upload.Enabled, [Is].True, "the folder holds every file the uploader lists")
+            messages = CloseMessages(Sub() upload.PerformClick())
+        End Using
+
+        Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(1505)}))
+        Assert.That(IO.File.Exists(Path.Combine(_data, "groups", "Setting", "plant.msf")))
+        Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "def", "Def.dat")), [Is].EqualTo("definition"))
+    End Sub
+
+    <Test>
+    Public Sub SettingDownloadWindow_Download_ReadsTheSettingBack()
+        ' The controller holds a setting of Picoss FX (as an upload leaves it).
+        Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_FX) With {.SystemModelNo = 1}
+        Dim held As String = Path.Combine(_data, "groups", "Setting")
+        Directory.CreateDirectory(held)
+        Call New SettingManager().Write(Path.Combine(held, "plant.msf"), settings)
+        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.Picoss_FX, 1, True)
+        settings.SystemSetting.BuildingName = "Annex"
+        Call New FileManagerFactory().GetFileManager(modelDefault, settings, New EquipmentEntity()).OutputFiles(Path.Combine(held, "def"))
+        IO.File.WriteAllText(Path.Combine(held, "setting.txt"), "DefNo=1" & vbLf & "File=plant.msf")
+        Dim folder As String = Path.Combine(_folder, "down")
+        Directory.CreateDirectory(folder)
+
+        Using window As New SFC.SettingDownloadWindow() With {.Parameter = NewParameter()}
+            window.Show()
+            Find(Of ComboBox)(window, "TargetSystemComboBox").SelectedValue = CInt(SystemTypes.Picoss_FX)
+            Find(Of TextBox)(window, "DownloadFolderTextBox").Text = folder
+            Find(Of Control)(window, "IpAddressNetworkBox").Text = "127.0.0.1"
+            Dim download As Button = Find(Of Button)(window, "DownloadButton")
+            Assert.That(download.Enabled, [Is].True)
+            Assert.That(CloseMessages(Sub() download.PerformClick()), [Is].Empty)
+
+            Assert.That(window.DialogResult, [Is].EqualTo(DialogResult.OK))
+            Assert.That(window.DownloadSettingFilePath, [Is].EqualTo(Path.Combine(folder, "plant.msf")))
+            ' The definition files were read into the setting downloaded.
+            Assert.That(window.DownloadSettings.SystemSetting.BuildingName, [Is].EqualTo("Annex"))
+        End Using
     End Sub
 
     <Test>

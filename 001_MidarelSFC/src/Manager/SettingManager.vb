@@ -11,9 +11,12 @@ Namespace Manager
     Public Class SettingManager
 
         ''' <summary>
-        ''' 設定ファイルを読み込む。設定ファイルとして解釈できないファイルは Nothing を返す。
+        ''' 設定ファイルを読み込む。無いファイル（空のパスも）と設定ファイルとして解釈できないファイルは Nothing を返す。
         ''' </summary>
         Public Function Read(ByVal path As String) As Midarel.Entity.Settings
+            If Not IO.File.Exists(path) Then
+                Return Nothing
+            End If
             Try
                 Using stream As New FileStream(path, FileMode.Open, FileAccess.Read)
                     Using reader As XmlReader = XmlReader.Create(stream)
