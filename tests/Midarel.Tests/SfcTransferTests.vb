@@ -189,7 +189,10 @@ Public Class SfcTransferTests
             window.Show()
             Find(Of ComboBox)(window, "TargetSystemComboBox").SelectedValue = CInt(SystemTypes.Picoss_FX)
             Find(Of TextBox)(window, "DownloadFolderTextBox").Text = folder
-            Find(Of Control)(window, "IpAddressNetworkBox").Text = "127.0.0.1"
+            ' The model's address (127.0.0.1) is shown; the user types its last field again.
+            Dim lastField As TextBox = Find(Of Control)(window, "IpAddressNetworkBox").Controls.OfType(Of TextBox)().Last()
+            lastField.Text = String.Empty
+            lastField.Text = "1"
             Dim download As Button = Find(Of Button)(window, "DownloadButton")
             Assert.That(download.Enabled, [Is].True)
             Assert.That(CloseMessages(Sub() download.PerformClick()), [Is].Empty)
