@@ -34,6 +34,10 @@ Namespace UI.Forms.Control
             AuthenticationLayout.Dock = DockStyle.Fill
             AuthenticationLayout.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 150))
             AuthenticationLayout.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+            PopIpAddressTextBox.Name = "PopIpAddressTextBox"
+            PopPortNumberNumericUpDown.Name = "PopPortNumberNumericUpDown"
+            AccountTextBox.Name = "AccountTextBox"
+            PasswordTextBox.Name = "PasswordTextBox"
             PopPortNumberNumericUpDown.Maximum = 65535
             PopPortNumberNumericUpDown.Width = 80
             AccountTextBox.Width = 200

@@ -8,7 +8,7 @@ Namespace UI.Forms.Control
     Public Class MultiAuthenticationControl
         Inherits AbstractMailSettingControl
 
-        Private ReadOnly AuthenticationComboBox As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 200}
+        Private ReadOnly AuthenticationComboBox As New ComboBox With {.Name = "AuthenticationComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Width = 200}
 
         Public Sub New()
             AuthenticationComboBox.Items.AddRange(New Object() {"None", "POP before SMTP", "SMTP authentication"})

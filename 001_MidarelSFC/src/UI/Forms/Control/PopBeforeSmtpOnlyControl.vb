@@ -7,7 +7,7 @@ Namespace UI.Forms.Control
     Public Class PopBeforeSmtpOnlyControl
         Inherits AbstractMailSettingControl
 
-        Private ReadOnly PopBeforeSmtpCheckBox As New CheckBox With {.Text = "Use POP before SMTP", .AutoSize = True}
+        Private ReadOnly PopBeforeSmtpCheckBox As New CheckBox With {.Name = "PopBeforeSmtpCheckBox", .Text = "Use POP before SMTP", .AutoSize = True}
 
         Public Sub New()
             AddRow("Authentication", PopBeforeSmtpCheckBox)

@@ -1,0 +1,123 @@
+Imports System.Collections.Generic
+Imports System.Reflection
+Imports System.Threading
+Imports Midarel.SFC
+
+''' <summary>
+''' MidarelSFC's system configuration window and the dialogs it opens (mail, TCC-LINK), under Xvfb.
+''' </summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SfcConfigurationTests
+
+    ''' <summary>
+    ''' Shows form modally and runs act on it once it is up; message boxes are closed and their
+    ''' texts kept in messages. Returns the form's result.
+    ''' </summary>
+    Private Shared Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal act As Action(Of Form)) As DialogResult
+        Dim acted As Boolean = False
+        Dim ticks As Integer = 0
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    ticks += 1
+                    Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
+                    If open.Length = 0 Then Return
+                    Dim top As Form = open(open.Length - 1)
+                    If top.GetType().Name = "MessageBoxForm" Then
+                        messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
+                        ' OK answers a question, so a dialog asking before it closes can close.
+                        top.DialogResult = DialogResult.OK
+                    ElseIf Not acted AndAlso top Is form Then
+                        acted = True
+                        form.BeginInvoke(New MethodInvoker(Sub() act(form)))
+                    ElseIf ticks > 100 Then
+                        top.Close()
+                    End If
+                End Sub
+            timer.Start()
+            Return form.ShowDialog()
+        End Using
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function MailDialog(ByVal settings As Midarel.Entity.Settings) As MailSettingDialog
+        Dim dialog As New MailSettingDialog()
+        dialog.SystemDefault = New Midarel.SFC.Entity.SystemModelDefault With {.IsSupportedMulthSendAuthentication = True}
+        dialog.Settings = settings
+        Return dialog
+    End Function
+
+    Private Shared Sub FillMail(ByVal form As Form, ByVal account As String)
+        Find(Of TextBox)(form, "MailAddressTextBox").Text = "alarm@example.com"
+        Find(Of Control)(form, "SmtpIpAddressTextBox").Text = "127.0.0.1"
+        Find(Of ComboBox)(form, "AuthenticationComboBox").SelectedIndex = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp
+        Find(Of Control)(form, "PopIpAddressTextBox").Text = "127.0.0.2"
+        Find(Of TextBox)(form, "AccountTextBox").Text = account
+        Find(Of TextBox)(form, "PasswordTextBox").Text = "secret"
+        Find(Of Button)(form, "OKActionButton").PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub MailSettingDialog_Ok_StoresAddressSmtpAndPopBeforeSmtp()
+        Dim settings As New Midarel.Entity.Settings()
+        Dim messages As New List(Of String)
+        Using dialog As MailSettingDialog = MailDialog(settings)
+            Assert.That(Drive(dialog, messages, Sub(f) FillMail(f, "user01")), [Is].EqualTo(DialogResult.OK))
+        End Using
+        Assert.That(messages, [Is].Empty)
+        With settings.MailSetting
+            Assert.That(.Address, [Is].EqualTo("alarm@example.com"))
+            Assert.That(.SmtpServer.IPAddress, [Is].EqualTo("127.0.0.1"))
+            Assert.That(.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp))
+            Assert.That(.PopServer.IPAddress, [Is].EqualTo("127.0.0.2"))
+            Assert.That(.AccountID, [Is].EqualTo("user01"))
+            Assert.That(.Password, [Is].EqualTo("secret"))
+        End With
+    End Sub
+
+    <Test>
+    Public Sub MailSettingDialog_AccountWithSpace_ShowsMessage714AndKeepsSettings()
+        Dim settings As New Midarel.Entity.Settings()
+        Dim messages As New List(Of String)
+        Using dialog As MailSettingDialog = MailDialog(settings)
+            ' The check fails and the dialog stays open; Cancel then asks (712) before closing.
+            Assert.That(Drive(dialog, messages,
+                              Sub(f)
+                                  FillMail(f, "user 01")
+                                  Find(Of Button)(f, "CancelActionButton").PerformClick()
+                              End Sub), [Is].EqualTo(DialogResult.Cancel))
+            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(714), dialog.MessageManager.GetMessage(712)}))
+        End Using
+        Assert.That(settings.MailSetting.AccountID, [Is].Empty)
+        Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.None))
+    End Sub
+
+    <Test>
+    Public Sub TccLinkSettingDialog_SameAddressTwice_ShowsMessage2112ThenOkStoresAddresses()
+        Dim settings As New Midarel.Entity.Settings()
+        settings.TccLinkSetting = New Midarel.Entity.TccLinkSetting(Midarel.GroupSettingType.Normal)
+        Dim messages As New List(Of String)
+        Using dialog As New TccLinkSettingDialog()
+            dialog.Settings = settings
+            Dim result As DialogResult = Drive(dialog, messages,
+                Sub(f)
+                    Dim grid As DataGridView = Find(Of DataGridView)(f, "ChildGridView")
+                    grid.Rows(0).Cells(1).Value = True
+                    grid.Rows(1).Cells(1).Value = True
+                    grid.Rows(1).Cells(2).Value = "1"
+                    Find(Of Button)(f, "btnOK").PerformClick()
+                    ' After the message the second child gets its own address.
+                    grid.Rows(1).Cells(2).Value = "5"
+                    Find(Of Button)(f, "btnOK").PerformClick()
+                End Sub)
+            Assert.That(result, [Is].EqualTo(DialogResult.OK))
+            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(2112, 1)}))
+        End Using
+        Assert.That(settings.TccLinkSetting.Children(1).Enabled, [Is].True)
+        Assert.That(settings.TccLinkSetting.Children(1).Address, [Is].EqualTo(5))
+    End Sub
+
+End Class
