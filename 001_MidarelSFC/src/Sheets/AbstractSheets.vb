@@ -289,9 +289,15 @@ Namespace Sheets
         ''' column's byte limit.
         ''' </summary>
         Protected Function IncrementFits(ByVal column As Integer, ByVal text As String) As Boolean
+            Return IncrementFits(column, text, Integer.MaxValue)
+        End Function
+
+        ''' <summary>The same, and the text counted up has at most maxLength characters.</summary>
+        Protected Function IncrementFits(ByVal column As Integer, ByVal text As String, ByVal maxLength As Integer) As Boolean
+            If String.IsNullOrEmpty(text) Then Return True
+            Dim counted As String = Midarel.Common.Util.StringUtils.IncrementString(text)
             Dim limit As Integer = TextLimit(column)
-            If String.IsNullOrEmpty(text) OrElse limit <= 0 Then Return True
-            Return ByteCount(Midarel.Common.Util.StringUtils.IncrementString(text)) <= limit
+            Return counted.Length <= maxLength AndAlso (limit <= 0 OrElse ByteCount(counted) <= limit)
         End Function
 
 #End Region

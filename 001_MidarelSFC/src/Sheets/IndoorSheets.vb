@@ -219,9 +219,9 @@ Namespace Sheets
             If Not CheckIncrementStringLength(kind, source.UnitName) Then Throw New ApplicationException(GetMessage(3602))
         End Sub
 
-        ''' <summary>Whether the text counted up once still fits the unit name column.</summary>
+        ''' <summary>Whether the text counted up once still fits the unit name column and the kind's length.</summary>
         Public Function CheckIncrementStringLength(ByVal kind As Const_CharacterMaxCount, ByVal text As String) As Boolean
-            Return IncrementFits(UnitNameColumn, text)
+            Return IncrementFits(UnitNameColumn, text, kind)
         End Function
 
 #End Region

@@ -197,9 +197,9 @@ Namespace Sheets
             End If
         End Sub
 
-        ''' <summary>Whether the text counted up once still fits the unit name column.</summary>
+        ''' <summary>Whether the text counted up once still fits the unit name column and the kind's length.</summary>
         Public Function CheckIncrementStringLength(ByVal kind As Const_CharacterMaxCount, ByVal text As String) As Boolean
-            Return IncrementFits(5, text)
+            Return IncrementFits(5, text, kind)
         End Function
 
         ''' <summary>Whether another unit already has this local serial No.</summary>
