@@ -178,14 +178,24 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 一グループのチェック — the rows to copy, delete or insert at must be chosen (a row
-        ''' that holds a unit), else message 3601.
+        ''' 一グループのチェック — a unit must be chosen (message 3601), and a chosen child unit
+        ''' of a combined model only together with its parent, the row before its children
+        ''' (message 3612).
         ''' </summary>
         Public Sub CheckRangeInFamily()
-            For Each row As Integer In SelectedRowIndexes()
-                If TypeOf Me.Sheet.Rows(row).Tag Is OutdoorSetting Then Return
+            Dim rows As List(Of Integer) = SelectedRowIndexes()
+            If Not rows.Exists(Function(row) TypeOf Me.Sheet.Rows(row).Tag Is OutdoorSetting) Then
+                Throw New ApplicationException(GetMessage(3601))
+            End If
+            For Each row As Integer In rows
+                Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
+                If outdoor Is Nothing OrElse outdoor.IsParent Then Continue For
+                Dim parent As Integer = row - 1
+                While parent >= 0 AndAlso TypeOf Me.Sheet.Rows(parent).Tag Is OutdoorSetting AndAlso Not DirectCast(Me.Sheet.Rows(parent).Tag, OutdoorSetting).IsParent
+                    parent -= 1
+                End While
+                If parent >= 0 AndAlso Not rows.Contains(parent) Then Throw New ApplicationException(GetMessage(3612))
             Next
-            Throw New ApplicationException(GetMessage(3601))
         End Sub
 
         ''' <summary>Throws when a multi-copy of the active unit's name would pass the column's byte limit (message 3602).</summary>
@@ -244,9 +254,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>ローカルシリアルNo.の最大値</summary>
+        ''' <summary>ローカルシリアルNo.の最大値 (one for each outdoor unit that can be set)</summary>
         Public Function MaxSerialNo(ByVal systemDefault As SystemModelDefault) As Integer
-            Return Math.Max(MaxOutdoorUnit, MaxParentUnit(-1))
+            Return MaxOutdoorUnit
         End Function
 
 #End Region
