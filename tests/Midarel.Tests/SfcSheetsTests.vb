@@ -191,4 +191,36 @@ Public Class SfcSheetsTests
         Assert.IsTrue(equipment.CheckEquipmentNumber(4))
     End Sub
 
+    <Test>
+    Public Sub Interfaces_AddressesNumberedPerServer_AndTheGatewaysChannelsShown()
+        Dim settings As New Settings()
+        Dim server As ServerSetting = settings.ServerSettings(0)
+        server.TcsNetCount = 2
+        server.DigitalIOCount = 1
+        server.TcsNetInterface(0).InterfaceNo = 0
+        server.TcsNetInterface(1).InterfaceNo = 1
+        server.DigitalIOInterface(1).InterfaceNo = 0
+        Dim address As New AddressSheets(NewSheet("shtInterfaceAddress"), settings)
+        address.SetValue()
+        address.NumberingAddressData()
+        address.ChangeRelayHidden(False)
+        Assert.AreEqual({2, 1}, {server.TcsNetInterface(0).InterfaceNo, server.TcsNetInterface(1).InterfaceNo})
+        Assert.AreEqual(1, server.DigitalIOInterface(0).InterfaceNo, "addresses count per kind")
+        Assert.AreEqual(0, server.DigitalIOInterface(1).InterfaceNo, "an interface the count leaves out")
+
+        Dim dioSheet As SettingSheet = NewSheet("shtInterfaceSettingDio")
+        Dim dio As New DigitalIOSheets(dioSheet, settings)
+        server.DigitalIOInterface(0).Channels(5).IOFunction = IOFunctions.FaultSignalOutput
+        dio.SetValue(0)
+        dio.SetHeader(0)
+        dio.SetName()
+        dio.ChangeInterfaceHidden(0)
+        Assert.AreEqual("2 OUT", dioSheet.RowHeaders(1, 5).Caption)
+        Assert.IsTrue(dio.CheckFaultSignalOutput())
+        Assert.IsFalse(dioSheet.Rows(7).Hidden)
+        Assert.IsTrue(dioSheet.Rows(8).Hidden)
+        server.DigitalIOInterface(1).Channels(4).IOFunction = IOFunctions.FaultSignalOutput
+        Assert.Throws(Of ApplicationException)(Sub() dio.CheckSameControlLinkFunction())
+    End Sub
+
 End Class

@@ -81,54 +81,57 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>The server index of the row's interface (-1 for none).</summary>
-        Private Function ServerOf(ByVal relay As RelayInterface) As Integer
-            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
-                If item.Item2 Is relay Then Return item.Item1
-            Next
-            Return -1
+        ''' <summary>The kind of interface a caption names (TCS-NET, DIO, Pulse).</summary>
+        Private Shared Function KindOf(ByVal caption As String) As String
+            Return caption.Substring(0, caption.LastIndexOf(" "c))
         End Function
 
-        ''' <summary>Whether another interface of the row's server already has the address.</summary>
+        ''' <summary>Whether another counted interface of the same kind on the row's server already has the address.</summary>
         Public Function CheckSameAddress(ByVal row As Integer, ByVal address As Integer) As Boolean
             Dim relay As RelayInterface = TryCast(Me.Sheet.Rows(row).Tag, RelayInterface)
             If relay Is Nothing OrElse address <= 0 Then Return False
-            Dim server As Integer = ServerOf(relay)
+            Dim server As Integer = -1
+            Dim kind As String = Nothing
             For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
-                If item.Item1 = server AndAlso item.Item4 AndAlso item.Item2 IsNot relay AndAlso item.Item2.InterfaceNo = address Then Return True
+                If item.Item2 Is relay Then
+                    server = item.Item1
+                    kind = KindOf(item.Item3)
+                End If
+            Next
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
+                If item.Item1 = server AndAlso item.Item4 AndAlso KindOf(item.Item3) = kind AndAlso item.Item2 IsNot relay AndAlso item.Item2.InterfaceNo = address Then Return True
             Next
             Return False
         End Function
 
         ''' <summary>
-        ''' 割り当て番号の採番 — counted interfaces without an address take the lowest free
-        ''' addresses of their server.
+        ''' 割り当て番号の採番 — counted interfaces without an address take the lowest
+        ''' addresses free among the interfaces of the same kind on their server.
         ''' </summary>
         Public Sub NumberingAddressData()
-            For server As Integer = 0 To Me.Settings.ServerSettings.Count - 1
-                Dim used As New HashSet(Of Integer)
-                Dim relays As New List(Of RelayInterface)
-                For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
-                    If item.Item1 <> server OrElse Not item.Item4 Then Continue For
-                    relays.Add(item.Item2)
-                    If item.Item2.InterfaceNo > 0 Then used.Add(item.Item2.InterfaceNo)
-                Next
-                Dim no As Integer = 0
-                For Each relay As RelayInterface In relays
-                    If relay.InterfaceNo > 0 Then Continue For
-                    Do
-                        no += 1
-                    Loop While used.Contains(no)
-                    relay.InterfaceNo = no
-                    used.Add(no)
-                Next
+            Dim used As New Dictionary(Of String, HashSet(Of Integer))
+            Dim missing As New List(Of Tuple(Of Integer, RelayInterface, String, Boolean))
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
+                If Not item.Item4 Then Continue For
+                Dim key As String = item.Item1.ToString() & "/" & KindOf(item.Item3)
+                If Not used.ContainsKey(key) Then used.Add(key, New HashSet(Of Integer))
+                If item.Item2.InterfaceNo > 0 Then used(key).Add(item.Item2.InterfaceNo) Else missing.Add(item)
+            Next
+            For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In missing
+                Dim numbers As HashSet(Of Integer) = used(item.Item1.ToString() & "/" & KindOf(item.Item3))
+                Dim no As Integer = 1
+                While numbers.Contains(no)
+                    no += 1
+                End While
+                item.Item2.InterfaceNo = no
+                numbers.Add(no)
             Next
             SetValue()
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — every shown interface needs an address (message 238), unique on its
-        ''' server (message 3606).
+        ''' 入力チェック — every shown interface needs an address (message 238), unique among
+        ''' the interfaces of its kind on its server (message 3606).
         ''' </summary>
         Public Sub Check()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
