@@ -67,10 +67,12 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 中継器の表示 — only the interfaces the servers' counts include show; outside secret
-        ''' mode the pulse interfaces (addressed by the controller) are hidden as well.
+        ''' 中継器の表示 — the rows are written again (the counts they follow may have changed);
+        ''' only the interfaces the servers' counts include show, and outside secret mode the
+        ''' pulse interfaces (addressed by the controller) are hidden as well.
         ''' </summary>
         Public Sub ChangeRelayHidden(ByVal isSecretMode As Boolean)
+            SetValue()
             Dim shown As New HashSet(Of RelayInterface)
             For Each item As Tuple(Of Integer, RelayInterface, String, Boolean) In Interfaces()
                 If item.Item4 AndAlso (isSecretMode OrElse Not item.Item3.StartsWith("Pulse", StringComparison.Ordinal)) Then shown.Add(item.Item2)
