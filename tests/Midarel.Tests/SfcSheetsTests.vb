@@ -223,4 +223,25 @@ Public Class SfcSheetsTests
         Assert.Throws(Of ApplicationException)(Sub() dio.CheckSameControlLinkFunction())
     End Sub
 
+    <Test>
+    Public Sub BACnet_SheetValuesReachTheSettingsOnlyOnSetSettings_AndDefaultsComeBack()
+        Dim settings As New Settings()
+        Dim manager As New ResourceManager("Midarel.SFC.BACnetSettingDialog", GetType(SettingSheet).Assembly)
+        Dim sheet As New SettingSheet() With {.Name = "BACnetSheet"}
+        sheet.Data = CType(manager.GetObject("BACnetSheet.Data", CultureInfo.InvariantCulture), SheetData)
+        Dim bacnet As New BACnetSettingSheets(sheet, settings)
+        bacnet.SetValue()
+        Dim row As Integer = Enumerable.Range(0, sheet.MaxRows).First(Function(r) sheet.GetText(0, r) = "Baudrate")
+        sheet(2, row).Value = 19200
+        Assert.AreEqual(9600, settings.BACnetSetting.Baudrate)
+        bacnet.SetSettings()
+        Assert.AreEqual(19200, settings.BACnetSetting.Baudrate)
+
+        bacnet.SetSecretMode(False)
+        Assert.IsTrue(sheet.Rows(Enumerable.Range(0, sheet.MaxRows).First(Function(r) sheet.GetText(0, r) = "IndoorCountType")).Hidden)
+        bacnet.InitializeBACnetSetting()
+        Assert.AreEqual(9600, settings.BACnetSetting.Baudrate)
+        Assert.AreEqual("9600", sheet.GetText(2, row))
+    End Sub
+
 End Class
