@@ -284,7 +284,7 @@ Namespace Sheets
                 n += 1
                 outdoor.LocalSerialNo = n
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>未採番のシリアルNo.の採番 — units without a serial No. get the lowest free ones.</summary>
@@ -302,7 +302,7 @@ Namespace Sheets
                 outdoor.LocalSerialNo = n
                 used.Add(n)
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>Touch-screen types: the serial No. follows the No. where it is missing.</summary>
@@ -313,7 +313,7 @@ Namespace Sheets
             NumberingSerialNoMissing()
         End Sub
 
-        Private Sub RefreshColumn(ByVal column As Integer)
+        Private Sub Refresh()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
                 If outdoor IsNot Nothing Then WriteRow(row, outdoor)
@@ -354,7 +354,7 @@ Namespace Sheets
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
                 If outdoor.InterfaceNo = oldNo Then outdoor.InterfaceNo = newNo
             Next
-            RefreshColumn(1)
+            Refresh()
         End Sub
 
         ''' <summary>電力計チャンネル項目 — column 7 lists the power-meter pulse channels.</summary>

@@ -46,15 +46,14 @@ Namespace Sheets
             ' 月報用テナント番号はテナントのみ
             Me.Sheet.Columns(3).Hidden = (_item <> ZoneNameItems.Tenant)
             If _item = ZoneNameItems.Tenant Then
-                SetComboNumbers()
+                SetTenantNoColumn()
             End If
             ShowRows(Of ZoneNameEntity)(Me.Names, AddressOf WriteRow)
         End Sub
 
-        Private Sub SetComboNumbers()
-            Dim editor As New NumberEditor()
-            editor.MaxValue = 9999
-            Me.Sheet.Columns(3).Editor = editor
+        ''' <summary>A tenant's monthly-report tenant is chosen from the monthly-report tenants.</summary>
+        Private Sub SetTenantNoColumn()
+            SetComboItems(3, IndoorSheets.NameItems(Me.Settings.ZoneNameSetting.MonthlyReportTenants))
         End Sub
 
         Private Sub WriteRow(ByVal row As Integer, ByVal name As ZoneNameEntity)
