@@ -50,6 +50,7 @@ Namespace Sheets
         ''' <summary>
         ''' 行を設定する
         ''' One row per item: the item goes into the row's Tag and write fills its cells. The
+        ''' rows are made anew (no editor, state or caption of an earlier item stays) and the
         ''' change events do not run (the cells are written directly).
         ''' </summary>
         Protected Sub ShowRows(Of T)(ByVal items As IEnumerable(Of T), ByVal write As Action(Of Integer, T))
@@ -57,6 +58,7 @@ Namespace Sheets
             Dim active As Position = Me.Sheet.ActivePosition
             Me.Sheet.BeginOperation()
             Try
+                Me.Sheet.MaxRows = 0
                 Me.Sheet.MaxRows = list.Count
                 For row As Integer = 0 To list.Count - 1
                     Me.Sheet.Rows(row).Tag = list(row)

@@ -38,8 +38,13 @@ Namespace Sheets
         Public Sub SetValue()
             ChangeServerItem()
             ChangeZoneNameItem()
+            SetComboItems(12, ChannelItems(IOFunctions.DoorLock, False))
+            SetComboItems(13, ChannelItems(IOFunctions.FireAlarm, False))
+            SetComboItems(19, ChannelItems(IOFunctions.Pulse, True))
             ShowRows(Of IndoorSetting)(Me.Zone.GetIndoorList(), AddressOf WriteRow)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeInterfaceItem(row)
+                ChangeOutdoorItem(row)
                 ChangeCellEnabled(row)
             Next
             Me.Sheet.Sort()

@@ -29,7 +29,11 @@ Namespace Sheets
         ''' <summary>値を設定する</summary>
         Public Sub SetValue()
             ChangeServerItems()
+            ChangePowerMeterChannelItem()
             ShowRows(Of OutdoorSetting)(Me.Settings.OutdoorSettings, AddressOf WriteRow)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeInterfaceItem(row)
+            Next
             NumberingModelID()
         End Sub
 
