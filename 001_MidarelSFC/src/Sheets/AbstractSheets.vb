@@ -201,6 +201,18 @@ Namespace Sheets
             Return Math.Min(count, Me.Settings.ServerSettings.Length)
         End Function
 
+        ''' <summary>The interface numbers of a server's TCS-NET interfaces in use, as combo items (none for an unknown server).</summary>
+        Protected Function InterfaceItems(ByVal serverNo As Integer) As List(Of ComboItem)
+            Dim items As New List(Of ComboItem)
+            If serverNo < 0 OrElse serverNo >= Me.Settings.ServerSettings.Length Then Return items
+            Dim server As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(serverNo)
+            For i As Integer = 0 To Math.Min(server.TcsNetCount, server.TcsNetInterface.Length) - 1
+                Dim no As Integer = server.TcsNetInterface(i).InterfaceNo
+                If no > 0 Then items.Add(New ComboItem(no, no.ToString()))
+            Next
+            Return items
+        End Function
+
         ''' <summary>The used servers as combo items (value: the server's No.; text: its name).</summary>
         Protected Function ServerItems() As List(Of ComboItem)
             Dim items As New List(Of ComboItem)

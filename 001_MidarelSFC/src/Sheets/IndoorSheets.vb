@@ -300,11 +300,8 @@ Namespace Sheets
         ''' <summary>インターフェース項目 — column 1 of a row lists its server's interface numbers.</summary>
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
-            If indoor Is Nothing OrElse indoor.Server < 0 OrElse indoor.Server >= Me.Settings.ServerSettings.Count Then Return
-            Dim items As New List(Of ComboItem)
-            For Each relay As RelayInterface In Me.Settings.ServerSettings(indoor.Server).TcsNetInterface
-                If relay.InterfaceNo > 0 Then items.Add(New ComboItem(relay.InterfaceNo, relay.InterfaceNo.ToString()))
-            Next
+            If indoor Is Nothing Then Return
+            Dim items As List(Of ComboItem) = InterfaceItems(indoor.Server)
             If items.Count > 0 Then SetComboItems(1, row, items)
         End Sub
 

@@ -337,21 +337,13 @@ Namespace Sheets
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
             If outdoor Is Nothing Then Return
-            Dim items As New List(Of ComboItem)
-            For Each relay As RelayInterface In InterfacesOf(outdoor.Server)
-                If relay.InterfaceNo > 0 Then items.Add(New ComboItem(relay.InterfaceNo, relay.InterfaceNo.ToString()))
-            Next
+            Dim items As List(Of ComboItem) = InterfaceItems(outdoor.Server)
             If items.Count = 0 Then Return
             Dim editor As New SuperiorComboEditor()
             editor.Editable = True
             editor.Items.AddRange(items)
             Me.Sheet(1, row).Editor = editor
         End Sub
-
-        Private Function InterfacesOf(ByVal serverIndex As Integer) As IEnumerable(Of RelayInterface)
-            If serverIndex < 0 OrElse serverIndex >= Me.Settings.ServerSettings.Count Then Return New List(Of RelayInterface)
-            Return Me.Settings.ServerSettings(serverIndex).TcsNetInterface
-        End Function
 
         ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)
