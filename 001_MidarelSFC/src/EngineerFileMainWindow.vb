@@ -1,7 +1,7 @@
-Imports System.Collections
 Imports System.IO
-Imports System.Reflection
 Imports System.Text
+Imports System.Xml.Linq
+Imports System.Xml.Serialization
 
 ''' <summary>
 ''' エンジニアファイル画面
@@ -97,9 +97,12 @@ Partial Public Class EngineerFileMainWindow
         Me.SettingTreeView.BeginUpdate()
         Try
             Me.SettingTreeView.Nodes.Clear()
-            Dim root As TreeNode = Me.SettingTreeView.Nodes.Add(Path.GetFileName(filePath))
-            AddNodes(root.Nodes, settings, New ArrayList)
-            root.Expand()
+            '読み込んだ設定値を設定ファイルと同じ XML にして項目にする
+            Dim text As New StringWriter
+            Dim serializer As New XmlSerializer(GetType(Midarel.Entity.Settings))
+            serializer.Serialize(text, settings)
+            AddNode(Me.SettingTreeView.Nodes, XDocument.Parse(text.ToString()).Root)
+            Me.SettingTreeView.Nodes(0).Expand()
         Finally
             Me.SettingTreeView.EndUpdate()
         End Try
@@ -107,63 +110,27 @@ Partial Public Class EngineerFileMainWindow
     End Sub
 
     ''' <summary>
-    ''' オブジェクトの公開プロパティを木の項目にします。
+    ''' 要素を木の項目にします。値だけの要素は「名前 = 値」、属性は「名前 = 値」の子項目です。
     ''' </summary>
     ''' <param name="nodes">追加先</param>
-    ''' <param name="target">オブジェクト</param>
-    ''' <param name="parents">親のオブジェクト（循環参照を辿らないため）</param>
-    Private Sub AddNodes(ByVal nodes As TreeNodeCollection, ByVal target As Object, ByVal parents As ArrayList)
-        If TypeOf target Is IEnumerable Then
-            Dim index As Integer = 0
-            For Each item As Object In DirectCast(target, IEnumerable)
-                AddNode(nodes, String.Format("[{0}]", index), item, parents)
-                index += 1
-            Next
+    ''' <param name="element">設定値の要素</param>
+    Private Shared Sub AddNode(ByVal nodes As TreeNodeCollection, ByVal element As XElement)
+        If Not element.HasElements AndAlso Not element.HasAttributes Then
+            nodes.Add(String.Format("{0} = {1}", element.Name.LocalName, element.Value))
             Return
         End If
-        For Each prop As PropertyInfo In target.GetType().GetProperties(BindingFlags.Public Or BindingFlags.Instance)
-            If prop.GetIndexParameters().Length > 0 OrElse Not prop.CanRead Then
+        Dim node As TreeNode = nodes.Add(element.Name.LocalName)
+        For Each attribute As XAttribute In element.Attributes()
+            ' 名前空間の宣言は設定値ではない
+            If attribute.IsNamespaceDeclaration Then
                 Continue For
             End If
-            AddNode(nodes, prop.Name, prop.GetValue(target, Nothing), parents)
+            node.Nodes.Add(String.Format("{0} = {1}", attribute.Name.LocalName, attribute.Value))
+        Next
+        For Each child As XElement In element.Elements()
+            AddNode(node.Nodes, child)
         Next
     End Sub
-
-    ''' <summary>
-    ''' 値を一つの項目にします。値が単純な型なら「名前 = 値」、そうでなければ子項目を持つ項目です。
-    ''' </summary>
-    Private Sub AddNode(ByVal nodes As TreeNodeCollection, ByVal name As String, ByVal value As Object, ByVal parents As ArrayList)
-        If IsSimple(value) Then
-            nodes.Add(String.Format("{0} = {1}", name, FormatValue(value)))
-            Return
-        End If
-        ' 親と同じオブジェクトは辿らない
-        For Each parent As Object In parents
-            If Object.ReferenceEquals(parent, value) Then
-                Return
-            End If
-        Next
-        Dim node As TreeNode = nodes.Add(name)
-        parents.Add(value)
-        AddNodes(node.Nodes, value, parents)
-        parents.RemoveAt(parents.Count - 1)
-        If TypeOf value Is ICollection Then
-            node.Text = String.Format("{0} ({1})", name, DirectCast(value, ICollection).Count)
-        End If
-    End Sub
-
-    Private Shared Function IsSimple(ByVal value As Object) As Boolean
-        Return value Is Nothing OrElse TypeOf value Is String OrElse value.GetType().IsPrimitive _
-            OrElse value.GetType().IsEnum OrElse TypeOf value Is Decimal OrElse TypeOf value Is DateTime _
-            OrElse TypeOf value Is System.Net.IPAddress
-    End Function
-
-    Private Shared Function FormatValue(ByVal value As Object) As String
-        If value Is Nothing Then
-            Return String.Empty
-        End If
-        Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
-    End Function
 
     ''' <summary>
     ''' 設定値の木をエンジニアファイルのテキスト（1 行 1 項目、階層は字下げ）にします。

@@ -74,8 +74,10 @@ Partial Public Class ModelEditorMainWindow
         Next
 
         Me.ModelGridView.Rows.Clear()
+        '行の Tag に元の要素を持つ（子要素は保存時にそのまま残す）
         For Each element As XElement In _document.Root.Elements(ModelElementName)
             Dim index As Integer = Me.ModelGridView.Rows.Add()
+            Me.ModelGridView.Rows(index).Tag = element
             For Each attribute As XAttribute In element.Attributes()
                 Me.ModelGridView.Rows(index).Cells(attribute.Name.LocalName).Value = attribute.Value
             Next
@@ -94,18 +96,24 @@ Partial Public Class ModelEditorMainWindow
             If row.IsNewRow Then
                 Continue For
             End If
-            Dim element As New XElement(ModelElementName)
+            '追加した行は新しい要素、元からある行は元の要素の属性を書き換える
+            Dim element As XElement = TryCast(row.Tag, XElement)
+            If element Is Nothing Then
+                element = New XElement(ModelElementName)
+            End If
             For Each column As DataGridViewColumn In Me.ModelGridView.Columns
-                '空欄の属性は書かない
+                '空欄の属性は消す
                 Dim value As String = Convert.ToString(row.Cells(column.Index).Value)
-                If Not String.IsNullOrEmpty(value) Then
+                If String.IsNullOrEmpty(value) Then
+                    element.SetAttributeValue(column.Name, Nothing)
+                Else
                     element.SetAttributeValue(column.Name, value.Trim())
                 End If
             Next
             models.Add(element)
         Next
 
-        '機種の要素だけを入れ替える（コメントなどは残す）
+        '機種の要素だけを一覧の順に入れ替える（削除した行の要素は消える。コメントなどは残す）
         Dim original As String = System.IO.File.ReadAllText(_filePath)
         _document.Root.Elements(ModelElementName).Remove()
         _document.Root.Add(models)
@@ -115,7 +123,6 @@ Partial Public Class ModelEditorMainWindow
             Parameter.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
         Catch ex As Exception
             System.IO.File.WriteAllText(_filePath, original)
-            _document = XDocument.Parse(original)
             Throw New ApplicationException(MessageManager.GetMessage(1901, ex.Message), ex)
         End Try
     End Sub

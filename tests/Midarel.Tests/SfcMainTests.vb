@@ -1,3 +1,6 @@
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
@@ -33,6 +36,125 @@ Public Class SfcMainTests
             Assert.That(dialog.SystemModelNo, [Is].EqualTo(2))
             Assert.That(dialog.ServerType, [Is].EqualTo(Midarel.ServerTypes.Bac5100If))
         End Using
+    End Sub
+
+    ''' <summary>Closes each message box shown while work runs, keeping its text.</summary>
+    Private Shared Function CloseMessages(ByVal work As Action) As List(Of String)
+        Dim messages As New List(Of String)
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                        messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                        box.Close()
+                    Next
+                End Sub
+            timer.Start()
+            work()
+        End Using
+        Return messages
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function WriteSetting(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".msf")
+        Dim settings As New Midarel.Entity.Settings(systemType)
+        settings.SystemModelNo = modelNo
+        settings.Customer = "Europe"
+        Call New SFC.Manager.SettingManager().Write(path, settings)
+        Return path
+    End Function
+
+    <Test>
+    Public Sub ModelEditorMainWindow_RenamedModel_IsSavedAndKeepsItsConvertionSetting()
+        Dim original As String = IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath)
+        Dim parameter As New Parameter()
+        Try
+            Using window As New ModelEditorMainWindow()
+                window.Parameter = parameter
+                window.Show()
+                Dim grid As DataGridView = Find(Of DataGridView)(window, "ModelGridView")
+                Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("SystemType").Value) = "CM" AndAlso CStr(r.Cells("No").Value) = "2")
+                row.Cells("Name").Value = "CM renamed"
+                window.Save()
+            End Using
+            Dim model As CorrespondenceModel = parameter.SystemModelNameEntity.GetCorrespondenceModel(Midarel.SystemTypes.CM, 2)
+            Assert.That(model.ModelName, [Is].EqualTo("CM renamed"))
+            Assert.That(model.DefaultSetting.Convertion, [Is].EqualTo(ConvertionUses.Source Or ConvertionUses.Destination))
+            Assert.That(New SFC.Manager.CorrespondenceModelManager().Read().GetCorrespondenceModel(Midarel.SystemTypes.CM, 2).ModelName, [Is].EqualTo("CM renamed"))
+        Finally
+            IO.File.WriteAllText(SFC.Manager.CorrespondenceModelManager.FilePath, original)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub ModelEditorMainWindow_UnknownSystemType_RestoresTheTable()
+        Dim original As String = IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath)
+        Try
+            Using window As New ModelEditorMainWindow()
+                window.Parameter = New Parameter()
+                window.Show()
+                Find(Of DataGridView)(window, "ModelGridView").Rows(0).Cells("SystemType").Value = "NoSuchSystem"
+                Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(Sub() window.Save())
+                Assert.That(ex.Message, Does.StartWith("The model table could not be read"))
+            End Using
+            Assert.That(IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath), [Is].EqualTo(original))
+        Finally
+            IO.File.WriteAllText(SFC.Manager.CorrespondenceModelManager.FilePath, original)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub EngineerFileMainWindow_SettingFile_IsListedAndWrittenAsText()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 2)
+        Try
+            Using window As New EngineerFileMainWindow()
+                window.Show()
+                Assert.That(Find(Of Button)(window, "OutputActionButton").Enabled, [Is].False)
+                window.OpenFile(path)
+                Dim text As String = window.MakeText()
+                Assert.That(text, Does.StartWith("Settings" & Environment.NewLine))
+                Assert.That(text, Does.Contain(Environment.NewLine & "  SystemType = CM" & Environment.NewLine))
+                Assert.That(text, Does.Contain(Environment.NewLine & "  SystemModelNo = 2" & Environment.NewLine))
+                Assert.That(Find(Of Button)(window, "OutputActionButton").Enabled, [Is].True)
+                ' Not a setting file: message 2.
+                Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(Sub() window.OpenFile(SFC.Manager.CorrespondenceModelManager.FilePath))
+                Assert.That(ex.Message, [Is].EqualTo(window.MessageManager.GetMessage(2)))
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub DataConvertDialog_Convert_WritesTheDestinationModelsFile()
+        Dim source As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Dim destination As String = source & ".out.msf"
+        Try
+            Using dialog As New DataConvertDialog()
+                dialog.Parameter = New Parameter()
+                dialog.Parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
+                dialog.Show()
+                Find(Of TextBox)(dialog, "SourceFilePathTextBox").Text = source
+                ' The file chooses the source system and model; the destination follows the system.
+                Assert.That(Find(Of ComboBox)(dialog, "SourceSystemComboBox").SelectedValue, [Is].EqualTo(CInt(Midarel.SystemTypes.CM)))
+                Dim models As ComboBox = Find(Of ComboBox)(dialog, "DestinationModelComboBox")
+                models.SelectedIndex = models.FindStringExact("CM (2nd)")
+                Find(Of TextBox)(dialog, "DestinationFilePathTextBox").Text = destination
+                Dim messages As List(Of String) = CloseMessages(Sub() Find(Of Button)(dialog, "ConvertActionButton").PerformClick())
+                Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(2102)}))
+                Assert.That(dialog.IsConverted, [Is].True)
+            End Using
+            Dim converted As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(destination)
+            Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
+            Assert.That(converted.Customer, [Is].EqualTo("Europe"))
+        Finally
+            IO.File.Delete(source)
+            IO.File.Delete(destination)
+        End Try
     End Sub
 
 End Class
