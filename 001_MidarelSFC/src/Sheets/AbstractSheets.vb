@@ -50,6 +50,7 @@ Namespace Sheets
         ''' <summary>
         ''' 行を設定する
         ''' One row per item: the item goes into the row's Tag and write fills its cells. The
+        ''' rows are made anew (no editor, state or caption of an earlier item stays) and the
         ''' change events do not run (the cells are written directly).
         ''' </summary>
         Protected Sub ShowRows(Of T)(ByVal items As IEnumerable(Of T), ByVal write As Action(Of Integer, T))
@@ -57,6 +58,7 @@ Namespace Sheets
             Dim active As Position = Me.Sheet.ActivePosition
             Me.Sheet.BeginOperation()
             Try
+                Me.Sheet.MaxRows = 0
                 Me.Sheet.MaxRows = list.Count
                 For row As Integer = 0 To list.Count - 1
                     Me.Sheet.Rows(row).Tag = list(row)
@@ -197,6 +199,18 @@ Namespace Sheets
             Dim count As Integer = 1
             If Me.Settings.SystemSetting.IntegrationServer <> Permissions.Prohibition Then count += Me.Settings.SystemSetting.GatewayCount
             Return Math.Min(count, Me.Settings.ServerSettings.Length)
+        End Function
+
+        ''' <summary>The interface numbers of a server's TCS-NET interfaces in use, as combo items (none for an unknown server).</summary>
+        Protected Function InterfaceItems(ByVal serverNo As Integer) As List(Of ComboItem)
+            Dim items As New List(Of ComboItem)
+            If serverNo < 0 OrElse serverNo >= Me.Settings.ServerSettings.Length Then Return items
+            Dim server As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(serverNo)
+            For i As Integer = 0 To Math.Min(server.TcsNetCount, server.TcsNetInterface.Length) - 1
+                Dim no As Integer = server.TcsNetInterface(i).InterfaceNo
+                If no > 0 Then items.Add(New ComboItem(no, no.ToString()))
+            Next
+            Return items
         End Function
 
         ''' <summary>The used servers as combo items (value: the server's No.; text: its name).</summary>

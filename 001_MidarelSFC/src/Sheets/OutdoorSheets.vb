@@ -29,7 +29,11 @@ Namespace Sheets
         ''' <summary>値を設定する</summary>
         Public Sub SetValue()
             ChangeServerItems()
+            ChangePowerMeterChannelItem()
             ShowRows(Of OutdoorSetting)(Me.Settings.OutdoorSettings, AddressOf WriteRow)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeInterfaceItem(row)
+            Next
             NumberingModelID()
         End Sub
 
@@ -284,7 +288,7 @@ Namespace Sheets
                 n += 1
                 outdoor.LocalSerialNo = n
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>未採番のシリアルNo.の採番 — units without a serial No. get the lowest free ones.</summary>
@@ -302,7 +306,7 @@ Namespace Sheets
                 outdoor.LocalSerialNo = n
                 used.Add(n)
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>Touch-screen types: the serial No. follows the No. where it is missing.</summary>
@@ -313,7 +317,7 @@ Namespace Sheets
             NumberingSerialNoMissing()
         End Sub
 
-        Private Sub RefreshColumn(ByVal column As Integer)
+        Private Sub Refresh()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
                 If outdoor IsNot Nothing Then WriteRow(row, outdoor)
@@ -333,10 +337,7 @@ Namespace Sheets
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
             If outdoor Is Nothing Then Return
-            Dim items As New List(Of ComboItem)
-            For Each relay As RelayInterface In InterfacesOf(outdoor.Server)
-                If relay.InterfaceNo > 0 Then items.Add(New ComboItem(relay.InterfaceNo, relay.InterfaceNo.ToString()))
-            Next
+            Dim items As List(Of ComboItem) = InterfaceItems(outdoor.Server)
             If items.Count = 0 Then Return
             Dim editor As New SuperiorComboEditor()
             editor.Editable = True
@@ -344,17 +345,12 @@ Namespace Sheets
             Me.Sheet(1, row).Editor = editor
         End Sub
 
-        Private Function InterfacesOf(ByVal serverIndex As Integer) As IEnumerable(Of RelayInterface)
-            If serverIndex < 0 OrElse serverIndex >= Me.Settings.ServerSettings.Count Then Return New List(Of RelayInterface)
-            Return Me.Settings.ServerSettings(serverIndex).TcsNetInterface
-        End Function
-
         ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
                 If outdoor.InterfaceNo = oldNo Then outdoor.InterfaceNo = newNo
             Next
-            RefreshColumn(1)
+            Refresh()
         End Sub
 
         ''' <summary>電力計チャンネル項目 — column 7 lists the power-meter pulse channels.</summary>
