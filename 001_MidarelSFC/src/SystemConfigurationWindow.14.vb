@@ -321,7 +321,7 @@ Partial Public Class SystemConfigurationWindow
 
             ' Only rows tagged with a DigitalIOEquipmentSetting are checked. Other rows may be
             ' left freely.
-            If TypeOf Me.shtDigitalIOEquipment.Rows(Me.shtDigitalIOEquipment.ActivePosition.Row).Tag Is Entity.DigitalIOEquipmentSetting Then
+            If TypeOf Me.shtDigitalIOEquipment.Rows(Me.shtDigitalIOEquipment.ActivePosition.Row).Tag Is Midarel.Entity.DigitalIOEquipmentSetting Then
                 Dim dblPlan As New Sheets.DigitalIOEquipmentSheets(Me.shtDigitalIOEquipment, Me.Settings)
                 Select Case Me.shtDigitalIOEquipment.ActivePosition.Column
                     Case 16
@@ -361,10 +361,10 @@ Partial Public Class SystemConfigurationWindow
 
             ' Columns 0 to 16 map one to one onto the properties of the row's setting. Rows
             ' without a DigitalIOEquipmentSetting tag are not written back.
-            If TypeOf Me.shtDigitalIOEquipment.Rows(e.Position.Row).Tag Is Entity.DigitalIOEquipmentSetting Then
+            If TypeOf Me.shtDigitalIOEquipment.Rows(e.Position.Row).Tag Is Midarel.Entity.DigitalIOEquipmentSetting Then
                 Me.IsEdited = True
 
-                Dim dblSetting As Entity.DigitalIOEquipmentSetting = CType(Me.shtDigitalIOEquipment.Rows(e.Position.Row).Tag, Entity.DigitalIOEquipmentSetting)
+                Dim dblSetting As Midarel.Entity.DigitalIOEquipmentSetting = CType(Me.shtDigitalIOEquipment.Rows(e.Position.Row).Tag, Midarel.Entity.DigitalIOEquipmentSetting)
 
                 Select Case e.Position.Column
                     Case 0

@@ -145,7 +145,7 @@ Partial Public Class SystemConfigurationWindow
                             ' idx * 8 + index2. For example, the second interface (idx 1) and
                             ' third channel (index2 2) give row 10.
                             Me.SetSheetFocus(1, idx * 8 + index2, Me.shtInterfaceSettingPulse)
-                            Throw New ApplicationException(Me.MessageManager.GetMessage(SFC.MessageCodes.PulseContantRange, server.MasterName, idx + 1, channel.Name))
+                            Throw New ApplicationException(Me.MessageManager.GetMessage(Midarel.MessageCodes.PulseContantRange, server.MasterName, idx + 1, channel.Name))
                         End If
                     End If
                 Next

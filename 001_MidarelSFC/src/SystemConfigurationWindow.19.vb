@@ -43,10 +43,10 @@ Partial Public Class SystemConfigurationWindow
             'IPアドレスが有効か
             Dim ipAddress As String = String.Empty
             ipAddress = serverSetting.IPAddress
-            Dim ip As Net.IPAddress = Nothing
+            Dim ip As System.Net.IPAddress = Nothing
             ' These parse checks run before the value checks below. A malformed address therefore
             ' gets message 209 rather than the value-level messages.
-            If Net.IPAddress.TryParse(ipAddress, ip) = False Then
+            If System.Net.IPAddress.TryParse(ipAddress, ip) = False Then
                 SetSheetFocus(1, 1, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
             End If
@@ -55,7 +55,7 @@ Partial Public Class SystemConfigurationWindow
             Dim subnetMask As String = String.Empty
             subnetMask = serverSetting.SubnetMask
             ip = Nothing
-            If Net.IPAddress.TryParse(subnetMask, ip) = False Then
+            If System.Net.IPAddress.TryParse(subnetMask, ip) = False Then
                 SetSheetFocus(2, 1, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
@@ -65,7 +65,7 @@ Partial Public Class SystemConfigurationWindow
                 Dim defaultGateWay As String = String.Empty
                 defaultGateWay = serverSetting.DefaultGateway
                 ip = Nothing
-                If Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
+                If System.Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
                     SetSheetFocus(3, 1, Me.shtServerSetting)
                     Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
                 End If
@@ -158,8 +158,8 @@ Partial Public Class SystemConfigurationWindow
             'IPアドレスが有効か
             Dim ipAddress As String = String.Empty
             ipAddress = serverSetting.IPAddress
-            Dim ip As Net.IPAddress = Nothing
-            If Net.IPAddress.TryParse(ipAddress, ip) = False Then
+            Dim ip As System.Net.IPAddress = Nothing
+            If System.Net.IPAddress.TryParse(ipAddress, ip) = False Then
                 SetSheetFocus(1, 1, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
             End If
@@ -168,7 +168,7 @@ Partial Public Class SystemConfigurationWindow
             Dim subnetMask As String = String.Empty
             subnetMask = serverSetting.SubnetMask
             ip = Nothing
-            If Net.IPAddress.TryParse(subnetMask, ip) = False Then
+            If System.Net.IPAddress.TryParse(subnetMask, ip) = False Then
                 SetSheetFocus(2, 1, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
@@ -178,7 +178,7 @@ Partial Public Class SystemConfigurationWindow
                 Dim defaultGateWay As String = String.Empty
                 defaultGateWay = serverSetting.DefaultGateway
                 ip = Nothing
-                If Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
+                If System.Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
                     SetSheetFocus(3, 1, Me.shtServerSetting)
                     Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
                 End If

@@ -187,11 +187,11 @@ Partial Public Class SystemConfigurationWindow
 
         'デマンド項目の表示変更はデータの設定で行う
         Me.tabSetting.Controls.Remove(Me.DemandTabPage)
-        For Each serverSetting As Entity.ServerSetting In Settings.ServerSettings
+        For Each serverSetting As Midarel.Entity.ServerSetting In Settings.ServerSettings
             ' Every digital I/O interface of every server is searched before the controller's
             ' built-in I/O.
             For index As Integer = 0 To serverSetting.DigitalIOCount - 1
-                Dim digitalIOCollection As Entity.DigitalIOCollection = serverSetting.DigitalIOInterface(index)
+                Dim digitalIOCollection As Midarel.Entity.DigitalIOCollection = serverSetting.DigitalIOInterface(index)
                 If 0 < digitalIOCollection.GetChannelList(IOFunctions.Demand).Length Then
                     Me.tabSetting.Controls.Add(Me.DemandTabPage)
                     Exit Sub
@@ -204,7 +204,7 @@ Partial Public Class SystemConfigurationWindow
                 ' Built-in I/O is searched only when it is not switched off, or always for
                 ' wireless DIO. If nothing matches, the demand tab stays removed.
                 If Settings.SystemSetting.ControllerBuiltInIO <> Permissions.OFF OrElse Settings.SystemType = SystemTypes.WirelessDIO Then
-                    For Each relayInterface As Entity.RelayInterface In Settings.ControllerBuildInSetting.IOInterface
+                    For Each relayInterface As Midarel.Entity.RelayInterface In Settings.ControllerBuildInSetting.IOInterface
                         If 0 < relayInterface.GetChannelList(IOFunctions.Demand).Length Then
                             Me.tabSetting.Controls.Add(Me.DemandTabPage)
                             Exit Sub
@@ -263,8 +263,8 @@ Partial Public Class SystemConfigurationWindow
             Case SystemTypes.WebBased
                 ' For web-based systems the indoor sheet belongs to the zone selected in the tree.
                 ' If that node does not hold a ZoneComposite, the indoor sheet is left unchanged.
-                If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Entity.ZoneComposite Then Exit Sub
-                Dim parent As Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
+                If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Midarel.Entity.ZoneComposite Then Exit Sub
+                Dim parent As Midarel.Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
                 '室内機項目設定
                 Dim indoorSheet As New Sheets.IndoorSheets(shtIndoor, Settings, parent)
                 indoorSheet.ChangeServerItem()
@@ -299,8 +299,8 @@ Partial Public Class SystemConfigurationWindow
         Next
 
         '全体設定で操作したサーバーの設定をツリーで選択したゾーンの情報に反映
-        If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Entity.ZoneComposite AndAlso Me.Settings.SystemType = SystemTypes.WebBased Then Exit Sub
-        Dim parent As Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
+        If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Midarel.Entity.ZoneComposite AndAlso Me.Settings.SystemType = SystemTypes.WebBased Then Exit Sub
+        Dim parent As Midarel.Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
         '室内機項目設定
         Dim indoorSheet As New Sheets.IndoorSheets(shtIndoor, Settings, parent)
         For row As Integer = 0 To shtIndoor.MaxRows - 1
@@ -340,8 +340,8 @@ Partial Public Class SystemConfigurationWindow
     Private Sub ChangeOutdoorItem()
         ' Indoor rows are refreshed only against a zone held by the selected tree node. Otherwise
         ' nothing is changed.
-        If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Entity.ZoneComposite Then Exit Sub
-        Dim parent As Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
+        If Not TypeOf (Me.ZoneTreeView.SelectedNode.Tag) Is Midarel.Entity.ZoneComposite Then Exit Sub
+        Dim parent As Midarel.Entity.ZoneComposite = Me.ZoneTreeView.SelectedNode.Tag
         '室内機項目設定
         Dim indoorSheet As New Sheets.IndoorSheets(shtIndoor, Settings, parent)
         For row As Integer = 0 To shtIndoor.MaxRows - 1
@@ -419,9 +419,9 @@ Partial Public Class SystemConfigurationWindow
     Private Sub ChangeChildrenUnitValue(ByVal column As Integer, ByVal row As Integer, ByVal value As Object)
         ' Only rows tagged with an outdoor setting can have combined child units. Other rows are
         ' ignored.
-        If TypeOf shtOutdoor.Rows(row).Tag Is Entity.OutdoorSetting Then
-            Dim outdoorSetting As Entity.OutdoorSetting = DirectCast(shtOutdoor.Rows(row).Tag, Entity.OutdoorSetting)
-            Dim equipmentCollection As Entity.OutdoorCapacity = Parameter.EquipmentEntity.GetOutdoorCapacity(CInt(outdoorSetting.UnitType), outdoorSetting.CapacityNo)
+        If TypeOf shtOutdoor.Rows(row).Tag Is Midarel.Entity.OutdoorSetting Then
+            Dim outdoorSetting As Midarel.Entity.OutdoorSetting = DirectCast(shtOutdoor.Rows(row).Tag, Midarel.Entity.OutdoorSetting)
+            Dim equipmentCollection As Midarel.Entity.OutdoorCapacity = Parameter.EquipmentEntity.GetOutdoorCapacity(CInt(outdoorSetting.UnitType), outdoorSetting.CapacityNo)
             ' A missing capacity entry, or a model that is not combined, leaves the child rows
             ' untouched.
             If equipmentCollection IsNot Nothing AndAlso 1 < equipmentCollection.CombinedModel.Count Then

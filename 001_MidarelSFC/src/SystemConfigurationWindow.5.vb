@@ -22,7 +22,7 @@ Partial Public Class SystemConfigurationWindow
             Cursor.Current = Cursors.WaitCursor
             If Me.ZoneTreeView.SelectedNode Is Nothing Then Exit Sub
 
-            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
 
                 Dim max As Integer = 0
                 Dim unitCount As Integer = 0
@@ -78,7 +78,7 @@ Partial Public Class SystemConfigurationWindow
                         maxUnitKind = Me.MessageManager.GetMessage(MessageContants.MaxIndoorCount)
                 End Select
 
-                Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+                Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
 
                 Dim sheet As New Sheets.IndoorSheets(Me.shtIndoor, Me.Settings, zone)
 
@@ -92,7 +92,7 @@ Partial Public Class SystemConfigurationWindow
                 Using dlg As New UnitCopyDialog
                     ' The active row's Tag has to be an IndoorSetting. Its Server and InterfaceNo
                     ' select the interface whose units are counted.
-                    Dim indoorTag As Entity.IndoorSetting = CType(Me.shtIndoor.Rows(Me.shtIndoor.ActivePosition.Row).Tag, Entity.IndoorSetting)
+                    Dim indoorTag As Midarel.Entity.IndoorSetting = CType(Me.shtIndoor.Rows(Me.shtIndoor.ActivePosition.Row).Tag, Midarel.Entity.IndoorSetting)
                     Dim interfaceUnitCount As Integer = Utility.SettingUtility.GetIndoorCount(Me.Settings, Me.Settings.ZoneSetting.GetindoorListToInterface(indoorTag.Server, indoorTag.InterfaceNo))
                     ' An interface already at 64 is refused before the dialog opens.
                     If interfaceUnitCount >= 64 Then
@@ -183,7 +183,7 @@ Partial Public Class SystemConfigurationWindow
             ' The default question is replaced only when a selected parent still has children.
             Dim messageId As Integer = MessageContants.DeleteIndoor
             Dim selectedRows As Range() = CType(Me.shtIndoor, PSC.Framework.UI.Forms.Control.AbstractSheet).GetSelectedRows
-            Dim _indoorList As List(Of Entity.IndoorSetting) = Settings.ZoneSetting.GetIndoorList()
+            Dim _indoorList As List(Of Midarel.Entity.IndoorSetting) = Settings.ZoneSetting.GetIndoorList()
             For Each _range As Range In selectedRows
                 Dim _hasChild As Boolean = False
                 ' A selected parent row with any child in the whole indoor list, matched where
@@ -191,7 +191,7 @@ Partial Public Class SystemConfigurationWindow
                 ' inner Exit For leaves only the child search. The remaining rows of that range
                 ' are still scanned before the outer loop stops.
                 For rowIndex As Integer = _range.TopRow To _range.BottomRow
-                    Dim _indoorSetting As Entity.IndoorSetting = CType(Me.shtIndoor.Rows(rowIndex).Tag, Entity.IndoorSetting)
+                    Dim _indoorSetting As Midarel.Entity.IndoorSetting = CType(Me.shtIndoor.Rows(rowIndex).Tag, Midarel.Entity.IndoorSetting)
                     If _indoorSetting.IsParent = True Then
                         For child As Integer = 0 To _indoorList.Count - 1 Step 1
                             If _indoorList(child).ParentID = _indoorSetting.ModelID Then
@@ -210,9 +210,9 @@ Partial Public Class SystemConfigurationWindow
                 Exit Sub
             End If
 
-            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
 
-                Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+                Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
                 Dim sheet As New Sheets.IndoorSheets(Me.shtIndoor, Me.Settings, zone)
 
                 sheet.Remove()
@@ -278,9 +278,9 @@ Partial Public Class SystemConfigurationWindow
 
                     If Me.ZoneTreeView.SelectedNode Is Nothing Then Exit Sub
 
-                    If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+                    If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
 
-                        Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+                        Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
                         Dim sheet As New Sheets.IndoorSheets(Me.shtIndoor, Me.Settings, zone)
 
                         sheet.Insert()
@@ -338,10 +338,10 @@ Partial Public Class SystemConfigurationWindow
 
             If Me.ZoneTreeView.SelectedNode Is Nothing Then Exit Sub
 
-            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
 
                 Dim targetRow As SheetRow = Me.shtIndoor.Rows(Me.shtIndoor.ActivePosition.Row)
-                Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+                Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
                 Dim sheet As New Sheets.IndoorSheets(Me.shtIndoor, Me.Settings, zone)
 
                 ' _isRun is True only while the rows move. Finally resets it even when Up throws.
@@ -376,10 +376,10 @@ Partial Public Class SystemConfigurationWindow
 
             If Me.ZoneTreeView.SelectedNode Is Nothing Then Exit Sub
 
-            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+            If TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
 
                 Dim targetRow As SheetRow = Me.shtIndoor.Rows(Me.shtIndoor.ActivePosition.Row)
-                Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+                Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
                 Dim sheet As New Sheets.IndoorSheets(Me.shtIndoor, Me.Settings, zone)
 
                 ' _isRun is True only while the rows move. Finally resets it even when Down
@@ -416,11 +416,11 @@ Partial Public Class SystemConfigurationWindow
                 Exit Sub
             End If
 
-            If Not TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Entity.ZoneComposite Then
+            If Not TypeOf Me.ZoneTreeView.SelectedNode.Tag Is Midarel.Entity.ZoneComposite Then
                 Exit Sub
             End If
 
-            Dim zone As Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Entity.ZoneComposite)
+            Dim zone As Midarel.Entity.ZoneComposite = CType(Me.ZoneTreeView.SelectedNode.Tag, Midarel.Entity.ZoneComposite)
             Dim indoorSheet As New Sheets.IndoorSheets(shtIndoor, Settings, zone)
             indoorSheet.ClearSerialNo()
 
@@ -550,7 +550,7 @@ Partial Public Class SystemConfigurationWindow
             Using dlg As New UnitCopyDialog
                 ' The active row's Tag has to be an OutdoorSetting. Its Server and InterfaceNo
                 ' select the interface counted below.
-                Dim outdoorTag As Entity.OutdoorSetting = CType(Me.shtOutdoor.Rows(Me.shtOutdoor.ActivePosition.Row).Tag, Entity.OutdoorSetting)
+                Dim outdoorTag As Midarel.Entity.OutdoorSetting = CType(Me.shtOutdoor.Rows(Me.shtOutdoor.ActivePosition.Row).Tag, Midarel.Entity.OutdoorSetting)
                 Dim interfaceunitCount As Integer = Me.Settings.OutdoorSettings.GetOutdoorListToInterface(outdoorTag.Server, outdoorTag.InterfaceNo).Count
                 ' An interface already at 24 outdoor units is refused before the dialog opens.
                 If interfaceunitCount >= 24 Then
@@ -698,7 +698,7 @@ Partial Public Class SystemConfigurationWindow
 
             ' TypeOf on a Nothing tag is False, so an empty active row also takes this branch. It
             ' runs CheckRangeInFamily and leaves without inserting.
-            If TypeOf Me.shtOutdoor.Rows(Me.shtOutdoor.ActivePosition.Row).Tag IsNot Entity.OutdoorSetting Then
+            If TypeOf Me.shtOutdoor.Rows(Me.shtOutdoor.ActivePosition.Row).Tag IsNot Midarel.Entity.OutdoorSetting Then
                 sheet.CheckRangeInFamily() ''一グループのチェック
                 Exit Sub
             End If
