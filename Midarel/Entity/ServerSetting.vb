@@ -9,9 +9,9 @@ Namespace Entity
 
         ''' <summary>TCS-NET インターフェースの最大数</summary>
         Public Const MaxTcsNetInterface As Integer = 8
-        ''' <summary>DIO インターフェースの最大数</summary>
-        Public Const MaxDigitalIOInterface As Integer = 8
-        ''' <summary>パルスインターフェースの最大数</summary>
+        ''' <summary>DIO インターフェースの最大数（チャンネルの番号の式が 4 つまで）</summary>
+        Public Const MaxDigitalIOInterface As Integer = 4
+        ''' <summary>パルスインターフェースの最大数（チャンネルの番号の式が 4 つまで）</summary>
         Public Const MaxPulseInterface As Integer = 4
         ''' <summary>内蔵 IO インターフェースの数</summary>
         Public Const BuiltInIOInterfaceCount As Integer = 1

@@ -84,12 +84,24 @@ Namespace Entity
         End Function
 
         ''' <summary>
-        ''' チャンネルの番号（室内機・接点機器の *Channel の値）。インターフェースの種類、サーバ、
-        ''' インターフェース、チャンネルの位置（それぞれ 0 から 99）から一意に決まり、0 にはならない。
-        ''' 例: (0, 1, 2, Dio) は 2000102 + 1 = 2000103。
+        ''' チャンネルの番号（室内機・接点機器の *Channel の値、0 は未設定）。サーバ i、インターフェース j、
+        ''' チャンネル c の番号は ((i * 4) + j) * 8 + c + 1（設定画面の Web 変換・BACnet の確認と同じ式。
+        ''' サーバにインターフェース 4 つ、インターフェースにチャンネル 8 つまで）。DIO とパルスは同じ番号で
+        ''' （パルスは PowerMeterChannel とだけ比べる）、コントローラ内蔵・IO キット・IO コントローラの
+        ''' 接点は種類ごとに別の範囲（10000 ずつ）にする。例: (1, 2, 3, Dio) は 52。
         ''' </summary>
         Public Function GetInterfaceUniqueNo(ByVal serverIndex As Integer, ByVal interfaceIndex As Integer, ByVal channelIndex As Integer, ByVal [function] As IFFunctions) As Integer
-            Return ((CInt([function]) * 100 + serverIndex) * 100 + interfaceIndex) * 100 + channelIndex + 1
+            Dim no As Integer = ((serverIndex * 4) + interfaceIndex) * 8 + channelIndex + 1
+            Select Case [function]
+                Case IFFunctions.ControllerRelay
+                    Return 10000 + no
+                Case IFFunctions.IoKitRelay
+                    Return 20000 + no
+                Case IFFunctions.IoControllerRelay
+                    Return 30000 + no
+                Case Else
+                    Return no
+            End Select
         End Function
 
         Private Shared Function CreateServers(ByVal count As Integer, ByVal firstNo As Integer, ByVal name As String) As ServerSetting()

@@ -199,14 +199,21 @@ Public Class SfcEntityTests
         Assert.That(indoor.GeneralChannel, [Is].EqualTo(18))
     End Sub
 
+    ''' <summary>
+    ''' The settings window numbers gateway channels ((server * 4 + interface) * 8 + channel + 1,
+    ''' SystemConfigurationWindow.23) and compares the units' channels with the sheets' numbers.
+    ''' </summary>
     <Test>
-    Public Sub InterfaceChannelNumbersAreDistinct()
+    Public Sub InterfaceChannelNumbersFollowTheWindowsFormula()
         Dim settings As New Midarel.Entity.Settings()
+        Assert.That(settings.GetInterfaceUniqueNo(1, 2, 3, IFFunctions.Dio), [Is].EqualTo(52))
+        Assert.That(settings.GetInterfaceUniqueNo(1, 2, 3, IFFunctions.PulseKWH), [Is].EqualTo(52))
+        ' The relays one touch screen check compares with the same unit property never share a number.
         Dim numbers As New HashSet(Of Integer)
-        For Each [function] As IFFunctions In [Enum].GetValues(GetType(IFFunctions))
-            For server As Integer = 0 To 2
-                For iface As Integer = 0 To 2
-                    For channel As Integer = 0 To 7
+        For Each [function] As IFFunctions In {IFFunctions.Dio, IFFunctions.ControllerRelay, IFFunctions.IoKitRelay, IFFunctions.IoControllerRelay}
+            For server As Integer = 0 To Midarel.Entity.Settings.MaxGateway
+                For iface As Integer = 0 To ServerSetting.MaxDigitalIOInterface - 1
+                    For channel As Integer = 0 To ServerSetting.ChannelCount - 1
                         Assert.That(numbers.Add(settings.GetInterfaceUniqueNo(server, iface, channel, [function])), [Is].True)
                     Next
                 Next
