@@ -39,6 +39,45 @@ Public Class SfcConfigurationTests
         End Using
     End Function
 
+    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages.</summary>
+    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action)
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each top As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                        If top.Visible AndAlso top.GetType().Name = "MessageBoxForm" Then
+                            messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
+                            top.DialogResult = DialogResult.OK
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            act()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens the window as MainWindow does for a new settings file of the system and model: the
+    ''' model default and sheet setting from the managers, then Startup and Show.
+    ''' </summary>
+    Private Shared Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "") As SystemConfigurationWindow
+        Dim param As New Midarel.SFC.Entity.Parameter()
+        param.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
+        Dim window As New SystemConfigurationWindow()
+        window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
+        window.FilePath = filePath
+        window.Settings = settings
+        window.Parameter = param
+        window.SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
+        AnsweringMessages(messages,
+            Sub()
+                window.Startup()
+                window.Show(owner)
+                Application.DoEvents()
+            End Sub)
+        Return window
+    End Function
+
     Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
@@ -118,6 +157,47 @@ Public Class SfcConfigurationTests
         End Using
         Assert.That(settings.TccLinkSetting.Children(1).Enabled, [Is].True)
         Assert.That(settings.TccLinkSetting.Children(1).Address, [Is].EqualTo(5))
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_Startup_FillsTheSystemSheet()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        settings.SystemSetting.BuildingName = "Head office"
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem")
+                Assert.That(sheet.GetValue(New GrapeCity.Win.ElTabelleSheet.Position(0, 0)), [Is].EqualTo("Head office"))
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_TypedBuildingName_IsEditedAndSavedToTheFile()
+        Dim messages As New List(Of String)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcConfigurationTests.xml")
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem")
+                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(0, 0)
+                sheet.EditState = True
+                sheet.ActiveCell.Text = "Branch"
+                sheet.EditState = False
+                Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+                Assert.That(window.IsEdited, [Is].True)
+                Assert.That(window.Text, [Does].StartWith("SfcConfigurationTests.xml* - "))
+                ' File > Save asks before overwriting (226), then writes the settings file.
+                Dim save As ToolStripItem = CType(GetType(SystemConfigurationWindow).GetProperty("FileSaveToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
+                AnsweringMessages(messages, Sub() save.PerformClick())
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "SfcConfigurationTests.xml")}))
+                Assert.That(window.IsEdited, [Is].False)
+            End Using
+        End Using
+        Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
     End Sub
 
 End Class
