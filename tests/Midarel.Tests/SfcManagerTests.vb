@@ -332,3 +332,35 @@ Public Class SfcCheckerTests
     End Sub
 
 End Class
+
+''' <summary>The settings file as the system configuration window saves it.</summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SfcSaveTests
+
+    <Test>
+    Public Sub ConfigurationWindow_SavesTheSettingsFile_AndTheHistory()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "sfc-save-" & Guid.NewGuid().ToString("N") & ".msf")
+        Dim param As New SFC.Entity.Parameter()
+        param.EquipmentEntity = New EquipmentManager().GetModel(50, "Europe")
+        param.SystemModelNameEntity = New CorrespondenceModelManager().Read()
+        Dim settings As New Settings(SystemTypes.CM) With {.SystemModelNo = 1}
+        SFC.Utility.SettingUtility.InitializeSystemSetting(settings)
+        settings.SystemSetting.BuildingName = "Saved building"
+        Using window As New SFC.SystemConfigurationWindow()
+            window.SystemDefault = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.CM, 1, True)
+            window.Settings = settings
+            window.Parameter = param
+            window.SheetSetting = New SheetSettingManager().GetSheetSetting(SystemTypes.CM, ServerTypes.None)
+            window.Startup()
+            Try
+                GetType(SFC.SystemConfigurationWindow).GetMethod("SaveFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke(window, {path})
+                Assert.That(New SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Saved building"))
+                Assert.That(param.ProjectEntity.HistoryCollection.GetFileHistory(path), [Is].Not.Null)
+                Assert.That(window.FilePath, [Is].EqualTo(path))
+            Finally
+                IO.File.Delete(path)
+            End Try
+        End Using
+    End Sub
+
+End Class
