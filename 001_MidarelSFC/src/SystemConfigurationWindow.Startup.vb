@@ -41,6 +41,9 @@ Partial Public Class SystemConfigurationWindow
                 Next
             End If
 
+            'ゾーンツリー（ルート選択で室内機シートを表示。チャンネル項目の設定が選択中のゾーンを使う）
+            SetZoneTree()
+
             'シートの値設定
             Call New SystemSheets(shtSystem, Settings).SetValue()
             Call New BuiltInIOSheets(BuiltInIoChannelSheet, Settings).SetValue()
@@ -59,9 +62,6 @@ Partial Public Class SystemConfigurationWindow
             ChangeControlCommunicationSheets()
             '制御（室内）は最初に開いた時に作成する
             _isChangeControlIndoor = True
-
-            'ゾーンツリー（ルート選択で室内機シートを表示）
-            SetZoneTree()
 
             'ゾーン名称（フロア）
             cmbZoneName.SelectedIndex = 0
