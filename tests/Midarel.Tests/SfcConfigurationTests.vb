@@ -200,4 +200,47 @@ Public Class SfcConfigurationTests
         Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
     End Sub
 
+    Private Shared Function Item(ByVal window As SystemConfigurationWindow, ByVal name As String) As ToolStripItem
+        Return CType(GetType(SystemConfigurationWindow).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
+    End Function
+
+    <Test>
+    Public Sub SystemConfigurationWindow_IndoorNew_AddsAUnitWhenAZoneIsSelected()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 1"))
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
+                Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
+                ' Units belong to the level below the building (one level in use): not on the root.
+                Assert.That(Item(window, "tsbIndoorNew").Enabled, [Is].False)
+                tree.SelectedNode = tree.Nodes(0).Nodes(0)
+                AnsweringMessages(messages, Sub() Item(window, "tsbIndoorNew").PerformClick())
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Assert.That(settings.ZoneSetting.GetIndoorList().Count, [Is].EqualTo(1))
+                Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").MaxRows, [Is].EqualTo(1))
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_CheckWithoutBuildingName_ShowsTheRowAndNoTree()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
+                AnsweringMessages(messages, Sub() Item(window, "OperationTreeDisplayToolStripMenuItem").PerformClick())
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem")
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, sheet.RowHeaders(0, 0).Caption)}))
+                ' The check puts the focus on the system tab's building name.
+                Assert.That(Find(Of TabControl)(window, "tabSetting").SelectedTab.Name, [Is].EqualTo("SystemTabPage"))
+                Assert.That(Application.OpenForms.OfType(Of ZoneNameDialog)().Any(Function(f) f.Visible), [Is].False)
+            End Using
+        End Using
+    End Sub
+
 End Class
