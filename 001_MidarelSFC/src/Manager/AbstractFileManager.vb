@@ -32,7 +32,7 @@ Namespace Manager
         ''' <summary>
         ''' 定義ファイル名（アプリケーション設定 DefNo）
         ''' </summary>
-        Public Shared Function GetDefinitionFileName() As String
+        Friend Shared Function GetDefinitionFileName() As String
             Return AppUtils.GetAppSetting("DefNo")
         End Function
 
