@@ -22,7 +22,6 @@ Namespace Manager
 
         Private ReadOnly _messageManager As MessageManager
         Private ReadOnly _systemDefault As Entity.SystemModelDefault
-        Private ReadOnly _parameter As Entity.Parameter
         Private _settings As Midarel.Entity.Settings
 
         ''' <summary>処理の状態（開始・完了・失敗）</summary>
@@ -36,7 +35,6 @@ Namespace Manager
         Public Sub New(ByVal messageManager As MessageManager, ByVal systemDefault As Entity.SystemModelDefault, ByVal parameter As Entity.Parameter)
             _messageManager = messageManager
             _systemDefault = systemDefault
-            _parameter = parameter
         End Sub
 
         ''' <summary>
