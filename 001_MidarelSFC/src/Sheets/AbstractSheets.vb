@@ -50,6 +50,7 @@ Namespace Sheets
         ''' <summary>
         ''' 行を設定する
         ''' One row per item: the item goes into the row's Tag and write fills its cells. The
+        ''' rows are made anew (no editor, state or caption of an earlier item stays) and the
         ''' change events do not run (the cells are written directly).
         ''' </summary>
         Protected Sub ShowRows(Of T)(ByVal items As IEnumerable(Of T), ByVal write As Action(Of Integer, T))
@@ -57,6 +58,7 @@ Namespace Sheets
             Dim active As Position = Me.Sheet.ActivePosition
             Me.Sheet.BeginOperation()
             Try
+                Me.Sheet.MaxRows = 0
                 Me.Sheet.MaxRows = list.Count
                 For row As Integer = 0 To list.Count - 1
                     Me.Sheet.Rows(row).Tag = list(row)
@@ -199,6 +201,18 @@ Namespace Sheets
             Return Math.Min(count, Me.Settings.ServerSettings.Length)
         End Function
 
+        ''' <summary>The interface numbers of a server's TCS-NET interfaces in use, as combo items (none for an unknown server).</summary>
+        Protected Function InterfaceItems(ByVal serverNo As Integer) As List(Of ComboItem)
+            Dim items As New List(Of ComboItem)
+            If serverNo < 0 OrElse serverNo >= Me.Settings.ServerSettings.Length Then Return items
+            Dim server As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(serverNo)
+            For i As Integer = 0 To Math.Min(server.TcsNetCount, server.TcsNetInterface.Length) - 1
+                Dim no As Integer = server.TcsNetInterface(i).InterfaceNo
+                If no > 0 Then items.Add(New ComboItem(no, no.ToString()))
+            Next
+            Return items
+        End Function
+
         ''' <summary>The used servers as combo items (value: the server's No.; text: its name).</summary>
         Protected Function ServerItems() As List(Of ComboItem)
             Dim items As New List(Of ComboItem)
@@ -289,9 +303,15 @@ Namespace Sheets
         ''' column's byte limit.
         ''' </summary>
         Protected Function IncrementFits(ByVal column As Integer, ByVal text As String) As Boolean
+            Return IncrementFits(column, text, Integer.MaxValue)
+        End Function
+
+        ''' <summary>The same, and the text counted up has at most maxLength characters.</summary>
+        Protected Function IncrementFits(ByVal column As Integer, ByVal text As String, ByVal maxLength As Integer) As Boolean
+            If String.IsNullOrEmpty(text) Then Return True
+            Dim counted As String = Midarel.Common.Util.StringUtils.IncrementString(text)
             Dim limit As Integer = TextLimit(column)
-            If String.IsNullOrEmpty(text) OrElse limit <= 0 Then Return True
-            Return ByteCount(Midarel.Common.Util.StringUtils.IncrementString(text)) <= limit
+            Return counted.Length <= maxLength AndAlso (limit <= 0 OrElse ByteCount(counted) <= limit)
         End Function
 
 #End Region

@@ -29,7 +29,11 @@ Namespace Sheets
         ''' <summary>値を設定する</summary>
         Public Sub SetValue()
             ChangeServerItems()
+            ChangePowerMeterChannelItem()
             ShowRows(Of OutdoorSetting)(Me.Settings.OutdoorSettings, AddressOf WriteRow)
+            For row As Integer = 0 To Me.Sheet.MaxRows - 1
+                ChangeInterfaceItem(row)
+            Next
             NumberingModelID()
         End Sub
 
@@ -178,14 +182,24 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 一グループのチェック — the rows to copy, delete or insert at must be chosen (a row
-        ''' that holds a unit), else message 3601.
+        ''' 一グループのチェック — a unit must be chosen (message 3601), and a chosen child unit
+        ''' of a combined model only together with its parent, the row before its children
+        ''' (message 3612).
         ''' </summary>
         Public Sub CheckRangeInFamily()
-            For Each row As Integer In SelectedRowIndexes()
-                If TypeOf Me.Sheet.Rows(row).Tag Is OutdoorSetting Then Return
+            Dim rows As List(Of Integer) = SelectedRowIndexes()
+            If Not rows.Exists(Function(row) TypeOf Me.Sheet.Rows(row).Tag Is OutdoorSetting) Then
+                Throw New ApplicationException(GetMessage(3601))
+            End If
+            For Each row As Integer In rows
+                Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
+                If outdoor Is Nothing OrElse outdoor.IsParent Then Continue For
+                Dim parent As Integer = row - 1
+                While parent >= 0 AndAlso TypeOf Me.Sheet.Rows(parent).Tag Is OutdoorSetting AndAlso Not DirectCast(Me.Sheet.Rows(parent).Tag, OutdoorSetting).IsParent
+                    parent -= 1
+                End While
+                If parent >= 0 AndAlso Not rows.Contains(parent) Then Throw New ApplicationException(GetMessage(3612))
             Next
-            Throw New ApplicationException(GetMessage(3601))
         End Sub
 
         ''' <summary>Throws when a multi-copy of the active unit's name would pass the column's byte limit (message 3602).</summary>
@@ -197,9 +211,9 @@ Namespace Sheets
             End If
         End Sub
 
-        ''' <summary>Whether the text counted up once still fits the unit name column.</summary>
+        ''' <summary>Whether the text counted up once still fits the unit name column and the kind's length.</summary>
         Public Function CheckIncrementStringLength(ByVal kind As Const_CharacterMaxCount, ByVal text As String) As Boolean
-            Return IncrementFits(5, text)
+            Return IncrementFits(5, text, kind)
         End Function
 
         ''' <summary>Whether another unit already has this local serial No.</summary>
@@ -244,9 +258,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>ローカルシリアルNo.の最大値</summary>
+        ''' <summary>ローカルシリアルNo.の最大値 (one for each outdoor unit that can be set)</summary>
         Public Function MaxSerialNo(ByVal systemDefault As SystemModelDefault) As Integer
-            Return Math.Max(MaxOutdoorUnit, MaxParentUnit(-1))
+            Return MaxOutdoorUnit
         End Function
 
 #End Region
@@ -274,7 +288,7 @@ Namespace Sheets
                 n += 1
                 outdoor.LocalSerialNo = n
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>未採番のシリアルNo.の採番 — units without a serial No. get the lowest free ones.</summary>
@@ -292,7 +306,7 @@ Namespace Sheets
                 outdoor.LocalSerialNo = n
                 used.Add(n)
             Next
-            RefreshColumn(9)
+            Refresh()
         End Sub
 
         ''' <summary>Touch-screen types: the serial No. follows the No. where it is missing.</summary>
@@ -303,7 +317,7 @@ Namespace Sheets
             NumberingSerialNoMissing()
         End Sub
 
-        Private Sub RefreshColumn(ByVal column As Integer)
+        Private Sub Refresh()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
                 If outdoor IsNot Nothing Then WriteRow(row, outdoor)
@@ -323,10 +337,7 @@ Namespace Sheets
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
             If outdoor Is Nothing Then Return
-            Dim items As New List(Of ComboItem)
-            For Each relay As RelayInterface In InterfacesOf(outdoor.Server)
-                If relay.InterfaceNo > 0 Then items.Add(New ComboItem(relay.InterfaceNo, relay.InterfaceNo.ToString()))
-            Next
+            Dim items As List(Of ComboItem) = InterfaceItems(outdoor.Server)
             If items.Count = 0 Then Return
             Dim editor As New SuperiorComboEditor()
             editor.Editable = True
@@ -334,17 +345,12 @@ Namespace Sheets
             Me.Sheet(1, row).Editor = editor
         End Sub
 
-        Private Function InterfacesOf(ByVal serverIndex As Integer) As IEnumerable(Of RelayInterface)
-            If serverIndex < 0 OrElse serverIndex >= Me.Settings.ServerSettings.Count Then Return New List(Of RelayInterface)
-            Return Me.Settings.ServerSettings(serverIndex).TcsNetInterface
-        End Function
-
         ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
                 If outdoor.InterfaceNo = oldNo Then outdoor.InterfaceNo = newNo
             Next
-            RefreshColumn(1)
+            Refresh()
         End Sub
 
         ''' <summary>電力計チャンネル項目 — column 7 lists the power-meter pulse channels.</summary>
