@@ -204,6 +204,59 @@ Public Class SfcTransferTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Saves into the file dialog that is open (Mono's dialog form: its editable file name box
+    ''' and its Save button).
+    ''' </summary>
+    Private Shared Sub SaveAs(ByVal dialog As Form, ByVal filePath As String)
+        Dim all As New List(Of Control)
+        Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
+        Do While pending.Count > 0
+            Dim control As Control = pending.Pop()
+            all.Add(control)
+            For Each child As Control In control.Controls
+                pending.Push(child)
+            Next
+        Loop
+        all.OfType(Of ComboBox)().First(Function(x) x.GetType() Is GetType(ComboBox) AndAlso x.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
+        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = "Save").PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub PulseCheckWindow_Start_ReadsTheMetersIntoTheSheetAndTheFile()
+        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200")
+        Dim output As String = Path.Combine(_folder, "pulse.xls")
+
+        Using window As New SFC.PulseCheckWindow() With {.Parameter = NewParameter()}
+            window.Show()
+            Find(Of ComboBox)(window, "TargetSystemComboBox").SelectedValue = CInt(SystemTypes.Picoss_FX)
+            Dim lastField As TextBox = Find(Of Control)(window, "IpAddressNetworkBox").Controls.OfType(Of TextBox)().Last()
+            lastField.Text = String.Empty
+            lastField.Text = "1"
+            Dim tools As ToolStrip = window.Controls.OfType(Of ToolStrip)().First(Function(x) x.Items.ContainsKey("StartToolStripButton"))
+            Dim start As ToolStripItem = tools.Items("StartToolStripButton")
+            Assert.That(start.Enabled, [Is].True)
+
+            Dim saved As Boolean = False
+            Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler timer.Tick, Sub()
+                                           Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                           If dialog Is Nothing OrElse saved Then Return
+                                           saved = True
+                                           SaveAs(dialog, output)
+                                       End Sub
+                timer.Start()
+                Assert.That(CloseMessages(Sub() start.PerformClick()), [Is].Empty)
+            End Using
+
+            Dim sheet As GrapeCity.Win.ElTabelleSheet.Sheet = Find(Of GrapeCity.Win.ElTabelleSheet.Sheet)(window, "PulseDataSheet")
+            Assert.That(sheet.MaxRows, [Is].EqualTo(1))
+            Assert.That(sheet.RowHeaders(0, 0).Caption, [Is].EqualTo("Main"))
+            Assert.That(IO.File.Exists(output), "the history is written at each reading")
+            tools.Items("StopToolStripButton").PerformClick()
+        End Using
+    End Sub
+
     <Test>
     Public Sub AddressSearchDialog_ShowsTheAddressTheDeviceAnswers()
         Dim responder As New ControllerDevice.SearchResponder(Integer.Parse(ConfigurationManager.AppSettings("SearchPort")))
