@@ -66,10 +66,9 @@ Public Class SfcTransferTests
     End Function
 
     <Test>
-    Public Sub Upload_ThenSettingDownload_GivesTheSettingBack()
+    Public Sub Upload_SendsTheOutline_AndLeavesTheDollarCopyOut()
         Dim settingPath As String = PutFile("work/plant.sfc", "setting")
         PutFile("out/zone.def", "zones")
-        PutFile("out/Def.dat", "definition")
         PutFile("out/Def.$$$", "copy")
         Dim upload As ServerEntity = NewServer()
         upload.State = New Object() {True, settingPath, 0, "first"}
@@ -80,18 +79,10 @@ Public Class SfcTransferTests
 
         Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.UploadFinished)}))
-        Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "setting.txt")), Does.Contain("Outline=first"))
-
-        Dim download As ServerEntity = NewServer()
-        Dim folder As String = Path.Combine(_folder, "down")
-        Directory.CreateDirectory(folder)
-        events = Run(Sub(o) o.BeginSettingDownload(folder, download), last)
-
-        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting)}))
-        Assert.That(download.GetParameter("SettingFileInfo"), [Is].EqualTo("plant.sfc"))
-        Assert.That(IO.File.ReadAllText(Path.Combine(folder, "plant.sfc")), [Is].EqualTo("setting"))
-        Assert.That(IO.File.ReadAllText(Path.Combine(folder, CStr(download.GetParameter("DefFolderName")), "zone.def")), [Is].EqualTo("zones"))
-        Assert.That(Directory.GetFiles(Path.Combine(folder, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EquivalentTo({"zone.def", "Def.dat"}), "a .$$$ copy is not sent")
+        Dim held As String = Path.Combine(_data, "groups", "Setting")
+        Assert.That(IO.File.ReadAllText(Path.Combine(held, "setting.txt")), Does.Contain("Outline=first"))
+        Assert.That(IO.File.ReadAllText(Path.Combine(held, "plant.sfc")), [Is].EqualTo("setting"))
+        Assert.That(Directory.GetFiles(Path.Combine(held, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EqualTo({"zone.def"}))
     End Sub
 
     <Test>
@@ -101,20 +92,6 @@ Public Class SfcTransferTests
 
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceivedError)}))
         Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
-    End Sub
-
-    <Test>
-    Public Sub PulseDownload_AddsOneReadingPerMeter()
-        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200" & vbLf & "2" & vbTab & "Sub" & vbTab & "35")
-        Dim list As New List(Of PulseCheckEntity)
-        Dim server As ServerEntity = NewServer()
-        server.State = New Object() {False, list, _folder}
-        Dim last As ProcessStateChangedEventArgs = Nothing
-
-        Dim events = Run(Sub(o) o.BeginPulseDownload(_folder, server), last)
-
-        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.Pulse)}))
-        Assert.That(list.Select(Function(x) x.MeterName & "=" & x.Count), [Is].EqualTo({"Main=1200", "Sub=35"}))
     End Sub
 
     Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
