@@ -26,7 +26,7 @@ Namespace Sheets
         End Sub
 
         Private Sub WriteRow(ByVal row As Integer, ByVal reading As PulseCheckEntity)
-            Put(0, row, reading.ReadTime.ToString("yyyy/MM/dd HH:mm"))
+            Put(0, row, reading.ReadTime.ToString("yyyy/MM/dd HH:mm", Globalization.CultureInfo.InvariantCulture))
             Put(1, row, reading.Count)
             Me.Sheet.RowHeaders(0, row).Caption = If(String.IsNullOrEmpty(reading.MeterName), reading.MeterNo.ToString(), reading.MeterName)
         End Sub
