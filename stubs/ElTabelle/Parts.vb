@@ -334,6 +334,8 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
         Public Property Text As String
             Get
                 If _sheet.IsEditing(_column, _row) Then Return _sheet.EditingText
+                Dim committing As String = _sheet.CommittingText(_column, _row)
+                If committing IsNot Nothing Then Return committing
                 Return Editor.Format(Data.Value)
             End Get
             Set(value As String)

@@ -42,6 +42,9 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
         Private _editBox As TextBox
         Private _editCombo As ComboBox
         Private _editPosition As Position = Position.Empty
+        ' The cell whose typed text is being committed (ValueChanging still sees that text) and the text.
+        Private _committing As Position = Position.Empty
+        Private _committingText As String
         Private _ending As Boolean
         Private _dropDownPending As Boolean
 
@@ -482,6 +485,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Dim d As CellData = RowList(row).Cells(column)
             Dim e As New ValueChangingEventArgs(New Position(column, row), d.Value, value)
             OnValueChanging(e)
+            _committing = Position.Empty
             If e.Cancel Then
                 Invalidate()
                 Return False
@@ -581,6 +585,12 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 End If
             End Set
         End Property
+
+        ''' <summary>The typed text of a cell whose edit is being committed (during ValueChanging), else Nothing.</summary>
+        Friend Function CommittingText(ByVal column As Integer, ByVal row As Integer) As String
+            If _committing.Column = column AndAlso _committing.Row = row AndAlso column >= 0 Then Return _committingText
+            Return Nothing
+        End Function
 
         Friend Function IsEditing(ByVal column As Integer, ByVal row As Integer) As Boolean
             Return _editPosition.Column = column AndAlso _editPosition.Row = row AndAlso _editPosition.Column >= 0
@@ -703,7 +713,13 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 ' A number that cannot be read (or is out of range) leaves the old value.
                 Dim refused As Boolean = TypeOf editor Is NumberEditor AndAlso newValue Is Nothing AndAlso newText.Trim().Length > 0
                 If Not refused AndAlso Not Object.Equals(oldValue, newValue) AndAlso editor.Format(oldValue) <> newText Then
-                    ChangeValue(pos.Column, pos.Row, newValue)
+                    _committing = pos
+                    _committingText = newText
+                    Try
+                        ChangeValue(pos.Column, pos.Row, newValue)
+                    Finally
+                        _committing = Position.Empty
+                    End Try
                 End If
                 OnCellNotify(New CellNotifyEventArgs(CellNotifyEvents.Fix, pos))
             End If
