@@ -334,6 +334,8 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
         Public Property Text As String
             Get
                 If _sheet.IsEditing(_column, _row) Then Return _sheet.EditingText
+                Dim typed As String = _sheet.CommittingText(_column, _row)
+                If typed IsNot Nothing Then Return typed
                 Return Editor.Format(Data.Value)
             End Get
             Set(value As String)

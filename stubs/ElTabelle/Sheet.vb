@@ -582,6 +582,15 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             End Set
         End Property
 
+        Private _commitPosition As Position = Position.Empty
+        Private _commitText As String
+
+        ''' <summary>The text typed into the cell whose edit is being committed, or Nothing.</summary>
+        Friend Function CommittingText(ByVal column As Integer, ByVal row As Integer) As String
+            If _commitPosition.Column = column AndAlso _commitPosition.Row = row AndAlso _commitPosition.Column >= 0 Then Return _commitText
+            Return Nothing
+        End Function
+
         Friend Function IsEditing(ByVal column As Integer, ByVal row As Integer) As Boolean
             Return _editPosition.Column = column AndAlso _editPosition.Row = row AndAlso _editPosition.Column >= 0
         End Function
@@ -703,7 +712,14 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 ' A number that cannot be read (or is out of range) leaves the old value.
                 Dim refused As Boolean = TypeOf editor Is NumberEditor AndAlso newValue Is Nothing AndAlso newText.Trim().Length > 0
                 If Not refused AndAlso Not Object.Equals(oldValue, newValue) AndAlso editor.Format(oldValue) <> newText Then
-                    ChangeValue(pos.Column, pos.Row, newValue)
+                    ' While ValueChanging/ValueChanged run, the active cell's Text is still the typed text.
+                    _commitPosition = pos
+                    _commitText = newText
+                    Try
+                        ChangeValue(pos.Column, pos.Row, newValue)
+                    Finally
+                        _commitPosition = Position.Empty
+                    End Try
                 End If
                 OnCellNotify(New CellNotifyEventArgs(CellNotifyEvents.Fix, pos))
             End If

@@ -243,4 +243,29 @@ Public Class SfcConfigurationTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub SystemConfigurationWindow_IpAddressOfAnotherServer_IsRefused()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
+                Dim typeIp As Action(Of Integer) =
+                    Sub(row)
+                        sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, row)
+                        sheet.EditState = True
+                        sheet.ActiveCell.Text = "127.0.0.5"
+                        AnsweringMessages(messages, Sub() sheet.EditState = False)
+                    End Sub
+                typeIp(9)
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Assert.That(settings.ServerSettings(0).IPAddress, [Is].EqualTo("127.0.0.5"))
+                typeIp(10)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
+                Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
+            End Using
+        End Using
+    End Sub
+
 End Class
