@@ -103,7 +103,10 @@ Partial Public Class SystemConfigurationWindow
         ZoneTreeView.BeginUpdate()
         Try
             ZoneTreeView.Nodes.Clear()
-            ZoneTreeView.Nodes.Add(CreateZoneNode(Settings.ZoneSetting))
+            'ルートは建物（ノード名は建物名称）
+            Dim root As TreeNode = CreateZoneNode(Settings.ZoneSetting)
+            root.Text = Settings.SystemSetting.BuildingName
+            ZoneTreeView.Nodes.Add(root)
             ZoneTreeView.ExpandAll()
         Finally
             ZoneTreeView.EndUpdate()
