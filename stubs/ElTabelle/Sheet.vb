@@ -42,9 +42,6 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
         Private _editBox As TextBox
         Private _editCombo As ComboBox
         Private _editPosition As Position = Position.Empty
-        ' The cell whose typed text is being committed (ValueChanging still sees that text) and the text.
-        Private _committing As Position = Position.Empty
-        Private _committingText As String
         Private _ending As Boolean
         Private _dropDownPending As Boolean
 
@@ -485,7 +482,8 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Dim d As CellData = RowList(row).Cells(column)
             Dim e As New ValueChangingEventArgs(New Position(column, row), d.Value, value)
             OnValueChanging(e)
-            _committing = Position.Empty
+            ' From here the cell holds e.Value (ValueChanging may have changed it): its Text is the stored value's.
+            _commitPosition = Position.Empty
             If e.Cancel Then
                 Invalidate()
                 Return False
@@ -586,9 +584,12 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             End Set
         End Property
 
-        ''' <summary>The typed text of a cell whose edit is being committed (during ValueChanging), else Nothing.</summary>
+        Private _commitPosition As Position = Position.Empty
+        Private _commitText As String
+
+        ''' <summary>The text typed into the cell whose edit is being committed, or Nothing.</summary>
         Friend Function CommittingText(ByVal column As Integer, ByVal row As Integer) As String
-            If _committing.Column = column AndAlso _committing.Row = row AndAlso column >= 0 Then Return _committingText
+            If _commitPosition.Column = column AndAlso _commitPosition.Row = row AndAlso _commitPosition.Column >= 0 Then Return _commitText
             Return Nothing
         End Function
 
@@ -713,12 +714,13 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 ' A number that cannot be read (or is out of range) leaves the old value.
                 Dim refused As Boolean = TypeOf editor Is NumberEditor AndAlso newValue Is Nothing AndAlso newText.Trim().Length > 0
                 If Not refused AndAlso Not Object.Equals(oldValue, newValue) AndAlso editor.Format(oldValue) <> newText Then
-                    _committing = pos
-                    _committingText = newText
+                    ' While ValueChanging runs, the active cell's Text is still the typed text.
+                    _commitPosition = pos
+                    _commitText = newText
                     Try
                         ChangeValue(pos.Column, pos.Row, newValue)
                     Finally
-                        _committing = Position.Empty
+                        _commitPosition = Position.Empty
                     End Try
                 End If
                 OnCellNotify(New CellNotifyEventArgs(CellNotifyEvents.Fix, pos))
