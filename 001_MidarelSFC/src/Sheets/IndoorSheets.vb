@@ -94,13 +94,9 @@ Namespace Sheets
 
 #Region " Rows "
 
-        ''' <summary>The zone that holds a unit (searched from the shown zone down).</summary>
+        ''' <summary>The zone that holds a unit (the shown zone for a unit in none).</summary>
         Private Function ParentOf(ByVal indoor As IndoorSetting) As ZoneComposite
-            If Me.Zone.Children.Contains(indoor) Then Return Me.Zone
-            For Each child As ZoneComposite In Me.Zone.GetZoneList()
-                If child.Children.Contains(indoor) Then Return child
-            Next
-            Return Me.Zone
+            Return If(Me.Settings.ZoneSetting.GetZone(indoor), Me.Zone)
         End Function
 
         ''' <summary>新規 — a new unit at the end of the zone, on the active unit's server and interface.</summary>
