@@ -347,7 +347,7 @@ Partial Public Class SystemConfigurationWindow
                 ' _isRun is True only while the rows move. Finally resets it even when Up throws.
                 _isRun = True
                 sheet.Up()
-
+                _isRun = False
                 Me.IsEdited = True
             End If
 
@@ -386,7 +386,7 @@ Partial Public Class SystemConfigurationWindow
                 ' throws.
                 _isRun = True
                 sheet.Down()
-
+                _isRun = False
                 Me.IsEdited = True
             End If
 
