@@ -482,6 +482,8 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Dim d As CellData = RowList(row).Cells(column)
             Dim e As New ValueChangingEventArgs(New Position(column, row), d.Value, value)
             OnValueChanging(e)
+            ' From here the cell holds e.Value (ValueChanging may have changed it): its Text is the stored value's.
+            _commitPosition = Position.Empty
             If e.Cancel Then
                 Invalidate()
                 Return False
@@ -712,7 +714,7 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 ' A number that cannot be read (or is out of range) leaves the old value.
                 Dim refused As Boolean = TypeOf editor Is NumberEditor AndAlso newValue Is Nothing AndAlso newText.Trim().Length > 0
                 If Not refused AndAlso Not Object.Equals(oldValue, newValue) AndAlso editor.Format(oldValue) <> newText Then
-                    ' While ValueChanging/ValueChanged run, the active cell's Text is still the typed text.
+                    ' While ValueChanging runs, the active cell's Text is still the typed text.
                     _commitPosition = pos
                     _commitText = newText
                     Try
