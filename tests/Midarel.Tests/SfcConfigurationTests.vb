@@ -39,8 +39,8 @@ Public Class SfcConfigurationTests
         End Using
     End Function
 
-    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages.</summary>
-    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action)
+    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages; dialogAct runs on the first dialog opened.</summary>
+    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, Optional ByVal dialogAct As Action(Of Form) = Nothing)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
@@ -48,6 +48,11 @@ Public Class SfcConfigurationTests
                         If top.Visible AndAlso top.GetType().Name = "MessageBoxForm" Then
                             messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
                             top.DialogResult = DialogResult.OK
+                        ElseIf top.Visible AndAlso top.Modal AndAlso dialogAct IsNot Nothing Then
+                            ' A dialog the window opened: act on it once.
+                            Dim stepToRun As Action(Of Form) = dialogAct
+                            dialogAct = Nothing
+                            top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
                         End If
                     Next
                 End Sub
@@ -264,6 +269,28 @@ Public Class SfcConfigurationTests
                 typeIp(10)
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
                 Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_LevelNameOk_RelabelsZoneListAndIndoorHeader()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                AnsweringMessages(messages, Sub() Item(window, "OperationLevelToolStripMenuItem").PerformClick(),
+                                  Sub(dialog)
+                                      Find(Of TextBox)(dialog, "txtZone1Name").Text = "Storey"
+                                      Find(Of Button)(dialog, "btnOK").PerformClick()
+                                  End Sub)
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Assert.That(settings.LevelSetting.Levels(0).Name, [Is].EqualTo("Storey"))
+                Assert.That(window.IsEdited, [Is].True)
+                Assert.That(Find(Of ComboBox)(window, "cmbZoneName").GetItemText(Find(Of ComboBox)(window, "cmbZoneName").Items(0)), [Is].EqualTo("Storey"))
+                Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").ColumnHeaders(9, 0).Caption,
+                            [Is].EqualTo(window.MessageManager.GetMessage(Midarel.MessageCodes.AirConditionerCaption1, "Storey")))
             End Using
         End Using
     End Sub
