@@ -295,4 +295,25 @@ Public Class SfcConfigurationTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub SystemConfigurationWindow_NewFloorName_IsStoredInTheFloorList()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
+                AnsweringMessages(messages, Sub() Item(window, "tsbZoneNameNew").PerformClick())
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtZoneNameSetting")
+                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, 0)
+                sheet.EditState = True
+                sheet.ActiveCell.Text = "North wing"
+                sheet.EditState = False
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Assert.That(settings.ZoneNameSetting.FloorNames.Count, [Is].EqualTo(1))
+                Assert.That(settings.ZoneNameSetting.FloorNames(0).Name, [Is].EqualTo("North wing"))
+            End Using
+        End Using
+    End Sub
+
 End Class
