@@ -482,6 +482,8 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Dim d As CellData = RowList(row).Cells(column)
             Dim e As New ValueChangingEventArgs(New Position(column, row), d.Value, value)
             OnValueChanging(e)
+            ' From here the cell holds e.Value (ValueChanging may have changed it): its Text is the stored value's.
+            _commitPosition = Position.Empty
             If e.Cancel Then
                 Invalidate()
                 Return False
@@ -581,6 +583,15 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 End If
             End Set
         End Property
+
+        Private _commitPosition As Position = Position.Empty
+        Private _commitText As String
+
+        ''' <summary>The text typed into the cell whose edit is being committed, or Nothing.</summary>
+        Friend Function CommittingText(ByVal column As Integer, ByVal row As Integer) As String
+            If _commitPosition.Column = column AndAlso _commitPosition.Row = row AndAlso _commitPosition.Column >= 0 Then Return _commitText
+            Return Nothing
+        End Function
 
         Friend Function IsEditing(ByVal column As Integer, ByVal row As Integer) As Boolean
             Return _editPosition.Column = column AndAlso _editPosition.Row = row AndAlso _editPosition.Column >= 0
@@ -703,7 +714,14 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 ' A number that cannot be read (or is out of range) leaves the old value.
                 Dim refused As Boolean = TypeOf editor Is NumberEditor AndAlso newValue Is Nothing AndAlso newText.Trim().Length > 0
                 If Not refused AndAlso Not Object.Equals(oldValue, newValue) AndAlso editor.Format(oldValue) <> newText Then
-                    ChangeValue(pos.Column, pos.Row, newValue)
+                    ' While ValueChanging runs, the active cell's Text is still the typed text.
+                    _commitPosition = pos
+                    _commitText = newText
+                    Try
+                        ChangeValue(pos.Column, pos.Row, newValue)
+                    Finally
+                        _commitPosition = Position.Empty
+                    End Try
                 End If
                 OnCellNotify(New CellNotifyEventArgs(CellNotifyEvents.Fix, pos))
             End If
