@@ -3,8 +3,8 @@ Namespace Controller
     ''' <summary>
     ''' MidarelSFC の OperationController が StatusChanged で知らせるイベントの種類（EventType）。
     ''' Pulse: the pulse download put its readings into the list of server.State(1); Error: it
-    ''' failed (Exception). UploadFailed (18) and UploadFinished (20): an upload ended (the
-    ''' window then settles a ".$$$" copy of the definition file, app setting DefNo).
+    ''' failed (Exception). UploadFailed (18) and UploadFinished (20): an upload failed or went
+    ''' through.
     ''' </summary>
     Public Enum CommandEventTypes
         Pulse = 1
