@@ -353,6 +353,28 @@ Public Class SfcSheetsTests
         Assert.AreEqual(1, messages.Count, String.Join(" / ", messages))
     End Sub
 
+    <Test>
+    Public Sub MainWindow_History_ListsTheFilesAndDeletesTheSelectedOne()
+        Dim messages As New List(Of String)
+        Dim parameter As New Midarel.SFC.Entity.Parameter()
+        parameter.ProjectEntity.HistoryCollection.AddFileHistory(IO.Path.Combine("old", "a.msf"), New Settings())
+        parameter.ProjectEntity.HistoryCollection.AddFileHistory(IO.Path.Combine("new", "b.msf"), New Settings())
+        Using window As New MainWindow() With {.Parameter = parameter}
+            Dim sheet As SettingSheet = CType(GetType(MainWindow).GetProperty("HistorySheet", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), SettingSheet)
+            AnsweringMessages(messages, Sub()
+                                            GetType(MainWindow).GetMethod("UpdateHistory", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, Nothing)
+                                            Assert.AreEqual({"b.msf", "a.msf"}, {sheet.GetText(0, 0), sheet.GetText(0, 1)})
+                                            Assert.AreEqual("new", sheet.GetText(1, 0))
+                                            SelectRows(sheet, 0, 0)
+                                            CType(GetType(MainWindow).GetProperty("ToolHistoryDeleteSelectToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem).PerformClick()
+                                        End Sub)
+            Assert.AreEqual(1, sheet.MaxRows)
+            Assert.AreEqual("a.msf", sheet.GetText(0, 0))
+        End Using
+        Assert.AreEqual(IO.Path.Combine("old", "a.msf"), parameter.ProjectEntity.HistoryCollection.Single().FilePath)
+        Assert.AreEqual(1, messages.Count, "the delete confirmation: " & String.Join(" / ", messages))
+    End Sub
+
 #End Region
 
 End Class
