@@ -66,10 +66,9 @@ Public Class SfcTransferTests
     End Function
 
     <Test>
-    Public Sub Upload_ThenSettingDownload_GivesTheSettingBack()
+    Public Sub Upload_SendsTheOutline_AndLeavesTheDollarCopyOut()
         Dim settingPath As String = PutFile("work/plant.sfc", "setting")
         PutFile("out/zone.def", "zones")
-        PutFile("out/Def.dat", "definition")
         PutFile("out/Def.$$$", "copy")
         Dim upload As ServerEntity = NewServer()
         upload.State = New Object() {True, settingPath, 0, "first"}
@@ -80,18 +79,10 @@ Public Class SfcTransferTests
 
         Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.UploadFinished)}))
-        Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "setting.txt")), Does.Contain("Outline=first"))
-
-        Dim download As ServerEntity = NewServer()
-        Dim folder As String = Path.Combine(_folder, "down")
-        Directory.CreateDirectory(folder)
-        events = Run(Sub(o) o.BeginSettingDownload(folder, download), last)
-
-        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting)}))
-        Assert.That(download.GetParameter("SettingFileInfo"), [Is].EqualTo("plant.sfc"))
-        Assert.That(IO.File.ReadAllText(Path.Combine(folder, "plant.sfc")), [Is].EqualTo("setting"))
-        Assert.That(IO.File.ReadAllText(Path.Combine(folder, CStr(download.GetParameter("DefFolderName")), "zone.def")), [Is].EqualTo("zones"))
-        Assert.That(Directory.GetFiles(Path.Combine(folder, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EquivalentTo({"zone.def", "Def.dat"}), "a .$$$ copy is not sent")
+        Dim held As String = Path.Combine(_data, "groups", "Setting")
+        Assert.That(IO.File.ReadAllText(Path.Combine(held, "setting.txt")), Does.Contain("Outline=first"))
+        Assert.That(IO.File.ReadAllText(Path.Combine(held, "plant.sfc")), [Is].EqualTo("setting"))
+        Assert.That(Directory.GetFiles(Path.Combine(held, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EqualTo({"zone.def"}))
     End Sub
 
     <Test>
@@ -101,20 +92,6 @@ Public Class SfcTransferTests
 
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceivedError)}))
         Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
-    End Sub
-
-    <Test>
-    Public Sub PulseDownload_AddsOneReadingPerMeter()
-        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200" & vbLf & "2" & vbTab & "Sub" & vbTab & "35")
-        Dim list As New List(Of PulseCheckEntity)
-        Dim server As ServerEntity = NewServer()
-        server.State = New Object() {False, list, _folder}
-        Dim last As ProcessStateChangedEventArgs = Nothing
-
-        Dim events = Run(Sub(o) o.BeginPulseDownload(_folder, server), last)
-
-        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.Pulse)}))
-        Assert.That(list.Select(Function(x) x.MeterName & "=" & x.Count), [Is].EqualTo({"Main=1200", "Sub=35"}))
     End Sub
 
     Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
@@ -201,6 +178,59 @@ Public Class SfcTransferTests
             Assert.That(window.DownloadSettingFilePath, [Is].EqualTo(Path.Combine(folder, "plant.msf")))
             ' The definition files were read into the setting downloaded.
             Assert.That(window.DownloadSettings.SystemSetting.BuildingName, [Is].EqualTo("Annex"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saves into the file dialog that is open (Mono's dialog form: its editable file name box
+    ''' and its Save button).
+    ''' </summary>
+    Private Shared Sub SaveAs(ByVal dialog As Form, ByVal filePath As String)
+        Dim all As New List(Of Control)
+        Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
+        Do While pending.Count > 0
+            Dim control As Control = pending.Pop()
+            all.Add(control)
+            For Each child As Control In control.Controls
+                pending.Push(child)
+            Next
+        Loop
+        all.OfType(Of ComboBox)().First(Function(x) x.GetType() Is GetType(ComboBox) AndAlso x.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
+        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = "Save").PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub PulseCheckWindow_Start_ReadsTheMetersIntoTheSheetAndTheFile()
+        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200")
+        Dim output As String = Path.Combine(_folder, "pulse.xls")
+
+        Using window As New SFC.PulseCheckWindow() With {.Parameter = NewParameter()}
+            window.Show()
+            Find(Of ComboBox)(window, "TargetSystemComboBox").SelectedValue = CInt(SystemTypes.Picoss_FX)
+            Dim lastField As TextBox = Find(Of Control)(window, "IpAddressNetworkBox").Controls.OfType(Of TextBox)().Last()
+            lastField.Text = String.Empty
+            lastField.Text = "1"
+            Dim tools As ToolStrip = window.Controls.OfType(Of ToolStrip)().First(Function(x) x.Items.ContainsKey("StartToolStripButton"))
+            Dim start As ToolStripItem = tools.Items("StartToolStripButton")
+            Assert.That(start.Enabled, [Is].True)
+
+            Dim saved As Boolean = False
+            Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler timer.Tick, Sub()
+                                           Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                           If dialog Is Nothing OrElse saved Then Return
+                                           saved = True
+                                           SaveAs(dialog, output)
+                                       End Sub
+                timer.Start()
+                Assert.That(CloseMessages(Sub() start.PerformClick()), [Is].Empty)
+            End Using
+
+            Dim sheet As GrapeCity.Win.ElTabelleSheet.Sheet = Find(Of GrapeCity.Win.ElTabelleSheet.Sheet)(window, "PulseDataSheet")
+            Assert.That(sheet.MaxRows, [Is].EqualTo(1))
+            Assert.That(sheet.RowHeaders(0, 0).Caption, [Is].EqualTo("Main"))
+            Assert.That(IO.File.Exists(output), "the history is written at each reading")
+            tools.Items("StopToolStripButton").PerformClick()
         End Using
     End Sub
 
