@@ -8,4 +8,4 @@ Imports System.Runtime.CompilerServices
 <Assembly: AssemblyCopyright("Copyright (C) Midarel. All rights reserved.")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
-<Assembly: InternalsVisibleTo("Midarel.Tests")>
+<Assembly: InternalsVisibleTo("Midarel.IT.Tests")>

@@ -14,7 +14,7 @@ Public Class ITMainWindowTests
 
     <SetUp>
     Public Sub SetUp()
-        _window = ITDialogTests.WithItMessages(New MainWindow())
+        _window = New MainWindow()
         _window.Show()
         Application.DoEvents()
     End Sub

@@ -21,14 +21,6 @@ Public Class ITDialogTests
         Directory.CreateDirectory(_folder)
     End Sub
 
-    ''' <summary>
-    ''' MidarelIT のメッセージ表を読むダイアログ。
-    ''' </summary>
-    Friend Shared Function WithItMessages(Of T As PSC.Framework.UI.Forms.Control.BasicForm)(ByVal window As T) As T
-        window.MessageManager.Resource = Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "IT", "Messages.xml")
-        Return window
-    End Function
-
     <TearDown>
     Public Sub TearDown()
         Directory.Delete(_folder, True)
@@ -55,7 +47,7 @@ Public Class ITDialogTests
 
     <Test>
     Public Sub WarningDialog_ShowsMessageNoText_AndOkFollowsTheConfirmation()
-        Using dialog As WarningDialog = WithItMessages(New WarningDialog())
+        Using dialog As WarningDialog = New WarningDialog()
             dialog.MessageNo = 104
             dialog.Show()
             Dim confirm As CheckBox = DirectCast(dialog.Controls.Find("MessageCheckBox", True).Single(), CheckBox)
@@ -71,7 +63,7 @@ Public Class ITDialogTests
 
     <Test>
     Public Sub RestoreFolder_NeedsBackupZipWithBackupTxt()
-        Using dialog As RestoreConfirmDialog = WithItMessages(New RestoreConfirmDialog())
+        Using dialog As RestoreConfirmDialog = New RestoreConfirmDialog()
             Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(601)))
             Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
             MakeZip("backup.zip", "other.txt")
@@ -87,7 +79,7 @@ Public Class ITDialogTests
         Directory.CreateDirectory(Path.Combine(_folder, "trend"))
         IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "12345")
         IO.File.WriteAllText(Path.Combine(_folder, "trend.txt"), "trend/t1.dat" & vbTab & "5" & vbCrLf)
-        Using dialog As RestoreConfirmDialog = WithItMessages(New RestoreConfirmDialog())
+        Using dialog As RestoreConfirmDialog = New RestoreConfirmDialog()
             Dim hasTrendFile As MethodInfo = GetType(RestoreConfirmDialog).GetMethod("HasTrendFile", BindingFlags.NonPublic Or BindingFlags.Instance)
             Assert.That(hasTrendFile.Invoke(dialog, New Object() {_folder}), [Is].True)
             IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "1234")
@@ -97,7 +89,7 @@ Public Class ITDialogTests
 
     <Test>
     Public Sub UpgradeFolder_NeedsVersionupZipWithVersionTxt()
-        Using dialog As UpgradeConfirmDialog = WithItMessages(New UpgradeConfirmDialog())
+        Using dialog As UpgradeConfirmDialog = New UpgradeConfirmDialog()
             Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(701)))
             MakeZip("versionup.zip", "backup.txt")
             Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(702)))
