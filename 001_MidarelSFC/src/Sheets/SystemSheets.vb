@@ -71,7 +71,7 @@ Namespace Sheets
         End Sub
 
         ''' <summary>The value a row shows (Nothing for a row without a property).</summary>
-        Public Function GetSettingValue(ByVal row As SystemSettingRows) As Object
+        Private Function GetSettingValue(ByVal row As SystemSettingRows) As Object
             If row >= SystemSettingRows.Contact01 AndAlso row < SystemSettingRows.Contact01 + ContactCount Then
                 Dim index As Integer = row - SystemSettingRows.Contact01
                 If Me.Settings.SystemSetting.Contacts Is Nothing OrElse index >= Me.Settings.SystemSetting.Contacts.Length Then Return Nothing
