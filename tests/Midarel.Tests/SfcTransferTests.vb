@@ -182,10 +182,10 @@ Public Class SfcTransferTests
     End Sub
 
     ''' <summary>
-    ''' Saves into the file dialog that is open (Mono's dialog form: its editable file name box
-    ''' and its Save button).
+    ''' Answers the file dialog that is open (Mono's dialog form: its editable file name box
+    ''' and its Save or Open button).
     ''' </summary>
-    Private Shared Sub SaveAs(ByVal dialog As Form, ByVal filePath As String)
+    Private Shared Sub SaveAs(ByVal dialog As Form, ByVal filePath As String, Optional ByVal button As String = "Save")
         Dim all As New List(Of Control)
         Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
         Do While pending.Count > 0
@@ -196,7 +196,7 @@ Public Class SfcTransferTests
             Next
         Loop
         all.OfType(Of ComboBox)().First(Function(x) x.GetType() Is GetType(ComboBox) AndAlso x.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
-        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = "Save").PerformClick()
+        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
     <Test>
@@ -231,6 +231,46 @@ Public Class SfcTransferTests
             Assert.That(sheet.RowHeaders(0, 0).Caption, [Is].EqualTo("Main"))
             Assert.That(IO.File.Exists(output), "the history is written at each reading")
             tools.Items("StopToolStripButton").PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The Excel template import as the main window runs it (Tool > Import > CM): the file is
+    ''' chosen, ProcessProgressDialog follows the import, the settings open in the configuration window.
+    ''' </summary>
+    <Test>
+    Public Sub MainWindowImport_ProgressDialog_OpensTheImportedSettings()
+        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True)
+        Dim book As NPOI.HSSF.UserModel.HSSFWorkbook
+        Using stream As New FileStream(modelDefault.GetAddressFullPath(), FileMode.Open, FileAccess.Read)
+            book = New NPOI.HSSF.UserModel.HSSFWorkbook(stream)
+        End Using
+        book.GetSheet("System").GetRow(1).GetCell(1).SetCellValue("Imported building")
+        Dim filled As String = Path.Combine(_folder, "filled.xls")
+        Directory.CreateDirectory(_folder)
+        Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
+            book.Write(stream, True)
+        End Using
+
+        Using window As New SFC.MainWindow() With {.Parameter = NewParameter(), .SheetSetting = New SheetSettingManager().GetSheetSetting()}
+            window.Show()
+            Dim menu As MenuStrip = window.Controls.OfType(Of MenuStrip)().First()
+            Dim import As ToolStripItem = DirectCast(DirectCast(menu.Items("ToolToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ToolImportToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ToolImportCMToolStripMenuItem")
+            Dim chosen As Boolean = False
+            Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler timer.Tick, Sub()
+                                           Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                           If dialog Is Nothing OrElse chosen Then Return
+                                           chosen = True
+                                           SaveAs(dialog, filled, "Open")
+                                       End Sub
+                timer.Start()
+                Assert.That(CloseMessages(Sub() import.PerformClick()), [Is].Empty)
+            End Using
+
+            Dim configuration As SFC.SystemConfigurationWindow = Application.OpenForms.OfType(Of SFC.SystemConfigurationWindow)().Single()
+            Assert.That(configuration.Settings.SystemSetting.BuildingName, [Is].EqualTo("Imported building"))
+            configuration.Dispose()
         End Using
     End Sub
 
