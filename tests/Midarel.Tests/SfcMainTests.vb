@@ -167,4 +167,62 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    ''' <summary>The main window as Startup makes it, with one setting file in the history.</summary>
+    Private Shared Function StartMainWindow(ByVal historyFile As String) As MainWindow
+        Dim parameter As New Parameter()
+        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
+        parameter.ProjectEntity.Frequency = 50
+        parameter.ProjectEntity.Customer = "Europe"
+        parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyFile, New SFC.Manager.SettingManager().Read(historyFile))
+        Dim window As New MainWindow()
+        window.Parameter = parameter
+        window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
+        window.Show()
+        Return window
+    End Function
+
+    <Test>
+    Public Sub MainWindow_HistoryDoubleClick_OpensTheFileInTheConfigurationWindow()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 2)
+        Try
+            Dim window As MainWindow = Nothing
+            Dim startMessages As List(Of String) = CloseMessages(Sub() window = StartMainWindow(path))
+            Assert.That(startMessages, [Is].Empty)
+            Using window
+                Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
+                Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
+                Dim sheet As Control = window.Controls.Find("HistorySheet", True)(0)
+                Dim messages As List(Of String) = CloseMessages(
+                    Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)}))
+                Assert.That(messages, [Is].Empty)
+                Dim opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+                Try
+                    Assert.That(opened.FilePath, [Is].EqualTo(path))
+                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
+                Finally
+                    opened.Dispose()
+                End Try
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MainWindow_DeleteAllHistory_Confirmed_EmptiesTheRecentFiles()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "ToolHistoryDeleteAllToolStripMenuItem").PerformClick(), DialogResult.OK)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(102)}))
+                Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(0))
+                Assert.That(MenuItem(window, "FileRecentUseToolStripMenuItem").Enabled, [Is].False)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class
