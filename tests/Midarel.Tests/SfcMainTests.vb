@@ -38,15 +38,19 @@ Public Class SfcMainTests
         End Using
     End Sub
 
-    ''' <summary>Closes each message box shown while work runs, keeping its text.</summary>
-    Private Shared Function CloseMessages(ByVal work As Action) As List(Of String)
+    ''' <summary>Closes each message box shown while work runs (with answer if given), keeping its text.</summary>
+    Private Shared Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
         Dim messages As New List(Of String)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
                     For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
                         messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                        box.Close()
+                        If answer = DialogResult.None Then
+                            box.Close()
+                        Else
+                            box.DialogResult = answer
+                        End If
                     Next
                 End Sub
             timer.Start()
@@ -59,10 +63,16 @@ Public Class SfcMainTests
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>A menu item of the window (a Friend WithEvents field).</summary>
+    Private Shared Function MenuItem(ByVal window As Form, ByVal name As String) As ToolStripMenuItem
+        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripMenuItem)
+    End Function
+
     Private Shared Function WriteSetting(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".msf")
         Dim settings As New Midarel.Entity.Settings(systemType)
         settings.SystemModelNo = modelNo
+        settings.Frequency = 50
         settings.Customer = "Europe"
         Call New SFC.Manager.SettingManager().Write(path, settings)
         Return path
@@ -154,6 +164,64 @@ Public Class SfcMainTests
         Finally
             IO.File.Delete(source)
             IO.File.Delete(destination)
+        End Try
+    End Sub
+
+    ''' <summary>The main window as Startup makes it, with one setting file in the history.</summary>
+    Private Shared Function StartMainWindow(ByVal historyFile As String) As MainWindow
+        Dim parameter As New Parameter()
+        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
+        parameter.ProjectEntity.Frequency = 50
+        parameter.ProjectEntity.Customer = "Europe"
+        parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyFile, New SFC.Manager.SettingManager().Read(historyFile))
+        Dim window As New MainWindow()
+        window.Parameter = parameter
+        window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
+        window.Show()
+        Return window
+    End Function
+
+    <Test>
+    Public Sub MainWindow_HistoryDoubleClick_OpensTheFileInTheConfigurationWindow()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 2)
+        Try
+            Dim window As MainWindow = Nothing
+            Dim startMessages As List(Of String) = CloseMessages(Sub() window = StartMainWindow(path))
+            Assert.That(startMessages, [Is].Empty)
+            Using window
+                Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
+                Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
+                Dim sheet As Control = window.Controls.Find("HistorySheet", True)(0)
+                Dim messages As List(Of String) = CloseMessages(
+                    Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)}))
+                Assert.That(messages, [Is].Empty)
+                Dim opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+                Try
+                    Assert.That(opened.FilePath, [Is].EqualTo(path))
+                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
+                Finally
+                    opened.Dispose()
+                End Try
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MainWindow_DeleteAllHistory_Confirmed_EmptiesTheRecentFiles()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "ToolHistoryDeleteAllToolStripMenuItem").PerformClick(), DialogResult.OK)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(102)}))
+                Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(0))
+                Assert.That(MenuItem(window, "FileRecentUseToolStripMenuItem").Enabled, [Is].False)
+            End Using
+        Finally
+            IO.File.Delete(path)
         End Try
     End Sub
 
