@@ -225,4 +225,43 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub MainWindow_FileOfAnotherRegion_IsRefusedWithMessage111()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim settings As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(path)
+            settings.CountryType = Midarel.CountryTypes.China
+            Call New SFC.Manager.SettingManager().Write(path, settings)
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "FileRecentUseToolStripMenuItem").DropDownItems(0).PerformClick())
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(111)}))
+                Assert.That(Application.OpenForms.OfType(Of SystemConfigurationWindow)(), [Is].Empty)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MainWindow_ModelMenu_SetsFrequencyAndCustomerOfTheProject()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                ' The saved 50 Hz / Europe is checked at start.
+                Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].True)
+                MenuItem(window, "ToolFrequency60HzKoreaModelToolStripMenuItem").PerformClick()
+                Assert.That(window.Parameter.ProjectEntity.Frequency, [Is].EqualTo(60))
+                Assert.That(window.Parameter.ProjectEntity.Customer, [Is].EqualTo("Korea"))
+                Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].False)
+                Assert.That(MenuItem(window, "ToolFrequency60HzKoreaModelToolStripMenuItem").Checked, [Is].True)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class
