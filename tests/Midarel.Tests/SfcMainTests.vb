@@ -264,4 +264,43 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub MainWindow_New_OpensTheChosenSystemsDefaultModelInTheConfigurationWindow()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                ' The system select dialog is modal: choose CM there and press OK.
+                Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler timer.Tick,
+                        Sub()
+                            Dim dialog As SystemSelectDialog = Application.OpenForms.OfType(Of SystemSelectDialog)().FirstOrDefault(Function(f) f.Visible)
+                            If dialog Is Nothing Then Return
+                            timer.Stop()
+                            Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(Midarel.SystemTypes.CM)
+                            Find(Of Button)(dialog, "OKActionButton").PerformClick()
+                        End Sub
+                    timer.Start()
+                    Dim messages As List(Of String) = CloseMessages(Sub() Find(Of Button)(window, "CreateButton").PerformClick())
+                    Assert.That(messages, [Is].Empty)
+                End Using
+                Dim opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+                Try
+                    Assert.That(opened.FilePath, [Is].Empty)
+                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
+                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
+                    Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
+                    Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
+                Finally
+                    opened.Dispose()
+                End Try
+                ' A new file is not a history entry.
+                Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(1))
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class
