@@ -303,4 +303,20 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub MainWindow_InitializerMissing_DisablesTheInitializationItem()
+        ' The tests' Initializer (MidarelIT.exe) is not beside them.
+        Assert.That(IO.File.Exists(IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "MidarelIT.exe")), [Is].False)
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Assert.That(MenuItem(window, "ToolInitializationToolStripMenuItem").Enabled, [Is].False)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class
