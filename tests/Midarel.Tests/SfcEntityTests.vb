@@ -220,6 +220,10 @@ Public Class SfcEntityTests
             Next
         Next
         Assert.That(numbers.Contains(0), [Is].False)
+        ' A count above the interfaces a server has (the server sheet allows it) adds the rest.
+        Dim server6 As New ServerSetting With {.DigitalIOCount = 6}
+        Assert.That(server6.DigitalIOInterface(5).InterfaceNo, [Is].EqualTo(6))
+        Assert.That(server6.DigitalIOInterface(5).Channels.Length, [Is].EqualTo(ServerSetting.ChannelCount))
     End Sub
 
     <Test>
