@@ -1,13 +1,9 @@
 Imports System.IO
 Imports System.IO.Compression
-Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Midarel.Entity
 Imports Midarel.Net.Scripts
 Imports Midarel.SFC.Entity
 Imports PSC.Framework.Net.Scripts
-Imports PSC.Framework.UI.Forms.Control
-Imports PSC.Framework.Util
 
 Namespace Controller
 
@@ -15,29 +11,17 @@ Namespace Controller
     ''' コントローラとの通信（アップロード、設定ダウンロード、パルスダウンロード）。
     ''' Runs the operation's action script (Scripts\SettingTransfer.xml, one Script per
     ''' operation) in the background, action by action, against server.Address on the port of app
-    ''' setting ControllerPort. The events are raised on the thread of SynchronizingObject.
+    ''' setting ControllerPort (ScriptController). StatusChanged: CommandEventTypes (upload,
+    ''' pulse) or CommandReceiveState (setting download).
     ''' </summary>
     Public Class OperationController
+        Inherits ScriptController
 
         Private Const ScriptFileName As String = "SettingTransfer.xml"
         ''' <summary>
         ''' 送信する定義ファイルを入れるフォルダ名（パッケージ内・ダウンロード先）
         ''' </summary>
         Private Const DefFolderName As String = "def"
-
-        ''' <summary>
-        ''' Progress texts by key (an action's Message names its key).
-        ''' </summary>
-        Public Property Messages As Dictionary(Of String, String)
-        Public Property SynchronizingObject As System.ComponentModel.ISynchronizeInvoke
-
-        Public Event ProcessStateChanged As EventHandler(Of ProcessStateChangedEventArgs)
-        Public Event ProgressChanged As EventHandler(Of ProgressChangedEventArgs)
-        ''' <summary>
-        ''' CommandEventTypes (upload, pulse) or CommandReceiveState (setting download).
-        ''' </summary>
-        Public Event StatusChanged As EventHandler(Of StatusChangedEventArgs)
-        Public Event ActionExecution As EventHandler(Of ActionExecutionEventArgs)
 
 #Region " Operations "
 
@@ -83,9 +67,7 @@ Namespace Controller
 
         Private Sub Begin(ByVal scriptName As String, ByVal folder As String, ByVal server As ServerEntity,
                           ByVal values As Dictionary(Of String, String), ByVal additionalFiles As List(Of FileInfo))
-            Dim worker As New Thread(Sub() Run(scriptName, folder, server, values, additionalFiles))
-            worker.IsBackground = True
-            worker.Start()
+            BeginRun(Sub() Run(scriptName, folder, server, values, additionalFiles))
         End Sub
 
         Private Shared Function NewValues(ByVal folder As String, ByVal server As ServerEntity) As Dictionary(Of String, String)
@@ -108,32 +90,23 @@ Namespace Controller
                         ByVal values As Dictionary(Of String, String), ByVal additionalFiles As List(Of FileInfo))
             Dim package As String = Nothing
             Try
-                Dim appFolder As String = Path.GetDirectoryName(GetType(OperationController).Assembly.Location)
-                Dim script As List(Of ActionEntity) = ScriptFile.Read(Path.Combine(appFolder, "Scripts", ScriptFileName), scriptName)
-                Dim client As New ActionClient(server.Address, Integer.Parse(AppUtils.GetAppSetting("ControllerPort")))
+                Dim script As List(Of ActionEntity) = ReadScript(ScriptFileName, scriptName)
+                Dim client As ActionClient = NewClient(server)
 
                 Dim replies As New Dictionary(Of String, String)
                 For index As Integer = 0 To script.Count - 1
                     Dim action As ActionEntity = script(index)
-                    If Not IsWanted(action.Condition, values, replies) Then
+                    If Not IsWanted(action.Condition, replies, Function(name) values.ContainsKey(name) AndAlso Not String.IsNullOrEmpty(values(name))) Then
                         Continue For
                     End If
-                    Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(index * 100 \ script.Count, GetMessage(action.Message))))
+                    OnProgressChanged(index * 100 \ script.Count, GetMessage(action.Message))
 
                     If action.Pack Then
                         package = PackSetting(folder, server, additionalFiles)
                         values("Package") = package
                     End If
 
-                    Dim reply As String
-                    Try
-                        reply = Execute(client, action, values)
-                    Catch ex As Exception
-                        Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, ex)))
-                        Throw
-                    End Try
-                    Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
-                    replies(action.Identifier) = reply.Trim()
+                    Dim reply As String = RunAction(action, replies, Function() Execute(client, action, values))
 
                     If action.Identifier = "setting_info" Then
                         ' コントローラの設定ファイル名
@@ -141,7 +114,7 @@ Namespace Controller
                     End If
                 Next
 
-                Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(100, GetMessage("Complete"))))
+                OnProgressChanged(100, GetMessage("Complete"))
                 Finish(scriptName, folder, server, values)
             Catch ex As Exception
                 Fail(scriptName, server, ex)
@@ -157,7 +130,7 @@ Namespace Controller
             Select Case scriptName
                 Case "Upload"
                     OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.UploadFinished, server, Nothing)
-                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Completed, GetMessage("Complete"), Nothing)))
+                    OnProcessStateChanged(ProcessState.Completed, GetMessage("Complete"), Nothing)
                 Case "SettingDownload"
                     If String.IsNullOrEmpty(values("File")) Then
                         Throw New InvalidOperationException(GetMessage("CannotFoundFile"))
@@ -165,11 +138,11 @@ Namespace Controller
                     server.SetParameter("SettingFileInfo", values("File"))
                     server.SetParameter("DefFolderName", DefFolderName)
                     OnStatusChanged(Global.Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)
-                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
+                    OnProcessStateChanged(ProcessState.Success, GetMessage("Complete"), Nothing)
                 Case "PulseDownload"
                     ReadPulse(Path.Combine(folder, "pulse.txt"), CType(server.State(1), List(Of PulseCheckEntity)))
                     OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.Pulse, server, Nothing)
-                    Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Success, GetMessage("Complete"), Nothing)))
+                    OnProcessStateChanged(ProcessState.Success, GetMessage("Complete"), Nothing)
             End Select
         End Sub
 
@@ -182,19 +155,19 @@ Namespace Controller
                 Case "PulseDownload"
                     OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.Error, server, ex)
             End Select
-            Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Failed, ex.Message, ex)))
+            OnProcessStateChanged(ProcessState.Failed, ex.Message, ex)
         End Sub
 
         ''' <summary>
         ''' Sends one action. A file sent or received is announced with its name (Started).
         ''' </summary>
         Private Function Execute(ByVal client As ActionClient, ByVal action As ActionEntity, ByVal values As Dictionary(Of String, String)) As String
-            Dim request As String = Resolve(action.Request, values)
-            Dim sendPath As String = ResolvePath(action.Send, values)
-            Dim receivePath As String = ResolvePath(action.Receive, values)
+            Dim lookup As Func(Of String, String) = Function(name) values(name)
+            Dim request As String = Resolve(action.Request, lookup)
+            Dim sendPath As String = ResolvePath(action.Send, lookup)
+            Dim receivePath As String = ResolvePath(action.Receive, lookup)
             If sendPath IsNot Nothing OrElse receivePath IsNot Nothing Then
-                Dim name As String = If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath))
-                Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Started, name, Nothing)))
+                OnProcessStateChanged(ProcessState.Started, If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath)), Nothing)
             End If
 
             Dim reply As String = client.Execute(action, request, sendPath, receivePath, Sub(size As Long)
@@ -277,64 +250,6 @@ Namespace Controller
             Next
             Return result
         End Function
-
-#End Region
-
-#Region " Script values "
-
-        ''' <summary>
-        ''' Replaces each {Name} of a script text by the operation's value of that name.
-        ''' </summary>
-        Private Shared Function Resolve(ByVal text As String, ByVal values As Dictionary(Of String, String)) As String
-            If String.IsNullOrEmpty(text) Then Return text
-            Return Regex.Replace(text, "\{(\w+)\}", Function(m As Match) values(m.Groups(1).Value))
-        End Function
-
-        Private Shared Function ResolvePath(ByVal text As String, ByVal values As Dictionary(Of String, String)) As String
-            If String.IsNullOrEmpty(text) Then Return Nothing
-            Return Resolve(text, values).Replace("/"c, Path.DirectorySeparatorChar)
-        End Function
-
-        ''' <summary>
-        ''' An action runs when its condition is empty, is identifier=reply of an earlier action
-        ''' that answered so, or names a value that is set.
-        ''' </summary>
-        Private Shared Function IsWanted(ByVal condition As String, ByVal values As Dictionary(Of String, String), ByVal replies As Dictionary(Of String, String)) As Boolean
-            If String.IsNullOrEmpty(condition) Then Return True
-            Dim reply As String = Nothing
-            If condition.Contains("=") Then
-                Dim parts As String() = condition.Split("="c)
-                Return replies.TryGetValue(parts(0), reply) AndAlso reply = parts(1)
-            End If
-            Return values.TryGetValue(condition, reply) AndAlso Not String.IsNullOrEmpty(reply)
-        End Function
-
-        Private Function GetMessage(ByVal key As String) As String
-            Dim text As String = Nothing
-            If key IsNot Nothing AndAlso Messages IsNot Nothing Then
-                Messages.TryGetValue(key, text)
-            End If
-            Return text
-        End Function
-
-#End Region
-
-#Region " Events "
-
-        Private Sub OnStatusChanged(ByVal eventType As Integer, ByVal server As ServerEntity, ByVal ex As Exception)
-            Raise(Sub() RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(eventType, server, ex)))
-        End Sub
-
-        ''' <summary>
-        ''' Raises on the SynchronizingObject's thread and waits.
-        ''' </summary>
-        Private Sub Raise(ByVal raiser As Action)
-            If SynchronizingObject IsNot Nothing AndAlso SynchronizingObject.InvokeRequired Then
-                SynchronizingObject.Invoke(raiser, Nothing)
-            Else
-                raiser()
-            End If
-        End Sub
 
 #End Region
 

@@ -1,12 +1,9 @@
 Imports System.IO
 Imports System.IO.Compression
-Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Midarel.Entity
 Imports Midarel.File
 Imports Midarel.Net.Scripts
 Imports PSC.Framework.Net.Scripts
-Imports PSC.Framework.UI.Forms.Control
 Imports PSC.Framework.Util
 
 Namespace Controller
@@ -14,31 +11,19 @@ Namespace Controller
     ''' <summary>
     ''' Runs an operation on a controller in the background: the operation's action script
     ''' (Scripts\Operations.xml, one Script per OperationTypes name) is sent action by action
-    ''' to server.Address on the port of app setting ControllerPort. The events are raised on
-    ''' the thread of SynchronizingObject.
+    ''' to server.Address on the port of app setting ControllerPort (ScriptController).
+    ''' StatusChanged: 18 cancel allowed, 19 cancel no longer allowed, 20 a transfer of
+    ''' GetParameter("size") bytes starts, 21 GetParameter("traffic") more bytes went.
     ''' </summary>
     Public Class OperationController
+        Inherits ScriptController
 
         Private Const ScriptFileName As String = "Operations.xml"
 
         ''' <summary>
-        ''' Progress texts by key (an action's Message names its key).
-        ''' </summary>
-        Public Property Messages As Dictionary(Of String, String)
-        Public Property SynchronizingObject As System.ComponentModel.ISynchronizeInvoke
-
-        Public Event ProcessStateChanged As EventHandler(Of ProcessStateChangedEventArgs)
-        Public Event ProgressChanged As EventHandler(Of ProgressChangedEventArgs)
-        ''' <summary>
-        ''' 18 cancel allowed, 19 cancel no longer allowed, 20 a transfer of GetParameter("size")
-        ''' bytes starts, 21 GetParameter("traffic") more bytes went.
-        ''' </summary>
-        Public Event StatusChanged As EventHandler(Of StatusChangedEventArgs)
-        ''' <summary>
         ''' Before each action; Cancel stops the operation there (Canceled, then Failed).
         ''' </summary>
         Public Event ActionExecuting As EventHandler(Of ActionCancelEventArgs)
-        Public Event ActionExecution As EventHandler(Of ActionExecutionEventArgs)
 
 #Region " Operations "
 
@@ -77,25 +62,22 @@ Namespace Controller
         End Sub
 
         Private Sub Begin(ByVal operation As OperationTypes, ByVal server As ServerEntity)
-            Dim worker As New Thread(Sub() Run(operation, server))
-            worker.IsBackground = True
-            worker.Start()
+            BeginRun(Sub() Run(operation, server))
         End Sub
 
 #End Region
 
         Private Sub Run(ByVal operation As OperationTypes, ByVal server As ServerEntity)
             Try
-                Dim folder As String = Path.GetDirectoryName(GetType(OperationController).Assembly.Location)
-                Dim script As List(Of ActionEntity) = ScriptFile.Read(Path.Combine(folder, "Scripts", ScriptFileName), operation.ToString())
-                Dim client As New ActionClient(server.Address, Integer.Parse(AppUtils.GetAppSetting("ControllerPort")))
+                Dim script As List(Of ActionEntity) = ReadScript(ScriptFileName, operation.ToString())
+                Dim client As ActionClient = NewClient(server)
 
                 OnStatusChanged(18, server)
                 Dim committed As Boolean = False
                 Dim replies As New Dictionary(Of String, String)
                 For index As Integer = 0 To script.Count - 1
                     Dim action As ActionEntity = script(index)
-                    If Not IsWanted(action.Condition, server, replies) Then
+                    If Not IsWanted(action.Condition, replies, Function(name) IsSet(name, server)) Then
                         Continue For
                     End If
                     If action.Commit AndAlso Not committed Then
@@ -106,33 +88,24 @@ Namespace Controller
                     Dim executing As New ActionCancelEventArgs(action)
                     Raise(Sub() RaiseEvent ActionExecuting(Me, executing))
                     If executing.Cancel Then
-                        Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Canceled, Nothing, Nothing)))
-                        Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Failed, Nothing, New OperationCanceledException())))
+                        OnProcessStateChanged(ProcessState.Canceled, Nothing, Nothing)
+                        OnProcessStateChanged(ProcessState.Failed, Nothing, New OperationCanceledException())
                         Return
                     End If
 
-                    Dim percentage As Integer = index * 100 \ script.Count
-                    Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(percentage, GetMessage(action.Message))))
+                    OnProgressChanged(index * 100 \ script.Count, GetMessage(action.Message))
 
-                    Dim reply As String
-                    Try
-                        reply = Execute(client, action, server)
-                    Catch ex As Exception
-                        Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, ex)))
-                        Throw
-                    End Try
-                    Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
-                    replies(action.Identifier) = reply.Trim()
+                    Dim reply As String = RunAction(action, replies, Function() Execute(client, action, server))
 
                     If action.Service = "upgrade" Then
                         server.SetParameter("Upgrades", ReadUpgrades(reply))
                     End If
                 Next
 
-                Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(100, GetMessage("Complete"))))
-                Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Completed, GetMessage("Complete"), Nothing)))
+                OnProgressChanged(100, GetMessage("Complete"))
+                OnProcessStateChanged(ProcessState.Completed, GetMessage("Complete"), Nothing)
             Catch ex As Exception
-                Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Failed, ex.Message, ex)))
+                OnProcessStateChanged(ProcessState.Failed, ex.Message, ex)
             End Try
         End Sub
 
@@ -141,12 +114,12 @@ Namespace Controller
         ''' 20 with its size) and followed block by block (21).
         ''' </summary>
         Private Function Execute(ByVal client As ActionClient, ByVal action As ActionEntity, ByVal server As ServerEntity) As String
-            Dim request As String = Resolve(action.Request, server)
-            Dim sendPath As String = ResolvePath(action.Send, server)
-            Dim receivePath As String = ResolvePath(action.Receive, server)
+            Dim lookup As Func(Of String, String) = Function(name) GetValue(name, server)
+            Dim request As String = Resolve(action.Request, lookup)
+            Dim sendPath As String = ResolvePath(action.Send, lookup)
+            Dim receivePath As String = ResolvePath(action.Receive, lookup)
             If sendPath IsNot Nothing OrElse receivePath IsNot Nothing Then
-                Dim name As String = If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath))
-                Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(ProcessState.Restoring, name, Nothing)))
+                OnProcessStateChanged(ProcessState.Restoring, If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath)), Nothing)
             End If
             If action.Pack Then
                 sendPath = PackFiles(sendPath)
@@ -224,34 +197,14 @@ Namespace Controller
 #Region " Script values "
 
         ''' <summary>
-        ''' Replaces each {Name} of a script text by the server's value of that name.
+        ''' A condition that is no identifier=reply holds when it names a group the server's
+        ''' TruncateGroup holds, or a value that is set.
         ''' </summary>
-        Private Shared Function Resolve(ByVal text As String, ByVal server As ServerEntity) As String
-            If String.IsNullOrEmpty(text) Then Return text
-            Return Regex.Replace(text, "\{(\w+)\}", Function(m As Match) GetValue(m.Groups(1).Value, server))
-        End Function
-
-        ''' <summary>
-        ''' An action runs when its condition is empty, is identifier=reply of an earlier action
-        ''' that answered so, names a group the server's TruncateGroup holds, or names a value
-        ''' that is set.
-        ''' </summary>
-        Private Shared Function IsWanted(ByVal condition As String, ByVal server As ServerEntity, ByVal replies As Dictionary(Of String, String)) As Boolean
-            If String.IsNullOrEmpty(condition) Then Return True
-            If condition.Contains("=") Then
-                Dim parts As String() = condition.Split("="c)
-                Dim reply As String = Nothing
-                Return replies.TryGetValue(parts(0), reply) AndAlso reply = parts(1)
-            End If
+        Private Shared Function IsSet(ByVal condition As String, ByVal server As ServerEntity) As Boolean
             If [Enum].IsDefined(GetType(TruncateGroup), condition) Then
                 Return server.TruncateGroup.HasFlag(CType([Enum].Parse(GetType(TruncateGroup), condition), TruncateGroup))
             End If
             Return Not String.IsNullOrEmpty(GetValue(condition, server))
-        End Function
-
-        Private Shared Function ResolvePath(ByVal text As String, ByVal server As ServerEntity) As String
-            If String.IsNullOrEmpty(text) Then Return Nothing
-            Return Resolve(text, server).Replace("/"c, Path.DirectorySeparatorChar)
         End Function
 
         Private Shared Function GetValue(ByVal name As String, ByVal server As ServerEntity) As String
@@ -276,34 +229,6 @@ Namespace Controller
                     Throw New InvalidOperationException("Unknown script value {" & name & "}")
             End Select
         End Function
-
-        Private Function GetMessage(ByVal key As String) As String
-            Dim text As String = Nothing
-            If key IsNot Nothing AndAlso Messages IsNot Nothing Then
-                Messages.TryGetValue(key, text)
-            End If
-            Return text
-        End Function
-
-#End Region
-
-#Region " Events "
-
-        Private Sub OnStatusChanged(ByVal eventType As Integer, ByVal server As ServerEntity)
-            Raise(Sub() RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(eventType, server, Nothing)))
-        End Sub
-
-        ''' <summary>
-        ''' Raises on the SynchronizingObject's thread and waits, so a handler reads the server's
-        ''' "size" and "traffic" before the next block changes them.
-        ''' </summary>
-        Private Sub Raise(ByVal raiser As Action)
-            If SynchronizingObject IsNot Nothing AndAlso SynchronizingObject.InvokeRequired Then
-                SynchronizingObject.Invoke(raiser, Nothing)
-            Else
-                raiser()
-            End If
-        End Sub
 
 #End Region
 

@@ -1,0 +1,140 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports Midarel.Entity
+Imports PSC.Framework.Net.Scripts
+Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Util
+
+Namespace Net.Scripts
+
+    ''' <summary>
+    ''' What both programs' OperationController share: an operation's action script (one Script
+    ''' of a file in Scripts\ beside the program) runs in the background, action by action,
+    ''' against server.Address on the port of app setting ControllerPort. The events are raised
+    ''' on the thread of SynchronizingObject.
+    ''' </summary>
+    Public MustInherit Class ScriptController
+
+        ''' <summary>
+        ''' Progress texts by key (an action's Message names its key).
+        ''' </summary>
+        Public Property Messages As Dictionary(Of String, String)
+        Public Property SynchronizingObject As System.ComponentModel.ISynchronizeInvoke
+
+        Public Event ProcessStateChanged As EventHandler(Of ProcessStateChangedEventArgs)
+        Public Event ProgressChanged As EventHandler(Of ProgressChangedEventArgs)
+        ''' <summary>
+        ''' The program's own event numbers (see each OperationController).
+        ''' </summary>
+        Public Event StatusChanged As EventHandler(Of StatusChangedEventArgs)
+        Public Event ActionExecution As EventHandler(Of ActionExecutionEventArgs)
+
+        ''' <summary>
+        ''' Runs run on a background thread.
+        ''' </summary>
+        Protected Shared Sub BeginRun(ByVal run As Action)
+            Dim worker As New Thread(Sub() run())
+            worker.IsBackground = True
+            worker.Start()
+        End Sub
+
+        ''' <summary>
+        ''' The actions of Script scriptName of Scripts\fileName beside the program.
+        ''' </summary>
+        Protected Function ReadScript(ByVal fileName As String, ByVal scriptName As String) As List(Of ActionEntity)
+            Dim folder As String = Path.GetDirectoryName(Me.GetType().Assembly.Location)
+            Return ScriptFile.Read(Path.Combine(folder, "Scripts", fileName), scriptName)
+        End Function
+
+        Protected Shared Function NewClient(ByVal server As ServerEntity) As ActionClient
+            Return New ActionClient(server.Address, Integer.Parse(AppUtils.GetAppSetting("ControllerPort")))
+        End Function
+
+        ''' <summary>
+        ''' Runs one action through execute and keeps its reply (trimmed) under its identifier.
+        ''' ActionExecution tells how it went; a failure goes on to the caller.
+        ''' </summary>
+        Protected Function RunAction(ByVal action As ActionEntity, ByVal replies As Dictionary(Of String, String), ByVal execute As Func(Of String)) As String
+            Dim reply As String
+            Try
+                reply = execute()
+            Catch ex As Exception
+                Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, ex)))
+                Throw
+            End Try
+            Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
+            replies(action.Identifier) = reply.Trim()
+            Return reply
+        End Function
+
+#Region " Script values "
+
+        ''' <summary>
+        ''' Replaces each {Name} of a script text by the operation's value of that name.
+        ''' </summary>
+        Protected Shared Function Resolve(ByVal text As String, ByVal getValue As Func(Of String, String)) As String
+            If String.IsNullOrEmpty(text) Then Return text
+            Return Regex.Replace(text, "\{(\w+)\}", Function(m As Match) getValue(m.Groups(1).Value))
+        End Function
+
+        Protected Shared Function ResolvePath(ByVal text As String, ByVal getValue As Func(Of String, String)) As String
+            If String.IsNullOrEmpty(text) Then Return Nothing
+            Return Resolve(text, getValue).Replace("/"c, Path.DirectorySeparatorChar)
+        End Function
+
+        ''' <summary>
+        ''' An action runs when its condition is empty, is identifier=reply of an earlier action
+        ''' that answered so, or is a name isSet holds.
+        ''' </summary>
+        Protected Shared Function IsWanted(ByVal condition As String, ByVal replies As Dictionary(Of String, String), ByVal isSet As Func(Of String, Boolean)) As Boolean
+            If String.IsNullOrEmpty(condition) Then Return True
+            If condition.Contains("=") Then
+                Dim parts As String() = condition.Split("="c)
+                Dim reply As String = Nothing
+                Return replies.TryGetValue(parts(0), reply) AndAlso reply = parts(1)
+            End If
+            Return isSet(condition)
+        End Function
+
+        Protected Function GetMessage(ByVal key As String) As String
+            Dim text As String = Nothing
+            If key IsNot Nothing AndAlso Messages IsNot Nothing Then
+                Messages.TryGetValue(key, text)
+            End If
+            Return text
+        End Function
+
+#End Region
+
+#Region " Events "
+
+        Protected Sub OnProcessStateChanged(ByVal state As ProcessState, ByVal message As String, ByVal ex As Exception)
+            Raise(Sub() RaiseEvent ProcessStateChanged(Me, New ProcessStateChangedEventArgs(state, message, ex)))
+        End Sub
+
+        Protected Sub OnProgressChanged(ByVal percentage As Integer, ByVal message As String)
+            Raise(Sub() RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs(percentage, message)))
+        End Sub
+
+        Protected Sub OnStatusChanged(ByVal eventType As Integer, ByVal server As ServerEntity, Optional ByVal ex As Exception = Nothing)
+            Raise(Sub() RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(eventType, server, ex)))
+        End Sub
+
+        ''' <summary>
+        ''' Raises on the SynchronizingObject's thread and waits, so a handler reads what the
+        ''' event's objects hold (e.g. the server's "size" and "traffic") before they change.
+        ''' </summary>
+        Protected Sub Raise(ByVal raiser As Action)
+            If SynchronizingObject IsNot Nothing AndAlso SynchronizingObject.InvokeRequired Then
+                SynchronizingObject.Invoke(raiser, Nothing)
+            Else
+                raiser()
+            End If
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace
