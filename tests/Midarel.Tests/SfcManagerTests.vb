@@ -166,7 +166,7 @@ Public Class SfcManagerTests
 
     <Test>
     Public Sub Equipment_ComesFromTheAdditionalModelListWhenItMatches()
-        Assert.That(New EquipmentManager().GetModel(60, "Korea").GetIndoorCapacity(1, 2).Name, [Is].EqualTo("MMU-AP0091-6"))
+        Assert.That(New EquipmentManager().GetModel(60, "Korea").GetIndoorCapacity(1, 2).Name, [Is].EqualTo("IU-C091-6"))
         Assert.Throws(Of ApplicationException)(Sub() Call New EquipmentManager().GetModel(60, "Europe"))
 
         Dim chosen As String = Path.Combine(_folder, "models.xml")
@@ -260,7 +260,7 @@ Public Class SfcManagerTests
             Using stream As New FileStream(list, FileMode.Open, FileAccess.Read)
                 Dim book As New HSSFWorkbook(stream)
                 Assert.That(book.GetSheet("Indoor").LastRowNum, [Is].EqualTo(4))
-                Assert.That(book.GetSheet("Outdoor").GetRow(2).GetCell(4).StringCellValue, [Is].EqualTo("MMY-MAP0806-6,MMY-MAP0806-6"))
+                Assert.That(book.GetSheet("Outdoor").GetRow(2).GetCell(4).StringCellValue, [Is].EqualTo("OU-080-6,OU-080-6"))
             End Using
         Finally
             manager.Write(saved)
