@@ -137,8 +137,7 @@ Namespace UI.Forms.Control
         End Sub
 
         Private Function HasExclusionCharacter(ByVal text As String) As Boolean
-            If String.IsNullOrEmpty(Me.ExclusionString) Then Return False
-            Return text.IndexOfAny(Me.ExclusionString.ToCharArray()) >= 0
+            Return PSC.Framework.Util.StringUtils.HasExclusionCharacter(Me.ExclusionString, text)
         End Function
 
         Private Sub ShowExclusionMessage(ByVal position As Position)
