@@ -45,6 +45,29 @@ Public Class ITDialogTests
         End Try
     End Function
 
+    ''' <summary>
+    ''' Startup: a second MidarelIT exits while the first runs. Mono names another managed process
+    ''' after its executable, so both run under a copy of the runtime named MidarelIT (README).
+    ''' </summary>
+    <Test>
+    Public Sub SecondInstance_ExitsWhileTheFirstRuns()
+        Dim runtime As String = Path.Combine(_folder, "MidarelIT")
+        IO.File.Copy("/proc/self/exe", runtime)
+        Process.Start("chmod", "+x " & runtime).WaitForExit()
+        Dim program As String = GetType(MainWindow).Assembly.Location
+        Using first As Process = Process.Start(runtime, """" & program & """ /nosplash")
+            Try
+                Thread.Sleep(5000)
+                Assert.That(first.HasExited, [Is].False)
+                Using second As Process = Process.Start(runtime, """" & program & """ /nosplash")
+                    Assert.That(second.WaitForExit(20000), [Is].True, "the second instance is still running")
+                End Using
+            Finally
+                If Not first.HasExited Then first.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Test>
     Public Sub WarningDialog_ShowsMessageNoText_AndOkFollowsTheConfirmation()
         Using dialog As WarningDialog = New WarningDialog()
