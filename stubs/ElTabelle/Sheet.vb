@@ -1141,6 +1141,12 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ''' <summary>A typed character starts an edit of the active cell: the form's menu mnemonics do not take it.</summary>
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            If Not Char.IsControl(charCode) Then Return True
+            Return MyBase.IsInputChar(charCode)
+        End Function
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Handled OrElse _editPosition.Column >= 0 Then Return

@@ -67,9 +67,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>初期化 — the objects are cleared (the controller lists its defaults again).</summary>
+        ''' <summary>初期化 — the objects go back to the controller's defaults.</summary>
         Public Sub InitializeAllSettings()
-            Me.Items.Clear()
+            Midarel.SFC.Utility.SettingUtility.InitializeControlObjects(Me.Settings)
             SetValue()
         End Sub
 

@@ -142,6 +142,41 @@ Namespace Utility
             settings.SystemSetting.TemperatureGraphDisplayMinimum = TemperatureUtility.GetGraphDisplayMinimum(unit, Nothing)
             settings.SystemSetting.TemperatureGraphDisplayMaximum = TemperatureUtility.GetGraphDisplayMaximum(unit, Nothing)
             settings.SystemSetting.IndoorUnitCount = 0
+            'BACnet（CBSC）は制御通信の機器設定・優先設定の行も作る
+            If settings.SystemType = SystemTypes.CBSC Then
+                InitializeControlObjects(settings)
+                InitializeControlPriorities(settings)
+            End If
+        End Sub
+
+        ''' <summary>コントローラが見せるオブジェクトの種類（機器設定の初期の行）</summary>
+        Private Shared ReadOnly DefaultObjectTypes() As String = {
+            "Device", "Analog Input", "Analog Value", "Binary Input", "Binary Output", "Binary Value",
+            "Multi-state Input", "Multi-state Value", "Notification Class", "Schedule", "Calendar", "Trend Log"}
+
+        ''' <summary>
+        ''' 機器設定の初期値 — one object of each type, in use, instance No. 1, named as its
+        ''' type, with the system's event priority.
+        ''' </summary>
+        Public Shared Sub InitializeControlObjects(ByVal settings As Midarel.Entity.Settings)
+            settings.ControlObjects.Clear()
+            For Each objectType As String In DefaultObjectTypes
+                settings.ControlObjects.Add(New Midarel.Entity.ControlObjectEntity With {
+                    .ObjectType = objectType, .InstanceNo = 1, .Name = objectType, .Use = True,
+                    .EventPriority = settings.SystemSetting.EventPriority})
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' 優先設定の初期値 — one row per function that controls the indoor units (the control
+        ''' indoor tabs and the link), the first the highest (1).
+        ''' </summary>
+        Public Shared Sub InitializeControlPriorities(ByVal settings As Midarel.Entity.Settings)
+            settings.ControlPriorities.Clear()
+            Dim functions() As String = {"Fire alarm", "Power outage", "Private power generation", "Security", "Demand", "General", "Link"}
+            For i As Integer = 0 To functions.Length - 1
+                settings.ControlPriorities.Add(New Midarel.Entity.ControlPriorityEntity With {.FunctionName = functions(i), .Priority = i + 1})
+            Next
         End Sub
 
         ''' <summary>
