@@ -44,6 +44,20 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             End Set
         End Property
 
+        ''' <summary>
+        ''' 値。入力中の文字列があれば先に値にする（.NET の NumericUpDown と同じ。Mono は入力前の値を返す）。
+        ''' </summary>
+        Public Shadows Property Value() As Decimal
+            Get
+                Dim typed As Decimal
+                If Me.UserEdit OrElse (Decimal.TryParse(Me.Text, typed) AndAlso typed <> MyBase.Value) Then Me.ValidateEditText()
+                Return MyBase.Value
+            End Get
+            Set(ByVal value As Decimal)
+                MyBase.Value = value
+            End Set
+        End Property
+
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             If Not String.IsNullOrEmpty(_possiblePattern) AndAlso Not Char.IsControl(e.KeyChar) _
                AndAlso Not Regex.IsMatch(e.KeyChar.ToString(), "^" & _possiblePattern & "$") Then
