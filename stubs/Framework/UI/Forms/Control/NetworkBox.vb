@@ -1,5 +1,6 @@
 ' Stand-in for the maker's framework: PSC.Framework.UI.Forms.Control.NetworkBox
-' (an IPv4 address entry: four number fields separated by dots, FieldChanged as a field changes).
+' (an IPv4 address entry: four number fields separated by dots, FieldChanged as a field changes,
+' whether the user types or code sets Text).
 Imports System.ComponentModel
 
 Namespace Global.PSC.Framework.UI.Forms.Control
@@ -16,7 +17,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
         Private _readOnly As Boolean
         Private _settingText As Boolean
 
-        ''' <summary>いずれかのフィールドの値が変わった時に発生します。</summary>
+        ''' <summary>いずれかのフィールドの値が変わった時（Text の設定を含む）に発生します。</summary>
         Public Event FieldChanged As EventHandler(Of NetworkBoxFieldChangedEventArgs)
 
         Public Sub New()
@@ -104,6 +105,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
                     _settingText = False
                 End Try
                 OnTextChanged(EventArgs.Empty)
+                RaiseEvent FieldChanged(Me, New NetworkBoxFieldChangedEventArgs())
             End Set
         End Property
 
