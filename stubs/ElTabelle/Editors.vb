@@ -110,6 +110,10 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet.Editors
         Public Property Editable As Boolean
 
         Public Function FindItem(ByVal value As Object) As ComboItem
+            ' An enum value matches the item of its integer value.
+            If value IsNot Nothing AndAlso value.GetType().IsEnum Then
+                value = Convert.ChangeType(value, [Enum].GetUnderlyingType(value.GetType()), CultureInfo.InvariantCulture)
+            End If
             For Each item As ComboItem In Items
                 If Object.Equals(item.Value, value) Then Return item
                 If item.Value IsNot Nothing AndAlso value IsNot Nothing AndAlso
