@@ -356,7 +356,9 @@ Public Class ControllerServer
     ''' restore: the backup's ROM must be the installed ROM; restore_exe: so must every other
     ''' version in it; rom: the package's ROM must not be older than the installed one;
     ''' upgrade: nor any other version in it (answers "same" when one of them is installed
-    ''' already); check: at least one version must differ.
+    ''' already); check: at least one version must differ; setting: the installed ROM must not
+    ''' be older than the program that wrote the setting package's definition files
+    ''' (def/Version.txt Program=, compared on its major.minor; nothing to check without them).
     ''' A refusal answers 409 with the reason.
     ''' </summary>
     Private Function Confirm(ByVal request As String) As String
@@ -385,6 +387,24 @@ Public Class ControllerServer
                 Dim package As Dictionary(Of String, String) = ReadUploadedVersions("versionup.zip", "version.txt")
                 If package.All(Function(x) installed.ContainsKey(x.Key) AndAlso CompareVersion(x.Value, installed(x.Key)) = 0) Then
                     Throw New RefusedException("every version in the package is installed already")
+                End If
+            Case "setting"
+                Dim written As New Dictionary(Of String, String)
+                Using archive As ZipArchive = OpenUploaded("setting.zip")
+                    Dim entry As ZipArchiveEntry = archive.GetEntry("def/Version.txt")
+                    If entry IsNot Nothing Then
+                        Using reader As New StreamReader(entry.Open(), Encoding.UTF8)
+                            written = ParseVersions(reader.ReadToEnd())
+                        End Using
+                    End If
+                End Using
+                Dim program As Version = Nothing
+                If Not written.ContainsKey("Program") OrElse Not Version.TryParse(written("Program"), program) Then
+                    Return "OK"
+                End If
+                Dim needed As String = program.Major & "." & program.Minor
+                If installed.ContainsKey("ROM") AndAlso CompareVersion(installed("ROM"), needed) < 0 Then
+                    Throw New RefusedException(String.Format("ROM {0} is older than the setting's program {1}", installed("ROM"), needed))
                 End If
             Case Else
                 Throw New ArgumentException("unknown check " & request)
