@@ -65,12 +65,14 @@ Namespace Net.Scripts
                             Directory.CreateDirectory(Path.GetDirectoryName(receivePath))
                             started(response.ContentLength)
                             Using file As New FileStream(receivePath, FileMode.Create, FileAccess.Write)
-                                Copy(reply, file, transferred)
+                                CheckLength(Copy(reply, file, transferred), response.ContentLength)
                             End Using
                             Return String.Empty
                         End If
-                        Using reader As New StreamReader(reply, Encoding.UTF8)
-                            Return reader.ReadToEnd()
+                        Using text As New MemoryStream()
+                            CheckLength(Copy(reply, text, Sub(count As Long)
+                                                              End Sub), response.ContentLength)
+                            Return Encoding.UTF8.GetString(text.ToArray())
                         End Using
                     End Using
                 End Using
@@ -89,14 +91,29 @@ Namespace Net.Scripts
             End Try
         End Function
 
-        Private Shared Sub Copy(ByVal source As Stream, ByVal destination As Stream, ByVal transferred As Action(Of Long))
+        ''' <summary>
+        ''' Copies source to its end; returns the bytes copied.
+        ''' </summary>
+        Private Shared Function Copy(ByVal source As Stream, ByVal destination As Stream, ByVal transferred As Action(Of Long)) As Long
             Dim buffer(BlockSize - 1) As Byte
+            Dim total As Long = 0
             Dim count As Integer = source.Read(buffer, 0, buffer.Length)
             Do While count > 0
                 destination.Write(buffer, 0, count)
                 transferred(count)
+                total += count
                 count = source.Read(buffer, 0, buffer.Length)
             Loop
+            Return total
+        End Function
+
+        ''' <summary>
+        ''' 途中で切れた応答: a reply that ends before its Content-Length (-1: not given) fails.
+        ''' </summary>
+        Private Shared Sub CheckLength(ByVal received As Long, ByVal contentLength As Long)
+            If contentLength >= 0 AndAlso received < contentLength Then
+                Throw New IOException(String.Format("The reply ended after {0} of {1} bytes.", received, contentLength))
+            End If
         End Sub
 
     End Class
