@@ -106,7 +106,7 @@ Namespace Controller
                         values("Package") = package
                     End If
 
-                    Dim reply As String = RunAction(action, replies, Function() Execute(client, action, values))
+                    Dim reply As String = RunAction(action, Function(name) values(name), replies, Function() Execute(client, action, values))
 
                     If action.Identifier = "setting_info" Then
                         ' コントローラの設定ファイル名

@@ -95,7 +95,7 @@ Namespace Controller
 
                     OnProgressChanged(index * 100 \ script.Count, GetMessage(action.Message))
 
-                    Dim reply As String = RunAction(action, replies, Function() Execute(client, action, server))
+                    Dim reply As String = RunAction(action, Function(name) GetValue(name, server), replies, Function() Execute(client, action, server))
 
                     If action.Service = "upgrade" Then
                         server.SetParameter("Upgrades", ReadUpgrades(reply))

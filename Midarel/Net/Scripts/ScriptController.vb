@@ -53,17 +53,22 @@ Namespace Net.Scripts
 
         ''' <summary>
         ''' Runs one action through execute and keeps its reply (trimmed) under its identifier.
-        ''' ActionExecution tells how it went; a failure goes on to the caller.
+        ''' ActionExecution tells how it went, with the action as it was sent (its Request with the
+        ''' values of getValue filled in); a failure goes on to the caller.
         ''' </summary>
-        Protected Function RunAction(ByVal action As ActionEntity, ByVal replies As Dictionary(Of String, String), ByVal execute As Func(Of String)) As String
+        Protected Function RunAction(ByVal action As ActionEntity, ByVal getValue As Func(Of String, String), ByVal replies As Dictionary(Of String, String), ByVal execute As Func(Of String)) As String
             Dim reply As String
+            Dim sent As ActionEntity = action
             Try
+                sent = New ActionEntity(action.Identifier, action.Service, Resolve(action.Request, getValue)) With {
+                    .Message = action.Message, .Send = action.Send, .Receive = action.Receive, .Condition = action.Condition,
+                    .Pack = action.Pack, .Extract = action.Extract, .Commit = action.Commit}
                 reply = execute()
             Catch ex As Exception
-                Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, ex)))
+                Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(sent, ex)))
                 Throw
             End Try
-            Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(action, Nothing)))
+            Raise(Sub() RaiseEvent ActionExecution(Me, New ActionExecutionEventArgs(sent, Nothing)))
             replies(action.Identifier) = reply.Trim()
             Return reply
         End Function
