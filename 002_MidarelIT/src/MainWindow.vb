@@ -615,6 +615,9 @@ Public Class MainWindow
 
     Protected Overrides Sub Initialize()
         MyBase.Initialize()
+        ' Mono's ToolStripPanel sizes itself to its first row only (the menu); the panel is kept
+        ' as high as the toolbar row below it, so that the Execute/Exit buttons show.
+        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, ToolStrip1.Bottom)
         Dim reader As New SFC.Manager.CorrespondenceModelManager()
         _systemModelList = reader.Read()
 
