@@ -16,8 +16,7 @@ Public Enum ServerTypes
     BACnetMSS = 16
 
     allhouse = 100
-    BACnet
-    Bac5100If
+    Bac5100If = 102
     BacLocal
     CM
     ColdHeat1000
@@ -45,4 +44,7 @@ Public Enum ServerTypes
     VideoProcessing_Scaling
     VideoProcessing_ScalingDSP
     WebIF
+
+    ' Other names of the servers above.
+    BACnet = WebIF          ' USB output of a BACnet system's setting: the main window writes it for WebIF
 End Enum

@@ -3,7 +3,8 @@
 ''' model tables), and -1 means no system chosen.
 ''' 0 to 2 are the Picoss controllers that take the language with ZServer, 3 always takes it,
 ''' 30 is Utility and 34/35 the I2 controllers (MidarelSFC's UploadWindow tests these numbers).
-''' The other names below are the names MidarelSFC's setting sheets use for their system families.
+''' The other names below are the names MidarelSFC's setting sheets use for their system families;
+''' a system offered by File > New keeps its number (the language resources list it).
 ''' </summary>
 Public Enum SystemTypes
     UNDEFINED = -1
@@ -35,28 +36,22 @@ Public Enum SystemTypes
     BSC
     CBBSC
     CBNT
-    CBSC
     CeilingSuspendedCassette
     centralcontroller
     centralcontrollerlite
-    ChillerCentralRemote
-    ChillerRemote
     CityMulti
     CITYMULTI_INTNET
-    CM
+    CM = 117
     Cmh
     Cmi
     Cms
     Cmx
     CompliantAdvanced
     CompliantBasic
-    CompliantChuGoku
     CompliantCM
     CompliantEX
-    CompliantHokuriku
     CompliantLarge
     CompliantLargeEX
-    CompliantMinami
     CompliantMulti
     CompliantTouch
     Compound
@@ -83,7 +78,6 @@ Public Enum SystemTypes
     FourLineControlType
     GATEWAY_TCS_H
     GPAC
-    Handy
     Hitachi_Set
     HOTEL
     HrcFresh
@@ -97,56 +91,68 @@ Public Enum SystemTypes
     LOSSNAY
     LOSSNAY_Centralized_Control_Set
     LOSSNAY_System
-    Mini
     MiniDc
     MLinkGateway
     Mr2
-    MultiRemote
-    NASRemote
+    MultiRemote = 175
+    NASRemote = 176
     NT
     OC_Set
     Outdoor_PURY
     PAC
-    PAC_Multi
     PAC_P
-    PAC_R
-    PAC_RB
     PAC_RP
     PC
-    PQ_CT
-    Rush
-    SAC
-    SAC_D
-    SAC_II
     SC
-    SeeMas
+    SeeMas = 193
     Setup
     Simple
     SixLineControlType
-    Smart
+    Smart = 197
     Standard
     STANDARD_AE_200
     STANDARD_TCS_H
-    TAE_200
     Tc
     Tch
     Tcs
     TouchScreen
-    TouchScreen_A
-    TouchScreen_B
-    TouchScreen_C
     Tsc
-    TSC0
-    TSC1
-    TSC128
+    TSC0 = 210
+    TSC1 = 211
+    TSC128 = 212
     Tsx
     VideoProcessing
     VrfController
     WallMountedCommercial
     Water_Source_VRF
-    WBC
-    WebBased
-    WirelessDIO
+    WBC = 218
     zonecontroller
     zonecontrollerlite
+    ' Other names of the systems above: the setting window's files name one system differently
+    ' from file to file; each such name takes the value of the system it stands for.
+    CBSC = BACnet                   ' SCW.24: "Only CBSC (BACnet)"
+    PQ_CT = BACnet                  ' CheckBACnet before DEF output, as BACnet before the tree display
+    Rush = Chiller                  ' CheckWebBased, as Chiller before DEF output
+    WebBased = Chiller              ' ChangeChannelItemWebBased: the web-based system of CheckWebBased
+    TAE_200 = Chiller               ' adds/removes the zones whose tools only Chiller shows
+    PAC_Multi = MultiRemote         ' CheckMultiRemote
+    ChillerRemote = NASRemote       ' CheckChillerRemote repeats the remote system checks
+    ChillerCentralRemote = NASRemote ' CheckChillerRemote
+    ' The touch screen controllers (CheckTouchScreen, ChangeChannelItemTouchScreen, touch screen CT):
+    ' each file lists the three in the same order as the template menus.
+    TouchScreen_A = TSC0
+    TouchScreen_B = TSC1
+    TouchScreen_C = TSC128
+    SAC_D = TSC0
+    SAC = TSC1                      ' the SAC layout keeps the demand outdoor tab for a touch screen CT (TSC1)
+    SAC_II = TSC128
+    Mini = TSC0
+    Handy = TSC1
+    WirelessDIO = TSC128
+    ' CheckCompliant
+    CompliantMinami = Compliant
+    CompliantHokuriku = Compliant
+    CompliantChuGoku = Compliant
+    PAC_RB = Compliant
+    PAC_R = Compliant
 End Enum

@@ -212,7 +212,7 @@ Public Class SfcConfigurationTests
     <Test>
     Public Sub SystemConfigurationWindow_IndoorNew_AddsAUnitWhenAZoneIsSelected()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Chiller) With {.SystemModelNo = 1}
         settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 1"))
         Using owner As New Form()
             owner.Show()

@@ -159,7 +159,7 @@ Public Class SfcManagerTests
         Assert.That(bacnet.Options.GetKeyValueEntity("DefaultModelNo").Value, [Is].EqualTo("1"))
         Assert.That(bacnet.ConnectableIndoorModel, [Is].EqualTo({ModelTypes.CAC, ModelTypes.Mr}))
         Assert.That(bacnet.DefaultAddress, [Is].EqualTo({"127.0.0.1", "127.0.0.1"}))
-        Assert.That(manager.GetSystemModelDefault(SystemTypes.BACnet, 9, False), [Is].Null)
+        Assert.That(manager.GetSystemModelDefault(SystemTypes.BACnet, 99, False), [Is].Null)
         Assert.That(SFC.Utility.SettingUtility.GetSystemModelNo(SystemTypes.BACnet, SFC.Utility.SettingUtility.GetBACnetServerType(2), True), [Is].EqualTo(2))
         Assert.That(New Midarel.Manager.BmsManager().GetBmsEntity(SystemTypes.TSC1, ServerTypes.TypeCT).FileExtension, [Is].EqualTo("msf"))
     End Sub
