@@ -16,7 +16,8 @@ Public Enum ServerTypes
     BACnetMSS = 16
 
     allhouse = 100
-    Bac5100If = 102
+    BACnet
+    Bac5100If
     BacLocal
     CM
     ColdHeat1000
@@ -44,7 +45,4 @@ Public Enum ServerTypes
     VideoProcessing_Scaling
     VideoProcessing_ScalingDSP
     WebIF
-
-    ' Other names of the servers above.
-    BACnet = WebIF          ' USB output of a BACnet system's setting: the main window writes it for WebIF
 End Enum

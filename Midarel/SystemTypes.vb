@@ -4,7 +4,7 @@
 ''' 0 to 2 are the Picoss controllers that take the language with ZServer, 3 always takes it,
 ''' 30 is Utility and 34/35 the I2 controllers (MidarelSFC's UploadWindow tests these numbers).
 ''' The other names below are the names MidarelSFC's setting sheets use for their system families;
-''' a system offered by File > New keeps its number (the language resources list it).
+''' each system has a fixed number, as File > New lists it (Resources/<lang>/SystemSelectDialog.xml).
 ''' </summary>
 Public Enum SystemTypes
     UNDEFINED = -1
@@ -27,119 +27,116 @@ Public Enum SystemTypes
     Picoss_I2 = 34
     Picoss_I2S = 35
 
-    ACP_Heat = 100
-    AdvancedGeneric
-    AdvancedIntelligent
-    AE_200
-    ATW
-    BM_Set
-    BSC
-    CBBSC
-    CBNT
-    CeilingSuspendedCassette
-    centralcontroller
-    centralcontrollerlite
-    CityMulti
-    CITYMULTI_INTNET
+    AdvancedGeneric = 101
+    AdvancedIntelligent = 102
+    AE_200 = 103
+    ATW = 104
+    BM_Set = 105
+    BSC = 106
+    CBBSC = 107
+    CBNT = 108
+    CeilingSuspendedCassette = 110
+    centralcontroller = 111
+    centralcontrollerlite = 112
+    CityMulti = 115
+    CITYMULTI_INTNET = 116
     CM = 117
-    Cmh
-    Cmi
-    Cms
-    Cmx
-    CompliantAdvanced
-    CompliantBasic
-    CompliantCM
-    CompliantEX
-    CompliantLarge
-    CompliantLargeEX
-    CompliantMulti
-    CompliantTouch
-    Compound
-    Connect_SetTypeControl
-    ControlPanel
-    CoolHeatControl
-    DC
-    DuctConcealed
-    EcoPower
-    EcoPowerLarge
-    EcoPowerStandardModel
-    EP_Set
-    ErvController
-    Esc
-    ExBACnet
-    ExGenericMulti
-    ExGenericMultiLonNV
-    ExGenericSingle
-    ExGenericSingleLonNV
-    ExTouchScreen
-    FloorStandingCommercial
-    FloorStandingPac
-    FMC
-    FourLineControlType
-    GATEWAY_TCS_H
-    GPAC
-    Hitachi_Set
-    HOTEL
-    HrcFresh
-    HrcVam
-    Hyoujiki
-    I
-    Intelligent
-    INTELLIGENT_AE_200
-    INTELLIGENT_TCS_H
-    LargeFloorStandingPac
-    LOSSNAY
-    LOSSNAY_Centralized_Control_Set
-    LOSSNAY_System
-    MiniDc
-    MLinkGateway
-    Mr2
+    Cmh = 118
+    Cmi = 119
+    Cms = 120
+    Cmx = 121
+    CompliantAdvanced = 122
+    CompliantBasic = 123
+    CompliantChuGoku = 124
+    CompliantEX = 126
+    CompliantHokuriku = 127
+    CompliantLarge = 128
+    CompliantLargeEX = 129
+    CompliantMinami = 130
+    CompliantMulti = 131
+    CompliantTouch = 132
+    Compound = 133
+    Connect_SetTypeControl = 134
+    ControlPanel = 135
+    CoolHeatControl = 136
+    DC = 137
+    DuctConcealed = 138
+    EcoPower = 139
+    EcoPowerLarge = 140
+    EcoPowerStandardModel = 141
+    ErvController = 143
+    Esc = 144
+    ExGenericMulti = 146
+    ExGenericMultiLonNV = 147
+    ExGenericSingle = 148
+    ExGenericSingleLonNV = 149
+    ExTouchScreen = 150
+    FloorStandingCommercial = 151
+    FloorStandingPac = 152
+    FMC = 153
+    GATEWAY_TCS_H = 155
+    GPAC = 156
+    Hitachi_Set = 158
+    HOTEL = 159
+    HrcFresh = 160
+    HrcVam = 161
+    Hyoujiki = 162
+    I = 163
+    INTELLIGENT_AE_200 = 165
+    INTELLIGENT_TCS_H = 166
+    LargeFloorStandingPac = 167
+    LOSSNAY = 168
+    LOSSNAY_Centralized_Control_Set = 169
+    LOSSNAY_System = 170
+    MiniDc = 172
+    MLinkGateway = 173
+    Mr2 = 174
     MultiRemote = 175
     NASRemote = 176
-    NT
-    OC_Set
-    Outdoor_PURY
-    PAC
-    PAC_P
-    PAC_RP
-    PC
-    SC
+    NT = 177
+    OC_Set = 178
+    Outdoor_PURY = 179
+    PAC = 180
+    PC = 186
+    SC = 192
     SeeMas = 193
-    Setup
-    Simple
-    SixLineControlType
+    Setup = 194
+    Simple = 195
     Smart = 197
-    Standard
-    STANDARD_AE_200
-    STANDARD_TCS_H
-    Tc
-    Tch
-    Tcs
-    TouchScreen
-    Tsc
+    Standard = 198
+    STANDARD_AE_200 = 199
+    STANDARD_TCS_H = 200
+    Tc = 202
+    Tch = 203
+    Tcs = 204
+    TouchScreen = 205
+    Tsc = 209
     TSC0 = 210
     TSC1 = 211
     TSC128 = 212
-    Tsx
-    VideoProcessing
-    VrfController
-    WallMountedCommercial
-    Water_Source_VRF
+    Tsx = 213
+    VideoProcessing = 214
+    VrfController = 215
+    WallMountedCommercial = 216
+    Water_Source_VRF = 217
     WBC = 218
-    zonecontroller
-    zonecontrollerlite
+    zonecontroller = 221
+    zonecontrollerlite = 222
+
     ' Other names of the systems above: the setting window's files name one system differently
     ' from file to file; each such name takes the value of the system it stands for.
     CBSC = BACnet                   ' SCW.24: "Only CBSC (BACnet)"
     PQ_CT = BACnet                  ' CheckBACnet before DEF output, as BACnet before the tree display
+    EP_Set = BACnet                 ' adds indoor units against BACnetSetting's count type and both limits, as BACnet does
     Rush = Chiller                  ' CheckWebBased, as Chiller before DEF output
     WebBased = Chiller              ' ChangeChannelItemWebBased: the web-based system of CheckWebBased
     TAE_200 = Chiller               ' adds/removes the zones whose tools only Chiller shows
+    ExBACnet = Chiller              ' web server or gateways by server integration, as TAE_200's server list
     PAC_Multi = MultiRemote         ' CheckMultiRemote
     ChillerRemote = NASRemote       ' CheckChillerRemote repeats the remote system checks
     ChillerCentralRemote = NASRemote ' CheckChillerRemote
     ' The touch screen controllers (CheckTouchScreen, ChangeChannelItemTouchScreen, touch screen CT):
-    ' each file lists the three in the same order as the template menus.
+    ' each file names the three in the same order, as the template menus list TSC0, TSC1, TSC128.
     TouchScreen_A = TSC0
     TouchScreen_B = TSC1
     TouchScreen_C = TSC128
@@ -149,10 +146,15 @@ Public Enum SystemTypes
     Mini = TSC0
     Handy = TSC1
     WirelessDIO = TSC128
-    ' CheckCompliant
-    CompliantMinami = Compliant
-    CompliantHokuriku = Compliant
-    CompliantChuGoku = Compliant
+    Intelligent = TSC0
+    FourLineControlType = TSC1
+    SixLineControlType = TSC128
+    ' CheckCompliant, in the order the tree display and DEF output list them.
     PAC_RB = Compliant
-    PAC_R = Compliant
+    PAC_R = CompliantMinami
+    PAC_P = CompliantHokuriku
+    PAC_RP = CompliantChuGoku
+    ' Two names of one system.
+    ACP_Heat = CoolHeatControl      ' resets the control mode of a changed unit for cool/heat mixed, as CoolHeatControl does
+    CompliantCM = TouchScreen       ' stores the server integration row whose change touchscreen checks (gateways x 256 units)
 End Enum

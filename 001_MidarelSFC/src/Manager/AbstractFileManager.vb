@@ -55,7 +55,7 @@ Namespace Manager
 
         Private Sub WriteVersion(ByVal path As String)
             Dim lines As New StringBuilder()
-            lines.AppendLine("SystemType=" & Me.Settings.SystemType.ToString())
+            lines.AppendLine("SystemType=" & EnumNames.GetName(Me.Settings.SystemType))
             lines.AppendLine("ServerType=" & Me.Settings.ServerType.ToString())
             lines.AppendLine("SystemModelNo=" & Me.Settings.SystemModelNo.ToString())
             If Me.OutputVersion IsNot Nothing Then

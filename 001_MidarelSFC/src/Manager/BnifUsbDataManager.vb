@@ -32,7 +32,7 @@ Namespace Manager
             Dim upload As String = Path.Combine(root, UploadFolderName)
             If Directory.Exists(upload) Then Directory.Delete(upload, True)
             Dim lines As New StringBuilder()
-            lines.AppendLine("SystemType=" & _settings.SystemType.ToString())
+            lines.AppendLine("SystemType=" & EnumNames.GetName(_settings.SystemType))
             lines.AppendLine("ServerType=" & _settings.ServerType.ToString())
             lines.AppendLine("SystemModelNo=" & _settings.SystemModelNo.ToString())
             lines.AppendLine("Requested=" & DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss"))

@@ -173,7 +173,7 @@ Namespace Manager
         Friend Shared Function ToText(ByVal value As Object) As String
             If value Is Nothing Then Return String.Empty
             If TypeOf value Is DateTime Then Return DirectCast(value, DateTime).ToString("yyyy/MM/dd HH:mm:ss", CultureInfo.InvariantCulture)
-            If TypeOf value Is [Enum] Then Return value.ToString()
+            If TypeOf value Is [Enum] Then Return EnumNames.GetName(DirectCast(value, [Enum]))
             Return Convert.ToString(value, CultureInfo.InvariantCulture)
         End Function
 

@@ -215,9 +215,9 @@ Namespace Utility
         ''' システム名（メッセージ表の "SystemName.{システム種別}"）。表に無ければ列挙体の名前。
         ''' </summary>
         Public Shared Function GetSystemName(ByVal systemType As SystemTypes, ByVal messageManager As MessageManager) As String
-            Dim name As String = messageManager.GetMessage("SystemName." & systemType.ToString())
+            Dim name As String = messageManager.GetMessage("SystemName." & EnumNames.GetName(systemType))
             If String.IsNullOrEmpty(name) Then
-                Return systemType.ToString()
+                Return EnumNames.GetName(systemType)
             End If
             Return name
         End Function
