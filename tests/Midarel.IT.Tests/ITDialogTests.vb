@@ -17,8 +17,7 @@ Public Class ITDialogTests
 
     <SetUp>
     Public Sub SetUp()
-        _folder = Path.Combine(Path.GetTempPath(), "ittest" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(_folder)
+        _folder = NewFolder("ittest")
     End Sub
 
     <TearDown>

@@ -14,9 +14,7 @@ Public Class ITMainWindowTests
 
     <SetUp>
     Public Sub SetUp()
-        _window = New MainWindow()
-        _window.Show()
-        Application.DoEvents()
+        _window = OpenWindow(New List(Of String))
     End Sub
 
     <TearDown>
@@ -32,10 +30,6 @@ Public Class ITMainWindowTests
         Application.DoEvents()
     End Sub
 
-    Private Function Find(ByVal name As String) As Control
-        Return _window.Controls.Find(name, True).Single()
-    End Function
-
     Private Function CallPrivate(ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return GetType(MainWindow).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_window, args)
     End Function
@@ -46,7 +40,7 @@ Public Class ITMainWindowTests
         Assert.That(_window.TargetSystemComboBox.SelectedValue, [Is].EqualTo(CInt(SystemTypes.Picoss_GX)))
         Assert.That(_window.TargetSystemModelComboBox.Text, [Is].EqualTo("GX server"))
         Assert.That(_window.IpAddressNetworkBox.Text, [Is].EqualTo("127.0.0.1"))
-        Assert.That(Find("PingButton").Enabled, [Is].True)
+        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].True)
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].True)
     End Sub
 
@@ -56,7 +50,7 @@ Public Class ITMainWindowTests
         Assert.That(_window.TargetSystemModelComboBox.Text, [Is].EqualTo("Trend client"))
         Assert.That(_window.IpAddressNetworkBox.Enabled, [Is].True)
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
-        Assert.That(Find("InitializeGroupBox").Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "InitializeGroupBox").Enabled, [Is].False)
         Assert.That(_window.ToolDownloadToolStripMenuItem.Enabled, [Is].True)
         Assert.That(_window.ToolRestoreToolStripMenuItem.Enabled, [Is].False)
         Assert.That(_window.ToolUpgradeToolStripMenuItem.Enabled, [Is].True)
@@ -71,28 +65,28 @@ Public Class ITMainWindowTests
         Assert.That(_window.IpAddressNetworkBox.Text, [Is].EqualTo("..."))
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
         Assert.That(_window.ToolFullBackupToolStripMenuItem.Enabled, [Is].False)
-        Assert.That(DirectCast(Find("IconCheckBox"), CheckBox).Enabled, [Is].False)
-        Assert.That(Find("TrendGroupBox").Enabled, [Is].False)
+        Assert.That(DirectCast(Find(Of Control)(_window, "IconCheckBox"), CheckBox).Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "TrendGroupBox").Enabled, [Is].False)
     End Sub
 
     <Test>
     Public Sub IncompleteAddress_DisablesPingAndExecute()
         _window.IpAddressNetworkBox.Text = "127.0.0"
         CallPrivate("IpAddressNetworkBox_Validated", _window.IpAddressNetworkBox, EventArgs.Empty)
-        Assert.That(Find("PingButton").Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].False)
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
     End Sub
 
     <Test>
     Public Sub DeleteMode_NeedsSomethingTicked()
-        DirectCast(Find("DeleteRadioButton"), RadioButton).Checked = True
-        Assert.That(Find("DeleteGroupBox").Enabled, [Is].True)
+        DirectCast(Find(Of Control)(_window, "DeleteRadioButton"), RadioButton).Checked = True
+        Assert.That(Find(Of Control)(_window, "DeleteGroupBox").Enabled, [Is].True)
         For Each box As CheckBox In _window.DeleteFlowLayoutPanel.Controls.OfType(Of CheckBox)()
             box.Checked = False
         Next
-        DirectCast(Find("TrendCheckBox"), CheckBox).Checked = False
+        DirectCast(Find(Of Control)(_window, "TrendCheckBox"), CheckBox).Checked = False
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
-        DirectCast(Find("AlarmCheckBox"), CheckBox).Checked = True
+        DirectCast(Find(Of Control)(_window, "AlarmCheckBox"), CheckBox).Checked = True
         Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].True)
     End Sub
 

@@ -20,10 +20,9 @@ Public Class OperationControllerTests
 
     <SetUp>
     Public Sub SetUp()
-        _folder = Path.Combine(Path.GetTempPath(), "octest" & Guid.NewGuid().ToString("N"))
+        _folder = NewFolder("octest")
         _data = Path.Combine(_folder, "device")
-        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")))
-        _device.Start()
+        _device = StartController(_data)
     End Sub
 
     <TearDown>
@@ -227,8 +226,7 @@ Public Class OperationControllerTests
     <Test>
     Public Sub NoControllerAtTheAddress_FailsAtConnect()
         _device.Close()
-        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")) + 1)
-        _device.Start()
+        _device = StartController(_data, 1)
 
         Assert.That(FailedAction(Run(Sub(o, s) o.BeginTruncate(s), NewServer(OperationTypes.Truncate, TruncateGroup.Alarm))), [Is].EqualTo("connect"))
     End Sub

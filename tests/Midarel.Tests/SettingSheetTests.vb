@@ -28,18 +28,11 @@ Public Class SettingSheetTests
         _form.Dispose()
     End Sub
 
-    Private Sub Type(ByVal column As Integer, ByVal row As Integer, ByVal text As String)
-        _sheet.ActivePosition = New Position(column, row)
-        _sheet.EditState = True
-        _sheet.ActiveCell.Text = text
-        _sheet.EditState = False
-    End Sub
-
     <Test>
     Public Sub TypedNameIsStoredAndRaisesValueChanged()
         Dim changed As New List(Of Position)
         AddHandler _sheet.ValueChanged, Sub(s, e) changed.Add(e.Position)
-        Type(1, 0, "Zone A")
+        Type(_sheet, 1, 0, "Zone A")
         Assert.AreEqual("Zone A", _sheet.GetValue(New Position(1, 0)))
         Assert.AreEqual(1, changed.Count)
         Assert.AreEqual(1, changed(0).Column)
@@ -50,7 +43,7 @@ Public Class SettingSheetTests
         _sheet.SetValue(1, 0, "Zone A")
         Dim changing As Integer = 0
         AddHandler _sheet.ValueChanging, Sub(s, e) changing += 1
-        Type(1, 0, "Zone/B")
+        Type(_sheet, 1, 0, "Zone/B")
         Assert.AreEqual("Zone A", _sheet.GetValue(New Position(1, 0)))
         Assert.AreEqual(0, changing)
     End Sub

@@ -9,84 +9,6 @@ Imports Midarel.SFC
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationTests
 
-    ''' <summary>
-    ''' Shows form modally and runs act on it once it is up; message boxes are closed and their
-    ''' texts kept in messages. Returns the form's result.
-    ''' </summary>
-    Private Shared Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal act As Action(Of Form)) As DialogResult
-        Dim acted As Boolean = False
-        Dim ticks As Integer = 0
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    ticks += 1
-                    Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
-                    If open.Length = 0 Then Return
-                    Dim top As Form = open(open.Length - 1)
-                    If top.GetType().Name = "MessageBoxForm" Then
-                        messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                        ' OK answers a question, so a dialog asking before it closes can close.
-                        top.DialogResult = DialogResult.OK
-                    ElseIf Not acted AndAlso top Is form Then
-                        acted = True
-                        form.BeginInvoke(New MethodInvoker(Sub() act(form)))
-                    ElseIf ticks > 100 Then
-                        top.Close()
-                    End If
-                End Sub
-            timer.Start()
-            Return form.ShowDialog()
-        End Using
-    End Function
-
-    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages; dialogAct runs on the first dialog opened.</summary>
-    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, Optional ByVal dialogAct As Action(Of Form) = Nothing)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each top As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                        If top.Visible AndAlso top.GetType().Name = "MessageBoxForm" Then
-                            messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                            top.DialogResult = DialogResult.OK
-                        ElseIf top.Visible AndAlso top.Modal AndAlso dialogAct IsNot Nothing Then
-                            ' A dialog the window opened: act on it once.
-                            Dim stepToRun As Action(Of Form) = dialogAct
-                            dialogAct = Nothing
-                            top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' Opens the window as MainWindow does for a new settings file of the system and model: the
-    ''' model default and sheet setting from the managers, then Startup and Show.
-    ''' </summary>
-    Private Shared Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "") As SystemConfigurationWindow
-        Dim param As New Midarel.SFC.Entity.Parameter()
-        param.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
-        Dim window As New SystemConfigurationWindow()
-        window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
-        window.FilePath = filePath
-        window.Settings = settings
-        window.Parameter = param
-        window.SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
-        AnsweringMessages(messages,
-            Sub()
-                window.Startup()
-                window.Show(owner)
-                Application.DoEvents()
-            End Sub)
-        Return window
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Function MailDialog(ByVal settings As Midarel.Entity.Settings) As MailSettingDialog
         Dim dialog As New MailSettingDialog()
         dialog.SystemDefault = New Midarel.SFC.Entity.SystemModelDefault With {.IsSupportedMulthSendAuthentication = True}
@@ -204,10 +126,6 @@ Public Class SfcConfigurationTests
         End Using
         Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
     End Sub
-
-    Private Shared Function Item(ByVal window As SystemConfigurationWindow, ByVal name As String) As ToolStripItem
-        Return CType(GetType(SystemConfigurationWindow).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
-    End Function
 
     <Test>
     Public Sub SystemConfigurationWindow_IndoorNew_AddsAUnitWhenAZoneIsSelected()

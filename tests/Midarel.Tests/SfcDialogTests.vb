@@ -14,38 +14,6 @@ Public Class SfcDialogTests
     ''' <summary>The SFC password the code checks against.</summary>
     Private Const Password As String = "PASSWORD_PLACEHOLDER"
 
-    ''' <summary>
-    ''' Shows form modally. Each open modal form (top one first) gets the next step; a message box
-    ''' is closed and its text kept. Returns the form's result; messages gets the message texts.
-    ''' </summary>
-    Private Shared Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal ParamArray steps() As Action(Of Form)) As DialogResult
-        Dim pending As New Queue(Of Action(Of Form))(steps)
-        Dim acted As New HashSet(Of Form)
-        Dim ticks As Integer = 0
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    ticks += 1
-                    Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
-                    If open.Length = 0 Then Return
-                    Dim top As Form = open(open.Length - 1)
-                    If top.GetType().Name = "MessageBoxForm" Then
-                        messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                        top.Close()
-                    ElseIf pending.Count > 0 AndAlso Not acted.Contains(top) Then
-                        acted.Add(top)
-                        Dim stepToRun As Action(Of Form) = pending.Dequeue()
-                        top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
-                    ElseIf ticks > 100 Then
-                        ' Safety: never leave a test hanging on a modal window.
-                        top.Close()
-                    End If
-                End Sub
-            timer.Start()
-            Return form.ShowDialog()
-        End Using
-    End Function
-
     Private Shared Sub EnterPassword(ByVal dialog As Form, ByVal text As String)
         dialog.Controls("PasswordTextBox").Text = text
         DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()

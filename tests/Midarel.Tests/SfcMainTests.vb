@@ -38,36 +38,6 @@ Public Class SfcMainTests
         End Using
     End Sub
 
-    ''' <summary>Closes each message box shown while work runs (with answer if given), keeping its text.</summary>
-    Private Shared Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
-        Dim messages As New List(Of String)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
-                        messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                        If answer = DialogResult.None Then
-                            box.Close()
-                        Else
-                            box.DialogResult = answer
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            work()
-        End Using
-        Return messages
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
-    ''' <summary>A menu item of the window (a Friend WithEvents field).</summary>
-    Private Shared Function MenuItem(ByVal window As Form, ByVal name As String) As ToolStripMenuItem
-        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripMenuItem)
-    End Function
-
     Private Shared Function WriteSetting(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".msf")
         Dim settings As New Midarel.Entity.Settings(systemType)

@@ -247,67 +247,13 @@ Public Class SfcSheetsTests
 
 #Region " The system configuration window "
 
-    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages.</summary>
-    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each top As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                        If top.Visible AndAlso top.GetType().Name = "MessageBoxForm" Then
-                            messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                            top.DialogResult = DialogResult.OK
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
-    End Sub
-
-    ''' <summary>Opens the window as MainWindow does for new settings, and runs act on it.</summary>
-    Private Shared Sub WithWindow(ByVal settings As Settings, ByVal messages As List(Of String), ByVal act As Action(Of SystemConfigurationWindow))
-        Using owner As New Form()
-            owner.Show()
-            Using window As New SystemConfigurationWindow()
-                window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
-                window.FilePath = String.Empty
-                window.Settings = settings
-                window.Parameter = New Midarel.SFC.Entity.Parameter() With {.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()}
-                window.SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
-                AnsweringMessages(messages, Sub()
-                                                window.Startup()
-                                                window.Show(owner)
-                                                Application.DoEvents()
-                                                act(window)
-                                                window.IsEdited = False
-                                            End Sub)
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Find(ByVal window As Form, ByVal name As String) As SettingSheet
-        Return DirectCast(window.Controls.Find(name, True)(0), SettingSheet)
-    End Function
-
-    Private Shared Sub Click(ByVal window As SystemConfigurationWindow, ByVal name As String)
-        CType(GetType(SystemConfigurationWindow).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem).PerformClick()
-    End Sub
-
-    ''' <summary>Types text into a cell as the user does.</summary>
-    Private Shared Sub Type(ByVal sheet As SettingSheet, ByVal column As Integer, ByVal row As Integer, ByVal text As String)
-        sheet.ActivePosition = New Position(column, row)
-        sheet.EditState = True
-        sheet.ActiveCell.Text = text
-        sheet.EditState = False
-    End Sub
-
     <Test>
     Public Sub Window_OutdoorNewCopyDelete_ChangeTheOutdoorUnits()
         Dim messages As New List(Of String)
         Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         WithWindow(settings, messages,
             Sub(window)
-                Dim sheet As SettingSheet = Find(window, "shtOutdoor")
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
                 Click(window, "tsbOutdoorNew")
                 Type(sheet, 5, 0, "OU-1")
                 Click(window, "tsbOutdoorCopy")
@@ -327,7 +273,7 @@ Public Class SfcSheetsTests
         WithWindow(settings, messages,
             Sub(window)
                 DirectCast(window.Controls.Find("tabSetting", True)(0), TabControl).SelectedTab = DirectCast(window.Controls.Find("ZoneTabPage", True)(0), TabPage)
-                Dim sheet As SettingSheet = Find(window, "shtZoneNameSetting")
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtZoneNameSetting")
                 Click(window, "tsbZoneNameNew")
                 Type(sheet, 1, sheet.MaxRows - 1, "Floor 7")
                 Click(window, "tsbZoneNameCopy")
@@ -343,7 +289,7 @@ Public Class SfcSheetsTests
         Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         WithWindow(settings, messages,
             Sub(window)
-                Dim sheet As SettingSheet = Find(window, "shtServerSetting")
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
                 Dim row As Integer = Enumerable.Range(0, sheet.MaxRows).First(Function(r) sheet.Rows(r).Tag Is settings.ServerSettings(0))
                 Type(sheet, 1, row, "192.168.001.020")
                 Assert.AreEqual("192.168.1.20", settings.ServerSettings(0).IPAddress)

@@ -21,10 +21,9 @@ Public Class SfcTransferTests
 
     <SetUp>
     Public Sub SetUp()
-        _folder = Path.Combine(Path.GetTempPath(), "sfcnet" & Guid.NewGuid().ToString("N"))
+        _folder = NewFolder("sfcnet")
         _data = Path.Combine(_folder, "device")
-        _device = New ControllerDevice.ControllerServer(_data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")))
-        _device.Start()
+        _device = StartController(_data)
     End Sub
 
     <TearDown>
@@ -93,29 +92,6 @@ Public Class SfcTransferTests
         Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandReceiveState.ReceivedError)}))
         Assert.That(last.State, [Is].EqualTo(ProcessState.Failed))
     End Sub
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
-    ''' <summary>
-    ''' Runs act while a timer closes every message box that opens and keeps its text.
-    ''' </summary>
-    Private Shared Function CloseMessages(ByVal act As Action) As List(Of String)
-        Dim messages As New List(Of String)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToArray()
-                        messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                        box.Close()
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
-        Return messages
-    End Function
 
     ''' <summary>The program's parameter with the model table, as Startup makes it.</summary>
     Private Shared Function NewParameter() As Parameter
