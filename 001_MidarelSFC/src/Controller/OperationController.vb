@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.IO.Compression
 Imports Midarel.Entity
 Imports Midarel.Net.Scripts
 Imports Midarel.SFC.Entity
@@ -198,33 +197,13 @@ Namespace Controller
                 files.AddRange(additionalFiles.Select(Function(x) x.FullName).Where(Function(x) Not files.Contains(x)))
             End If
 
-            Dim zipPath As String = Path.GetTempFileName()
-            System.IO.File.Delete(zipPath)
-            Using archive As ZipArchive = ZipFile.Open(zipPath, ZipArchiveMode.Create)
-                If System.IO.File.Exists(settingPath) Then
-                    archive.CreateEntryFromFile(settingPath, Path.GetFileName(settingPath))
-                End If
-                For Each filePath As String In files
-                    archive.CreateEntryFromFile(filePath, DefFolderName & "/" & Path.GetFileName(filePath))
-                Next
-            End Using
-            Return zipPath
+            Dim entries As New List(Of KeyValuePair(Of String, String))
+            If System.IO.File.Exists(settingPath) Then
+                entries.Add(New KeyValuePair(Of String, String)(settingPath, Path.GetFileName(settingPath)))
+            End If
+            entries.AddRange(files.Select(Function(x) New KeyValuePair(Of String, String)(x, DefFolderName & "/" & Path.GetFileName(x))))
+            Return PackFiles(entries)
         End Function
-
-        ''' <summary>
-        ''' Unpacks a zip received into its folder (over files of the same name) and removes it.
-        ''' </summary>
-        Private Shared Sub ExtractFiles(ByVal zipPath As String)
-            Dim folder As String = Path.GetDirectoryName(zipPath)
-            Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
-                For Each entry As ZipArchiveEntry In archive.Entries.Where(Function(x) x.Name.Length > 0)
-                    Dim target As String = Path.Combine(folder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
-                    Directory.CreateDirectory(Path.GetDirectoryName(target))
-                    entry.ExtractToFile(target, True)
-                Next
-            End Using
-            System.IO.File.Delete(zipPath)
-        End Sub
 
         ''' <summary>
         ''' The meters' readings (number, tab, name, tab, pulse count per line), one entity each,
@@ -238,18 +217,6 @@ Namespace Controller
             Next
             System.IO.File.Delete(filePath)
         End Sub
-
-        ''' <summary>
-        ''' KEY=value lines.
-        ''' </summary>
-        Private Shared Function ReadValues(ByVal reply As String) As Dictionary(Of String, String)
-            Dim result As New Dictionary(Of String, String)
-            For Each line As String In reply.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                Dim index As Integer = line.IndexOf("="c)
-                If index > 0 Then result(line.Substring(0, index)) = line.Substring(index + 1)
-            Next
-            Return result
-        End Function
 
 #End Region
 

@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.IO
-Imports System.Threading
+Imports Midarel.Net.Scripts
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 Imports PSC.Framework.UI.Forms.Control
@@ -58,9 +58,7 @@ Namespace Manager
         ''' </summary>
         Public Sub BeginImportTemplate(ByVal path As String)
             _settings = Nothing
-            Dim worker As New Thread(Sub() ImportTemplate(path))
-            worker.IsBackground = True
-            worker.Start()
+            ScriptController.BeginRun(Sub() ImportTemplate(path))
         End Sub
 
         Private Sub ImportTemplate(ByVal path As String)
@@ -167,22 +165,11 @@ Namespace Manager
         End Function
 
         Private Sub OnProcessStateChanged(ByVal e As ProcessStateChangedEventArgs)
-            Raise(Sub() RaiseEvent ProcessStateChanged(Me, e))
+            ScriptController.Raise(Me.SynchronizingObject, Sub() RaiseEvent ProcessStateChanged(Me, e))
         End Sub
 
         Private Sub OnProgressChanged(ByVal e As PSC.Framework.UI.Forms.Control.ProgressChangedEventArgs)
-            Raise(Sub() RaiseEvent ProgressChanged(Me, e))
-        End Sub
-
-        ''' <summary>
-        ''' SynchronizingObject のスレッドでイベントを発生させる。
-        ''' </summary>
-        Private Sub Raise(ByVal action As Action)
-            If Me.SynchronizingObject IsNot Nothing AndAlso Me.SynchronizingObject.InvokeRequired Then
-                Me.SynchronizingObject.Invoke(action, Nothing)
-            Else
-                action()
-            End If
+            ScriptController.Raise(Me.SynchronizingObject, Sub() RaiseEvent ProgressChanged(Me, e))
         End Sub
 
     End Class

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.IO.Compression
 Imports Midarel.Entity
 Imports Midarel.File
 Imports Midarel.Net.Scripts
@@ -31,8 +30,11 @@ Namespace Controller
             Begin(OperationTypes.Setting, server)
         End Sub
 
+        ''' <summary>
+        ''' The same actions as the setting (Script "Setting").
+        ''' </summary>
         Public Sub BeginTruncate(ByVal server As ServerEntity)
-            Begin(OperationTypes.Truncate, server)
+            Begin(OperationTypes.Setting, server)
         End Sub
 
         Public Sub BeginInitialize(ByVal server As ServerEntity)
@@ -122,7 +124,7 @@ Namespace Controller
                 OnProcessStateChanged(ProcessState.Restoring, If(sendPath IsNot Nothing, request, Path.GetFileName(receivePath)), Nothing)
             End If
             If action.Pack Then
-                sendPath = PackFiles(sendPath)
+                sendPath = PackList(sendPath)
             End If
 
             Try
@@ -148,50 +150,20 @@ Namespace Controller
         ''' The files a list names (trend.txt: name, tab, size per line, names relative to the
         ''' list's folder with "/"), packed under those names into a temporary zip.
         ''' </summary>
-        Private Shared Function PackFiles(ByVal listPath As String) As String
+        Private Shared Function PackList(ByVal listPath As String) As String
             Dim folder As String = Path.GetDirectoryName(listPath)
             Dim logs As New LogCollection
             Using stream As New LogStream(listPath, SystemTypes.OV)
                 stream.Read(logs)
             End Using
-
-            Dim zipPath As String = Path.GetTempFileName()
-            System.IO.File.Delete(zipPath)
-            Using archive As ZipArchive = ZipFile.Open(zipPath, ZipArchiveMode.Create)
-                For Each log As LogEntity In logs
-                    archive.CreateEntryFromFile(Path.Combine(folder, log.FileName.Replace("/"c, Path.DirectorySeparatorChar)), log.FileName)
-                Next
-            End Using
-            Return zipPath
+            Return PackFiles(logs.Cast(Of LogEntity)().Select(Function(log) New KeyValuePair(Of String, String)(Path.Combine(folder, log.FileName.Replace("/"c, Path.DirectorySeparatorChar)), log.FileName)))
         End Function
-
-        ''' <summary>
-        ''' Unpacks a zip received into its folder (over files of the same name) and removes it.
-        ''' </summary>
-        Private Shared Sub ExtractFiles(ByVal zipPath As String)
-            Dim folder As String = Path.GetDirectoryName(zipPath)
-            Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
-                For Each entry As ZipArchiveEntry In archive.Entries
-                    Dim target As String = Path.Combine(folder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
-                    Directory.CreateDirectory(Path.GetDirectoryName(target))
-                    entry.ExtractToFile(target, True)
-                Next
-            End Using
-            System.IO.File.Delete(zipPath)
-        End Sub
 
         ''' <summary>
         ''' The upgrade's reply: KEY=old,new per line.
         ''' </summary>
         Private Shared Function ReadUpgrades(ByVal reply As String) As Dictionary(Of String, String())
-            Dim upgrades As New Dictionary(Of String, String())
-            For Each line As String In reply.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                Dim index As Integer = line.IndexOf("="c)
-                If index > 0 Then
-                    upgrades(line.Substring(0, index)) = line.Substring(index + 1).Split(","c)
-                End If
-            Next
-            Return upgrades
+            Return ReadValues(reply).ToDictionary(Function(x) x.Key, Function(x) x.Value.Split(","c))
         End Function
 
 #Region " Script values "

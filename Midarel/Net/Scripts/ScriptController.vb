@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.IO.Compression
 Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports Midarel.Entity
@@ -33,7 +34,7 @@ Namespace Net.Scripts
         ''' <summary>
         ''' Runs run on a background thread.
         ''' </summary>
-        Protected Shared Sub BeginRun(ByVal run As Action)
+        Public Shared Sub BeginRun(ByVal run As Action)
             Dim worker As New Thread(Sub() run())
             worker.IsBackground = True
             worker.Start()
@@ -107,6 +108,51 @@ Namespace Net.Scripts
 
 #End Region
 
+#Region " Files "
+
+        ''' <summary>
+        ''' A temporary zip of the files (path, name in the zip); the caller deletes it.
+        ''' </summary>
+        Protected Shared Function PackFiles(ByVal files As IEnumerable(Of KeyValuePair(Of String, String))) As String
+            Dim zipPath As String = Path.GetTempFileName()
+            System.IO.File.Delete(zipPath)
+            Using archive As ZipArchive = ZipFile.Open(zipPath, ZipArchiveMode.Create)
+                For Each file As KeyValuePair(Of String, String) In files
+                    archive.CreateEntryFromFile(file.Key, file.Value)
+                Next
+            End Using
+            Return zipPath
+        End Function
+
+        ''' <summary>
+        ''' Unpacks a zip received into its folder (over files of the same name) and removes it.
+        ''' </summary>
+        Protected Shared Sub ExtractFiles(ByVal zipPath As String)
+            Dim folder As String = Path.GetDirectoryName(zipPath)
+            Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
+                For Each entry As ZipArchiveEntry In archive.Entries.Where(Function(x) x.Name.Length > 0)
+                    Dim target As String = Path.Combine(folder, entry.FullName.Replace("/"c, Path.DirectorySeparatorChar))
+                    Directory.CreateDirectory(Path.GetDirectoryName(target))
+                    entry.ExtractToFile(target, True)
+                Next
+            End Using
+            System.IO.File.Delete(zipPath)
+        End Sub
+
+        ''' <summary>
+        ''' A reply of KEY=value lines.
+        ''' </summary>
+        Protected Shared Function ReadValues(ByVal reply As String) As Dictionary(Of String, String)
+            Dim result As New Dictionary(Of String, String)
+            For Each line As String In reply.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                Dim index As Integer = line.IndexOf("="c)
+                If index > 0 Then result(line.Substring(0, index)) = line.Substring(index + 1)
+            Next
+            Return result
+        End Function
+
+#End Region
+
 #Region " Events "
 
         Protected Sub OnProcessStateChanged(ByVal state As ProcessState, ByVal message As String, ByVal ex As Exception)
@@ -126,8 +172,15 @@ Namespace Net.Scripts
         ''' event's objects hold (e.g. the server's "size" and "traffic") before they change.
         ''' </summary>
         Protected Sub Raise(ByVal raiser As Action)
-            If SynchronizingObject IsNot Nothing AndAlso SynchronizingObject.InvokeRequired Then
-                SynchronizingObject.Invoke(raiser, Nothing)
+            Raise(SynchronizingObject, raiser)
+        End Sub
+
+        ''' <summary>
+        ''' Raises on the thread of synchronizingObject (if any) and waits.
+        ''' </summary>
+        Public Shared Sub Raise(ByVal synchronizingObject As System.ComponentModel.ISynchronizeInvoke, ByVal raiser As Action)
+            If synchronizingObject IsNot Nothing AndAlso synchronizingObject.InvokeRequired Then
+                synchronizingObject.Invoke(raiser, Nothing)
             Else
                 raiser()
             End If
