@@ -42,10 +42,24 @@ Public Module WindowDriver
     End Function
 
     ''' <summary>
-    ''' Runs act while each message box shown is answered (answer; None closes it) and its text kept
-    ''' in messages; dialogAct runs once on the first other modal dialog opened.
+    ''' Runs act while each message box shown is answered OK and its text kept in messages; each
+    ''' dialog step runs once on the next other modal dialog opened (a dialog the last step opens
+    ''' gets the next step).
     ''' </summary>
-    Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, Optional ByVal dialogAct As Action(Of Form) = Nothing, Optional ByVal answer As DialogResult = DialogResult.OK)
+    Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, ByVal ParamArray dialogSteps() As Action(Of Form))
+        Answering(messages, act, DialogResult.OK, dialogSteps)
+    End Sub
+
+    ''' <summary>Closes each message box shown while work runs (with answer if given); returns their texts.</summary>
+    Public Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
+        Dim messages As New List(Of String)
+        Answering(messages, work, answer, {})
+        Return messages
+    End Function
+
+    Private Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
+        Dim pending As New Queue(Of Action(Of Form))(dialogSteps)
+        Dim acted As New HashSet(Of Form)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
@@ -58,10 +72,8 @@ Public Module WindowDriver
                             Else
                                 top.DialogResult = answer
                             End If
-                        ElseIf top.Modal AndAlso dialogAct IsNot Nothing Then
-                            ' A dialog the window opened: act on it once.
-                            Dim stepToRun As Action(Of Form) = dialogAct
-                            dialogAct = Nothing
+                        ElseIf top.Modal AndAlso pending.Count > 0 AndAlso acted.Add(top) Then
+                            Dim stepToRun As Action(Of Form) = pending.Dequeue()
                             top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
                         End If
                     Next
@@ -70,13 +82,6 @@ Public Module WindowDriver
             act()
         End Using
     End Sub
-
-    ''' <summary>Closes each message box shown while work runs (with answer if given); returns their texts.</summary>
-    Public Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
-        Dim messages As New List(Of String)
-        AnsweringMessages(messages, work, Nothing, answer)
-        Return messages
-    End Function
 
     ''' <summary>
     ''' Shows form modally. The first step runs on form once it is up, each further step on the next

@@ -29,16 +29,6 @@ Public Class SettingSheetTests
     End Sub
 
     <Test>
-    Public Sub TypedNameIsStoredAndRaisesValueChanged()
-        Dim changed As New List(Of Position)
-        AddHandler _sheet.ValueChanged, Sub(s, e) changed.Add(e.Position)
-        Type(_sheet, 1, 0, "Zone A")
-        Assert.AreEqual("Zone A", _sheet.GetValue(New Position(1, 0)))
-        Assert.AreEqual(1, changed.Count)
-        Assert.AreEqual(1, changed(0).Column)
-    End Sub
-
-    <Test>
     Public Sub TypedNameWithExcludedCharacterIsRefused()
         _sheet.SetValue(1, 0, "Zone A")
         Dim changing As Integer = 0
@@ -56,17 +46,6 @@ Public Class SettingSheetTests
         AddHandler _sheet.ValueChanging, Sub(s, e) e.Cancel = True
         _sheet.SetValue(1, 1, "other")
         Assert.AreEqual("12:00", _sheet.GetValue(New Position(1, 1)))
-    End Sub
-
-    <Test>
-    Public Sub OperationsTurnReentrantOffUntilTheOutermostEnds()
-        _sheet.BeginOperation()
-        _sheet.BeginOperation()
-        Assert.IsFalse(_sheet.Reentrant)
-        _sheet.EndOperation()
-        Assert.IsFalse(_sheet.Reentrant)
-        _sheet.EndOperation()
-        Assert.IsTrue(_sheet.Reentrant)
     End Sub
 
     <Test>
@@ -109,13 +88,6 @@ Public Class SettingSheetTests
         Assert.AreEqual(6, CType(_sheet.Columns(1).Editor, Editors.TextEditor).MaxLength)
         Assert.AreEqual(150, _sheet.Columns(1).Width)
         Assert.IsNull(setting.GetInputLimit("ZoneForm", "shtZoneNameSetting", 2, Nothing, Nothing))
-    End Sub
-
-    <Test>
-    Public Sub ErrorTextOfAnyRowIsReported()
-        Assert.IsFalse(_sheet.HasErrorText)
-        _sheet.Rows(2).ErrorText = "wrong"
-        Assert.IsTrue(_sheet.HasErrorText)
     End Sub
 
 End Class

@@ -104,27 +104,28 @@ Public Class SfcConfigurationTests
     <Test>
     Public Sub SystemConfigurationWindow_TypedBuildingName_IsEditedAndSavedToTheFile()
         Dim messages As New List(Of String)
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcConfigurationTests.xml")
+        Dim folder As String = NewFolder("sfcconf")
+        Dim path As String = IO.Path.Combine(folder, "SfcConfigurationTests.xml")
         Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
-                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem")
-                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(0, 0)
-                sheet.EditState = True
-                sheet.ActiveCell.Text = "Branch"
-                sheet.EditState = False
-                Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Branch"))
-                Assert.That(window.IsEdited, [Is].True)
-                Assert.That(window.Text, [Does].StartWith("SfcConfigurationTests.xml* - "))
-                ' File > Save asks before overwriting (226), then writes the settings file.
-                Dim save As ToolStripItem = CType(GetType(SystemConfigurationWindow).GetProperty("FileSaveToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
-                AnsweringMessages(messages, Sub() save.PerformClick())
-                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "SfcConfigurationTests.xml")}))
-                Assert.That(window.IsEdited, [Is].False)
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    Type(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem"), 0, 0, "Branch")
+                    Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+                    Assert.That(window.IsEdited, [Is].True)
+                    Assert.That(window.Text, [Does].StartWith("SfcConfigurationTests.xml* - "))
+                    ' File > Save asks before overwriting (226), then writes the settings file and its history.
+                    AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "SfcConfigurationTests.xml")}))
+                    Assert.That(window.IsEdited, [Is].False)
+                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path), [Is].Not.Null)
+                End Using
             End Using
-        End Using
-        Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
     <Test>
@@ -140,7 +141,7 @@ Public Class SfcConfigurationTests
                 ' Units belong to the level below the building (one level in use): not on the root.
                 Assert.That(Item(window, "tsbIndoorNew").Enabled, [Is].False)
                 tree.SelectedNode = tree.Nodes(0).Nodes(0)
-                AnsweringMessages(messages, Sub() Item(window, "tsbIndoorNew").PerformClick())
+                AnsweringMessages(messages, Sub() Click(window, "tsbIndoorNew"))
                 Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
                 Assert.That(settings.ZoneSetting.GetIndoorList().Count, [Is].EqualTo(1))
                 Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").MaxRows, [Is].EqualTo(1))
@@ -174,17 +175,12 @@ Public Class SfcConfigurationTests
             owner.Show()
             Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
                 Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
-                Dim typeIp As Action(Of Integer) =
-                    Sub(row)
-                        sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, row)
-                        sheet.EditState = True
-                        sheet.ActiveCell.Text = "127.0.0.5"
-                        AnsweringMessages(messages, Sub() sheet.EditState = False)
-                    End Sub
-                typeIp(9)
+                Dim typeIp As Action(Of Integer, String) = Sub(row, text) AnsweringMessages(messages, Sub() Type(sheet, 1, row, text))
+                typeIp(9, "127.000.0.005")
                 Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                ' Typed with leading zeros, stored plain.
                 Assert.That(settings.ServerSettings(0).IPAddress, [Is].EqualTo("127.0.0.5"))
-                typeIp(10)
+                typeIp(10, "127.0.0.5")
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
                 Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
             End Using
@@ -213,25 +209,43 @@ Public Class SfcConfigurationTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File > DEF output saves the file (226 asks first), writes the definition files into the
+    ''' folder chosen (the file's folder is offered), keeps that folder in the history and offers
+    ''' the upload; the files read back into the settings (as a download reads them).
+    ''' </summary>
     <Test>
-    Public Sub SystemConfigurationWindow_NewFloorName_IsStoredInTheFloorList()
+    Public Sub SystemConfigurationWindow_DefOutput_WritesTheDefinitionFilesIntoTheFolderChosen()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
-                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
-                AnsweringMessages(messages, Sub() Item(window, "tsbZoneNameNew").PerformClick())
-                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtZoneNameSetting")
-                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, 0)
-                sheet.EditState = True
-                sheet.ActiveCell.Text = "North wing"
-                sheet.EditState = False
-                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
-                Assert.That(settings.ZoneNameSetting.FloorNames.Count, [Is].EqualTo(1))
-                Assert.That(settings.ZoneNameSetting.FloorNames(0).Name, [Is].EqualTo("North wing"))
+        Dim folder As String = NewFolder("sfcdef")
+        Dim path As String = IO.Path.Combine(folder, "plant.msf")
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.CM) With {.SystemModelNo = 1}
+        Midarel.SFC.Utility.SettingUtility.InitializeSystemSetting(settings)
+        settings.SystemSetting.BuildingName = "Main building"
+        Call New Midarel.SFC.Manager.SettingManager().Write(path, settings)
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    window.Parameter.EquipmentEntity = New Midarel.SFC.Manager.EquipmentManager().GetModel(50, "Europe")
+                    Dim done As String = Nothing
+                    AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"),
+                                      Sub(folderDialog) AnswerFileDialog(folderDialog, Nothing, "OK"),
+                                      Sub(check)
+                                          done = check.Controls.Find("lblMessage", True)(0).Text
+                                          Find(Of Button)(check, "btnOK").PerformClick()
+                                      End Sub)
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "plant.msf")}))
+                    Assert.That(done, [Is].EqualTo(window.MessageManager.GetMessage(3)))
+                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
+                End Using
             End Using
-        End Using
+            Dim downloaded As New Midarel.Entity.Settings(Midarel.SystemTypes.CM)
+            Call New Midarel.SFC.Manager.ReadDefFileManager(downloaded).ReadDefFileSetting(folder)
+            Assert.That(downloaded.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
 End Class

@@ -31,55 +31,6 @@ Public Class SfcDialogTests
     End Sub
 
     <Test>
-    Public Sub PasswordDialog_EmptyPassword_IsNotOk()
-        Dim messages As New List(Of String)
-        Using dialog As New PasswordDialog()
-            Assert.That(Drive(dialog, messages, Sub(f) EnterPassword(f, "")), [Is].Not.EqualTo(DialogResult.OK))
-            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(1601)}))
-        End Using
-    End Sub
-
-    <Test>
-    Public Sub PasswordDialog_CodePassword_IsOk()
-        Dim messages As New List(Of String)
-        Using dialog As New PasswordDialog()
-            Assert.That(Drive(dialog, messages, Sub(f) EnterPassword(f, Password)), [Is].EqualTo(DialogResult.OK))
-            Assert.That(messages, [Is].Empty)
-        End Using
-    End Sub
-
-    <Test>
-    Public Sub SplashWindow_ShowSplash_ShowsVersionAndCopyrightUntilClosed()
-        Dim splash As New SplashWindow()
-        splash.ShowSplash(GetType(SplashWindow))
-        Try
-            Dim shown As Form = Application.OpenForms.OfType(Of SplashWindow)().Single(Function(f) f IsNot splash)
-            Dim version As String = GetType(SplashWindow).Assembly.GetName().Version.ToString(3)
-            Assert.That(shown.Controls("VersionLabel").Text, [Is].EqualTo("Version " & version))
-            ' Every period of the copyright ends a line.
-            Assert.That(shown.Controls("CopyrightLabel").Text, Does.StartWith("Copyright 2006 Example Corporation." & vbCrLf))
-        Finally
-            splash.CloseSplash()
-        End Try
-        Assert.That(Application.OpenForms.OfType(Of SplashWindow)(), [Is].Empty)
-    End Sub
-
-    <Test>
-    Public Sub SplashWindow_ClickInRangeWithPassword_ReturnsOk()
-        Dim messages As New List(Of String)
-        Using dialog As New SplashWindow()
-            dialog.CanRollChange = True
-            dialog.SetClickableRange()
-            dialog.RollDialog = New PasswordDialog()
-            Dim inside As Point = New Point(dialog.ClickableRange.X + 1, dialog.ClickableRange.Y + 1)
-            Dim result As DialogResult = Drive(dialog, messages,
-                Sub(f) GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New MouseEventArgs(MouseButtons.Left, 1, inside.X, inside.Y, 0)}),
-                Sub(f) EnterPassword(f, Password))
-            Assert.That(result, [Is].EqualTo(DialogResult.OK))
-        End Using
-    End Sub
-
-    <Test>
     Public Sub DebugWindow_FailedAction_IsListedAndTraced()
         Dim failure As Exception
         Try

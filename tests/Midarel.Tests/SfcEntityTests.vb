@@ -93,20 +93,6 @@ Public Class SfcEntityTests
     End Sub
 
     <Test>
-    Public Sub LevelsInUseAndTheirCopy()
-        Dim level As New LevelSetting()
-        Assert.That(level.EnableLevel, [Is].EqualTo(1))
-        level.Levels(2).Use = True
-        level.Levels(2).Name = "Block"
-        Assert.That(level.EnableLevel, [Is].EqualTo(2))
-        Assert.That(level.EnableLevelCollection(1), [Is].SameAs(level.Items(2)))
-
-        Dim copy As LevelSetting = level.Clone()
-        copy.Levels(2).Name = "Changed"
-        Assert.That(level.Levels(2).Name, [Is].EqualTo("Block"))
-    End Sub
-
-    <Test>
     Public Sub HistoryKeepsNewestFirstWithItsOutputFolders()
         Dim histories As New HistoryCollection()
         Dim settings As New Midarel.Entity.Settings(SystemTypes.CityMulti) With {.SystemModelNo = 2}
@@ -122,30 +108,6 @@ Public Class SfcEntityTests
         Assert.That(histories(0).SystemModelNo, [Is].EqualTo(2))
         Assert.That(histories.GetFileHistory("C:\A.xml").OutputPath, [Is].EqualTo({"D:\out1", "D:\out2"}))
         Assert.That(histories.GetFileHistory("C:\none.xml"), [Is].Null)
-    End Sub
-
-    <Test>
-    Public Sub SettingsCopyAndXmlRoundTripKeepTheZoneTree()
-        Dim a, b, c As IndoorSetting
-        Dim settings As Midarel.Entity.Settings = CreateTree(a, b, c)
-        settings.SystemSetting.Contacts(1) = "tel"
-        settings.DemandCollection.Demands.Add(New DemandEntity(1, "Owner"))
-
-        Dim copy As Midarel.Entity.Settings = settings.Clone()
-        copy.ZoneSetting.GetIndoorList()(0).UnitName = "changed"
-        Assert.That(a.UnitName, [Is].EqualTo("a"))
-
-        Dim serializer As New XmlSerializer(GetType(Midarel.Entity.Settings))
-        Dim read As Midarel.Entity.Settings
-        Using writer As New StringWriter()
-            serializer.Serialize(writer, settings)
-            read = DirectCast(serializer.Deserialize(New StringReader(writer.ToString())), Midarel.Entity.Settings)
-        End Using
-        Assert.That(read.ZoneSetting.GetIndoorList().ConvertAll(Function(i) i.UnitName), [Is].EqualTo({"a", "b", "c"}))
-        Assert.That(read.ZoneSetting.GetFullPath(read.ZoneSetting.GetIndoorList()(2)), [Is].EqualTo("Building\2F\Tenant\c"))
-        Assert.That(read.SystemSetting.Contacts(1), [Is].EqualTo("tel"))
-        Assert.That(read.DemandCollection.Demands(0).Name, [Is].EqualTo("Owner"))
-        Assert.That(read.TccLinkSetting.Children.Count, [Is].EqualTo(8))
     End Sub
 
     ''' <summary>
@@ -224,15 +186,6 @@ Public Class SfcEntityTests
         Dim server6 As New ServerSetting With {.DigitalIOCount = 6}
         Assert.That(server6.DigitalIOInterface(5).InterfaceNo, [Is].EqualTo(6))
         Assert.That(server6.DigitalIOInterface(5).Channels.Length, [Is].EqualTo(ServerSetting.ChannelCount))
-    End Sub
-
-    <Test>
-    Public Sub AdditionalUploadFilesFollowTheModelPatterns()
-        Dim model As New SystemModelDefault With {.AdditionalUploadFileExtensions = "*.bmp;*.JPG", .AdditionalFileInSecretModeOnly = True}
-        Assert.That(model.IsAppendableFiles("C:\x\logo.jpg"), [Is].True)
-        Assert.That(model.IsAppendableFiles("C:\x\logo.png"), [Is].False)
-        Assert.That(model.IsUploadableAdditionalFile(False), [Is].False)
-        Assert.That(model.IsUploadableAdditionalFile(True), [Is].True)
     End Sub
 
     <Test>

@@ -289,4 +289,87 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    ''' <summary>Tool > Template > CM copies CM's template to the file chosen, then says so (3).</summary>
+    <Test>
+    Public Sub MainWindow_TemplateOutput_CopiesTheSystemsTemplate()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Dim folder As String = NewFolder("sfctemplate")
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Dim target As String = IO.Path.Combine(folder, "cm.xls")
+                Assert.That(ChoosingFile(target, Sub() Click(window, "ToolTemplateCMToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(3)}))
+                Dim template As String = New SFC.Manager.SystemModelDefaultManager().GetDefaultWithUpdateNo(Midarel.SystemTypes.CM, Midarel.ServerTypes.None, 0, True).GetAddressFullPath()
+                Assert.That(IO.File.ReadAllBytes(target), [Is].EqualTo(IO.File.ReadAllBytes(template)))
+            End Using
+        Finally
+            IO.File.Delete(path)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Tool > Initialization starts the Initializer beside the program with "/nosplash" (here a
+    ''' script in its place that writes down its arguments).
+    ''' </summary>
+    <Test>
+    Public Sub MainWindow_Initialization_StartsTheInitializerWithNoSplash()
+        Dim initializer As String = IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "MidarelIT.exe")
+        Dim folder As String = NewFolder("sfcinit")
+        Dim arguments As String = IO.Path.Combine(folder, "arguments.txt")
+        IO.File.WriteAllText(initializer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & arguments & "'" & vbLf)
+        Process.Start("chmod", "+x """ & initializer & """").WaitForExit()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Assert.That(CloseMessages(Sub() Click(window, "ToolInitializationToolStripMenuItem")), [Is].Empty)
+            End Using
+            Dim timeout As DateTime = DateTime.Now.AddSeconds(10)
+            Do While Not (IO.File.Exists(arguments) AndAlso New IO.FileInfo(arguments).Length > 0) AndAlso DateTime.Now < timeout
+                Thread.Sleep(100)
+            Loop
+            Assert.That(IO.File.ReadAllText(arguments).Trim(), [Is].EqualTo("/nosplash"))
+        Finally
+            IO.File.Delete(initializer)
+            IO.File.Delete(path)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Help > Version shows the splash with the version; a click in its range asks the password,
+    ''' and the right one turns secret mode on (the language menu shows).
+    ''' </summary>
+    <Test>
+    Public Sub MainWindow_HelpVersion_PasswordTurnsOnSecretMode()
+        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Try
+            Dim window As MainWindow = Nothing
+            CloseMessages(Sub() window = StartMainWindow(path))
+            Using window
+                Dim messages As New List(Of String)
+                Dim version As String = Nothing
+                AnsweringMessages(messages, Sub() Click(window, "HelpVersionToolStripMenuItem"),
+                    Sub(splash)
+                        version = splash.Controls("VersionLabel").Text
+                        Dim range As Rectangle = DirectCast(splash, SplashWindow).ClickableRange
+                        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(splash, {New MouseEventArgs(MouseButtons.Left, 1, range.X + 1, range.Y + 1, 0)})
+                    End Sub,
+                    Sub(dialog)
+                        dialog.Controls("PasswordTextBox").Text = "PASSWORD_PLACEHOLDER"
+                        DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()
+                    End Sub)
+                Assert.That(messages, [Is].Empty)
+                Assert.That(version, [Is].EqualTo("Version " & GetType(SplashWindow).Assembly.GetName().Version.ToString(3)))
+                Assert.That(window.IsSecretMode, [Is].True)
+                Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class

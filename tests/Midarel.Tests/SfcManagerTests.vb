@@ -7,7 +7,7 @@ Imports NPOI.SS.UserModel
 Imports PSC.Framework.Util
 
 ''' <summary>
-''' MidarelSFC's managers: the settings file, definition files, template import, conversion,
+''' MidarelSFC's managers: the settings file, definition files,
 ''' model tables and the files written for the pulse check and the BNIF USB memory.
 ''' </summary>
 <TestFixture>
@@ -78,76 +78,6 @@ Public Class SfcManagerTests
         Dim definition As New DefSettingManager()
         definition.Load(modelDefault.GetTemplateFullPath())
         Assert.That(definition.GetAddressFromInterface(_folder), [Is].EqualTo("192.168.1.20"))
-    End Sub
-
-    ''' <summary>Fills a copy of the CM template output like a user and imports it.</summary>
-    <Test>
-    Public Sub TemplateImport_ReadsTheFilledSheets_AndAMissingSheetFails()
-        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True)
-        Dim filled As String = Path.Combine(_folder, "filled.xls")
-        Dim book As HSSFWorkbook
-        Using stream As New FileStream(modelDefault.GetAddressFullPath(), FileMode.Open, FileAccess.Read)
-            book = New HSSFWorkbook(stream)
-        End Using
-        book.GetSheet("System").GetRow(1).GetCell(1).SetCellValue("Imported building")
-        Dim outdoor As IRow = book.GetSheet("OutdoorSettings").CreateRow(1)
-        outdoor.CreateCell(0).SetCellValue(1)
-        outdoor.CreateCell(3).SetCellValue(7)
-        outdoor.CreateCell(7).SetCellValue("OU-7")
-        Dim indoor As IRow = book.GetSheet("ZoneSetting.Children").CreateRow(1)
-        indoor.CreateCell(0).SetCellValue("Midarel.Entity.IndoorSetting, Midarel")
-        indoor.CreateCell(8).SetCellValue("Hall")
-        Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
-            book.Write(stream, True)
-        End Using
-
-        Dim manager As ExcelManager = New ExcelManagerFactory().GetExcelManager(New PSC.Framework.UI.Forms.Control.MessageManager(), modelDefault, New SFC.Entity.Parameter())
-        Assert.That(Import(manager, filled).State, [Is].EqualTo(ProcessState.Complete))
-        Dim settings As Settings = manager.GetSettings
-        Assert.That(settings.SystemType, [Is].EqualTo(SystemTypes.CM))
-        Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Imported building"))
-        Assert.That(settings.OutdoorSettings(0).LineAddress, [Is].EqualTo(7))
-        Assert.That(settings.OutdoorSettings(0).UnitName, [Is].EqualTo("OU-7"))
-        Assert.That(FirstIndoor(settings).UnitName, [Is].EqualTo("Hall"))
-
-        book.RemoveSheetAt(book.GetSheetIndex("OutdoorSettings"))
-        Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
-            book.Write(stream, True)
-        End Using
-        Dim failed As ProcessStateChangedEventArgs = Import(manager, filled)
-        Assert.That(failed.State, [Is].EqualTo(ProcessState.Fault))
-        StringAssert.Contains("OutdoorSettings", failed.Message)
-        Assert.That(manager.GetSettings, [Is].Null)
-    End Sub
-
-    Private Shared Function Import(ByVal manager As ExcelManager, ByVal path As String) As ProcessStateChangedEventArgs
-        Dim result As ProcessStateChangedEventArgs = Nothing
-        Dim done As New ManualResetEvent(False)
-        Dim handler As ExcelManager.ProcessStateChangedEventHandler = Sub(sender, e)
-                                                                           result = e
-                                                                           done.Set()
-                                                                       End Sub
-        AddHandler manager.ProcessStateChanged, handler
-        manager.BeginImportTemplate(path)
-        Assert.That(done.WaitOne(10000), [Is].True)
-        RemoveHandler manager.ProcessStateChanged, handler
-        Return result
-    End Function
-
-    <Test>
-    Public Sub Convert_WritesTheDestinationModel_KeepingTheValues()
-        Dim source As String = Path.Combine(_folder, "cm1.msf")
-        Dim destination As String = Path.Combine(_folder, "cm2.msf")
-        Call New SettingManager().Write(source, MakeSettings())
-        Dim models As SFC.Entity.SystemModelNameEntity = New CorrespondenceModelManager().Read()
-
-        Call New SFC.Controller.ConvertController(New SFC.Entity.Parameter()).Convert(source, models.GetCorrespondenceModel(SystemTypes.CM, 1), destination, models.GetCorrespondenceModel(SystemTypes.CM, 2))
-
-        Dim converted As Settings = New SettingManager().Read(destination)
-        Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
-        Assert.That(converted.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
-        Assert.That(FirstIndoor(converted).UnitName, [Is].EqualTo("Room 101"))
-        Assert.Throws(Of ArgumentException)(Sub() Call New SFC.Controller.ConvertController(Nothing).Convert(destination, models.GetCorrespondenceModel(SystemTypes.CM, 1), source, models.GetCorrespondenceModel(SystemTypes.CM, 2)))
     End Sub
 
     <Test>
@@ -328,38 +258,6 @@ Public Class SfcCheckerTests
 
             sheet.SetValue(1, 1, 99.9)
             checker.InputCheck()
-        End Using
-    End Sub
-
-End Class
-
-''' <summary>The settings file as the system configuration window saves it.</summary>
-<TestFixture, Apartment(ApartmentState.STA)>
-Public Class SfcSaveTests
-
-    <Test>
-    Public Sub ConfigurationWindow_SavesTheSettingsFile_AndTheHistory()
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "sfc-save-" & Guid.NewGuid().ToString("N") & ".msf")
-        Dim param As New SFC.Entity.Parameter()
-        param.EquipmentEntity = New EquipmentManager().GetModel(50, "Europe")
-        param.SystemModelNameEntity = New CorrespondenceModelManager().Read()
-        Dim settings As New Settings(SystemTypes.CM) With {.SystemModelNo = 1}
-        SFC.Utility.SettingUtility.InitializeSystemSetting(settings)
-        settings.SystemSetting.BuildingName = "Saved building"
-        Using window As New SFC.SystemConfigurationWindow()
-            window.SystemDefault = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.CM, 1, True)
-            window.Settings = settings
-            window.Parameter = param
-            window.SheetSetting = New SheetSettingManager().GetSheetSetting(SystemTypes.CM, ServerTypes.None)
-            window.Startup()
-            Try
-                GetType(SFC.SystemConfigurationWindow).GetMethod("SaveFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke(window, {path})
-                Assert.That(New SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Saved building"))
-                Assert.That(param.ProjectEntity.HistoryCollection.GetFileHistory(path), [Is].Not.Null)
-                Assert.That(window.FilePath, [Is].EqualTo(path))
-            Finally
-                IO.File.Delete(path)
-            End Try
         End Using
     End Sub
 

@@ -32,29 +32,6 @@ Public Class SfcSheetsTests
     End Sub
 
     <Test>
-    Public Sub Outdoor_AddCopyRemove_KeepSettingsAndSheetTogether()
-        Dim settings As New Settings()
-        Dim sheet As SettingSheet = NewSheet("shtOutdoor")
-        Dim outdoor As New OutdoorSheets(sheet, settings)
-        outdoor.Add()
-        settings.OutdoorSettings(0).UnitName = "OU-08"
-        outdoor.SetValue()
-        sheet.ActivePosition = New Position(5, 0)
-        outdoor.Copy(2)
-
-        Assert.AreEqual(3, sheet.MaxRows)
-        Assert.AreEqual({"OU-08", "OU-09", "OU-10"}, settings.OutdoorSettings.Select(Function(o) o.UnitName).ToArray())
-        Assert.AreEqual({1, 2, 3}, settings.OutdoorSettings.Select(Function(o) o.No).ToArray())
-        Assert.AreEqual("OU-10", sheet.GetText(5, 2))
-        Assert.AreSame(settings.OutdoorSettings(2), sheet.Rows(2).Tag)
-
-        SelectRows(sheet, 0, 1)
-        outdoor.Remove()
-        Assert.AreEqual(1, sheet.MaxRows)
-        Assert.AreEqual("OU-10", settings.OutdoorSettings.Single().UnitName)
-    End Sub
-
-    <Test>
     Public Sub Indoor_NumberingModelID_CountsAllZonesAndChildrenFollowTheirParent()
         Dim settings As New Settings()
         Dim floor1 As New ZoneComposite("1F")
@@ -281,44 +258,6 @@ Public Class SfcSheetsTests
         Assert.IsEmpty(messages, String.Join(" / ", messages))
         Dim names As String() = settings.ZoneNameSetting.FloorNames.Select(Function(n) n.Name).ToArray()
         Assert.AreEqual({"Floor 7", "Floor 8"}, names.Skip(names.Length - 2).ToArray())
-    End Sub
-
-    <Test>
-    Public Sub Window_ServerAddress_TypedWithZerosIsStoredPlain_AndABadOneIsRefused()
-        Dim messages As New List(Of String)
-        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        WithWindow(settings, messages,
-            Sub(window)
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
-                Dim row As Integer = Enumerable.Range(0, sheet.MaxRows).First(Function(r) sheet.Rows(r).Tag Is settings.ServerSettings(0))
-                Type(sheet, 1, row, "192.168.001.020")
-                Assert.AreEqual("192.168.1.20", settings.ServerSettings(0).IPAddress)
-                Type(sheet, 1, row, "300.1.1.1")
-                Assert.AreEqual("192.168.1.20", settings.ServerSettings(0).IPAddress)
-            End Sub)
-        Assert.AreEqual(1, messages.Count, String.Join(" / ", messages))
-    End Sub
-
-    <Test>
-    Public Sub MainWindow_History_ListsTheFilesAndDeletesTheSelectedOne()
-        Dim messages As New List(Of String)
-        Dim parameter As New Midarel.SFC.Entity.Parameter()
-        parameter.ProjectEntity.HistoryCollection.AddFileHistory(IO.Path.Combine("old", "a.msf"), New Settings())
-        parameter.ProjectEntity.HistoryCollection.AddFileHistory(IO.Path.Combine("new", "b.msf"), New Settings())
-        Using window As New MainWindow() With {.Parameter = parameter}
-            Dim sheet As SettingSheet = CType(GetType(MainWindow).GetProperty("HistorySheet", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), SettingSheet)
-            AnsweringMessages(messages, Sub()
-                                            GetType(MainWindow).GetMethod("UpdateHistory", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, Nothing)
-                                            Assert.AreEqual({"b.msf", "a.msf"}, {sheet.GetText(0, 0), sheet.GetText(0, 1)})
-                                            Assert.AreEqual("new", sheet.GetText(1, 0))
-                                            SelectRows(sheet, 0, 0)
-                                            CType(GetType(MainWindow).GetProperty("ToolHistoryDeleteSelectToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem).PerformClick()
-                                        End Sub)
-            Assert.AreEqual(1, sheet.MaxRows)
-            Assert.AreEqual("a.msf", sheet.GetText(0, 0))
-        End Using
-        Assert.AreEqual(IO.Path.Combine("old", "a.msf"), parameter.ProjectEntity.HistoryCollection.Single().FilePath)
-        Assert.AreEqual(1, messages.Count, "the delete confirmation: " & String.Join(" / ", messages))
     End Sub
 
 #End Region

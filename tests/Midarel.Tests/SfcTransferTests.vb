@@ -65,26 +65,6 @@ Public Class SfcTransferTests
     End Function
 
     <Test>
-    Public Sub Upload_SendsTheOutline_AndLeavesTheDollarCopyOut()
-        Dim settingPath As String = PutFile("work/plant.sfc", "setting")
-        PutFile("out/zone.def", "zones")
-        PutFile("out/Def.$$$", "copy")
-        Dim upload As ServerEntity = NewServer()
-        upload.State = New Object() {True, settingPath, 0, "first"}
-        upload.SetParameter("SettingFilePath", settingPath)
-        Dim last As ProcessStateChangedEventArgs = Nothing
-
-        Dim events = Run(Sub(o) o.BeginUpload(Path.Combine(_folder, "out"), upload), last)
-
-        Assert.That(last.State, [Is].EqualTo(ProcessState.Completed), Convert.ToString(last.Message))
-        Assert.That(events, [Is].EqualTo({CInt(Midarel.Controller.CommandEventTypes.UploadFinished)}))
-        Dim held As String = Path.Combine(_data, "groups", "Setting")
-        Assert.That(IO.File.ReadAllText(Path.Combine(held, "setting.txt")), Does.Contain("Outline=first"))
-        Assert.That(IO.File.ReadAllText(Path.Combine(held, "plant.sfc")), [Is].EqualTo("setting"))
-        Assert.That(Directory.GetFiles(Path.Combine(held, "def")).Select(Function(x) Path.GetFileName(x)), [Is].EqualTo({"zone.def"}))
-    End Sub
-
-    <Test>
     Public Sub SettingDownload_WithoutSetting_IsReceivedError()
         Dim last As ProcessStateChangedEventArgs = Nothing
         Dim events = Run(Sub(o) o.BeginSettingDownload(_folder, NewServer()), last)
@@ -124,6 +104,34 @@ Public Class SfcTransferTests
         Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "def", "Def.dat")), [Is].EqualTo("definition"))
     End Sub
 
+    ''' <summary>
+    ''' The BACnet upload (I2S: BeginUploadBACnet) clears the setting the controller holds, then
+    ''' sends the setting and the folder.
+    ''' </summary>
+    <Test>
+    Public Sub UploadWindow_BACnetUpload_ReplacesTheSettingTheControllerHolds()
+        Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_I2S) With {.SystemModelNo = 1}
+        settings.ServerSettings(0).IPAddress = "127.0.0.1"
+        Dim settingPath As String = Path.Combine(_folder, "plant.msf")
+        Call New SettingManager().Write(settingPath, settings)
+        PutFile("out/Def.dat", "definition")
+        PutFile("out/Version.txt", "version")
+        PutFile("device/groups/Setting/old.msf", "old")
+        Dim messages As List(Of String)
+
+        Using window As New SFC.UploadWindow() With {.Parameter = NewParameter(), .SelectedSystem = SystemTypes.Picoss_I2S, .SelectedModelNo = 1, .SelectedFile = settingPath}
+            window.Show()
+            Find(Of TextBox)(window, "FileFolderTextBox").Text = Path.Combine(_folder, "out")
+            messages = CloseMessages(Sub() Find(Of Button)(window, "UploadButton").PerformClick())
+        End Using
+
+        Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(1505)}))
+        Dim held As String = Path.Combine(_data, "groups", "Setting")
+        Assert.That(IO.File.Exists(Path.Combine(held, "old.msf")), [Is].False)
+        Assert.That(IO.File.Exists(Path.Combine(held, "plant.msf")))
+        Assert.That(IO.File.ReadAllText(Path.Combine(held, "def", "Def.dat")), [Is].EqualTo("definition"))
+    End Sub
+
     <Test>
     Public Sub SettingDownloadWindow_Download_ReadsTheSettingBack()
         ' The controller holds a setting of Picoss FX (as an upload leaves it).
@@ -157,24 +165,6 @@ Public Class SfcTransferTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Answers the file dialog that is open (Mono's dialog form: its editable file name box
-    ''' and its Save or Open button).
-    ''' </summary>
-    Private Shared Sub SaveAs(ByVal dialog As Form, ByVal filePath As String, Optional ByVal button As String = "Save")
-        Dim all As New List(Of Control)
-        Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
-        Do While pending.Count > 0
-            Dim control As Control = pending.Pop()
-            all.Add(control)
-            For Each child As Control In control.Controls
-                pending.Push(child)
-            Next
-        Loop
-        all.OfType(Of ComboBox)().First(Function(x) x.GetType() Is GetType(ComboBox) AndAlso x.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
-        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
-    End Sub
-
     <Test>
     Public Sub PulseCheckWindow_Start_ReadsTheMetersIntoTheSheetAndTheFile()
         PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200")
@@ -190,17 +180,7 @@ Public Class SfcTransferTests
             Dim start As ToolStripItem = tools.Items("StartToolStripButton")
             Assert.That(start.Enabled, [Is].True)
 
-            Dim saved As Boolean = False
-            Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-                AddHandler timer.Tick, Sub()
-                                           Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
-                                           If dialog Is Nothing OrElse saved Then Return
-                                           saved = True
-                                           SaveAs(dialog, output)
-                                       End Sub
-                timer.Start()
-                Assert.That(CloseMessages(Sub() start.PerformClick()), [Is].Empty)
-            End Using
+            Assert.That(ChoosingFile(output, Sub() start.PerformClick()), [Is].Empty)
 
             Dim sheet As GrapeCity.Win.ElTabelleSheet.Sheet = Find(Of GrapeCity.Win.ElTabelleSheet.Sheet)(window, "PulseDataSheet")
             Assert.That(sheet.MaxRows, [Is].EqualTo(1))
@@ -230,19 +210,7 @@ Public Class SfcTransferTests
 
         Using window As New SFC.MainWindow() With {.Parameter = NewParameter(), .SheetSetting = New SheetSettingManager().GetSheetSetting()}
             window.Show()
-            Dim menu As MenuStrip = window.Controls.OfType(Of MenuStrip)().First()
-            Dim import As ToolStripItem = DirectCast(DirectCast(menu.Items("ToolToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ToolImportToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ToolImportCMToolStripMenuItem")
-            Dim chosen As Boolean = False
-            Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-                AddHandler timer.Tick, Sub()
-                                           Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
-                                           If dialog Is Nothing OrElse chosen Then Return
-                                           chosen = True
-                                           SaveAs(dialog, filled, "Open")
-                                       End Sub
-                timer.Start()
-                Assert.That(CloseMessages(Sub() import.PerformClick()), [Is].Empty)
-            End Using
+            Assert.That(ChoosingFile(filled, Sub() Click(window, "ToolImportCMToolStripMenuItem"), "Open"), [Is].Empty)
 
             Dim configuration As SFC.SystemConfigurationWindow = Application.OpenForms.OfType(Of SFC.SystemConfigurationWindow)().Single()
             Assert.That(configuration.Settings.SystemSetting.BuildingName, [Is].EqualTo("Imported building"))

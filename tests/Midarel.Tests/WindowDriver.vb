@@ -52,10 +52,24 @@ Public Module WindowDriver
     End Function
 
     ''' <summary>
-    ''' Runs act while each message box shown is answered (answer; None closes it) and its text kept
-    ''' in messages; dialogAct runs once on the first other modal dialog opened.
+    ''' Runs act while each message box shown is answered OK and its text kept in messages; each
+    ''' dialog step runs once on the next other modal dialog opened (a dialog the last step opens
+    ''' gets the next step).
     ''' </summary>
-    Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, Optional ByVal dialogAct As Action(Of Form) = Nothing, Optional ByVal answer As DialogResult = DialogResult.OK)
+    Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, ByVal ParamArray dialogSteps() As Action(Of Form))
+        Answering(messages, act, DialogResult.OK, dialogSteps)
+    End Sub
+
+    ''' <summary>Closes each message box shown while work runs (with answer if given); returns their texts.</summary>
+    Public Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
+        Dim messages As New List(Of String)
+        Answering(messages, work, answer, {})
+        Return messages
+    End Function
+
+    Private Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
+        Dim pending As New Queue(Of Action(Of Form))(dialogSteps)
+        Dim acted As New HashSet(Of Form)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
@@ -68,10 +82,8 @@ Public Module WindowDriver
                             Else
                                 top.DialogResult = answer
                             End If
-                        ElseIf top.Modal AndAlso dialogAct IsNot Nothing Then
-                            ' A dialog the window opened: act on it once.
-                            Dim stepToRun As Action(Of Form) = dialogAct
-                            dialogAct = Nothing
+                        ElseIf top.Modal AndAlso pending.Count > 0 AndAlso acted.Add(top) Then
+                            Dim stepToRun As Action(Of Form) = pending.Dequeue()
                             top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
                         End If
                     Next
@@ -81,11 +93,44 @@ Public Module WindowDriver
         End Using
     End Sub
 
-    ''' <summary>Closes each message box shown while work runs (with answer if given); returns their texts.</summary>
-    Public Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
-        Dim messages As New List(Of String)
-        AnsweringMessages(messages, work, Nothing, answer)
-        Return messages
+    ''' <summary>
+    ''' Answers an open file dialog (Mono's dialog form): filePath (if any) goes into its editable
+    ''' file name box, then its button of that caption is pressed (a folder dialog: "OK" on the
+    ''' folder it opened in).
+    ''' </summary>
+    Public Sub AnswerFileDialog(ByVal dialog As Form, ByVal filePath As String, Optional ByVal button As String = "Save")
+        Dim all As New List(Of Control)
+        Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
+        Do While pending.Count > 0
+            Dim control As Control = pending.Pop()
+            all.Add(control)
+            For Each child As Control In control.Controls
+                pending.Push(child)
+            Next
+        Loop
+        If filePath IsNot Nothing Then
+            all.OfType(Of ComboBox)().First(Function(x) x.GetType() Is GetType(ComboBox) AndAlso x.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
+        End If
+        all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs work while the first file or folder dialog that opens is answered (AnswerFileDialog)
+    ''' and message boxes are closed; returns the message texts.
+    ''' </summary>
+    Public Function ChoosingFile(ByVal filePath As String, ByVal work As Action, Optional ByVal button As String = "Save") As List(Of String)
+        Dim answered As Boolean = False
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                    If dialog Is Nothing OrElse answered Then Return
+                    answered = True
+                    AnswerFileDialog(dialog, filePath, button)
+                End Sub
+            timer.Start()
+            Return CloseMessages(work)
+        End Using
     End Function
 
     ''' <summary>
@@ -174,3 +219,25 @@ Public Module WindowDriver
     End Function
 
 End Module
+
+''' <summary>
+''' For the whole run the user's data folder (Parameter.xml) is a temporary one, so no test reads
+''' or changes the user's own.
+''' </summary>
+<SetUpFixture>
+Public Class DataHome
+
+    Private _folder As String
+
+    <OneTimeSetUp>
+    Public Sub SetUp()
+        _folder = NewFolder("sfcdata")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", _folder)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub TearDown()
+        Directory.Delete(_folder, True)
+    End Sub
+
+End Class
