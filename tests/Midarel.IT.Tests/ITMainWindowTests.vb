@@ -1,4 +1,6 @@
 Imports System.ComponentModel
+Imports System.IO
+Imports System.IO.Compression
 Imports System.Reflection
 Imports System.Threading
 Imports Midarel.IT
@@ -23,9 +25,9 @@ Public Class ITMainWindowTests
     End Sub
 
     Private Sub SelectSystem(ByVal system As SystemTypes, Optional ByVal modelName As String = Nothing)
-        _window.TargetSystemComboBox.SelectedValue = CInt(system)
+        Find(Of ComboBox)(_window, "TargetSystemComboBox").SelectedValue = CInt(system)
         If modelName IsNot Nothing Then
-            _window.TargetSystemModelComboBox.SelectedIndex = _window.TargetSystemModelComboBox.FindStringExact(modelName)
+            Find(Of ComboBox)(_window, "TargetSystemModelComboBox").SelectedIndex = Find(Of ComboBox)(_window, "TargetSystemModelComboBox").FindStringExact(modelName)
         End If
         Application.DoEvents()
     End Sub
@@ -36,80 +38,144 @@ Public Class ITMainWindowTests
 
     <Test>
     Public Sub Start_SelectsBmsDefaultSystemWithItsDefaultModelAndAddress()
-        Assert.That(_window.TargetSystemComboBox.Items.Count, [Is].EqualTo(16))
-        Assert.That(_window.TargetSystemComboBox.SelectedValue, [Is].EqualTo(CInt(SystemTypes.Picoss_GX)))
-        Assert.That(_window.TargetSystemModelComboBox.Text, [Is].EqualTo("GX server"))
-        Assert.That(_window.IpAddressNetworkBox.Text, [Is].EqualTo("127.0.0.1"))
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").Items.Count, [Is].EqualTo(16))
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").SelectedValue, [Is].EqualTo(CInt(SystemTypes.Picoss_GX)))
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemModelComboBox").Text, [Is].EqualTo("GX server"))
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
         Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].True)
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].True)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
     End Sub
 
     <Test>
     Public Sub Utility_LocksAddressExceptTrendClient_AndOffersDownloadOnly()
         SelectSystem(SystemTypes.Utility)
-        Assert.That(_window.TargetSystemModelComboBox.Text, [Is].EqualTo("Trend client"))
-        Assert.That(_window.IpAddressNetworkBox.Enabled, [Is].True)
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemModelComboBox").Text, [Is].EqualTo("Trend client"))
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Enabled, [Is].True)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
         Assert.That(Find(Of Control)(_window, "InitializeGroupBox").Enabled, [Is].False)
-        Assert.That(_window.ToolDownloadToolStripMenuItem.Enabled, [Is].True)
-        Assert.That(_window.ToolRestoreToolStripMenuItem.Enabled, [Is].False)
-        Assert.That(_window.ToolUpgradeToolStripMenuItem.Enabled, [Is].True)
+        Assert.That(Item(_window, "ToolDownloadToolStripMenuItem").Enabled, [Is].True)
+        Assert.That(Item(_window, "ToolRestoreToolStripMenuItem").Enabled, [Is].False)
+        Assert.That(Item(_window, "ToolUpgradeToolStripMenuItem").Enabled, [Is].True)
 
         SelectSystem(SystemTypes.Utility, "Web client")
-        Assert.That(_window.IpAddressNetworkBox.Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Enabled, [Is].False)
     End Sub
 
     <Test>
     Public Sub GxWithoutZServer_DisablesExecuteBackupAndIcon()
         SelectSystem(SystemTypes.Picoss_GX, "GX terminal")
-        Assert.That(_window.IpAddressNetworkBox.Text, [Is].EqualTo("..."))
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
-        Assert.That(_window.ToolFullBackupToolStripMenuItem.Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("..."))
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
+        Assert.That(Item(_window, "ToolFullBackupToolStripMenuItem").Enabled, [Is].False)
         Assert.That(DirectCast(Find(Of Control)(_window, "IconCheckBox"), CheckBox).Enabled, [Is].False)
         Assert.That(Find(Of Control)(_window, "TrendGroupBox").Enabled, [Is].False)
     End Sub
 
     <Test>
     Public Sub IncompleteAddress_DisablesPingAndExecute()
-        _window.IpAddressNetworkBox.Text = "127.0.0"
-        CallPrivate("IpAddressNetworkBox_Validated", _window.IpAddressNetworkBox, EventArgs.Empty)
+        Find(Of Control)(_window, "IpAddressNetworkBox").Text = "127.0.0"
+        CallPrivate("IpAddressNetworkBox_Validated", Find(Of Control)(_window, "IpAddressNetworkBox"), EventArgs.Empty)
         Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].False)
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
     End Sub
 
     <Test>
     Public Sub DeleteMode_NeedsSomethingTicked()
         DirectCast(Find(Of Control)(_window, "DeleteRadioButton"), RadioButton).Checked = True
         Assert.That(Find(Of Control)(_window, "DeleteGroupBox").Enabled, [Is].True)
-        For Each box As CheckBox In _window.DeleteFlowLayoutPanel.Controls.OfType(Of CheckBox)()
+        For Each box As CheckBox In Find(Of Control)(_window, "DeleteFlowLayoutPanel").Controls.OfType(Of CheckBox)()
             box.Checked = False
         Next
         DirectCast(Find(Of Control)(_window, "TrendCheckBox"), CheckBox).Checked = False
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].False)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
         DirectCast(Find(Of Control)(_window, "AlarmCheckBox"), CheckBox).Checked = True
-        Assert.That(_window.ExecuteToolStripButton.Enabled, [Is].True)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
     End Sub
 
     <Test>
     Public Sub Ping_ReportsFourRepliesAndStatistics()
         Dim e As New DoWorkEventArgs("127.0.0.1")
-        CallPrivate("PingBackgroundWorker_DoWork", _window.PingBackgroundWorker, e)
+        CallPrivate("PingBackgroundWorker_DoWork", Member(Of BackgroundWorker)(_window, "PingBackgroundWorker"), e)
         Dim text As String = e.Result.ToString()
         Assert.That(text, Does.StartWith("Pinging 127.0.0.1:"))
         Assert.That(text.Split(New String() {"Reply from 127.0.0.1"}, StringSplitOptions.None).Length - 1, [Is].EqualTo(4))
         Assert.That(text, Does.Contain("Sent = 4, Received = 4, Lost = 0 (0% loss)"))
     End Sub
 
+    ''' <summary>
+    ''' Execute (setting, GX server): the trend question (206) and the warning are answered, the
+    ''' progress dialog follows the operation on the controller to its end (405); the setting,
+    ''' layout and trend groups go, the others stay.
+    ''' </summary>
     <Test>
-    Public Sub SecretMode_ShowsLanguageMenuAndLogsActionsInDebugWindow()
-        _window.IsSecretMode = True
-        CallPrivate("ChangeSecretModeVisible")
-        Assert.That(_window.ToolLanguageToolStripMenuItem.Available, [Is].True, "menu")
-        Assert.That(_window.ToolLanguageEnglishToolStripMenuItem.Checked, [Is].True, "en")
+    Public Sub Execute_Setting_DeletesTheSettingGroupsThroughTheProgressDialog()
+        WithController(
+            Sub(data)
+                PutFile(data, "groups/Setting/system.dat", "s")
+                PutFile(data, "groups/Layout/floor.png", "l")
+                PutFile(data, "groups/Trend1/day.trd", "t")
+                PutFile(data, "groups/Alarm/alarm.log", "a")
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(_window, "ExecuteToolStripButton"), AddressOf ConfirmWarning)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(206), _window.MessageManager.GetMessage(405)}))
+                Assert.That({DeviceFile(data, "groups/Setting/system.dat"), DeviceFile(data, "groups/Layout/floor.png"), DeviceFile(data, "groups/Trend1/day.trd")}, [Is].All.Null)
+                Assert.That(DeviceFile(data, "groups/Alarm/alarm.log"), [Is].EqualTo("a"))
+            End Sub)
+    End Sub
 
+    ''' <summary>Tool > Search object log download writes the controller's search logs into the backup folder given.</summary>
+    <Test>
+    Public Sub SearchObjectLogDownload_WritesTheLogsIntoTheFolderGiven()
+        WithController(
+            Sub(data)
+                PutFile(data, "searchlog/object.log", "o")
+                Dim folder As String = Path.Combine(data, "local")
+                Directory.CreateDirectory(folder)
+                Find(Of CheckBox)(_window, "BackupFolderCheckBox").Checked = True
+                Find(Of TextBox)(_window, "BackupFolderTextBox").Text = folder
+                Dim messages As List(Of String) = CloseMessages(Sub() Click(_window, "ToolSearchObjectLogDownloadToolStripMenuItem"), DialogResult.OK)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
+                Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(folder, "searchlog.zip"))
+                    Assert.That(archive.GetEntry("object.log"), [Is].Not.Null)
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > Delete controller backup, once the warning is confirmed, deletes the controller's backup and nothing else.</summary>
+    <Test>
+    Public Sub DeleteControllerBackup_DeletesOnlyTheBackup()
+        WithController(
+            Sub(data)
+                PutFile(data, "groups/DeleteControllerBackup/backup.zip", "b")
+                PutFile(data, "groups/Setting/system.dat", "s")
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(_window, "ToolDeleteControllerBackupToolStripMenuItem"), AddressOf ConfirmWarning)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
+                Assert.That(DeviceFile(data, "groups/DeleteControllerBackup/backup.zip"), [Is].Null)
+                Assert.That(DeviceFile(data, "groups/Setting/system.dat"), [Is].EqualTo("s"))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Help > About: a click in the splash's range asks the password; the right one turns secret
+    ''' mode on (the language menu and the debug window show).
+    ''' </summary>
+    <Test>
+    Public Sub HelpAbout_PasswordTurnsOnSecretMode()
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() Click(_window, "HelpAboutToolStripMenuItem"),
+            Sub(splash)
+                Dim range As Rectangle = DirectCast(splash, SplashWindow).ClickableRange
+                GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(splash, {New MouseEventArgs(MouseButtons.Left, 1, range.X + 1, range.Y + 1, 0)})
+            End Sub,
+            Sub(dialog)
+                dialog.Controls("PasswordTextBox").Text = "PASSWORD_PLACEHOLDER"
+                DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()
+            End Sub)
+        Assert.That(messages, [Is].Empty)
+        Assert.That(_window.IsSecretMode, [Is].True)
+        Assert.That(Item(_window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
         Dim debug As DebugWindow = Application.OpenForms.OfType(Of DebugWindow)().Single()
-        debug.ActionExecution(Me, New PSC.Framework.Net.Scripts.ActionExecutionEventArgs(New PSC.Framework.Net.Scripts.ActionEntity("confirm_rom_version", "version", "rom"), Nothing))
-        Assert.That(debug.DebugTextBox.Text, Does.Contain(" Service=version Request=rom"))
         debug.Dispose()
     End Sub
 

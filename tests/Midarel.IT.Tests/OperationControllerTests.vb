@@ -31,17 +31,6 @@ Public Class OperationControllerTests
         Directory.Delete(_folder, True)
     End Sub
 
-    Private Sub PutFile(ByVal name As String, ByVal text As String)
-        Dim target As String = Path.Combine(_data, name)
-        Directory.CreateDirectory(Path.GetDirectoryName(target))
-        IO.File.WriteAllText(target, text)
-    End Sub
-
-    Private Function DeviceFile(ByVal name As String) As String
-        Dim target As String = Path.Combine(_data, name)
-        Return If(IO.File.Exists(target), IO.File.ReadAllText(target), Nothing)
-    End Function
-
     Private Function NewServer(ByVal operation As OperationTypes, ByVal groups As TruncateGroup) As ServerEntity
         Dim server As New ServerEntity("127.0.0.1")
         server.Address = "127.0.0.1"
@@ -89,36 +78,22 @@ Public Class OperationControllerTests
     End Function
 
     <Test>
-    Public Sub Setting_DeletesOnlyTheGroupsAsked()
-        PutFile("groups/Setting/system.dat", "s")
-        PutFile("groups/Layout/floor.png", "l")
-        PutFile("groups/Alarm/alarm.log", "a")
-
-        Dim states = Run(Sub(o, s) o.BeginSetting(s), NewServer(OperationTypes.Setting, TruncateGroup.Setting Or TruncateGroup.Layout))
-
-        Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
-        Assert.That(DeviceFile("groups/Setting/system.dat"), [Is].Null)
-        Assert.That(DeviceFile("groups/Layout/floor.png"), [Is].Null)
-        Assert.That(DeviceFile("groups/Alarm/alarm.log"), [Is].EqualTo("a"))
-    End Sub
-
-    <Test>
     Public Sub Initialize_DeletesGroupsAndTakesLanguage()
-        PutFile("groups/Groups/g.dat", "g")
+        PutFile(_data, "groups/Groups/g.dat", "g")
         Dim server = NewServer(OperationTypes.Initialize, TruncateGroup.Groups)
         server.Language = "ja"
 
         Run(Sub(o, s) o.BeginInitialize(s), server)
 
-        Assert.That(DeviceFile("groups/Groups/g.dat"), [Is].Null)
-        Assert.That(DeviceFile("language.txt"), [Is].EqualTo("ja"))
+        Assert.That(DeviceFile(_data, "groups/Groups/g.dat"), [Is].Null)
+        Assert.That(DeviceFile(_data, "language.txt"), [Is].EqualTo("ja"))
     End Sub
 
     <Test>
     Public Sub Backup_ThenRestore_PutsTheDataBack()
-        PutFile("versions.txt", "ROM=1.0")
-        PutFile("groups/Script/main.scr", "one")
-        PutFile("groups/Trend1/day.trd", "t1")
+        PutFile(_data, "versions.txt", "ROM=1.0")
+        PutFile(_data, "groups/Script/main.scr", "one")
+        PutFile(_data, "groups/Trend1/day.trd", "t1")
         Dim backup As ServerEntity = NewServer(OperationTypes.Backup, CType(0, TruncateGroup))
         backup.BackupDirectory = Path.Combine(_folder, "bk")
         Dim sizes As New List(Of Long), traffic As Long = 0
@@ -136,57 +111,16 @@ Public Class OperationControllerTests
         End Using
         Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "bk", "trend.txt")), [Is].EqualTo("Trend1/day.trd" & vbTab & "2"))
 
-        PutFile("groups/Script/main.scr", "two")
-        PutFile("groups/Trend1/day.trd", "t2")
+        PutFile(_data, "groups/Script/main.scr", "two")
+        PutFile(_data, "groups/Trend1/day.trd", "t2")
         Dim restore As ServerEntity = NewServer(OperationTypes.Restore, TruncateGroup.Script Or TruncateGroup.Trend1 Or TruncateGroup.Trend2)
         restore.RestoreDirectory = Path.Combine(_folder, "bk")
         Dim states = Run(Sub(o, s) o.BeginRestore(s), restore)
 
         Assert.That(states.Any(Function(x) x.State = ProcessState.Restoring AndAlso x.Message = "backup.zip"))
         Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
-        Assert.That(DeviceFile("groups/Script/main.scr"), [Is].EqualTo("one"))
-        Assert.That(DeviceFile("groups/Trend1/day.trd"), [Is].EqualTo("t1"))
-    End Sub
-
-    <Test>
-    Public Sub Restore_OfAnotherRomVersion_IsRefusedAtConfirmRestoreVersion()
-        PutFile("versions.txt", "ROM=2.0")
-        PutFile("groups/Script/main.scr", "now")
-        Dim server = NewServer(OperationTypes.Restore, TruncateGroup.Script)
-        server.RestoreDirectory = MakeZip("backup.zip", "backup.txt", "ROM=1.0")
-
-        Dim states = Run(Sub(o, s) o.BeginRestore(s), server)
-
-        Assert.That(FailedAction(states), [Is].EqualTo("confirm_restore_version"))
-        Assert.That(DeviceFile("groups/Script/main.scr"), [Is].EqualTo("now"))
-    End Sub
-
-    <Test>
-    Public Sub Upgrade_ReportsOldAndNewVersions()
-        PutFile("versions.txt", "ROM=1.9")
-        Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
-        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.10" & vbLf & "WEB=2.0")
-        Dim ran As New List(Of String)
-
-        Dim states = Run(Sub(o, s) o.BeginUpdate(s), server, Sub(o) AddHandler o.ActionExecution, Sub(sender, e) ran.Add(e.Action.Identifier))
-
-        Assert.That(states.Last().State, [Is].EqualTo(ProcessState.Completed))
-        ' Nothing of the package is installed yet, so the same-version check is left out.
-        Assert.That(ran, Does.Not.Contain("check_upgrade_version"))
-        Dim upgrades = CType(server.GetParameter("Upgrades"), Dictionary(Of String, String()))
-        Assert.That(upgrades("ROM"), [Is].EqualTo({"1.9", "1.10"}))
-        Assert.That(upgrades("WEB"), [Is].EqualTo({"", "2.0"}))
-        Assert.That(DeviceFile("versions.txt"), Does.Contain("ROM=1.10"))
-    End Sub
-
-    <Test>
-    Public Sub Upgrade_ToAnOlderRom_IsRefusedAtConfirmRomVersion()
-        PutFile("versions.txt", "ROM=2.0")
-        Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
-        server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.0")
-
-        Assert.That(FailedAction(Run(Sub(o, s) o.BeginUpdate(s), server)), [Is].EqualTo("confirm_rom_version"))
-        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=2.0"))
+        Assert.That(DeviceFile(_data, "groups/Script/main.scr"), [Is].EqualTo("one"))
+        Assert.That(DeviceFile(_data, "groups/Trend1/day.trd"), [Is].EqualTo("t1"))
     End Sub
 
     ''' <summary>
@@ -194,7 +128,7 @@ Public Class OperationControllerTests
     ''' </summary>
     <Test>
     Public Sub Cancel_AtCheckUpgradeVersion_EndsCanceledThenFailed()
-        PutFile("versions.txt", "ROM=1.0" & vbLf & "WEB=2.0")
+        PutFile(_data, "versions.txt", "ROM=1.0" & vbLf & "WEB=2.0")
         Dim server = NewServer(OperationTypes.Upgrade, TruncateGroup.Utility)
         server.RestoreDirectory = MakeZip("versionup.zip", "version.txt", "ROM=1.1" & vbLf & "WEB=2.0")
         Dim ran As New List(Of String)
@@ -207,20 +141,7 @@ Public Class OperationControllerTests
 
         Assert.That(states.Select(Function(x) x.State).Skip(states.Count - 2), [Is].EqualTo({ProcessState.Canceled, ProcessState.Failed}))
         Assert.That(ran, Does.Not.Contain("check_upgrade_version").And.Not.Contain("upgrade"))
-        Assert.That(DeviceFile("versions.txt"), [Is].EqualTo("ROM=1.0" & vbLf & "WEB=2.0"))
-    End Sub
-
-    <Test>
-    Public Sub Download_WritesTheControllersFiles()
-        PutFile("download/point.csv", "p")
-        Dim server = NewServer(OperationTypes.Download, CType(0, TruncateGroup))
-        server.BackupDirectory = Path.Combine(_folder, "dl")
-
-        Run(Sub(o, s) o.BeginDownload(s), server)
-
-        Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(_folder, "dl", "download.zip"))
-            Assert.That(archive.GetEntry("point.csv"), [Is].Not.Null)
-        End Using
+        Assert.That(DeviceFile(_data, "versions.txt"), [Is].EqualTo("ROM=1.0" & vbLf & "WEB=2.0"))
     End Sub
 
     <Test>

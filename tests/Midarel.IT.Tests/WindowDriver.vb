@@ -16,9 +16,14 @@ Public Module WindowDriver
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>A member the designer made (a Friend WithEvents field) of the window.</summary>
+    Public Function Member(Of T)(ByVal window As Form, ByVal name As String) As T
+        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), T)
+    End Function
+
     ''' <summary>A menu or tool strip item of the window (a Friend WithEvents field).</summary>
     Public Function Item(ByVal window As Form, ByVal name As String) As ToolStripItem
-        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
+        Return Member(Of ToolStripItem)(window, name)
     End Function
 
     ''' <summary>A menu item of the window (a Friend WithEvents field).</summary>
@@ -151,5 +156,39 @@ Public Module WindowDriver
         device.Start()
         Return device
     End Function
+
+    ''' <summary>
+    ''' Runs act with the controller stand-in started on a new data folder (act gets the folder),
+    ''' then stops it and removes the folder.
+    ''' </summary>
+    Public Sub WithController(ByVal act As Action(Of String))
+        Dim data As String = NewFolder("device")
+        Dim device As ControllerDevice.ControllerServer = StartController(data)
+        Try
+            act(data)
+        Finally
+            device.Close()
+            Directory.Delete(data, True)
+        End Try
+    End Sub
+
+    ''' <summary>Writes a file of the stand-in's data (name relative to data, with "/").</summary>
+    Public Sub PutFile(ByVal data As String, ByVal name As String, ByVal text As String)
+        Dim target As String = Path.Combine(data, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(target))
+        IO.File.WriteAllText(target, text)
+    End Sub
+
+    ''' <summary>The text of a file of the stand-in's data; Nothing when it is not there.</summary>
+    Public Function DeviceFile(ByVal data As String, ByVal name As String) As String
+        Dim target As String = Path.Combine(data, name)
+        Return If(IO.File.Exists(target), IO.File.ReadAllText(target), Nothing)
+    End Function
+
+    ''' <summary>Confirms the warning dialog (its check box, then OK).</summary>
+    Public Sub ConfirmWarning(ByVal dialog As Form)
+        Find(Of CheckBox)(dialog, "MessageCheckBox").Checked = True
+        Find(Of Button)(dialog, "WarningOkButton").PerformClick()
+    End Sub
 
 End Module

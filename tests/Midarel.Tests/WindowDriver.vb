@@ -18,9 +18,14 @@ Public Module WindowDriver
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>A member the designer made (a Friend WithEvents field) of the window.</summary>
+    Public Function Member(Of T)(ByVal window As Form, ByVal name As String) As T
+        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), T)
+    End Function
+
     ''' <summary>A menu or tool strip item of the window (a Friend WithEvents field).</summary>
     Public Function Item(ByVal window As Form, ByVal name As String) As ToolStripItem
-        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
+        Return Member(Of ToolStripItem)(window, name)
     End Function
 
     ''' <summary>A menu item of the window (a Friend WithEvents field).</summary>

@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports System.Runtime.CompilerServices
 
 ' プログラムの名前、著作権、バージョン（スプラッシュと About に表示）
 <Assembly: AssemblyTitle("MidarelIT")>
@@ -8,4 +7,3 @@ Imports System.Runtime.CompilerServices
 <Assembly: AssemblyCopyright("Copyright (C) Midarel. All rights reserved.")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
-<Assembly: InternalsVisibleTo("Midarel.IT.Tests")>
