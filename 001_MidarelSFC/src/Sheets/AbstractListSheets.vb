@@ -53,7 +53,10 @@ Namespace Sheets
             Me.Sheet.RowHeaders(0, row).Caption = (row + 1).ToString()
         End Sub
 
-        ''' <summary>変更値の取得 — the edited cell's value goes into its item.</summary>
+        ''' <summary>
+        ''' Puts the edited cell's value into its item.
+        ''' </summary>
+        ''' <param name="position">The cell edited.</param>
         Public Sub GetChangedValue(ByVal position As Position)
             Dim item As T = TryCast(Me.Sheet.Rows(position.Row).Tag, T)
             Dim prop As PropertyInfo = ColumnProperty(position.Column)
@@ -72,8 +75,9 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 変更値のチェック — an address column takes only an address (message 3604).
+        ''' Lets an address column take only an address (message 3604).
         ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
         Public Sub CheckChangingValue(ByVal e As ValueChangingEventArgs)
             If Array.IndexOf(Me.AddressColumns, e.Position.Column) < 0 Then Return
             Dim text As String = If(e.Value Is Nothing, String.Empty, e.Value.ToString().Trim())
@@ -83,7 +87,12 @@ Namespace Sheets
             End If
         End Sub
 
-        ''' <summary>IPアドレス変更 — an address is stored without leading zeros; another row may not have it.</summary>
+        ''' <summary>
+        ''' Stores an address without leading zeros; another row may not have it (message 3606).
+        ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
+        ''' <param name="columnName">The name of the column.</param>
+        ''' <param name="isEdited">Whether the cell was edited by the user.</param>
         Public Sub SetChangedIpAddress(ByVal e As ValueChangingEventArgs, ByVal columnName As String, ByVal isEdited As Boolean)
             Dim text As String = If(e.Value Is Nothing, String.Empty, e.Value.ToString().Trim())
             If text.Length = 0 OrElse Not StringUtility.CheckValidIpAddress(text) Then Return
@@ -99,12 +108,16 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>追加チェック — the list has room (message 3608).</summary>
+        ''' <summary>
+        ''' Checks that the list has room for one more (message 3608).
+        ''' </summary>
         Public Sub CheckAdd()
             If Me.Items.Count >= Me.MaxCount Then Throw New ApplicationException(GetMessage(3608, Me.MaxCount))
         End Sub
 
-        ''' <summary>追加 — a new item at the end.</summary>
+        ''' <summary>
+        ''' Adds a new item at the end.
+        ''' </summary>
         Public Sub Add()
             Me.Items.Add(NewItem())
             SetValue()
@@ -115,7 +128,9 @@ Namespace Sheets
             Return New T()
         End Function
 
-        ''' <summary>削除 — the selected items.</summary>
+        ''' <summary>
+        ''' Removes the selected items.
+        ''' </summary>
         Public Sub Remove()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
             For Each row As Integer In rows
@@ -126,7 +141,10 @@ Namespace Sheets
             If rows.Count > 0 Then SelectRow(Math.Min(rows(0), Me.Sheet.MaxRows - 1))
         End Sub
 
-        ''' <summary>並べ替え — by a column; the list takes the new order.</summary>
+        ''' <summary>
+        ''' Sorts the rows by a column; the list takes the new order.
+        ''' </summary>
+        ''' <param name="column">The column to sort by.</param>
         Public Sub Sort(ByVal column As Integer)
             DemandSheets.Sort(Me.Sheet, column)
             Dim ordered As List(Of T) = RowItems(Of T)()
@@ -138,8 +156,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — every address cell holds a valid address (message 3611), none of
-        ''' them twice in a column (message 3606).
+        ''' Checks that every address cell holds a valid address (message 3611) and none of them
+        ''' twice in a column (message 3606).
         ''' </summary>
         Public Overridable Sub Check()
             For Each column As Integer In Me.AddressColumns

@@ -192,9 +192,10 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 使用するサーバーの数 — the first server, and with server integration one more for
+        ''' The number of servers in use: the first server, and with server integration one more for
         ''' each integrated gateway.
         ''' </summary>
+        ''' <returns>The number of servers.</returns>
         Protected Function UsedServerCount() As Integer
             Dim count As Integer = 1
             If Me.Settings.SystemSetting.IntegrationServer <> Permissions.Prohibition Then count += Me.Settings.SystemSetting.GatewayCount

@@ -67,10 +67,11 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 中継器の表示 — the rows are written again (the counts they follow may have changed);
-        ''' only the interfaces the servers' counts include show, and outside secret mode the
-        ''' pulse interfaces (addressed by the controller) are hidden as well.
+        ''' Writes the rows again (the counts they follow may have changed). Only the interfaces the
+        ''' servers' counts include show; outside secret mode the pulse interfaces (addressed by the
+        ''' controller) are hidden as well.
         ''' </summary>
+        ''' <param name="isSecretMode">Whether the program is in secret mode.</param>
         Public Sub ChangeRelayHidden(ByVal isSecretMode As Boolean)
             SetValue()
             Dim shown As New HashSet(Of RelayInterface)
@@ -107,8 +108,8 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 割り当て番号の採番 — counted interfaces without an address take the lowest
-        ''' addresses free among the interfaces of the same kind on their server.
+        ''' Numbers the addresses: counted interfaces without an address take the lowest addresses
+        ''' free among the interfaces of the same kind on their server.
         ''' </summary>
         Public Sub NumberingAddressData()
             Dim used As New Dictionary(Of String, HashSet(Of Integer))
@@ -132,8 +133,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — every shown interface needs an address (message 238), unique among
-        ''' the interfaces of its kind on its server (message 3606).
+        ''' Checks that every shown interface has an address (message 238), unique among the
+        ''' interfaces of its kind on its server (message 3606).
         ''' </summary>
         Public Sub Check()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1

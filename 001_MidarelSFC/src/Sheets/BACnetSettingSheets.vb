@@ -58,7 +58,10 @@ Namespace Sheets
                                                End Sub)
         End Sub
 
-        ''' <summary>シークレットモード — the maker's items show in secret mode only.</summary>
+        ''' <summary>
+        ''' Shows the maker's items in secret mode only.
+        ''' </summary>
+        ''' <param name="isSecretMode">Whether the program is in secret mode.</param>
         Public Sub SetSecretMode(ByVal isSecretMode As Boolean)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim prop As PropertyInfo = TryCast(Me.Sheet.Rows(row).Tag, PropertyInfo)
@@ -67,9 +70,9 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 変更値のチェック — a value that is not of the item's type is put back to the
-        ''' setting's (message 3610).
+        ''' Puts a value that is not of the item's type back to the setting's (message 3610).
         ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
         Public Sub CheckChangedValue(ByVal e As ValueChangedEventArgs)
             Dim prop As PropertyInfo = TryCast(Me.Sheet.Rows(e.Position.Row).Tag, PropertyInfo)
             If prop Is Nothing Then Return
@@ -91,7 +94,9 @@ Namespace Sheets
             End Try
         End Function
 
-        ''' <summary>設定する — the sheet's values go into the settings.</summary>
+        ''' <summary>
+        ''' Puts the sheet's values into the settings.
+        ''' </summary>
         Public Sub SetSettings()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim prop As PropertyInfo = TryCast(Me.Sheet.Rows(row).Tag, PropertyInfo)
@@ -101,7 +106,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>初期値に戻す — the settings take the defaults of a new BACnet setting.</summary>
+        ''' <summary>
+        ''' Sets the settings back to the defaults of a new BACnet setting.
+        ''' </summary>
         Public Sub InitializeBACnetSetting()
             Me.Settings.BACnetSetting = New BACnetSetting()
             SetValue()

@@ -42,7 +42,10 @@ Namespace Sheets
             End Get
         End Property
 
-        ''' <summary>入力チェック — addresses as the base checks, and system numbers unique (message 3606).</summary>
+        ''' <summary>
+        ''' Checks the addresses as the base class does, and that the system numbers are unique
+        ''' (message 3606).
+        ''' </summary>
         Public Overrides Sub Check()
             MyBase.Check()
             Dim seen As New HashSet(Of Integer)

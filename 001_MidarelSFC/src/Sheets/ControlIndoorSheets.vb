@@ -54,7 +54,9 @@ Namespace Sheets
             Return CInt(_property.GetValue(indoor, Nothing))
         End Function
 
-        ''' <summary>列設定 — one column per channel of the function, headed by the channel's name.</summary>
+        ''' <summary>
+        ''' Sets one column per channel of the function, headed by the channel's name.
+        ''' </summary>
         Public Sub SetControlColumns()
             Dim channels As List(Of KeyValuePair(Of Integer, Channel)) = FunctionChannels()
             Me.Sheet.MaxColumns = FirstChannelColumn + channels.Count
@@ -65,7 +67,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>セルの編集設定 — the channel cells only show (set up and release go through the buttons).</summary>
+        ''' <summary>
+        ''' Makes the channel cells show only (setting up and releasing go through the buttons).
+        ''' </summary>
         Public Sub SetAllCellEditer()
             For column As Integer = FirstChannelColumn To Me.Sheet.MaxColumns - 1
                 Me.Sheet.Columns(column).Editor = If(Me.IsDemand, CType(New NumberEditor(), CellEditor), New CheckBoxEditor())
@@ -93,9 +97,9 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 設定・解除 — the selected cells' units are set up on the cell's channel (level: the
-        ''' demand level; 0 releases a unit from the cell's channel).
+        ''' Sets up the selected cells' units on the cell's channel, or releases them from it.
         ''' </summary>
+        ''' <param name="level">The demand level; 0 releases the units.</param>
         Public Sub ChangeControlSetting(ByVal level As Integer)
             Dim channels As List(Of KeyValuePair(Of Integer, Channel)) = FunctionChannels()
             Dim blocks As New List(Of Range)(Me.Sheet.GetBlocks())
@@ -118,7 +122,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>入力チェック — a unit's channel must still have the sheet's function (message 3609).</summary>
+        ''' <summary>
+        ''' Checks that each unit's channel still has the sheet's function (message 3609).
+        ''' </summary>
         Public Sub Check()
             Dim numbers As New HashSet(Of Integer)
             For Each pair As KeyValuePair(Of Integer, Channel) In FunctionChannels()

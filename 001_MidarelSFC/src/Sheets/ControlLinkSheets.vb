@@ -53,9 +53,11 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 機能の使用チェック — whether an input number being changed is used by an indoor
-        ''' unit (the change then needs confirmation).
+        ''' Whether an input number being changed is used by an indoor unit (the change then needs
+        ''' confirmation).
         ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
+        ''' <returns>True when an indoor unit uses it.</returns>
         Public Function CheckUsedIoFunction(ByVal e As ValueChangingEventArgs) As Boolean
             If e.Position.Column = 0 OrElse e.OldValue Is Nothing OrElse Not IsNumeric(e.OldValue) Then Return False
             Return IsUsedInput(Convert.ToInt32(e.OldValue))

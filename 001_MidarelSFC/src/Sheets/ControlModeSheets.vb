@@ -43,8 +43,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' チェックボックスの確定 — the mode checked in the active row becomes the unit's only
-        ''' mode (the row's other mode boxes are cleared).
+        ''' Makes the mode checked in the active row the unit's only mode (the row's other mode
+        ''' boxes are cleared).
         ''' </summary>
         Public Sub FixedCheckBox()
             Dim position As Position = Me.Sheet.ActivePosition
@@ -57,7 +57,10 @@ Namespace Sheets
             WriteRow(position.Row, indoor)
         End Sub
 
-        ''' <summary>変更値の取得 — the edited cell goes into the unit's control mode.</summary>
+        ''' <summary>
+        ''' Puts the edited cell into the unit's control mode.
+        ''' </summary>
+        ''' <param name="position">The cell edited.</param>
         Public Sub GetChangedValue(ByVal position As Position)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(position.Row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
@@ -77,7 +80,9 @@ Namespace Sheets
             End Select
         End Sub
 
-        ''' <summary>初期温度の設定 — every unit's control mode starts again from the defaults of the temperature unit.</summary>
+        ''' <summary>
+        ''' Starts every unit's control mode again from the defaults of the temperature unit.
+        ''' </summary>
         Public Sub ChangeInitializeTemperature()
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
                 indoor.ControlLink.Mode = SettingUtility.InitializeControlModeEntity(indoor, Me.Settings.SystemSetting.TemperatureUnit, Me.Settings.ServerType)
@@ -85,7 +90,9 @@ Namespace Sheets
             SetValue()
         End Sub
 
-        ''' <summary>温度列の設定 — the set temperatures' range follows the temperature unit (°C 16-30, °F 61-86).</summary>
+        ''' <summary>
+        ''' Sets the range of the set temperatures by the temperature unit (°C 16-30, °F 61-86).
+        ''' </summary>
         Public Sub UpdateTemperatureColumns()
             Dim fahrenheit As Boolean = (Me.Settings.SystemSetting.TemperatureUnit = TemperatureUnits.Fahrenheit)
             For Each column As Integer In New Integer() {CoolColumn, HeatColumn}

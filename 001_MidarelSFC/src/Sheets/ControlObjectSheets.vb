@@ -37,9 +37,9 @@ Namespace Sheets
         End Property
 
         ''' <summary>
-        ''' 表示 — outside secret mode the objects not in use are hidden and the instance
-        ''' numbers cannot be changed.
+        ''' Outside secret mode hides the objects not in use and locks the instance numbers.
         ''' </summary>
+        ''' <param name="isSecretMode">Whether the program is in secret mode.</param>
         Public Sub ChangeObjectHidden(ByVal isSecretMode As Boolean)
             Me.Sheet.Columns(1).Lock = Not isSecretMode
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
@@ -49,7 +49,7 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — instance numbers are unique within an object type (message 3606).
+        ''' Checks that the instance numbers are unique within an object type (message 3606).
         ''' </summary>
         Public Overrides Sub Check()
             Dim seen As New HashSet(Of String)
@@ -60,14 +60,18 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>イベント優先度の反映 — every object takes the system's event priority.</summary>
+        ''' <summary>
+        ''' Gives every object the system's event priority.
+        ''' </summary>
         Public Sub UpdateEventPriority()
             For Each item As ControlObjectEntity In Me.Items
                 item.EventPriority = Me.Settings.SystemSetting.EventPriority
             Next
         End Sub
 
-        ''' <summary>初期化 — the objects are cleared (the controller lists its defaults again).</summary>
+        ''' <summary>
+        ''' Clears the objects (the controller lists its defaults again).
+        ''' </summary>
         Public Sub InitializeAllSettings()
             Me.Items.Clear()
             SetValue()

@@ -42,10 +42,12 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' カスタム室外機No. — the custom units of one model type share an outdoor No.: the
-        ''' model types, in the order their first unit comes, follow the highest outdoor
-        ''' serial No.
+        ''' The outdoor No. of the custom units of a model type. The custom units of one model type
+        ''' share an outdoor No.: the model types, in the order their first unit comes, follow the
+        ''' highest outdoor serial No.
         ''' </summary>
+        ''' <param name="modelType">The model type.</param>
+        ''' <returns>The outdoor No.</returns>
         Public Function GetCustomOutdoorNo(ByVal modelType As ModelTypes) As Integer
             Dim max As Integer = 0
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
@@ -60,7 +62,10 @@ Namespace Sheets
             Return max + index + 1
         End Function
 
-        ''' <summary>未採番のシリアルNo.の採番 — custom units without one take the lowest numbers no indoor unit uses.</summary>
+        ''' <summary>
+        ''' Numbers the custom units without a serial No. with the lowest numbers no indoor unit
+        ''' uses.
+        ''' </summary>
         Public Sub NumberingSerialNoMissing()
             Dim used As New HashSet(Of Integer)
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()

@@ -36,17 +36,25 @@ Namespace Sheets
             Put(LevelColumn, row, indoor.DemandLevel)
         End Sub
 
-        ''' <summary>デマンド列 — shown only when some channel is a demand input.</summary>
+        ''' <summary>
+        ''' Shows the demand column only when some channel is a demand input.
+        ''' </summary>
         Public Sub SetDemandAlarmColumn()
             Me.Sheet.Columns(LevelColumn).Hidden = Not DemandSheets.HasDemandChannel(Me.Settings)
         End Sub
 
-        ''' <summary>デマンド列の選択肢 — the levels of the combo box, and none (-1).</summary>
+        ''' <summary>
+        ''' Sets the choices of the demand column: the levels of the combo box, and none (-1).
+        ''' </summary>
+        ''' <param name="items">The levels.</param>
         Public Sub SetDemandSheetEditer(ByVal items As List(Of ResourceItem))
             SetComboItems(LevelColumn, DemandSheets.LevelItems(items))
         End Sub
 
-        ''' <summary>デマンド設定 — the selected units take the level (-1 releases them).</summary>
+        ''' <summary>
+        ''' Gives the selected units the demand level.
+        ''' </summary>
+        ''' <param name="level">The level; -1 releases the units.</param>
         Public Sub ChangeDemandAlarmSetting(ByVal level As Integer)
             For Each row As Integer In SelectedRowIndexes()
                 Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)

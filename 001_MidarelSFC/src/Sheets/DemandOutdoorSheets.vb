@@ -31,7 +31,9 @@ Namespace Sheets
             Put(LevelColumn, row, outdoor.DemandLevel)
         End Sub
 
-        ''' <summary>デマンド列 — shown only when some channel is a demand input.</summary>
+        ''' <summary>
+        ''' Shows the demand column only when some channel is a demand input.
+        ''' </summary>
         Public Sub SetDemandAlarmColumn()
             Me.Sheet.Columns(LevelColumn).Hidden = Not DemandSheets.HasDemandChannel(Me.Settings)
         End Sub
@@ -41,7 +43,10 @@ Namespace Sheets
             SetComboItems(LevelColumn, DemandSheets.LevelItems(items))
         End Sub
 
-        ''' <summary>デマンド設定 — the selected units take the level (-1 releases them).</summary>
+        ''' <summary>
+        ''' Gives the selected units the demand level.
+        ''' </summary>
+        ''' <param name="level">The level; -1 releases the units.</param>
         Public Sub ChangeDemandAlarmSetting(ByVal level As Integer)
             For Each row As Integer In SelectedRowIndexes()
                 Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)

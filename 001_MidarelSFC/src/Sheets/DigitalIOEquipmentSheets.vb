@@ -77,7 +77,9 @@ Namespace Sheets
             If Me.Equipments.Count >= MaxDigitalIOEquipment Then Throw New ApplicationException(GetMessage(3608, MaxDigitalIOEquipment))
         End Sub
 
-        ''' <summary>複写チェック — an equipment must be chosen and the list have room.</summary>
+        ''' <summary>
+        ''' Checks that an equipment is chosen and the list has room.
+        ''' </summary>
         Public Sub CheckCopy()
             If ActiveItem(Of DigitalIOEquipmentSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
             CheckMaxDigitalIOEquipment()
@@ -92,7 +94,11 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>複写 — count copies after the last; a name ending in a digit counts up. Channels are not copied.</summary>
+        ''' <summary>
+        ''' Adds copies of the active equipment after the last one; a name ending in a digit counts
+        ''' up. Channels are not copied.
+        ''' </summary>
+        ''' <param name="count">The number of copies.</param>
         Public Sub Copy(ByVal count As Integer)
             Dim source As DigitalIOEquipmentSetting = ActiveItem(Of DigitalIOEquipmentSetting)()
             If source Is Nothing Then Return
@@ -114,7 +120,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>削除 — the selected equipments.</summary>
+        ''' <summary>
+        ''' Removes the selected equipments.
+        ''' </summary>
         Public Sub Remove()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
             For Each row As Integer In rows
@@ -150,8 +158,10 @@ Namespace Sheets
 #Region " Numbers "
 
         ''' <summary>
-        ''' 機器No.チェック — a typed number must be 1 to 9999 and no other equipment's.
+        ''' Whether a typed equipment number is 1 to 9999 and no other equipment's.
         ''' </summary>
+        ''' <param name="value">The number typed.</param>
+        ''' <returns>True when the number may be taken.</returns>
         Public Function CheckEquipmentNumber(ByVal value As Object) As Boolean
             If value Is Nothing OrElse Not IsNumeric(value) Then Return False
             Dim number As Integer = Convert.ToInt32(value)
@@ -163,7 +173,10 @@ Namespace Sheets
             Return True
         End Function
 
-        ''' <summary>機器No.の採番 — equipments without a number (or with a repeated one) take the lowest free numbers.</summary>
+        ''' <summary>
+        ''' Numbers the equipments without a number (or with a repeated one) with the lowest free
+        ''' numbers.
+        ''' </summary>
         Public Sub NumberingEquipmentNumber()
             Dim used As New HashSet(Of Integer)
             Dim missing As New List(Of DigitalIOEquipmentSetting)
@@ -189,7 +202,10 @@ Namespace Sheets
 
 #Region " Items "
 
-        ''' <summary>チャンネル項目 — the channel columns of a row list the digital I/O channels.</summary>
+        ''' <summary>
+        ''' Lets the channel columns of a row list the digital I/O channels.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeChannelItem(ByVal row As Integer)
             If row < 0 OrElse row >= Me.Sheet.MaxRows Then Return
             Dim items As New List(Of ComboItem)
@@ -202,14 +218,20 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>ゾーン名称項目 — columns 5, 6 and 7 list the floor, tenant and area names.</summary>
+        ''' <summary>
+        ''' Lets columns 5, 6 and 7 list the floor, tenant and area names.
+        ''' </summary>
         Public Sub ChangeZoneNameItem()
             SetComboItems(5, IndoorSheets.NameItems(Me.Settings.ZoneNameSetting.FloorNames))
             SetComboItems(6, IndoorSheets.NameItems(Me.Settings.ZoneNameSetting.TenantNames))
             SetComboItems(7, IndoorSheets.NameItems(Me.Settings.ZoneNameSetting.AreaNames))
         End Sub
 
-        ''' <summary>ゾーン名称項目 — the equipments follow renumbered names (old No. → new No.).</summary>
+        ''' <summary>
+        ''' Makes the equipments follow renumbered zone names.
+        ''' </summary>
+        ''' <param name="item">The name list renumbered.</param>
+        ''' <param name="changeNoList">Old No. to new No.</param>
         Public Sub ChangeZoneNameItem(ByVal item As ZoneNameItems, ByVal changeNoList As Dictionary(Of Integer, Integer))
             For Each equipment As DigitalIOEquipmentSetting In Me.Equipments
                 Dim no As Integer

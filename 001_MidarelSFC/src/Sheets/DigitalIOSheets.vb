@@ -33,7 +33,10 @@ Namespace Sheets
             Me.Sheet.EndOperation()
         End Sub
 
-        ''' <summary>値を設定する — the channels of the gateway's digital interfaces.</summary>
+        ''' <summary>
+        ''' Shows the channels of the gateway's digital interfaces.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub SetValue(ByVal gatewayNo As Integer)
             Dim channels As New List(Of Channel)
             Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
@@ -60,7 +63,10 @@ Namespace Sheets
             Return (index Mod half + 1).ToString() & If(index < half, " IN", " OUT")
         End Function
 
-        ''' <summary>見出し設定 — interface, channel (IN/OUT) and running number captions.</summary>
+        ''' <summary>
+        ''' Sets the interface, channel (IN/OUT) and running number captions.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub SetHeader(ByVal gatewayNo As Integer)
             Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
             If server Is Nothing Then Return
@@ -78,8 +84,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 接点名設定 — the digital channels of every server without a name are named after
-        ''' their place ("DIO1 5 OUT"); a row shows its channel's name in header column 2.
+        ''' Names the digital channels of every server that have no name after their place ("DIO1 5
+        ''' OUT"); a row shows its channel's name in header column 2.
         ''' </summary>
         Public Sub SetName()
             For Each server As ServerSetting In Me.Settings.ServerSettings
@@ -98,7 +104,10 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>インターフェースの表示 — rows beyond the gateway's DIO count are hidden.</summary>
+        ''' <summary>
+        ''' Hides the rows beyond the gateway's DIO count.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub ChangeInterfaceHidden(ByVal gatewayNo As Integer)
             Dim server As ServerSetting = GatewayServer(Me.Settings, gatewayNo)
             Dim shown As Integer = 0
@@ -145,9 +154,12 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 機能の使用チェック — whether the row's channel, with this function, is used by an
-        ''' indoor unit or equipment (its loss then needs confirmation).
+        ''' Whether the row's channel, with this function, is used by an indoor unit or equipment
+        ''' (its loss then needs confirmation).
         ''' </summary>
+        ''' <param name="row">The row.</param>
+        ''' <param name="ioFunction">The function.</param>
+        ''' <returns>True when it is used.</returns>
         Public Function CheckUsedIoFunction(ByVal row As Integer, ByVal ioFunction As IOFunctions) As Boolean
             Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
             If channel Is Nothing OrElse ioFunction = IOFunctions.None Then Return False
@@ -162,9 +174,11 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 複合外部機器 — a combined external device takes two channels: the pair channel is
-        ''' set to it (on) or cleared (off) and locked while combined.
+        ''' A combined external device takes two channels: the pair channel is set to it (on) or
+        ''' cleared (off), and locked while combined.
         ''' </summary>
+        ''' <param name="row">The row of the channel.</param>
+        ''' <param name="combine">Whether the device is combined.</param>
         Public Sub ChangeCombineExternalDevice(ByVal row As Integer, ByVal combine As Boolean)
             Dim pair As Integer = PairRow(row)
             If pair < 0 Then Return
@@ -203,8 +217,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 連動出力の重複チェック — a server outputs the fault signal and the system alarm on
-        ''' one channel each at most (message 3607 with the function).
+        ''' Checks that a server outputs the fault signal and the system alarm on one channel each
+        ''' at most (message 3607 with the function).
         ''' </summary>
         Public Sub CheckSameControlLinkFunction()
             For Each server As ServerSetting In Me.Settings.ServerSettings

@@ -31,7 +31,9 @@ Namespace Sheets
             Put(1, row, Path.GetDirectoryName(history.FilePath))
         End Sub
 
-        ''' <summary>削除 — the selected histories leave the project.</summary>
+        ''' <summary>
+        ''' Removes the selected histories from the project.
+        ''' </summary>
         Public Sub Remove()
             For Each row As Integer In SelectedRowIndexes()
                 Dim history As HistoryEntity = TryCast(Me.Sheet.Rows(row).Tag, HistoryEntity)

@@ -21,14 +21,18 @@ Namespace Sheets
             SetHeader()
         End Sub
 
-        ''' <summary>項目設定 — only the kits the system setting counts show.</summary>
+        ''' <summary>
+        ''' Shows only the kits the system setting counts.
+        ''' </summary>
         Public Sub ChangeChannelHidden()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Me.Sheet.Rows(row).Hidden = row >= Me.Settings.SystemSetting.IOKitCount
             Next
         End Sub
 
-        ''' <summary>見出し設定 — IO kit 1, 2, 3...</summary>
+        ''' <summary>
+        ''' Sets the captions IO kit 1, 2, 3...
+        ''' </summary>
         Public Sub SetHeader()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Me.Sheet.RowHeaders(0, row).Caption = "IO kit " & (row + 1).ToString()

@@ -81,7 +81,10 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>並べ替え — sorts the rows by a column (a click on a header).</summary>
+        ''' <summary>
+        ''' Sorts the rows by a column (a click on a header).
+        ''' </summary>
+        ''' <param name="column">The column to sort by.</param>
         Public Sub Sort(ByVal column As Integer)
             If Me.Sheet.SortKey = column AndAlso Me.Sheet.SortKeyOrder = SortOrder.Ascending Then
                 Me.Sheet.SortKeyOrder = SortOrder.Descending
@@ -99,7 +102,9 @@ Namespace Sheets
             Return If(Me.Settings.ZoneSetting.GetZone(indoor), Me.Zone)
         End Function
 
-        ''' <summary>新規 — a new unit at the end of the zone, on the active unit's server and interface.</summary>
+        ''' <summary>
+        ''' Adds a new unit at the end of the zone, on the active unit's server and interface.
+        ''' </summary>
         Public Sub Add()
             Dim indoor As IndoorSetting = NewIndoor()
             Me.Zone.Add(indoor)
@@ -108,7 +113,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>挿入 — a new unit before the active one.</summary>
+        ''' <summary>
+        ''' Inserts a new unit before the active one.
+        ''' </summary>
         Public Sub Insert()
             Dim current As IndoorSetting = ActiveItem(Of IndoorSetting)()
             Dim indoor As IndoorSetting = NewIndoor()
@@ -134,15 +141,18 @@ Namespace Sheets
             Return indoor
         End Function
 
-        ''' <summary>複写チェック — a unit must be chosen.</summary>
+        ''' <summary>
+        ''' Checks that a unit is chosen.
+        ''' </summary>
         Public Sub CheckCopy()
             If ActiveItem(Of IndoorSetting)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
         End Sub
 
         ''' <summary>
-        ''' 複写 — count copies of the active unit after the zone's last unit; a unit name that
-        ''' ends in a digit counts up with each copy.
+        ''' Adds copies of the active unit after the zone's last unit; a unit name that ends in a
+        ''' digit counts up with each copy.
         ''' </summary>
+        ''' <param name="count">The number of copies.</param>
         Public Sub Copy(ByVal count As Integer)
             Dim source As IndoorSetting = ActiveItem(Of IndoorSetting)()
             If source Is Nothing OrElse count <= 0 Then Return
@@ -176,7 +186,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>削除 — the selected units leave their zones.</summary>
+        ''' <summary>
+        ''' Removes the selected units from their zones.
+        ''' </summary>
         Public Sub Remove()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
             For Each row As Integer In rows
@@ -188,7 +200,9 @@ Namespace Sheets
             If rows.Count > 0 Then SelectRow(Math.Min(rows(0), Me.Sheet.MaxRows - 1))
         End Sub
 
-        ''' <summary>上へ — the active unit changes places with the one before it in its zone.</summary>
+        ''' <summary>
+        ''' Changes the places of the active unit and the one before it in its zone.
+        ''' </summary>
         Public Sub Up()
             Move(-1)
         End Sub
@@ -230,8 +244,8 @@ Namespace Sheets
 #Region " Numbering "
 
         ''' <summary>
-        ''' モデルID再採番 — every unit of every zone is numbered 1, 2, 3... in tree order; the
-        ''' children (ParentID) follow their parent's new ID.
+        ''' Numbers every unit of every zone 1, 2, 3... in tree order; the children (ParentID)
+        ''' follow their parent's new ID.
         ''' </summary>
         Public Sub NumberingModelID()
             Dim all As List(Of IndoorSetting) = New List(Of IndoorSetting)(Me.Settings.ZoneSetting.GetIndoorList())
@@ -247,7 +261,9 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>シリアルNo.の採番 — every unit in tree order 1, 2, 3...</summary>
+        ''' <summary>
+        ''' Numbers the serial No. of every unit 1, 2, 3... in tree order.
+        ''' </summary>
         Public Sub NumberingSerialNo()
             Dim n As Integer = 0
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
@@ -257,7 +273,9 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>未採番のシリアルNo.の採番 — units without one get the lowest free numbers.</summary>
+        ''' <summary>
+        ''' Numbers the units without a serial No. with the lowest free numbers.
+        ''' </summary>
         Public Sub NumberingSerialNoMissing()
             Dim all As New List(Of IndoorSetting)(Me.Settings.ZoneSetting.GetIndoorList())
             Dim used As New HashSet(Of Integer)
@@ -276,7 +294,9 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>シリアルNo.のクリア — the shown units lose their serial No. (numbered again on check).</summary>
+        ''' <summary>
+        ''' Clears the serial No. of the shown units (numbered again on check).
+        ''' </summary>
         Public Sub ClearSerialNo()
             For Each indoor As IndoorSetting In Me.Zone.GetIndoorList()
                 indoor.LocalSerialNo = 0
@@ -288,12 +308,17 @@ Namespace Sheets
 
 #Region " Items "
 
-        ''' <summary>サーバー項目 — column 0 lists the servers.</summary>
+        ''' <summary>
+        ''' Lets column 0 list the servers.
+        ''' </summary>
         Public Sub ChangeServerItem()
             SetComboItems(0, ServerItems())
         End Sub
 
-        ''' <summary>インターフェース項目 — column 1 of a row lists its server's interface numbers.</summary>
+        ''' <summary>
+        ''' Lets column 1 of a row list its server's interface numbers.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
@@ -301,7 +326,10 @@ Namespace Sheets
             If items.Count > 0 Then SetComboItems(1, row, items)
         End Sub
 
-        ''' <summary>室外機項目 — column 23 of a row lists the outdoor units on its interface.</summary>
+        ''' <summary>
+        ''' Lets column 23 of a row list the outdoor units on its interface.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeOutdoorItem(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
@@ -313,7 +341,9 @@ Namespace Sheets
             SetComboItems(23, row, items)
         End Sub
 
-        ''' <summary>ゾーン名称項目 — columns 9, 10 and 11 list the floor, tenant and area names.</summary>
+        ''' <summary>
+        ''' Lets columns 9, 10 and 11 list the floor, tenant and area names.
+        ''' </summary>
         Public Sub ChangeZoneNameItem()
             SetComboItems(9, NameItems(Me.Settings.ZoneNameSetting.FloorNames))
             SetComboItems(10, NameItems(Me.Settings.ZoneNameSetting.TenantNames))
@@ -321,9 +351,10 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' ゾーン名称項目 — after a renumbering of one name list (old No. → new No.), the units
-        ''' follow the new numbers.
+        ''' Makes the units follow the new numbers after a renumbering of one name list.
         ''' </summary>
+        ''' <param name="item">The name list renumbered.</param>
+        ''' <param name="changeNoList">Old No. to new No.</param>
         Public Sub ChangeZoneNameItem(ByVal item As ZoneNameItems, ByVal changeNoList As Dictionary(Of Integer, Integer))
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
                 Dim no As Integer
@@ -350,14 +381,21 @@ Namespace Sheets
             Return items
         End Function
 
-        ''' <summary>チャンネル項目 — columns 12, 13 and 19 of a row list the channels of their function.</summary>
+        ''' <summary>
+        ''' Lets columns 12, 13 and 19 of a row list the channels of their function.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeChannelItem(ByVal row As Integer)
             SetComboItems(12, row, ChannelItems(IOFunctions.DoorLock, False))
             SetComboItems(13, row, ChannelItems(IOFunctions.FireAlarm, False))
             SetComboItems(19, row, ChannelItems(IOFunctions.Pulse, True))
         End Sub
 
-        ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
+        ''' <summary>
+        ''' Moves the units on one interface number to another.
+        ''' </summary>
+        ''' <param name="oldNo">The interface number before.</param>
+        ''' <param name="newNo">The interface number after.</param>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
                 If indoor.InterfaceNo = oldNo Then indoor.InterfaceNo = newNo
@@ -365,20 +403,30 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>DIO番地の変更 — the rows list the channels again (their captions follow the interface).</summary>
+        ''' <summary>
+        ''' Lets the rows list the channels again (their captions follow the interface).
+        ''' </summary>
+        ''' <param name="relay">The interface changed.</param>
         Public Sub ChangeDioAddress(ByVal relay As RelayInterface)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 ChangeChannelItem(row)
             Next
         End Sub
 
-        ''' <summary>DIOチャンネルの削除 — units that referred to a channel whose function went no longer do.</summary>
+        ''' <summary>
+        ''' Clears a channel from the units that referred to it once its function went.
+        ''' </summary>
+        ''' <param name="channel">The channel.</param>
         Public Sub DeleteDioIndoorSetting(ByVal channel As Channel)
             ClearChannel(ChannelNoOf(channel))
             Refresh()
         End Sub
 
-        ''' <summary>DIO室内機の設定 — a unit whose model changed lists the channels again and keeps only channels that still exist.</summary>
+        ''' <summary>
+        ''' Lists the channels again for a unit whose model changed and keeps only channels that
+        ''' still exist.
+        ''' </summary>
+        ''' <param name="row">The row of the unit.</param>
         Public Sub ChangeDioIndoorSetting(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
@@ -397,7 +445,10 @@ Namespace Sheets
 
 #Region " Parents and children "
 
-        ''' <summary>親子の値 — the children (ParentID = the unit's model ID) take the parent's address and zone names.</summary>
+        ''' <summary>
+        ''' Gives the children (ParentID = the unit's model ID) the parent's address and zone names.
+        ''' </summary>
+        ''' <param name="parent">The parent unit.</param>
         Public Sub ChangeChildrenValue(ByVal parent As IndoorSetting)
             If parent.ParentID > 0 Then Return
             For Each child As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
@@ -412,7 +463,11 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>親IDの変更 — the old parent keeps its children only if some are left.</summary>
+        ''' <summary>
+        ''' Lets the old parent keep its children only if some are left.
+        ''' </summary>
+        ''' <param name="setting">The unit whose parent changed.</param>
+        ''' <param name="oldParentId">The model ID of the old parent.</param>
         Public Sub ChangeIdToParent(ByVal setting As IndoorSetting, ByVal oldParentId As Integer)
             If oldParentId = setting.ParentID Then Return
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
@@ -421,7 +476,10 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>子機の親存在 — a parent ID that names no unit (or the unit itself) is cleared.</summary>
+        ''' <summary>
+        ''' Clears a parent ID that names no unit (or the unit itself).
+        ''' </summary>
+        ''' <param name="setting">The unit.</param>
         Public Sub ChangeChildExistParent(ByVal setting As IndoorSetting)
             If setting.ParentID <= 0 Then Return
             For Each indoor As IndoorSetting In Me.Settings.ZoneSetting.GetIndoorList()
@@ -431,7 +489,10 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>セルの有効無効 — a child unit's address, zone and meter cells follow its parent and are locked.</summary>
+        ''' <summary>
+        ''' Makes a child unit's address, zone and meter cells follow its parent, locked.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeCellEnabled(ByVal row As Integer)
             Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
             If indoor Is Nothing Then Return
@@ -441,12 +502,21 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>入力範囲 — a Simple-mode system allows line addresses up to 31, others up to 28.</summary>
+        ''' <summary>
+        ''' Sets the range of the line address: up to 31 for a Simple-mode system, up to 28
+        ''' otherwise.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeInputRange(ByVal row As Integer)
             SetMaxValue(3, row, If(Me.Settings.SystemSetting.SimpleSettingMode = Permissions.Enable, 31, 28))
         End Sub
 
-        ''' <summary>汎用インターフェースの表示形式 — the cell shows a combo of the interfaces when on, a number otherwise.</summary>
+        ''' <summary>
+        ''' Shows the cell as a combo of the interfaces when on, as a number otherwise.
+        ''' </summary>
+        ''' <param name="column">The column.</param>
+        ''' <param name="row">The row.</param>
+        ''' <param name="isCombo">Whether the cell shows the combo.</param>
         Public Sub ChangeGeneralPurposeDisplayFormat(ByVal column As Integer, ByVal row As Integer, ByVal isCombo As Boolean)
             If column >= Me.Sheet.MaxColumns OrElse row >= Me.Sheet.MaxRows Then Return
             If isCombo Then

@@ -59,7 +59,9 @@ Namespace Sheets
 
 #Region " Rows "
 
-        ''' <summary>新規 — a new unit at the end, on the server and interface of the active row.</summary>
+        ''' <summary>
+        ''' Adds a new unit at the end, on the server and interface of the active row.
+        ''' </summary>
         Public Sub Add()
             Dim outdoor As OutdoorSetting = NewOutdoor()
             Me.Settings.OutdoorSettings.Add(outdoor)
@@ -67,7 +69,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>挿入 — a new unit before the active row.</summary>
+        ''' <summary>
+        ''' Inserts a new unit before the active row.
+        ''' </summary>
         Public Sub Insert()
             Dim current As OutdoorSetting = ActiveItem(Of OutdoorSetting)()
             Dim outdoor As OutdoorSetting = NewOutdoor()
@@ -78,9 +82,10 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 複写 — count copies of the active unit after the last one; a unit name ending in a
-        ''' digit counts up with each copy. Copies are new units (No and serial numbered anew).
+        ''' Adds copies of the active unit after the last one; a unit name ending in a digit counts
+        ''' up with each copy. Copies are new units (No. and serial No. numbered anew).
         ''' </summary>
+        ''' <param name="count">The number of copies.</param>
         Public Sub Copy(ByVal count As Integer)
             Dim source As OutdoorSetting = ActiveItem(Of OutdoorSetting)()
             If source Is Nothing OrElse count <= 0 Then Return
@@ -108,7 +113,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>削除 — the selected units.</summary>
+        ''' <summary>
+        ''' Removes the selected units.
+        ''' </summary>
         Public Sub Remove()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
             For Each row As Integer In rows
@@ -144,9 +151,11 @@ Namespace Sheets
 #Region " Checks "
 
         ''' <summary>
-        ''' 最大台数 — the outdoor units the server's (or, for -1, every used server's) TCS-NET
-        ''' lines take: 24 a line, at least one line, at most 512.
+        ''' The most outdoor units the TCS-NET lines of the server (or, for -1, of every used
+        ''' server) take: 24 a line, at least one line, at most 512.
         ''' </summary>
+        ''' <param name="serverIndex">The server; -1 for every used server.</param>
+        ''' <returns>The number of units.</returns>
         Public Function MaxParentUnit(ByVal serverIndex As Integer) As Integer
             Dim lines As Integer = 0
             For index As Integer = 0 To UsedServerCount() - 1
@@ -164,9 +173,11 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 複写チェック — refuses a copy onto an interface that has 24 units (message 274) and
-        ''' returns the question to ask from 16 units on (message 283); empty when none.
+        ''' Refuses a copy onto an interface that has 24 units (message 274); from 16 units on gives
+        ''' the question to ask (message 283).
         ''' </summary>
+        ''' <param name="serverIndex">The server.</param>
+        ''' <returns>The question; empty when none.</returns>
         Public Function CheckCopy(ByVal serverIndex As Integer) As String
             Dim source As OutdoorSetting = ActiveItem(Of OutdoorSetting)()
             If source Is Nothing Then Throw New ApplicationException(GetMessage(3601))
@@ -182,9 +193,8 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 一グループのチェック — a unit must be chosen (message 3601), and a chosen child unit
-        ''' of a combined model only together with its parent, the row before its children
-        ''' (message 3612).
+        ''' Checks that a unit is chosen (message 3601), and a chosen child unit of a combined model
+        ''' only together with its parent, the row before its children (message 3612).
         ''' </summary>
         Public Sub CheckRangeInFamily()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
@@ -226,7 +236,7 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' インターフェース台数チェック — no interface may hold more than 24 units.
+        ''' Checks that no interface holds more than 24 units.
         ''' </summary>
         Public Sub CheckInterfaceCount()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
@@ -239,7 +249,7 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — every unit needs an interface, a model and a name that is not blank;
+        ''' Checks that every unit has an interface, a model and a name that is not blank, and that
         ''' line address and local serial No. are unique on an interface.
         ''' </summary>
         Public Sub Check()
@@ -267,7 +277,9 @@ Namespace Sheets
 
 #Region " Numbering "
 
-        ''' <summary>モデルID再採番 — the row headers number the units 1, 2, 3... on each server.</summary>
+        ''' <summary>
+        ''' Numbers the units 1, 2, 3... in the row headers, on each server.
+        ''' </summary>
         Public Sub NumberingModelID()
             Dim counts As New Dictionary(Of Integer, Integer)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
@@ -281,7 +293,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>シリアルNo.の採番 — every unit in order 1, 2, 3...</summary>
+        ''' <summary>
+        ''' Numbers the serial No. of every unit 1, 2, 3... in order.
+        ''' </summary>
         Public Sub NumberingSerialNo()
             Dim n As Integer = 0
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
@@ -291,7 +305,9 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>未採番のシリアルNo.の採番 — units without a serial No. get the lowest free ones.</summary>
+        ''' <summary>
+        ''' Numbers the units without a serial No. with the lowest free numbers.
+        ''' </summary>
         Public Sub NumberingSerialNoMissing()
             Dim used As New HashSet(Of Integer)
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
@@ -328,12 +344,17 @@ Namespace Sheets
 
 #Region " Items "
 
-        ''' <summary>サーバー項目 — column 0 lists the servers (value: index; text: name or No.).</summary>
+        ''' <summary>
+        ''' Lets column 0 list the servers (value: index; text: name or No.).
+        ''' </summary>
         Public Sub ChangeServerItems()
             SetComboItems(0, ServerItems())
         End Sub
 
-        ''' <summary>インターフェース項目 — column 1 of a row lists the interface numbers of its server.</summary>
+        ''' <summary>
+        ''' Lets column 1 of a row list the interface numbers of its server.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
         Public Sub ChangeInterfaceItem(ByVal row As Integer)
             Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
             If outdoor Is Nothing Then Return
@@ -345,7 +366,11 @@ Namespace Sheets
             Me.Sheet(1, row).Editor = editor
         End Sub
 
-        ''' <summary>インターフェース番号の変更 — units on oldNo move to newNo.</summary>
+        ''' <summary>
+        ''' Moves the units on one interface number to another.
+        ''' </summary>
+        ''' <param name="oldNo">The interface number before.</param>
+        ''' <param name="newNo">The interface number after.</param>
         Public Sub ChangeInterfaceValue(ByVal oldNo As Integer, ByVal newNo As Integer)
             For Each outdoor As OutdoorSetting In Me.Settings.OutdoorSettings
                 If outdoor.InterfaceNo = oldNo Then outdoor.InterfaceNo = newNo
@@ -353,15 +378,21 @@ Namespace Sheets
             Refresh()
         End Sub
 
-        ''' <summary>電力計チャンネル項目 — column 7 lists the power-meter pulse channels.</summary>
+        ''' <summary>
+        ''' Lets column 7 list the power-meter pulse channels.
+        ''' </summary>
         Public Sub ChangePowerMeterChannelItem()
             SetComboItems(7, ChannelItems(IOFunctions.Pulse, True))
         End Sub
 
         ''' <summary>
-        ''' 子機の値の変更 — the childCount rows after a combined model's parent row take the
-        ''' parent's value in column.
+        ''' Gives the rows of a combined model's children, after the parent row, the parent's value
+        ''' in the column.
         ''' </summary>
+        ''' <param name="column">The column.</param>
+        ''' <param name="row">The parent's row.</param>
+        ''' <param name="childCount">The number of child rows.</param>
+        ''' <param name="value">The value.</param>
         Public Sub ChangeChildrenValue(ByVal column As Integer, ByVal row As Integer, ByVal childCount As Integer, ByVal value As Object)
             Me.Sheet.BeginOperation()
             Try
@@ -373,7 +404,11 @@ Namespace Sheets
             End Try
         End Sub
 
-        ''' <summary>合成モデルの挿入 — column 4 of the row lists the combined models of the capacity.</summary>
+        ''' <summary>
+        ''' Lets column 4 of the row list the combined models of the capacity.
+        ''' </summary>
+        ''' <param name="row">The row.</param>
+        ''' <param name="capacity">The capacity.</param>
         Public Sub InsertCombinatedModel(ByVal row As Integer, ByVal capacity As OutdoorCapacity)
             Dim items As New List(Of ComboItem)
             If capacity.CombinedModel.Count = 0 Then

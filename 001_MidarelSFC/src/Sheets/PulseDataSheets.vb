@@ -19,7 +19,9 @@ Namespace Sheets
             _pulseCheckList = pulseCheckList
         End Sub
 
-        ''' <summary>値を設定する — the newest reading shows last and becomes the active row.</summary>
+        ''' <summary>
+        ''' Shows the readings; the newest shows last and becomes the active row.
+        ''' </summary>
         Public Sub SetValue()
             ShowRows(Of PulseCheckEntity)(_pulseCheckList, AddressOf WriteRow)
             SelectRow(Me.Sheet.MaxRows - 1)

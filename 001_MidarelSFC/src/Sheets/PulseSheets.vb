@@ -36,7 +36,10 @@ Namespace Sheets
             Return channels(ioNo)
         End Function
 
-        ''' <summary>値を設定する — 8 rows for each pulse interface of the gateway.</summary>
+        ''' <summary>
+        ''' Shows 8 rows for each pulse interface of the gateway.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub SetValue(ByVal gatewayNo As Integer)
             Dim server As ServerSetting = DigitalIOSheets.GatewayServer(Me.Settings, gatewayNo)
             Dim count As Integer = If(server Is Nothing, 0, server.PulseInterface.Length * ChannelsPerInterface)
@@ -60,7 +63,10 @@ Namespace Sheets
             End Try
         End Sub
 
-        ''' <summary>見出し設定 — interface, channel and running number captions.</summary>
+        ''' <summary>
+        ''' Sets the interface, channel and running number captions.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub SetHeader(ByVal gatewayNo As Integer)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Me.Sheet.RowHeaders(0, row).Caption = "Pulse" & (row \ ChannelsPerInterface + 1).ToString()
@@ -69,7 +75,10 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>接点名設定 — no separate name column: the display name is the channel's name where it has none.</summary>
+        ''' <summary>
+        ''' Names the channels: with no separate name column, the display name is the channel's name
+        ''' where it has none.
+        ''' </summary>
         Public Sub SetName()
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim channel As Channel = TryCast(Me.Sheet.Rows(row).Tag, Channel)
@@ -79,7 +88,10 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>インターフェースの表示 — rows of interfaces beyond the gateway's pulse count are hidden.</summary>
+        ''' <summary>
+        ''' Hides the rows of the interfaces beyond the gateway's pulse count.
+        ''' </summary>
+        ''' <param name="gatewayNo">The gateway.</param>
         Public Sub ChangeInterfaceHidden(ByVal gatewayNo As Integer)
             Dim server As ServerSetting = DigitalIOSheets.GatewayServer(Me.Settings, gatewayNo)
             Dim shown As Integer = If(server Is Nothing, 0, server.PulseCount * ChannelsPerInterface)
@@ -100,9 +112,10 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' 電力量計番号の採番 — the power meters of the server (pulse channels without a meter
-        ''' serial No.) take the lowest free numbers.
+        ''' Numbers the power meters of the server (pulse channels without a meter serial No.) with
+        ''' the lowest free numbers.
         ''' </summary>
+        ''' <param name="serverIndex">The server.</param>
         Public Sub NumberingPowerMeterNo(ByVal serverIndex As Integer)
             Dim server As ServerSetting = DigitalIOSheets.GatewayServer(Me.Settings, serverIndex)
             If server Is Nothing Then Return

@@ -64,8 +64,7 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 項目設定 — the web converter, the gateways the system setting counts and the
-        ''' servers in use show.
+        ''' Shows the web converter, the gateways the system setting counts and the servers in use.
         ''' </summary>
         Public Sub ChangeSettingHidden()
             Dim shown As New HashSet(Of Integer)
@@ -81,7 +80,9 @@ Namespace Sheets
             Next
         End Sub
 
-        ''' <summary>見出し設定 — a server row's header is its master name (or its place: Server 1...).</summary>
+        ''' <summary>
+        ''' Sets each server row's header to its master name (or its place: Server 1...).
+        ''' </summary>
         Public Sub SetName()
             For Each pair As KeyValuePair(Of Integer, ServerSetting) In ServerRows()
                 If Not String.IsNullOrEmpty(pair.Value.MasterName) Then Me.Sheet.RowHeaders(0, pair.Key).Caption = pair.Value.MasterName
@@ -89,8 +90,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' IPアドレス設定 — the address cells show the servers' addresses; a server without a
-        ''' mask or gateway takes the web converter's.
+        ''' Shows the servers' addresses; a server without a mask or gateway takes the web
+        ''' converter's.
         ''' </summary>
         Public Sub SetIPAddress()
             Dim web As ServerSetting = Me.Settings.WebServerSetting
@@ -107,10 +108,12 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' IPアドレス変更 — typed text must be an address (IP, mask or gateway, as column
-        ''' names): else the change is refused with message 3604; an address is stored without
-        ''' leading zeros.
+        ''' Lets typed text be only an address (IP, mask or gateway, as the column names), else
+        ''' refuses the change (message 3604); an address is stored without leading zeros.
         ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
+        ''' <param name="columnName">The name of the column.</param>
+        ''' <param name="isEdited">Whether the cell was edited by the user.</param>
         Public Sub SetChangedIpAddress(ByVal e As ValueChangingEventArgs, ByVal columnName As String, ByVal isEdited As Boolean)
             SetChangedIpAddress(Me.Sheet, e, columnName, AddressOf GetMessage)
         End Sub
@@ -139,8 +142,9 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力チェック — each shown server needs a name (message 238), a valid address and
-        ''' mask and a gateway in its segment when one is given (not 0.0.0.0) (3611); addresses are unique (3606).
+        ''' Checks that each shown server has a name (message 238), a valid address and mask and,
+        ''' when one is given (not 0.0.0.0), a gateway in its segment (3611), and that the addresses
+        ''' are unique (3606).
         ''' </summary>
         Public Sub Check()
             Dim addresses As New HashSet(Of String)

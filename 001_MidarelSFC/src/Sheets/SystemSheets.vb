@@ -56,7 +56,9 @@ Namespace Sheets
             MyBase.New(sheet, settings)
         End Sub
 
-        ''' <summary>値を設定する — every row from the settings.</summary>
+        ''' <summary>
+        ''' Shows every row from the settings.
+        ''' </summary>
         Public Sub SetValue()
             Me.Sheet.BeginOperation()
             Try
@@ -92,8 +94,8 @@ Namespace Sheets
 #Region " Checks "
 
         ''' <summary>
-        ''' 入力チェック — the building name may not be blank (message 238) and no shown
-        ''' number may lie outside its row's range (message 3611).
+        ''' Checks that the building name is not blank (message 238) and no shown number lies
+        ''' outside its row's range (message 3611).
         ''' </summary>
         Public Sub Check()
             If String.IsNullOrEmpty(Me.Settings.SystemSetting.BuildingName) OrElse Me.Settings.SystemSetting.BuildingName.Trim().Length = 0 Then
@@ -110,9 +112,10 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力範囲チェック — a typed number outside its row's range is refused (message 3605
-        ''' with the row caption and the range).
+        ''' Refuses a typed number outside its row's range (message 3605 with the row caption and
+        ''' the range).
         ''' </summary>
+        ''' <param name="e">The change of the cell.</param>
         Public Sub CheckInputRange(ByVal e As ValueChangingEventArgs)
             Dim editor As NumberEditor = TryCast(Me.Sheet(e.Position.Column, e.Position.Row).Editor, NumberEditor)
             If editor Is Nothing OrElse e.Value Is Nothing OrElse Not IsNumeric(e.Value) Then Return
@@ -130,9 +133,11 @@ Namespace Sheets
 #Region " Items "
 
         ''' <summary>
-        ''' グループ分割の選択肢 — the group division row lists the given choices; without
-        ''' energy monitoring it keeps only the first and is disabled.
+        ''' Lets the group division row list the choices given; without energy monitoring it keeps
+        ''' only the first and is disabled.
         ''' </summary>
+        ''' <param name="monitoring">The energy monitoring.</param>
+        ''' <param name="items">The choices.</param>
         Public Sub ChangeDividTypeComboItems(ByVal monitoring As EnergyMonitorings, ByVal items As List(Of ComboItem))
             Dim row As Integer = SystemSettingRows.GroupDivision
             If row >= Me.Sheet.MaxRows OrElse items Is Nothing Then Return
@@ -149,7 +154,9 @@ Namespace Sheets
             End If
         End Sub
 
-        ''' <summary>言語統一 — the code-file language follows the language.</summary>
+        ''' <summary>
+        ''' Makes the code-file language follow the language.
+        ''' </summary>
         Public Sub ChangeSameLanguage()
             Dim row As Integer = SystemSettingRows.CodeFileLanguage
             Dim language As Object = Me.Sheet(ValueColumn, SystemSettingRows.Language).Value
@@ -158,7 +165,10 @@ Namespace Sheets
             End If
         End Sub
 
-        ''' <summary>項目の表示 — the secret rows show in secret mode only.</summary>
+        ''' <summary>
+        ''' Shows the secret rows in secret mode only.
+        ''' </summary>
+        ''' <param name="isSecretMode">Whether the program is in secret mode.</param>
         Public Sub ChangeSettingHidden(ByVal isSecretMode As Boolean)
             For Each row As SystemSettingRows In SecretRows
                 If CInt(row) < Me.Sheet.MaxRows Then Me.Sheet.Rows(row).Hidden = Not isSecretMode
@@ -166,8 +176,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 入力制限 — text rows take the byte limits the sheet setting gives the system
-        ''' (a cell entry before the column's).
+        ''' Gives the text rows the byte limits the sheet setting gives the system (a cell entry
+        ''' before the column's).
         ''' </summary>
         Public Sub ChangeInputLimitValue()
             Dim setting As Midarel.SFC.Entity.SheetSetting = Me.Sheet.SheetSetting

@@ -74,27 +74,37 @@ Namespace Sheets
             End Get
         End Property
 
-        ''' <summary>上限チェック — a list holds at most 255 names (message 3603 with the list's name).</summary>
+        ''' <summary>
+        ''' Checks that a list holds at most 255 names (message 3603 with the list's name).
+        ''' </summary>
+        ''' <param name="listName">The name of the list.</param>
         Public Sub CheckMaxZoneName(ByVal listName As String)
             If Me.Names.Count >= MaxZoneName Then
                 Throw New ApplicationException(GetMessage(3603, listName, MaxZoneName))
             End If
         End Sub
 
-        ''' <summary>複写チェック — a name must be chosen and the list have room.</summary>
+        ''' <summary>
+        ''' Checks that a name is chosen and the list has room.
+        ''' </summary>
+        ''' <param name="listName">The name of the list.</param>
         Public Sub CheckCopy(ByVal listName As String)
             If ActiveItem(Of ZoneNameEntity)() Is Nothing Then Throw New ApplicationException(GetMessage(3601))
             CheckMaxZoneName(listName)
         End Sub
 
-        ''' <summary>新規 — a new name at the end with the next free No.</summary>
+        ''' <summary>
+        ''' Adds a new name at the end with the next free No.
+        ''' </summary>
         Public Sub Add()
             Me.Names.Add(NewName(String.Empty))
             SetValue()
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>挿入 — a new name before the active one.</summary>
+        ''' <summary>
+        ''' Inserts a new name before the active one.
+        ''' </summary>
         Public Sub Insert()
             Dim current As ZoneNameEntity = ActiveItem(Of ZoneNameEntity)()
             Dim index As Integer = If(current Is Nothing, Me.Names.Count, Me.Names.IndexOf(current))
@@ -103,7 +113,10 @@ Namespace Sheets
             SelectRow(index)
         End Sub
 
-        ''' <summary>複写 — count copies of the active name after the last one; a name ending in a digit counts up.</summary>
+        ''' <summary>
+        ''' Adds copies of the active name after the last one; a name ending in a digit counts up.
+        ''' </summary>
+        ''' <param name="count">The number of copies.</param>
         Public Sub Copy(ByVal count As Integer)
             Dim source As ZoneNameEntity = ActiveItem(Of ZoneNameEntity)()
             If source Is Nothing Then Return
@@ -120,7 +133,9 @@ Namespace Sheets
             SelectRow(Me.Sheet.MaxRows - 1)
         End Sub
 
-        ''' <summary>削除 — the selected names.</summary>
+        ''' <summary>
+        ''' Removes the selected names.
+        ''' </summary>
         Public Sub Remove()
             Dim rows As List(Of Integer) = SelectedRowIndexes()
             For Each row As Integer In rows
@@ -187,9 +202,9 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' 全再採番 — the names are numbered 1, 2, 3... in list order; returns old No. → new No.
-        ''' so the units can follow.
+        ''' Numbers the names 1, 2, 3... in list order, so that the units can follow.
         ''' </summary>
+        ''' <returns>Old No. to new No.</returns>
         Public Function AgainAllNumberingNo() As Dictionary(Of Integer, Integer)
             Dim numbers As New Dictionary(Of Integer, Integer)
             Dim no As Integer = 0
@@ -203,7 +218,10 @@ Namespace Sheets
             Return numbers
         End Function
 
-        ''' <summary>月報用テナント番号の変更 — the tenants follow renumbered monthly-report tenants.</summary>
+        ''' <summary>
+        ''' Makes the tenants follow renumbered monthly-report tenants.
+        ''' </summary>
+        ''' <param name="numbers">Old No. to new No.</param>
         Public Sub ChangeMonthlyReportTenantNo(ByVal numbers As Dictionary(Of Integer, Integer))
             For Each tenant As ZoneNameEntity In Me.Settings.ZoneNameSetting.TenantNames
                 Dim no As Integer
@@ -212,8 +230,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' テナント自動設定 — the tenants become one per monthly-report tenant, with its name and
-        ''' its No. as their monthly-report tenant No.
+        ''' Makes the tenants one per monthly-report tenant, with its name, and its No. as their
+        ''' monthly-report tenant No.
         ''' </summary>
         Public Sub SetAutoTenantName()
             Dim tenants As List(Of ZoneNameEntity) = Me.Settings.ZoneNameSetting.TenantNames
