@@ -55,20 +55,25 @@ Namespace UI.Forms.Control
         ''' <summary>選択されている認証方式</summary>
         Protected MustOverride Property Authentication As Midarel.Entity.MailAuthenticationTypes
 
-        ''' <summary>1 行（ラベルとコントロール）を追加します。</summary>
-        Protected Sub AddRow(ByVal caption As String, ByVal control As System.Windows.Forms.Control)
+        ''' <summary>
+        ''' 1 行（ラベルとコントロール）を追加します。ラベルの文字は MailSettingDialog のコントロール
+        ''' リソース（Resources\言語\MailSettingDialog.xml）から、ラベルの名前で読まれます。
+        ''' </summary>
+        ''' <param name="labelName">ラベルの名前</param>
+        ''' <param name="control">入力欄</param>
+        Protected Sub AddRow(ByVal labelName As String, ByVal control As System.Windows.Forms.Control)
             AuthenticationLayout.RowStyles.Add(New RowStyle(SizeType.Absolute, 26))
-            AuthenticationLayout.Controls.Add(New Label With {.Text = caption, .AutoSize = True, .Anchor = AnchorStyles.Left})
+            AuthenticationLayout.Controls.Add(New Label With {.Name = labelName, .AutoSize = True, .Anchor = AnchorStyles.Left})
             AuthenticationLayout.Controls.Add(control)
             Me.Height = AuthenticationLayout.RowStyles.Count * 26 + 6
         End Sub
 
         ''' <summary>POP サーバ、アカウント ID、パスワードの行を追加します。</summary>
         Protected Sub AddAccountRows()
-            AddRow("POP server", PopIpAddressTextBox)
-            AddRow("POP port number", PopPortNumberNumericUpDown)
-            AddRow("Account ID", AccountTextBox)
-            AddRow("Password", PasswordTextBox)
+            AddRow("PopIpAddressLabel", PopIpAddressTextBox)
+            AddRow("PopPortNumberLabel", PopPortNumberNumericUpDown)
+            AddRow("AccountLabel", AccountTextBox)
+            AddRow("PasswordLabel", PasswordTextBox)
         End Sub
 
         Protected Sub OnEdited()

@@ -11,9 +11,8 @@ Namespace UI.Forms.Control
         Private ReadOnly AuthenticationComboBox As New ComboBox With {.Name = "AuthenticationComboBox", .DropDownStyle = ComboBoxStyle.DropDownList, .Width = 200}
 
         Public Sub New()
-            AuthenticationComboBox.Items.AddRange(New Object() {"None", "POP before SMTP", "SMTP authentication"})
-            AuthenticationComboBox.SelectedIndex = 0
-            AddRow("Authentication", AuthenticationComboBox)
+            ' 一覧の項目はコントロールリソースから読まれます。
+            AddRow("AuthenticationLabel", AuthenticationComboBox)
             AddAccountRows()
             AddHandler AuthenticationComboBox.SelectedIndexChanged, Sub(s, e)
                                                                         ChangeEnabled()

@@ -7,10 +7,10 @@ Namespace UI.Forms.Control
     Public Class PopBeforeSmtpOnlyControl
         Inherits AbstractMailSettingControl
 
-        Private ReadOnly PopBeforeSmtpCheckBox As New CheckBox With {.Name = "PopBeforeSmtpCheckBox", .Text = "Use POP before SMTP", .AutoSize = True}
+        Private ReadOnly PopBeforeSmtpCheckBox As New CheckBox With {.Name = "PopBeforeSmtpCheckBox", .AutoSize = True}
 
         Public Sub New()
-            AddRow("Authentication", PopBeforeSmtpCheckBox)
+            AddRow("AuthenticationLabel", PopBeforeSmtpCheckBox)
             AddAccountRows()
             AddHandler PopBeforeSmtpCheckBox.CheckedChanged, Sub(s, e)
                                                                  ChangeEnabled()
