@@ -17,8 +17,7 @@ Public Class ITDialogTests
 
     <SetUp>
     Public Sub SetUp()
-        _folder = Path.Combine(Path.GetTempPath(), "ittest" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(_folder)
+        _folder = NewFolder("ittest")
     End Sub
 
     <TearDown>
@@ -75,7 +74,7 @@ Public Class ITDialogTests
             dialog.Show()
             Dim confirm As CheckBox = DirectCast(dialog.Controls.Find("MessageCheckBox", True).Single(), CheckBox)
             Dim ok As Button = DirectCast(dialog.Controls.Find("WarningOkButton", True).Single(), Button)
-            Assert.That(dialog.MessageRichTextBox.Text, [Is].EqualTo(dialog.MessageManager.GetMessage(104)).And.Not.Empty)
+            Assert.That(Find(Of Control)(dialog, "MessageRichTextBox").Text, [Is].EqualTo(dialog.MessageManager.GetMessage(104)).And.Not.Empty)
             Assert.That(ok.Enabled, [Is].False)
             confirm.Checked = True
             Assert.That(ok.Enabled, [Is].True)
@@ -155,8 +154,8 @@ Public Class ITDialogTests
             Dim before As New Midarel.Net.Scripts.ActionCancelEventArgs(action)
             dialog.ActionExecuting(Me, before)
             Assert.That(before.Cancel, [Is].False)
-            dialog.CancelActionButton.PerformClick()
-            Assert.That(dialog.CancelActionButton.Enabled, [Is].False)
+            Find(Of Button)(dialog, "CancelActionButton").PerformClick()
+            Assert.That(Find(Of Button)(dialog, "CancelActionButton").Enabled, [Is].False)
             Dim after As New Midarel.Net.Scripts.ActionCancelEventArgs(action)
             dialog.ActionExecuting(Me, after)
             Assert.That(after.Cancel, [Is].True)
