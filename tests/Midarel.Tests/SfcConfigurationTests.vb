@@ -9,84 +9,6 @@ Imports Midarel.SFC
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationTests
 
-    ''' <summary>
-    ''' Shows form modally and runs act on it once it is up; message boxes are closed and their
-    ''' texts kept in messages. Returns the form's result.
-    ''' </summary>
-    Private Shared Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal act As Action(Of Form)) As DialogResult
-        Dim acted As Boolean = False
-        Dim ticks As Integer = 0
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    ticks += 1
-                    Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
-                    If open.Length = 0 Then Return
-                    Dim top As Form = open(open.Length - 1)
-                    If top.GetType().Name = "MessageBoxForm" Then
-                        messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                        ' OK answers a question, so a dialog asking before it closes can close.
-                        top.DialogResult = DialogResult.OK
-                    ElseIf Not acted AndAlso top Is form Then
-                        acted = True
-                        form.BeginInvoke(New MethodInvoker(Sub() act(form)))
-                    ElseIf ticks > 100 Then
-                        top.Close()
-                    End If
-                End Sub
-            timer.Start()
-            Return form.ShowDialog()
-        End Using
-    End Function
-
-    ''' <summary>Runs act while message boxes are answered OK and their texts kept in messages; dialogAct runs on the first dialog opened.</summary>
-    Private Shared Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, Optional ByVal dialogAct As Action(Of Form) = Nothing)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each top As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                        If top.Visible AndAlso top.GetType().Name = "MessageBoxForm" Then
-                            messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
-                            top.DialogResult = DialogResult.OK
-                        ElseIf top.Visible AndAlso top.Modal AndAlso dialogAct IsNot Nothing Then
-                            ' A dialog the window opened: act on it once.
-                            Dim stepToRun As Action(Of Form) = dialogAct
-                            dialogAct = Nothing
-                            top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' Opens the window as MainWindow does for a new settings file of the system and model: the
-    ''' model default and sheet setting from the managers, then Startup and Show.
-    ''' </summary>
-    Private Shared Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "") As SystemConfigurationWindow
-        Dim param As New Midarel.SFC.Entity.Parameter()
-        param.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
-        Dim window As New SystemConfigurationWindow()
-        window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
-        window.FilePath = filePath
-        window.Settings = settings
-        window.Parameter = param
-        window.SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
-        AnsweringMessages(messages,
-            Sub()
-                window.Startup()
-                window.Show(owner)
-                Application.DoEvents()
-            End Sub)
-        Return window
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Function MailDialog(ByVal settings As Midarel.Entity.Settings) As MailSettingDialog
         Dim dialog As New MailSettingDialog()
         dialog.SystemDefault = New Midarel.SFC.Entity.SystemModelDefault With {.IsSupportedMulthSendAuthentication = True}
@@ -182,37 +104,34 @@ Public Class SfcConfigurationTests
     <Test>
     Public Sub SystemConfigurationWindow_TypedBuildingName_IsEditedAndSavedToTheFile()
         Dim messages As New List(Of String)
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcConfigurationTests.xml")
+        Dim folder As String = NewFolder("sfcconf")
+        Dim path As String = IO.Path.Combine(folder, "SfcConfigurationTests.xml")
         Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
-                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem")
-                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(0, 0)
-                sheet.EditState = True
-                sheet.ActiveCell.Text = "Branch"
-                sheet.EditState = False
-                Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Branch"))
-                Assert.That(window.IsEdited, [Is].True)
-                Assert.That(window.Text, [Does].StartWith("SfcConfigurationTests.xml* - "))
-                ' File > Save asks before overwriting (226), then writes the settings file.
-                Dim save As ToolStripItem = CType(GetType(SystemConfigurationWindow).GetProperty("FileSaveToolStripMenuItem", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
-                AnsweringMessages(messages, Sub() save.PerformClick())
-                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "SfcConfigurationTests.xml")}))
-                Assert.That(window.IsEdited, [Is].False)
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    Type(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem"), 0, 0, "Branch")
+                    Assert.That(settings.SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+                    Assert.That(window.IsEdited, [Is].True)
+                    Assert.That(window.Text, [Does].StartWith("SfcConfigurationTests.xml* - "))
+                    ' File > Save asks before overwriting (226), then writes the settings file and its history.
+                    AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "SfcConfigurationTests.xml")}))
+                    Assert.That(window.IsEdited, [Is].False)
+                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path), [Is].Not.Null)
+                End Using
             End Using
-        End Using
-        Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Branch"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
-
-    Private Shared Function Item(ByVal window As SystemConfigurationWindow, ByVal name As String) As ToolStripItem
-        Return CType(GetType(SystemConfigurationWindow).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), ToolStripItem)
-    End Function
 
     <Test>
     Public Sub SystemConfigurationWindow_IndoorNew_AddsAUnitWhenAZoneIsSelected()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Chiller) With {.SystemModelNo = 1}
         settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 1"))
         Using owner As New Form()
             owner.Show()
@@ -222,7 +141,7 @@ Public Class SfcConfigurationTests
                 ' Units belong to the level below the building (one level in use): not on the root.
                 Assert.That(Item(window, "tsbIndoorNew").Enabled, [Is].False)
                 tree.SelectedNode = tree.Nodes(0).Nodes(0)
-                AnsweringMessages(messages, Sub() Item(window, "tsbIndoorNew").PerformClick())
+                AnsweringMessages(messages, Sub() Click(window, "tsbIndoorNew"))
                 Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
                 Assert.That(settings.ZoneSetting.GetIndoorList().Count, [Is].EqualTo(1))
                 Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").MaxRows, [Is].EqualTo(1))
@@ -256,17 +175,12 @@ Public Class SfcConfigurationTests
             owner.Show()
             Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
                 Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
-                Dim typeIp As Action(Of Integer) =
-                    Sub(row)
-                        sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, row)
-                        sheet.EditState = True
-                        sheet.ActiveCell.Text = "127.0.0.5"
-                        AnsweringMessages(messages, Sub() sheet.EditState = False)
-                    End Sub
-                typeIp(9)
+                Dim typeIp As Action(Of Integer, String) = Sub(row, text) AnsweringMessages(messages, Sub() Type(sheet, 1, row, text))
+                typeIp(9, "127.000.0.005")
                 Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                ' Typed with leading zeros, stored plain.
                 Assert.That(settings.ServerSettings(0).IPAddress, [Is].EqualTo("127.0.0.5"))
-                typeIp(10)
+                typeIp(10, "127.0.0.5")
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
                 Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
             End Using
@@ -295,25 +209,43 @@ Public Class SfcConfigurationTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File > DEF output saves the file (226 asks first), writes the definition files into the
+    ''' folder chosen (the file's folder is offered), keeps that folder in the history and offers
+    ''' the upload; the files read back into the settings (as a download reads them).
+    ''' </summary>
     <Test>
-    Public Sub SystemConfigurationWindow_NewFloorName_IsStoredInTheFloorList()
+    Public Sub SystemConfigurationWindow_DefOutput_WritesTheDefinitionFilesIntoTheFolderChosen()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
-                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
-                AnsweringMessages(messages, Sub() Item(window, "tsbZoneNameNew").PerformClick())
-                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtZoneNameSetting")
-                sheet.ActivePosition = New GrapeCity.Win.ElTabelleSheet.Position(1, 0)
-                sheet.EditState = True
-                sheet.ActiveCell.Text = "North wing"
-                sheet.EditState = False
-                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
-                Assert.That(settings.ZoneNameSetting.FloorNames.Count, [Is].EqualTo(1))
-                Assert.That(settings.ZoneNameSetting.FloorNames(0).Name, [Is].EqualTo("North wing"))
+        Dim folder As String = NewFolder("sfcdef")
+        Dim path As String = IO.Path.Combine(folder, "plant.msf")
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.CM) With {.SystemModelNo = 1}
+        Midarel.SFC.Utility.SettingUtility.InitializeSystemSetting(settings)
+        settings.SystemSetting.BuildingName = "Main building"
+        Call New Midarel.SFC.Manager.SettingManager().Write(path, settings)
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    window.Parameter.EquipmentEntity = New Midarel.SFC.Manager.EquipmentManager().GetModel(50, "Europe")
+                    Dim done As String = Nothing
+                    AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"),
+                                      Sub(folderDialog) AnswerFileDialog(folderDialog, Nothing, "OK"),
+                                      Sub(check)
+                                          done = check.Controls.Find("lblMessage", True)(0).Text
+                                          Find(Of Button)(check, "btnOK").PerformClick()
+                                      End Sub)
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "plant.msf")}))
+                    Assert.That(done, [Is].EqualTo(window.MessageManager.GetMessage(3)))
+                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
+                End Using
             End Using
-        End Using
+            Dim downloaded As New Midarel.Entity.Settings(Midarel.SystemTypes.CM)
+            Call New Midarel.SFC.Manager.ReadDefFileManager(downloaded).ReadDefFileSetting(folder)
+            Assert.That(downloaded.SystemSetting.BuildingName, [Is].EqualTo("Main building"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
 End Class
