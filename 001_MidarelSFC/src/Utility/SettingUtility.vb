@@ -155,8 +155,7 @@ Namespace Utility
             "Multi-state Input", "Multi-state Value", "Notification Class", "Schedule", "Calendar", "Trend Log"}
 
         ''' <summary>
-        ''' 機器設定の初期値 — one object of each type, in use, instance No. 1, named as its
-        ''' type, with the system's event priority.
+        ''' 機器設定の初期値（種類ごとに 1 つ、使用する、インスタンス番号 1、名称は種類、イベントの優先度はシステムの値）。
         ''' </summary>
         Public Shared Sub InitializeControlObjects(ByVal settings As Midarel.Entity.Settings)
             settings.ControlObjects.Clear()
@@ -168,8 +167,7 @@ Namespace Utility
         End Sub
 
         ''' <summary>
-        ''' 優先設定の初期値 — one row per function that controls the indoor units (the control
-        ''' indoor tabs and the link), the first the highest (1).
+        ''' 優先設定の初期値（室内機を制御する機能（制御（室内）の各タブと連動）ごとに 1 行、先頭が最も高い 1）。
         ''' </summary>
         Public Shared Sub InitializeControlPriorities(ByVal settings As Midarel.Entity.Settings)
             settings.ControlPriorities.Clear()
