@@ -133,7 +133,7 @@ Public Enum SystemTypes
     TAE_200 = Chiller               ' adds/removes the zones whose tools only Chiller shows
     ExBACnet = Chiller              ' web server or gateways by server integration, as TAE_200's server list
     PAC_Multi = MultiRemote         ' CheckMultiRemote
-    ChillerRemote = NASRemote       ' CheckChillerRemote repeats the remote system checks
+    ChillerRemote = NASRemote       ' CheckChillerRemote repeats MultiRemote's checks: the other remote system
     ChillerCentralRemote = NASRemote ' CheckChillerRemote
     ' The touch screen controllers (CheckTouchScreen, ChangeChannelItemTouchScreen, touch screen CT):
     ' each file names the three in the same order, as the template menus list TSC0, TSC1, TSC128.
