@@ -72,8 +72,8 @@ Public Class ITDialogTests
         Using dialog As WarningDialog = New WarningDialog()
             dialog.MessageNo = 104
             dialog.Show()
-            Dim confirm As CheckBox = DirectCast(dialog.Controls.Find("MessageCheckBox", True).Single(), CheckBox)
-            Dim ok As Button = DirectCast(dialog.Controls.Find("WarningOkButton", True).Single(), Button)
+            Dim confirm As CheckBox = Find(Of CheckBox)(dialog, "MessageCheckBox")
+            Dim ok As Button = Find(Of Button)(dialog, "WarningOkButton")
             Assert.That(Find(Of Control)(dialog, "MessageRichTextBox").Text, [Is].EqualTo(dialog.MessageManager.GetMessage(104)).And.Not.Empty)
             Assert.That(ok.Enabled, [Is].False)
             confirm.Checked = True

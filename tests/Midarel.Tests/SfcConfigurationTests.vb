@@ -232,7 +232,7 @@ Public Class SfcConfigurationTests
                     AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"),
                                       Sub(folderDialog) AnswerFileDialog(folderDialog, Nothing, "OK"),
                                       Sub(check)
-                                          done = check.Controls.Find("lblMessage", True)(0).Text
+                                          done = Find(Of Label)(check, "lblMessage").Text
                                           Find(Of Button)(check, "btnOK").PerformClick()
                                       End Sub)
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "plant.msf")}))

@@ -24,14 +24,14 @@ Public Class SfcMainTests
         Using dialog As New SystemSelectDialog()
             dialog.Parameter = parameter
             dialog.Show()
-            Dim systems As ComboBox = DirectCast(dialog.Controls.Find("SystemTypeComboBox", True)(0), ComboBox)
-            Dim models As ComboBox = DirectCast(dialog.Controls.Find("ModelNameComboBox", True)(0), ComboBox)
+            Dim systems As ComboBox = Find(Of ComboBox)(dialog, "SystemTypeComboBox")
+            Dim models As ComboBox = Find(Of ComboBox)(dialog, "ModelNameComboBox")
             ' One model only: the list is locked.
             Assert.That(models.Enabled, [Is].False)
             systems.SelectedValue = CInt(Midarel.SystemTypes.BACnet)
             ' The system's default model is chosen first.
             Assert.That(models.Text, [Is].EqualTo("MSS"))
-            DirectCast(dialog.Controls.Find("OKActionButton", True)(0), Button).PerformClick()
+            Find(Of Button)(dialog, "OKActionButton").PerformClick()
             Assert.That(dialog.SystemType, [Is].EqualTo(Midarel.SystemTypes.BACnet))
             Assert.That(dialog.SystemModelNo, [Is].EqualTo(2))
             Assert.That(dialog.ServerType, [Is].EqualTo(Midarel.ServerTypes.Bac5100If))
@@ -161,7 +161,7 @@ Public Class SfcMainTests
             Using window
                 Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
                 Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
-                Dim sheet As Control = window.Controls.Find("HistorySheet", True)(0)
+                Dim sheet As Control = Find(Of Control)(window, "HistorySheet")
                 Dim messages As List(Of String) = CloseMessages(
                     Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)}))
                 Assert.That(messages, [Is].Empty)

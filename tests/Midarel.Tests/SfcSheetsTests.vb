@@ -249,7 +249,7 @@ Public Class SfcSheetsTests
         Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         WithWindow(settings, messages,
             Sub(window)
-                DirectCast(window.Controls.Find("tabSetting", True)(0), TabControl).SelectedTab = DirectCast(window.Controls.Find("ZoneTabPage", True)(0), TabPage)
+                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
                 Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtZoneNameSetting")
                 Click(window, "tsbZoneNameNew")
                 Type(sheet, 1, sheet.MaxRows - 1, "Floor 7")
