@@ -137,174 +137,140 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>The main window as Startup makes it, with one setting file in the history.</summary>
-    Private Shared Function StartMainWindow(ByVal historyFile As String) As MainWindow
-        Dim parameter As New Parameter()
-        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-        parameter.ProjectEntity.Frequency = 50
-        parameter.ProjectEntity.Customer = "Europe"
-        parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyFile, New SFC.Manager.SettingManager().Read(historyFile))
-        Dim window As New MainWindow()
-        window.Parameter = parameter
-        window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
-        window.Show()
-        Return window
-    End Function
+    ''' <summary>
+    ''' Runs act on the main window as Startup makes it (no message at start), with one setting
+    ''' file of the system's model in the history; prepare may change the file first. The window
+    ''' closes and the file goes afterwards.
+    ''' </summary>
+    Private Shared Sub WithMainWindow(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal act As Action(Of MainWindow, String), Optional ByVal prepare As Action(Of Midarel.Entity.Settings) = Nothing)
+        Dim path As String = WriteSetting(systemType, modelNo)
+        Try
+            Dim manager As New SFC.Manager.SettingManager()
+            If prepare IsNot Nothing Then
+                Dim settings As Midarel.Entity.Settings = manager.Read(path)
+                prepare(settings)
+                manager.Write(path, settings)
+            End If
+            Dim parameter As New Parameter()
+            parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
+            parameter.ProjectEntity.Frequency = 50
+            parameter.ProjectEntity.Customer = "Europe"
+            parameter.ProjectEntity.HistoryCollection.AddFileHistory(path, manager.Read(path))
+            Using window As New MainWindow()
+                window.Parameter = parameter
+                window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
+                Assert.That(CloseMessages(Sub() window.Show()), [Is].Empty)
+                act(window, path)
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    ''' <summary>The configuration window the main window opened; it closes after check.</summary>
+    Private Shared Sub CheckOpened(ByVal check As Action(Of SystemConfigurationWindow))
+        Using opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+            check(opened)
+        End Using
+    End Sub
 
     <Test>
     Public Sub MainWindow_HistoryDoubleClick_OpensTheFileInTheConfigurationWindow()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 2)
-        Try
-            Dim window As MainWindow = Nothing
-            Dim startMessages As List(Of String) = CloseMessages(Sub() window = StartMainWindow(path))
-            Assert.That(startMessages, [Is].Empty)
-            Using window
+        WithMainWindow(Midarel.SystemTypes.CM, 2,
+            Sub(window, path)
                 Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
                 Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
                 Dim sheet As Control = Find(Of Control)(window, "HistorySheet")
                 Dim messages As List(Of String) = CloseMessages(
                     Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)}))
                 Assert.That(messages, [Is].Empty)
-                Dim opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
-                Try
-                    Assert.That(opened.FilePath, [Is].EqualTo(path))
-                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
-                Finally
-                    opened.Dispose()
-                End Try
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+                CheckOpened(Sub(opened)
+                                Assert.That(opened.FilePath, [Is].EqualTo(path))
+                                Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
+                            End Sub)
+            End Sub)
     End Sub
 
     <Test>
     Public Sub MainWindow_DeleteAllHistory_Confirmed_EmptiesTheRecentFiles()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
-                Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "ToolHistoryDeleteAllToolStripMenuItem").PerformClick(), DialogResult.OK)
+        WithMainWindow(Midarel.SystemTypes.CM, 1,
+            Sub(window, path)
+                Dim messages As List(Of String) = CloseMessages(Sub() Click(window, "ToolHistoryDeleteAllToolStripMenuItem"), DialogResult.OK)
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(102)}))
                 Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(0))
                 Assert.That(MenuItem(window, "FileRecentUseToolStripMenuItem").Enabled, [Is].False)
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+            End Sub)
     End Sub
 
     <Test>
     Public Sub MainWindow_FileOfAnotherRegion_IsRefusedWithMessage111()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim settings As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(path)
-            settings.CountryType = Midarel.CountryTypes.China
-            Call New SFC.Manager.SettingManager().Write(path, settings)
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
+        WithMainWindow(Midarel.SystemTypes.CM, 1,
+            Sub(window, path)
                 Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "FileRecentUseToolStripMenuItem").DropDownItems(0).PerformClick())
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(111)}))
                 Assert.That(Application.OpenForms.OfType(Of SystemConfigurationWindow)(), [Is].Empty)
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+            End Sub,
+            Sub(settings) settings.CountryType = Midarel.CountryTypes.China)
     End Sub
 
     <Test>
     Public Sub MainWindow_ModelMenu_SetsFrequencyAndCustomerOfTheProject()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
+        WithMainWindow(Midarel.SystemTypes.CM, 1,
+            Sub(window, path)
                 ' The saved 50 Hz / Europe is checked at start.
                 Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].True)
-                MenuItem(window, "ToolFrequency60HzKoreaModelToolStripMenuItem").PerformClick()
+                Click(window, "ToolFrequency60HzKoreaModelToolStripMenuItem")
                 Assert.That(window.Parameter.ProjectEntity.Frequency, [Is].EqualTo(60))
                 Assert.That(window.Parameter.ProjectEntity.Customer, [Is].EqualTo("Korea"))
                 Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].False)
                 Assert.That(MenuItem(window, "ToolFrequency60HzKoreaModelToolStripMenuItem").Checked, [Is].True)
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+            End Sub)
     End Sub
 
     <Test>
     Public Sub MainWindow_New_OpensTheChosenSystemsDefaultModelInTheConfigurationWindow()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
-                ' The system select dialog is modal: choose CM there and press OK.
-                Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-                    AddHandler timer.Tick,
-                        Sub()
-                            Dim dialog As SystemSelectDialog = Application.OpenForms.OfType(Of SystemSelectDialog)().FirstOrDefault(Function(f) f.Visible)
-                            If dialog Is Nothing Then Return
-                            timer.Stop()
-                            Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(Midarel.SystemTypes.CM)
-                            Find(Of Button)(dialog, "OKActionButton").PerformClick()
-                        End Sub
-                    timer.Start()
-                    Dim messages As List(Of String) = CloseMessages(Sub() Find(Of Button)(window, "CreateButton").PerformClick())
-                    Assert.That(messages, [Is].Empty)
-                End Using
-                Dim opened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
-                Try
-                    Assert.That(opened.FilePath, [Is].Empty)
-                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
-                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
-                    Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
-                    Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
-                Finally
-                    opened.Dispose()
-                End Try
+        WithMainWindow(Midarel.SystemTypes.CM, 1,
+            Sub(window, path)
+                ' The system select dialog: choose CM there and press OK.
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Find(Of Button)(window, "CreateButton").PerformClick(),
+                                  Sub(dialog)
+                                      Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(Midarel.SystemTypes.CM)
+                                      Find(Of Button)(dialog, "OKActionButton").PerformClick()
+                                  End Sub)
+                Assert.That(messages, [Is].Empty)
+                CheckOpened(Sub(opened)
+                                Assert.That(opened.FilePath, [Is].Empty)
+                                Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
+                                Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
+                                Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
+                                Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
+                            End Sub)
                 ' A new file is not a history entry.
                 Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(1))
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+            End Sub)
     End Sub
 
     <Test>
     Public Sub MainWindow_InitializerMissing_DisablesTheInitializationItem()
         ' The tests' Initializer (MidarelIT.exe) is not beside them.
         Assert.That(IO.File.Exists(IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "MidarelIT.exe")), [Is].False)
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
-                Assert.That(MenuItem(window, "ToolInitializationToolStripMenuItem").Enabled, [Is].False)
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+        WithMainWindow(Midarel.SystemTypes.CM, 1, Sub(window, path) Assert.That(MenuItem(window, "ToolInitializationToolStripMenuItem").Enabled, [Is].False))
     End Sub
 
     ''' <summary>Tool > Template > CM copies CM's template to the file chosen, then says so (3).</summary>
     <Test>
     Public Sub MainWindow_TemplateOutput_CopiesTheSystemsTemplate()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
         Dim folder As String = NewFolder("sfctemplate")
         Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
-                Dim target As String = IO.Path.Combine(folder, "cm.xls")
-                Assert.That(ChoosingFile(target, Sub() Click(window, "ToolTemplateCMToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(3)}))
-                Dim template As String = New SFC.Manager.SystemModelDefaultManager().GetDefaultWithUpdateNo(Midarel.SystemTypes.CM, Midarel.ServerTypes.None, 0, True).GetAddressFullPath()
-                Assert.That(IO.File.ReadAllBytes(target), [Is].EqualTo(IO.File.ReadAllBytes(template)))
-            End Using
+            WithMainWindow(Midarel.SystemTypes.CM, 1,
+                Sub(window, path)
+                    Dim target As String = IO.Path.Combine(folder, "cm.xls")
+                    Assert.That(ChoosingFile(target, Sub() Click(window, "ToolTemplateCMToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(3)}))
+                    Dim template As String = New SFC.Manager.SystemModelDefaultManager().GetDefaultWithUpdateNo(Midarel.SystemTypes.CM, Midarel.ServerTypes.None, 0, True).GetAddressFullPath()
+                    Assert.That(IO.File.ReadAllBytes(target), [Is].EqualTo(IO.File.ReadAllBytes(template)))
+                End Sub)
         Finally
-            IO.File.Delete(path)
             IO.Directory.Delete(folder, True)
         End Try
     End Sub
@@ -320,13 +286,8 @@ Public Class SfcMainTests
         Dim arguments As String = IO.Path.Combine(folder, "arguments.txt")
         IO.File.WriteAllText(initializer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & arguments & "'" & vbLf)
         Process.Start("chmod", "+x """ & initializer & """").WaitForExit()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
         Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
-                Assert.That(CloseMessages(Sub() Click(window, "ToolInitializationToolStripMenuItem")), [Is].Empty)
-            End Using
+            WithMainWindow(Midarel.SystemTypes.CM, 1, Sub(window, path) Assert.That(CloseMessages(Sub() Click(window, "ToolInitializationToolStripMenuItem")), [Is].Empty))
             Dim timeout As DateTime = DateTime.Now.AddSeconds(10)
             Do While Not (IO.File.Exists(arguments) AndAlso New IO.FileInfo(arguments).Length > 0) AndAlso DateTime.Now < timeout
                 Thread.Sleep(100)
@@ -334,7 +295,6 @@ Public Class SfcMainTests
             Assert.That(IO.File.ReadAllText(arguments).Trim(), [Is].EqualTo("/nosplash"))
         Finally
             IO.File.Delete(initializer)
-            IO.File.Delete(path)
             IO.Directory.Delete(folder, True)
         End Try
     End Sub
@@ -345,11 +305,8 @@ Public Class SfcMainTests
     ''' </summary>
     <Test>
     Public Sub MainWindow_HelpVersion_PasswordTurnsOnSecretMode()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Try
-            Dim window As MainWindow = Nothing
-            CloseMessages(Sub() window = StartMainWindow(path))
-            Using window
+        WithMainWindow(Midarel.SystemTypes.CM, 1,
+            Sub(window, path)
                 Dim messages As New List(Of String)
                 Dim version As String = Nothing
                 AnsweringMessages(messages, Sub() Click(window, "HelpVersionToolStripMenuItem"),
@@ -366,10 +323,7 @@ Public Class SfcMainTests
                 Assert.That(version, [Is].EqualTo("Version " & GetType(SplashWindow).Assembly.GetName().Version.ToString(3)))
                 Assert.That(window.IsSecretMode, [Is].True)
                 Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
-            End Using
-        Finally
-            IO.File.Delete(path)
-        End Try
+            End Sub)
     End Sub
 
 End Class
