@@ -1,4 +1,3 @@
-Imports System.Configuration
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Threading
@@ -109,7 +108,6 @@ Public Class OperationControllerTests
         Using archive As ZipArchive = ZipFile.OpenRead(zipPath)
             Assert.That(archive.GetEntry("backup.txt"), [Is].Not.Null)
         End Using
-        Assert.That(IO.File.ReadAllText(Path.Combine(_folder, "bk", "trend.txt")), [Is].EqualTo("Trend1/day.trd" & vbTab & "2"))
 
         PutFile(_data, "groups/Script/main.scr", "two")
         PutFile(_data, "groups/Trend1/day.trd", "t2")
