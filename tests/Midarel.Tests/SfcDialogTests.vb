@@ -38,14 +38,20 @@ Public Class SfcDialogTests
         Catch ex As Exception
             failure = ex
         End Try
-        Using window As New DebugWindow()
-            window.ActionExecution(Me, New ActionExecutionEventArgs(New ActionEntity("Check", "status", "get"), failure))
-            Dim text As String = window.Controls("DebugTextBox").Text
-            Assert.That(text, Does.Contain(" Service=status Request=get" & vbCrLf))
-            Assert.That(text, Does.Contain("(Exception) " & failure.Message & vbCrLf))
-        End Using
-        Dim log As String = IO.File.ReadAllText(Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "Trace.log"))
-        Assert.That(log, Does.Contain(failure.Message))
+        Dim logPath As String = Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "Trace.log")
+        Dim before As String = If(IO.File.Exists(logPath), IO.File.ReadAllText(logPath), Nothing)
+        Try
+            Using window As New DebugWindow()
+                window.ActionExecution(Me, New ActionExecutionEventArgs(New ActionEntity("Check", "status", "get"), failure))
+                Dim text As String = window.Controls("DebugTextBox").Text
+                Assert.That(text, Does.Contain(" Service=status Request=get" & vbCrLf))
+                Assert.That(text, Does.Contain("(Exception) " & failure.Message & vbCrLf))
+            End Using
+            Assert.That(IO.File.ReadAllText(logPath), Does.Contain(failure.Message))
+        Finally
+            ' The trace log as it was before.
+            If before Is Nothing Then IO.File.Delete(logPath) Else IO.File.WriteAllText(logPath, before)
+        End Try
     End Sub
 
 End Class
