@@ -172,7 +172,8 @@ Public Class SfcControlDemandTests
         ' One row per indoor unit, one column per channel of the tab's function.
         Assert.That(demand.MaxRows, [Is].EqualTo(2))
         Assert.That(demand.MaxColumns, [Is].EqualTo(2))
-        Assert.That(Find(Of Button)(window, "ControlSetupActionButton").Text, [Is].Not.Empty)
+        ' The buttons' captions come from the control resource (the designer's Japanese has no glyphs in Mono's font).
+        Assert.That({Find(Of Button)(window, "ControlSetupActionButton").Text, Find(Of Button)(window, "ControlReleaseActionButton").Text}, [Is].EqualTo({"Set", "Release"}))
         AnsweringMessages(messages,
             Sub()
                 SelectTab(window, "ControlIndoorTabControl", "ControlDemandTabPage")
@@ -215,6 +216,7 @@ Public Class SfcControlDemandTests
         Dim outdoor As SettingSheet = Find(Of SettingSheet)(window, "DemandOutdoorSheet")
         Assert.That(indoor.MaxRows, [Is].EqualTo(2))
         Assert.That(indoor.Columns(5).Hidden, [Is].False)
+        Assert.That({Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, Find(Of Button)(window, "DemandOutdoorReleaseActionButton").Text}, [Is].EqualTo({"Set", "Release"}))
         AnsweringMessages(messages,
             Sub()
                 indoor.ActivePosition = New Position(0, 0)
