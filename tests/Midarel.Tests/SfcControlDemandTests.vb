@@ -274,4 +274,13 @@ Public Class SfcControlDemandTests
         Assert.That(Find(Of SettingSheet)(window, "shtDigitalIOEquipment").GetText(4, 2), [Is].EqualTo("Pump 4"))
     End Sub
 
+    <Test>
+    Public Sub SystemEventPriority_AnsweredYes_GoesToTheNewFilesControlObjects()
+        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
+        Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.PriorityOfEvent, "5"), DialogResult.Yes)
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(MessageCodes.ChangePriority)}))
+        Assert.That(window.Settings.ControlObjects.Select(Function(o) o.EventPriority).Distinct(), [Is].EqualTo({5}))
+    End Sub
+
 End Class
