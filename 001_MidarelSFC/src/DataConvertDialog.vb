@@ -155,6 +155,8 @@ Public Partial Class DataConvertDialog
 
         ' The combo's DataSource must already be a List(Of ResourceItem) here, or the DirectCast
         ' inside SetSupportedSystemTypes throws.
+        ' 変換先も変換先に使える機種のあるシステム種類だけ（変換元の選択が変換先を選ぶので先に絞る）
+        SetSupportedSystemTypes(Me.DestinationSystemComboBox, ConvertionUses.Destination)
         SetSupportedSystemTypes(Me.SourceSystemComboBox, ConvertionUses.Source)
 
     End Sub
