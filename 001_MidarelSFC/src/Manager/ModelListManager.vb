@@ -27,7 +27,7 @@ Namespace Manager
             Dim row As Integer = 1
             For Each model As Midarel.Entity.IndoorModel In equipment.Indoor
                 For Each capacity As Midarel.Entity.IndoorCapacity In model.Capacity
-                    WriteRow(indoor, row, model.No, model.Name, capacity.No, capacity.Name, capacity.UnitType.ToString())
+                    WriteRow(indoor, row, model.No, model.Name, capacity.No, capacity.Name, GetUnitTypeName(capacity.UnitType))
                     row += 1
                 Next
             Next
@@ -36,7 +36,7 @@ Namespace Manager
             row = 1
             For Each model As Midarel.Entity.OutdoorModel In equipment.Outdoor
                 For Each capacity As Midarel.Entity.OutdoorCapacity In model.Capacity
-                    WriteRow(outdoor, row, model.UnitType.ToString(), model.Name, capacity.No, capacity.Name, String.Join(",", capacity.CombinedModel))
+                    WriteRow(outdoor, row, GetUnitTypeName(model.UnitType), model.Name, capacity.No, capacity.Name, String.Join(",", capacity.CombinedModel))
                     row += 1
                 Next
             Next
@@ -44,6 +44,20 @@ Namespace Manager
                 _book.Write(stream, True)
             End Using
         End Sub
+
+        ''' <summary>
+        ''' ユニット種別の名前（組み合わせは ", " で連ねる）。0 の名前（None / Undefined）は 0 の時だけ。
+        ''' Mono の Flags の ToString は 0 の二つ目の名前も連ねる（"Undefined, SMMS"）ので使わない。
+        ''' </summary>
+        Private Shared Function GetUnitTypeName(ByVal unitType As Midarel.UnitTypes) As String
+            Dim names As New List(Of String)
+            For Each value As Midarel.UnitTypes In [Enum].GetValues(GetType(Midarel.UnitTypes))
+                If value <> 0 AndAlso (unitType And value) = value Then
+                    names.Add([Enum].GetName(GetType(Midarel.UnitTypes), value))
+                End If
+            Next
+            Return If(names.Count = 0, unitType.ToString(), String.Join(", ", names))
+        End Function
 
         Private Shared Sub WriteRow(ByVal sheet As ISheet, ByVal index As Integer, ByVal ParamArray values() As Object)
             Dim row As IRow = sheet.CreateRow(index)
