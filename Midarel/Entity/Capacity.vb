@@ -15,6 +15,11 @@ Namespace Entity
         ''' <summary>接続できるユニット種別（ビットの組み合わせ）</summary>
         Public Property UnitType As UnitTypes = UnitTypes.None
 
+        ''' <summary>形式名（選択ダイアログのシートはこの文字列で表示する）</summary>
+        Public Overrides Function ToString() As String
+            Return Name
+        End Function
+
     End Class
 
 End Namespace

@@ -1,5 +1,5 @@
 ' Stand-in for the third-party grid GrapeCity.Win.ElTabelleSheet: the cell editors (text, number,
-' combo with items, check box). Each editor turns typed text into a value and a value into text.
+' date, combo with items, check box). Each editor turns typed text into a value and a value into text.
 Option Strict On
 
 Imports System.Collections.Generic
@@ -81,6 +81,31 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet.Editors
 
         Friend Overrides Function Clone() As CellEditor
             Return New NumberEditor() With {.MinValue = Me.MinValue, .MaxValue = Me.MaxValue, .DecimalPlaces = Me.DecimalPlaces}
+        End Function
+    End Class
+
+    ''' <summary>A date: typed text that is not a date gives Nothing.</summary>
+    Public Class DateEditor
+        Inherits CellEditor
+
+        ''' <summary>The date's text (a custom date and time format).</summary>
+        Public Property DateFormat As String = "yyyy/MM/dd"
+
+        Public Overrides Function Parse(ByVal text As String) As Object
+            Dim d As Date
+            If text Is Nothing Then Return Nothing
+            If Date.TryParseExact(text.Trim(), Me.DateFormat, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
+            If Date.TryParse(text.Trim(), CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
+            Return Nothing
+        End Function
+
+        Public Overrides Function Format(ByVal value As Object) As String
+            If TypeOf value Is Date Then Return CDate(value).ToString(Me.DateFormat, CultureInfo.CurrentCulture)
+            Return MyBase.Format(value)
+        End Function
+
+        Friend Overrides Function Clone() As CellEditor
+            Return New DateEditor() With {.DateFormat = Me.DateFormat}
         End Function
     End Class
 

@@ -325,8 +325,9 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                 If _sheet.IsEditing(_column, _row) Then
                     _sheet.EditingText = Editor.Format(value)
                 Else
+                    ' A value set by code raises ValueChanged as a user's edit does.
                     Data.Value = value
-                    _sheet.Refresh2()
+                    _sheet.ValueSet(Position)
                 End If
             End Set
         End Property

@@ -494,6 +494,12 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
             Return True
         End Function
 
+        ''' <summary>A cell's Value was set by code: ValueChanged runs for it.</summary>
+        Friend Sub ValueSet(ByVal position As Position)
+            OnValueChanged(New ValueChangedEventArgs(position))
+            Refresh2()
+        End Sub
+
         Protected Overridable Sub OnValueChanging(ByVal e As ValueChangingEventArgs)
             RaiseEvent ValueChanging(Me, e)
         End Sub

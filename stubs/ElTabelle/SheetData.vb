@@ -6,7 +6,7 @@
 '   cN  = captions (one per header row, split by /), width, editor, flags (h hidden, l locked, d disabled)
 '   rN  = captions (one per header column, split by /), editor for the row's cells, flags (h hidden)
 '   xC.R = corner caption
-' editors: t[max length]  n[min]~[max][~decimal places]  k (check box)  c[value:text/value:text...] (+ as
+' editors: t[max length]  n[min]~[max][~decimal places]  d[date format]  k (check box)  c[value:text/value:text...] (+ as
 '   first character: text that is no item may be typed).
 Option Strict On
 
@@ -119,6 +119,10 @@ Namespace Global.GrapeCity.Win.ElTabelleSheet
                     Return n
                 Case "k"c
                     Return New CheckBoxEditor()
+                Case "d"c
+                    Dim d As New DateEditor()
+                    If rest.Length > 0 Then d.DateFormat = rest
+                    Return d
                 Case "c"c
                     Dim c As New SuperiorComboEditor()
                     If rest.StartsWith("+") Then

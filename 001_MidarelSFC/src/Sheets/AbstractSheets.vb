@@ -76,7 +76,7 @@ Namespace Sheets
         Protected Sub Put(ByVal column As Integer, ByVal row As Integer, ByVal value As Object)
             If column >= Me.Sheet.MaxColumns Then Return
             If value IsNot Nothing AndAlso value.GetType().IsEnum Then value = Convert.ToInt32(value)
-            Me.Sheet(column, row).Value = value
+            Me.Sheet.ShowValue(column, row, value)
         End Sub
 
         ''' <summary>The Tag entities of the sheet's rows, in row order.</summary>

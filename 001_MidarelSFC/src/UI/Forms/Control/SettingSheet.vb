@@ -23,6 +23,7 @@ Namespace UI.Forms.Control
         Private _operationCount As Integer
         Private _reentrantBeforeOperation As Boolean
         Private _settingValue As Boolean
+        Private _showingValue As Boolean
         Private _dragPending As Boolean
         Private _dragStart As MouseEventArgs
 
@@ -124,6 +125,24 @@ Namespace UI.Forms.Control
 
         Public Sub SetValue(ByVal position As Position, ByVal value As Object)
             Me.SetValue(position.Column, position.Row, value)
+        End Sub
+
+        ''' <summary>
+        ''' 値を表示する
+        ''' Writes a value the settings already hold (filling the sheet): no change event runs.
+        ''' </summary>
+        Public Sub ShowValue(ByVal column As Integer, ByVal row As Integer, ByVal value As Object)
+            _showingValue = True
+            Try
+                Me(column, row).Value = value
+            Finally
+                _showingValue = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnValueChanged(ByVal e As ValueChangedEventArgs)
+            If _showingValue Then Return
+            MyBase.OnValueChanged(e)
         End Sub
 
         Protected Overrides Sub OnValueChanging(ByVal e As ValueChangingEventArgs)
