@@ -514,6 +514,9 @@ Partial Public Class SystemConfigurationWindow
                         Me.shtSystem.ActiveCell.Value = Me.shtSystem.CellValue
                     End If
                 End If
+            ElseIf Me.shtSystem.ActivePosition.Row = SystemSettingRows.DailyReport Then
+                ' A date entered again clears the mark the text that was no date left.
+                Me.shtSystem.Rows(Me.shtSystem.ActivePosition.Row).ErrorText = String.Empty
             End If
         Catch ex As Exception
             Me.ShowException(ex)
