@@ -369,6 +369,7 @@ Partial Public Class SystemConfigurationWindow
     ''' </summary>
     Private Sub ChangeInterfaceSheetsVisible()
         'shtInterfaceSettingPulse、shtInterfaceSettingDioどちらか、もしくは両方が表示されていれば登録する
+        '本体内蔵IOを使う場合は BuiltInIoChannelSheet も登録する（3 枚目）
         Dim sheetList As New List(Of SettingSheet)
 
         Dim i As Integer
@@ -387,6 +388,9 @@ Partial Public Class SystemConfigurationWindow
             End If
 
         Next
+        If Settings.SystemSetting.ControllerBuiltInIO = Permissions.Permit AndAlso BuiltInIoChannelSheet.MaxRows > 0 Then
+            sheetList.Add(BuiltInIoChannelSheet)
+        End If
 
         'リストに追加されていれば一画面に表示する
         '表示の更新

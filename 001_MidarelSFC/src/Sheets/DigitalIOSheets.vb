@@ -19,10 +19,34 @@ Namespace Sheets
             MyBase.New(sheet, settings)
         End Sub
 
-        ''' <summary>The server the gateway number names (Nothing when there is none).</summary>
+        ''' <summary>
+        ''' The server whose interfaces the interface setting page shows for the gateway number
+        ''' (Nothing when there is none): the part of the settings the window's pulse channel
+        ''' edits go to for the system (controller, compliant controller, intelligent servers),
+        ''' the web converter or the gateways the server combo lists for a web-based system,
+        ''' else the servers.
+        ''' </summary>
         Friend Shared Function GatewayServer(ByVal settings As Midarel.Entity.Settings, ByVal gatewayNo As Integer) As ServerSetting
-            If gatewayNo < 0 OrElse gatewayNo >= settings.ServerSettings.Count Then Return Nothing
-            Return settings.ServerSettings(gatewayNo)
+            Select Case settings.SystemType
+                Case SystemTypes.DC
+                    If settings.CountryType = CountryTypes.China Then Return settings.ControllerSetting
+                    Return ItemAt(settings.IntelligentServerSettings, gatewayNo)
+                Case SystemTypes.MiniDc, SystemTypes.Esc
+                    Return settings.ControllerSetting
+                Case SystemTypes.FloorStandingCommercial, SystemTypes.WallMountedCommercial, SystemTypes.CeilingSuspendedCassette, SystemTypes.DuctConcealed
+                    Return settings.CompliantSetting
+                Case SystemTypes.TAE_200
+                    If settings.SystemSetting.IntegrationServer <> Permissions.Permission Then Return settings.WebServerSetting
+                    Return ItemAt(settings.GatawayServerSettings, gatewayNo)
+                Case SystemTypes.FMC
+                    Return ItemAt(settings.GatawayServerSettings, gatewayNo)
+            End Select
+            Return ItemAt(settings.ServerSettings, gatewayNo)
+        End Function
+
+        Private Shared Function ItemAt(ByVal servers As ServerSetting(), ByVal index As Integer) As ServerSetting
+            If servers Is Nothing OrElse index < 0 OrElse index >= servers.Length Then Return Nothing
+            Return servers(index)
         End Function
 
         Public Sub BeginSheetUpdate()
