@@ -79,7 +79,7 @@ Public Class SfcConfigurationWindowTests
     ''' <summary>
     ''' Chiller: child zones are added from the tree's menu, renamed and deleted; units are added (new,
     ''' copy, multi copy), one deleted, the model chosen in the indoor model dialog from
-    ''' column 7, and units dragged to a second zone; the saved file keeps the zones and units.
+    ''' column 7 and by Ctrl+V, and units dragged to a second zone; the saved file keeps the zones and units.
     ''' </summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
@@ -123,6 +123,11 @@ Public Class SfcConfigurationWindowTests
                             If dialog.Visible Then dialog.Close()
                         End Sub)
                     Assert.That(sheet.GetText(7, 0), [Is].EqualTo("IU-C091"))
+                    ' Ctrl+V on column 7 looks the copied model name up.
+                    Clipboard.SetText("IU-W071")
+                    sheet.ActivePosition = New Position(7, 2)
+                    GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New KeyEventArgs(Keys.Control Or Keys.V)})
+                    Assert.That(sheet.GetText(7, 2), [Is].EqualTo("IU-W071"))
                     ' The last two rows dragged onto the second zone.
                     SelectRows(sheet, 1, 2)
                     Dim target As TreeNode = tree.Nodes(0).Nodes(1)
@@ -136,7 +141,7 @@ Public Class SfcConfigurationWindowTests
                     Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "South"}))
                     Assert.That(zones(0).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room1"}))
                     Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
-                    Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room2", "Room3"}))
+                    Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
                 End Sub)
         Finally
             IO.File.Delete(path)
