@@ -27,7 +27,17 @@ Namespace Entity
         Public Property UnitName As String = String.Empty
         ''' <summary>親機（LOSSNAY の連動の親）</summary>
         Public Property IsParent As Boolean = True
-        Public Property IsCustom As Boolean
+        ''' <summary>
+        ''' カスタム室内機（機種選択のカスタム：ユニット種別 SMMS_e_C で、パッケージの機種 19 以外）。
+        ''' 選んだ機種から決まる（設定画面は UnitType と ModelType を入れた直後にこれを見る）。
+        ''' </summary>
+        Public ReadOnly Property IsCustom As Boolean
+            Get
+                Return Me.UnitType = UnitTypes.SMMS_e_C AndAlso CInt(Me.ModelType) <> PackageModelNo
+            End Get
+        End Property
+        ''' <summary>パッケージ（機種選択のパッケージ）の機種番号</summary>
+        Private Const PackageModelNo As Integer = 19
         Public Property IsMulti As Boolean
         Public Property IsGeneric As Boolean
 #End Region

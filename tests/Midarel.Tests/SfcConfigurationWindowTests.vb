@@ -17,7 +17,7 @@ Public Class SfcConfigurationWindowTests
     ''' system (and model, when given) chosen in the system select dialog: the configuration
     ''' window it opens. act runs on it; it is closed unsaved afterwards.
     ''' </summary>
-    Private Shared Sub WithNewWindow(ByVal system As Midarel.SystemTypes, ByVal act As Action(Of SystemConfigurationWindow), Optional ByVal model As String = Nothing)
+    Private Shared Sub WithNewWindow(ByVal system As Midarel.SystemTypes, ByVal act As Action(Of SystemConfigurationWindow), Optional ByVal model As String = Nothing, Optional ByVal secretMode As Boolean = False)
         Dim parameter As New SFC.Entity.Parameter()
         parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
         parameter.ProjectEntity.Frequency = 50
@@ -25,6 +25,8 @@ Public Class SfcConfigurationWindowTests
         Dim main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()}
         Using main
             CloseMessages(Sub() main.Show())
+            ' Secret mode as the main window has it after its password dialog passed.
+            main.IsSecretMode = secretMode
             Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
                 AddHandler timer.Tick,
                     Sub()
@@ -143,6 +145,47 @@ Public Class SfcConfigurationWindowTests
                     Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
                     Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
                 End Sub)
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Secret mode: a unit given a custom model in the indoor model dialog is listed on the Other
+    ''' tab, where its file write setting is edited and saved.
+    ''' </summary>
+    <Test>
+    Public Sub Chiller_SecretMode_OtherTabListsCustomUnits()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcConfigurationWindowTests.custom.msf")
+        Try
+            WithNewWindow(Midarel.SystemTypes.Chiller,
+                Sub(window)
+                    SelectTab(window, "tabSetting", "IndoorTabPage")
+                    Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
+                    tree.SelectedNode = tree.Nodes(0)
+                    Click(window, "ZoneAppendToolStripMenuItem")
+                    tree.SelectedNode.EndEdit(False)
+                    Click(window, "OperationIndoorNewToolStripMenuItem")
+                    Click(window, "OperationIndoorNewToolStripMenuItem")
+                    Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+                    Type(sheet, 8, 1, "Lab")
+                    Dim messages As New List(Of String)
+                    AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
+                        Sub(dialog)
+                            Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
+                            Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
+                            Find(Of Button)(dialog, "btnOK").PerformClick()
+                            If dialog.Visible Then dialog.Close()
+                        End Sub)
+                    SelectTab(window, "tabSetting", "OtherTabPage")
+                    Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
+                    Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Lab"}))
+                    Type(custom, 4, 0, "No")
+                    Dim saved As Midarel.Entity.Settings = SaveAs(window, path)
+                    Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
+                    Assert.That(messages, [Is].Empty)
+                    Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
+                End Sub, secretMode:=True)
         Finally
             IO.File.Delete(path)
         End Try

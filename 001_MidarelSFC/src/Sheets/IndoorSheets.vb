@@ -168,7 +168,6 @@ Namespace Sheets
                 copy.UnitType = source.UnitType
                 copy.ModelNo = source.ModelNo
                 copy.ModelName = source.ModelName
-                copy.IsCustom = source.IsCustom
                 copy.IsMulti = source.IsMulti
                 copy.IsGeneric = source.IsGeneric
                 copy.FloorNo = source.FloorNo
