@@ -79,9 +79,9 @@ Public Class SfcConfigurationWindowTests
     End Function
 
     ''' <summary>
-    ''' Chiller: child zones are added from the tree's menu, renamed and deleted; units are added (new,
-    ''' copy, multi copy), one deleted, the model chosen in the indoor model dialog from
-    ''' column 7 and by Ctrl+V, and units dragged to a second zone; the saved file keeps the zones and units.
+    ''' Chiller: child zones are added from the tree's menu, renamed and deleted; units are added
+    ''' (new, copy, multi copy), one deleted, models chosen in the indoor model dialog from column 7
+    ''' and by Ctrl+V, and units dragged to a second zone; the saved file keeps zones and units.
     ''' </summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
