@@ -48,6 +48,10 @@ Partial Public Class SystemConfigurationWindow
             Call New SystemSheets(shtSystem, Settings).SetValue()
             Call New BuiltInIOSheets(BuiltInIoChannelSheet, Settings).SetValue()
             ChangeServerVisible()
+            'サーバーの選択が無く統合も無い機種は使用する唯一のサーバー（先頭）を表示する
+            If cmbServer.Items.Count = 0 AndAlso Settings.SystemSetting.IntegrationServer = Permissions.Prohibition Then
+                _selectedGatawayNo = 0
+            End If
             'インターフェース設定（ゲートウェイの選択が無い機種も選択中のゲートウェイで表示する）
             Dim dioSheet As New DigitalIOSheets(shtInterfaceSettingDio, Settings)
             dioSheet.SetValue(_selectedGatawayNo)

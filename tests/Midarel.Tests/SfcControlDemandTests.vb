@@ -283,4 +283,27 @@ Public Class SfcControlDemandTests
         Assert.That(window.Settings.ControlObjects.Select(Function(o) o.EventPriority).Distinct(), [Is].EqualTo({5}))
     End Sub
 
+    <Test>
+    Public Sub Demand_NewTouchCT_ADemandChannelOnTheInterfacePageBringsTheTabBack()
+        Dim messages As New List(Of String)
+        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.TSC1, "TSC1 CT")
+        Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
+        AnsweringMessages(messages,
+            Sub()
+                ' The server's DIO count on Server Setting, then the first channel's function on the interface page.
+                Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 9, "1")
+                SelectTab(window, "tabSetting", "ServerTabPage")
+                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+                dio.ActivePosition = New Position(0, 0)
+                dio.EditState = True
+                dio.ActiveCell.Value = CInt(Midarel.IOFunctions.Demand)
+                dio.EditState = False
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        Assert.That(SaveAs(window).ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
+    End Sub
+
 End Class
