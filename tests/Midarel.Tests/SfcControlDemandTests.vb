@@ -303,6 +303,9 @@ Public Class SfcControlDemandTests
             End Sub)
         Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        ' The page taken off at start has its control resource too: levels to choose, captions.
+        Assert.That(Find(Of ComboBox)(window, "DemandIndoorComboBox").Items.Count, [Is].EqualTo(4))
+        Assert.That(Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, [Is].EqualTo("Set"))
         Assert.That(SaveAs(window).ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
     End Sub
 

@@ -53,12 +53,27 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             End Get
         End Property
 
-        ''' <summary>フォーム上の全コントロール（子孫を含む、親が先）</summary>
+        ''' <summary>
+        ''' フォーム上の全コントロール（子孫を含む、親が先）。画面から外されているフォームのコントロール
+        ''' （外したタブページなど、後で戻されるもの）も含みます。
+        ''' </summary>
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public ReadOnly Property ChildControls() As List(Of System.Windows.Forms.Control)
             Get
                 Dim list As New List(Of System.Windows.Forms.Control)
                 AddChildren(Me, list)
+                Dim type As Type = Me.GetType()
+                Do While type IsNot Nothing AndAlso type IsNot GetType(BasicForm)
+                    For Each field As Reflection.FieldInfo In type.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.DeclaredOnly)
+                        Dim detached As System.Windows.Forms.Control = TryCast(field.GetValue(Me), System.Windows.Forms.Control)
+                        If detached Is Nothing OrElse TypeOf detached Is Form OrElse detached.Parent IsNot Nothing OrElse list.Contains(detached) Then
+                            Continue For
+                        End If
+                        list.Add(detached)
+                        AddChildren(detached, list)
+                    Next
+                    type = type.BaseType
+                Loop
                 Return list
             End Get
         End Property

@@ -56,6 +56,8 @@ Namespace Global.PSC.Framework.UI.Forms.Control
                 End If
                 Dim list As ListControl = TryCast(ctl, ListControl)
                 If list IsNot Nothing AndAlso item.Items IsNot Nothing Then
+                    ' 画面から外されているリスト（外したタブページ上）は自分のバインディングで項目を持ちます。
+                    If list.TopLevelControl Is Nothing Then list.BindingContext = New BindingContext()
                     list.DisplayMember = "Content"
                     list.ValueMember = "Value"
                     list.DataSource = New List(Of ResourceItem)(item.Items)
