@@ -9,7 +9,8 @@ Namespace Sheets
     ''' <summary>
     ''' サーバー設定シート
     ''' shtServerSetting: row 0 the web converter, rows 1-8 the gateway converters, rows 9 on
-    ''' the servers; each row's Tag is its ServerSetting. Columns: 0 name, 1 IP address,
+    ''' the servers (row 14 the compliant controller where the interface page shows it); each row's
+    ''' Tag is its ServerSetting. Columns: 0 name, 1 IP address,
     ''' 2 subnet mask, 3 default gateway, 4 TCS-NET count, 5 DIO count, 6 Modbus (pulse) count.
     ''' </summary>
     Public Class ServerSheets
@@ -18,6 +19,8 @@ Namespace Sheets
         Private Const WebRow As Integer = 0
         Private Const GatewayRow As Integer = 1
         Private Const ServerRow As Integer = 9
+        ' 準拠機種のコントローラの行（CheckCompliant がフォーカスする ServerDisplayRowCM）
+        Private Const CompliantRow As Integer = 14
         ' 未設定のアドレス
         Private Const NoAddress As String = "0.0.0.0"
 
@@ -37,7 +40,17 @@ Namespace Sheets
             For i As Integer = 0 To Me.Settings.ServerSettings.Count - 1
                 If ServerRow + i < Me.Sheet.MaxRows Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(ServerRow + i, Me.Settings.ServerSettings(i)))
             Next
+            ' The interface page's compliant controller (its DIO / Modbus counts) takes that row.
+            If IsCompliantPage() AndAlso CompliantRow < Me.Sheet.MaxRows Then
+                rows.RemoveAll(Function(pair) pair.Key = CompliantRow)
+                rows.Add(New KeyValuePair(Of Integer, ServerSetting)(CompliantRow, Me.Settings.CompliantSetting))
+            End If
             Return rows
+        End Function
+
+        ''' <summary>Whether the interface setting page shows the compliant controller's channels (the compliant commercial models).</summary>
+        Private Function IsCompliantPage() As Boolean
+            Return DigitalIOSheets.GatewayServer(Me.Settings, 0) Is Me.Settings.CompliantSetting
         End Function
 
         ''' <summary>値を設定する</summary>
@@ -75,6 +88,7 @@ Namespace Sheets
             For i As Integer = 0 To UsedServerCount() - 1
                 shown.Add(ServerRow + i)
             Next
+            If IsCompliantPage() Then shown.Add(CompliantRow)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Me.Sheet.Rows(row).Hidden = Not shown.Contains(row)
             Next
