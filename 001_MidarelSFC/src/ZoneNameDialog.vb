@@ -1,4 +1,4 @@
-Public Class ZoneNameDialog
+﻿Public Class ZoneNameDialog
 
 #Region " Define "
     ''' <summary>
@@ -40,13 +40,15 @@ Public Class ZoneNameDialog
 #Region " Event "
 
     ''' <summary>
-    ''' A user close, including Me.Close from the menu, is cancelled and the form only hidden, so
-    ''' this instance and its tree stay alive for reuse; other close reasons, such as application
-    ''' exit, close it for real.
+    ''' A user close of the modeless form, including Me.Close from the menu, is cancelled and the
+    ''' form only hidden, so this instance and its tree stay alive for reuse; other close reasons,
+    ''' such as application exit, close it for real. Shown with ShowDialog, the close goes on:
+    ''' it ends the modal loop and enables the owner again (a Hide there leaves the owner locked
+    ''' under Mono), and a closed modal form is hidden, not disposed, so it is reused all the same.
     ''' </summary>
     Private Sub ZoneNameDialog_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         Try
-            If e.CloseReason = CloseReason.UserClosing Then
+            If e.CloseReason = CloseReason.UserClosing AndAlso Not Me.Modal Then
                 'アプリケーションのクローズ処理ではない場合
                 '処理をキャンセルしHideする
                 e.Cancel = True
