@@ -123,7 +123,7 @@ Public Class SfcConfigurationTests
     End Sub
 
     <Test>
-    Public Sub MailSettingDialog_AccountWithSpace_ShowsMessage714AndKeepsSettings()
+    Public Sub MailSettingDialog_AccountWithSpace_ShowsMessage715AndKeepsSettings()
         Dim settings As New Midarel.Entity.Settings()
         Dim messages As New List(Of String)
         Using dialog As MailSettingDialog = MailDialog(settings)
@@ -133,7 +133,7 @@ Public Class SfcConfigurationTests
                                   FillMail(f, "user 01")
                                   Find(Of Button)(f, "CancelActionButton").PerformClick()
                               End Sub), [Is].EqualTo(DialogResult.Cancel))
-            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(714), dialog.MessageManager.GetMessage(712)}))
+            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(715), dialog.MessageManager.GetMessage(712)}))
         End Using
         Assert.That(settings.MailSetting.AccountID, [Is].Empty)
         Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.None))

@@ -113,7 +113,7 @@ Namespace UI.Forms.Control
             For Each box As TextBox In New TextBox() {AccountTextBox, PasswordTextBox}
                 If box.Text.Length = 0 OrElse System.Text.RegularExpressions.Regex.IsMatch(box.Text, InvalidIdPassCharacters) Then
                     box.Focus()
-                    Throw New ApplicationException(MessageManager.GetMessage(714))
+                    Throw New ApplicationException(MessageManager.GetMessage(715))
                 End If
             Next
         End Sub
