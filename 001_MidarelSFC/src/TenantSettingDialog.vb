@@ -853,11 +853,10 @@ Public Class TenantSettingDialog
 
     ''' <summary>請求先情報をリストボックスに更新します</summary>
     Private Sub UpdateDemandList()
-        ' Suspending and resuming the binding makes the combo reread the recipient list after an
-        ' add, delete or rename.
-        With Me.cmbDemandList.BindingContext.Item(Me.EditSettings.DemandCollection.Demands)
-            .SuspendBinding()
-            .ResumeBinding()
+        ' Refreshing the list's currency manager makes the combo reread the recipient list after
+        ' an add, delete or rename (a suspend and resume of the binding does not under Mono).
+        With DirectCast(Me.cmbDemandList.BindingContext.Item(Me.EditSettings.DemandCollection.Demands), CurrencyManager)
+            .Refresh()
         End With
     End Sub
 
