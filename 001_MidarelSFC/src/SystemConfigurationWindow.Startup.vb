@@ -29,6 +29,8 @@ Partial Public Class SystemConfigurationWindow
             ChangeDisplayHeader()
             ChangeInputLimitValue()
             ChangeMenuItemStartup()
+            'TCC-LINK子機設定は、TCC-LINK の設定を作るシステムタブの行（タッチコントローラ128グループ）があるときに表示
+            OperationTccLinkToolStripMenuItem.Visible = Not shtSystem.Rows(SystemSettingRows.TouchController128GroupSetting).Hidden
             SetSystemInformation()
 
             'グループ分割パターン（空白行は除く）
