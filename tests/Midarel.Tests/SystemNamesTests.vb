@@ -1,0 +1,78 @@
+Imports System.Collections.Generic
+Imports System.Threading
+Imports Midarel.SFC
+Imports Midarel.SFC.Entity
+
+''' <summary>
+''' Every system File > New offers: a new settings file opens in the configuration window, is saved
+''' there and opens again from the recent files.
+''' </summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SystemNamesTests
+
+    <Test>
+    Public Sub MainWindow_EachSystemOfNew_OpensSavesAndReopens()
+        Dim parameter As New Parameter()
+        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
+        parameter.ProjectEntity.Frequency = 50
+        parameter.ProjectEntity.Customer = "Europe"
+        Dim failures As New List(Of String)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SystemNamesTests-" & Guid.NewGuid().ToString("N") & ".msf")
+        Using window As New MainWindow()
+            window.Parameter = parameter
+            window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
+            window.Show()
+            Dim systems As New List(Of Integer)
+            Using dialog As New SystemSelectDialog() With {.Parameter = parameter}
+                dialog.Show()
+                For Each entry As PSC.Framework.Globalization.Localizer.ResourceItem In Find(Of ComboBox)(dialog, "SystemTypeComboBox").Items
+                    systems.Add(CInt(entry.Value))
+                Next
+            End Using
+            Assert.That(systems.Count, [Is].GreaterThan(25))
+            For Each system As Integer In systems
+                Dim name As String = EnumNames.GetName(CType(system, Midarel.SystemTypes))
+                Try
+                    ' File > New: choose the system in the system select dialog and press OK.
+                    Dim messages As New List(Of String)
+                    AnsweringMessages(messages, Sub() Find(Of Button)(window, "CreateButton").PerformClick(),
+                        Sub(dialog)
+                            Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = system
+                            Find(Of Button)(dialog, "OKActionButton").PerformClick()
+                        End Sub)
+                    Dim created As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().SingleOrDefault()
+                    If messages.Count > 0 OrElse created Is Nothing Then
+                        failures.Add(name & " New: " & String.Join(" / ", messages))
+                        Continue For
+                    End If
+                    Dim server As Midarel.ServerTypes = created.Settings.ServerType
+                    Dim modelNo As Integer = created.Settings.SystemModelNo
+                    ' File > Save of a new file asks where to save it.
+                    messages.AddRange(ChoosingFile(path, Sub() Click(created, "FileSaveToolStripMenuItem")))
+                    created.Dispose()
+                    If messages.Count > 0 OrElse Not IO.File.Exists(path) Then
+                        failures.Add(name & " Save: " & String.Join(" / ", messages))
+                        Continue For
+                    End If
+                    ' The main window lists the saved file when it shows again; open it from there.
+                    window.Hide()
+                    window.Show()
+                    AnsweringMessages(messages, Sub() MenuItem(window, "FileRecentUseToolStripMenuItem").DropDownItems(0).PerformClick())
+                    Dim reopened As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().SingleOrDefault()
+                    If messages.Count > 0 OrElse reopened Is Nothing Then
+                        failures.Add(name & " Reopen: " & String.Join(" / ", messages))
+                    ElseIf reopened.Settings.SystemType <> CType(system, Midarel.SystemTypes) OrElse reopened.Settings.ServerType <> server OrElse reopened.Settings.SystemModelNo <> modelNo Then
+                        failures.Add(String.Format("{0} reopened as {1}/{2}/{3}", name, EnumNames.GetName(reopened.Settings.SystemType), reopened.Settings.ServerType, reopened.Settings.SystemModelNo))
+                    End If
+                Finally
+                    For Each left As SystemConfigurationWindow In Application.OpenForms.OfType(Of SystemConfigurationWindow)().ToArray()
+                        left.Dispose()
+                    Next
+                    IO.File.Delete(path)
+                End Try
+            Next
+        End Using
+        Assert.That(failures, [Is].Empty, String.Join(Environment.NewLine, failures))
+    End Sub
+
+End Class
