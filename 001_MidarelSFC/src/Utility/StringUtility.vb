@@ -44,10 +44,10 @@ Namespace Utility
         ''' <summary>
         ''' デフォルトゲートウェイが IP アドレスと同じネットワークにあり、
         ''' ネットワークアドレス・ブロードキャストアドレス・IP アドレス自身でなければ True。
-        ''' ゲートウェイが空なら（設定しない）True。
+        ''' ゲートウェイが空か 0.0.0.0（サーバの既定値、設定しない）なら True。
         ''' </summary>
         Public Shared Function CheckValidDefaultGateway(ByVal ipAddress As String, ByVal subnetMask As String, ByVal defaultGateway As String) As Boolean
-            If String.IsNullOrEmpty(defaultGateway) Then Return True
+            If String.IsNullOrEmpty(defaultGateway) OrElse defaultGateway = "0.0.0.0" Then Return True
             Dim ip As Byte() = ToBytes(ipAddress)
             Dim mask As Byte() = ToBytes(subnetMask)
             Dim gateway As Byte() = ToBytes(defaultGateway)
