@@ -1,0 +1,234 @@
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports Midarel.SFC
+
+''' <summary>
+''' The operations and dialogs of MidarelSFC's system configuration window (check before output,
+''' zone name tree, USB output, mail / TCC-LINK / BACnet setting, tenant setting), under Xvfb.
+''' </summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SfcConfigurationDialogTests
+
+    ''' <summary>
+    ''' Runs act while message boxes are answered OK (their texts kept in messages) and stepToRun
+    ''' runs once on the first dialog of type T shown.
+    ''' </summary>
+    Private Shared Sub OnDialog(Of T As Form)(ByVal messages As List(Of String), ByVal act As Action, ByVal stepToRun As Action(Of T))
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each top As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
+                        If IsMessage(top) Then
+                            messages.Add(MessageText(top))
+                            top.DialogResult = DialogResult.OK
+                        ElseIf TypeOf top Is T AndAlso stepToRun IsNot Nothing Then
+                            Dim dialog As T = DirectCast(top, T)
+                            Dim once As Action(Of T) = stepToRun
+                            stepToRun = Nothing
+                            top.BeginInvoke(New MethodInvoker(Sub() once(dialog)))
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            act()
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub TenantSetting_AddRenameAndAssignAZone_ReachTheSettings()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        settings.ZoneSetting.Name = "Main building"
+        settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 1"))
+        settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 2"))
+        Dim shown As New List(Of String)
+        WithWindow(settings, messages,
+            Sub(window)
+                Dim typeName As Func(Of String, Action(Of DemandNameSettingDialog)) =
+                    Function(name) Sub(dialog)
+                                       Find(Of TextBox)(dialog, "txtDemandName").Text = name
+                                       Find(Of Button)(dialog, "btnOK").PerformClick()
+                                   End Sub
+                OnDialog(Of TenantSettingDialog)(messages,
+                    Sub() Click(window, "OperationFilteringToolStripMenuItem"),
+                    Sub(tenant)
+                        Dim list As ComboBox = Find(Of ComboBox)(tenant, "cmbDemandList")
+                        OnDialog(messages, Sub() Click(tenant, "tsbAppend"), typeName("Shop A"))
+                        shown.Add(list.Text)
+                        OnDialog(messages, Sub() Click(tenant, "tsbEdit"), typeName("Shop B"))
+                        shown.Add(list.Text)
+                        Dim tree As TreeView = Find(Of TreeView)(tenant, "ZoneTreeView")
+                        Dim node As TreeNode = tree.Nodes(0).Nodes(1)
+                        Dim bounds As Rectangle = node.Bounds
+                        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, New Object() {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, bounds.X + 2, bounds.Y + 2)})
+                        Click(tenant, "tsbSave")
+                        tenant.Close()
+                    End Sub)
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(shown, [Is].EqualTo({"Shop A", "Shop B"}))
+        Assert.That(settings.DemandCollection.Demands.Single().Name, [Is].EqualTo("Shop B"))
+        Assert.That(settings.ZoneSetting.GetZoneList().Single(Function(z) z.Name = "Floor 2").DemandNo, [Is].EqualTo(1))
+        Assert.That(settings.ZoneSetting.GetZoneList().Single(Function(z) z.Name = "Floor 1").DemandNo, [Is].EqualTo(0))
+    End Sub
+
+    <Test>
+    Public Sub MailAndTccLink_FromTheOperationMenu_AreStoredInTheSavedFile()
+        Dim messages As New List(Of String)
+        Dim folder As String = NewFolder("SfcMail")
+        Dim path As String = IO.Path.Combine(folder, "Mail.msf")
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    Assert.That(Item(window, "OperationMailToolStripMenuItem").Available AndAlso Item(window, "OperationMailToolStripMenuItem").Enabled, [Is].True)
+                    Assert.That(Item(window, "OperationTccLinkToolStripMenuItem").Available, [Is].True)
+                    OnDialog(Of MailSettingDialog)(messages, Sub() Click(window, "OperationMailToolStripMenuItem"),
+                        Sub(dialog)
+                            Find(Of TextBox)(dialog, "MailAddressTextBox").Text = "alarm@example.com"
+                            Find(Of Control)(dialog, "SmtpIpAddressTextBox").Text = "127.0.0.1"
+                            Find(Of Button)(dialog, "OKActionButton").PerformClick()
+                        End Sub)
+                    OnDialog(Of TccLinkSettingDialog)(messages, Sub() Click(window, "OperationTccLinkToolStripMenuItem"),
+                        Sub(dialog)
+                            Dim grid As DataGridView = Find(Of DataGridView)(dialog, "ChildGridView")
+                            grid.Rows(0).Cells(1).Value = True
+                            grid.Rows(0).Cells(2).Value = "3"
+                            Find(Of Button)(dialog, "btnOK").PerformClick()
+                        End Sub)
+                    Assert.That(window.IsEdited, [Is].True)
+                    AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Mail.msf")}))
+                End Using
+            End Using
+            Dim saved As Midarel.Entity.Settings = New Midarel.SFC.Manager.SettingManager().Read(path)
+            Assert.That(saved.MailSetting.Address, [Is].EqualTo("alarm@example.com"))
+            Assert.That(saved.MailSetting.SmtpServer.IPAddress, [Is].EqualTo("127.0.0.1"))
+            Assert.That(saved.TccLinkSetting.Children(0).Enabled, [Is].True)
+            Assert.That(saved.TccLinkSetting.Children(0).Address, [Is].EqualTo(3))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub BACnetSettingDefault_AsksItsOwnQuestionThenPutsTheDefaultsBack()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        settings.BACnetSetting.Baudrate = 19200
+        Dim question As String = Nothing
+        WithWindow(settings, messages,
+            Sub(window)
+                question = window.MessageManager.GetMessage(714)
+                OnDialog(Of BACnetSettingDialog)(messages, Sub() Click(window, "ToolBACnetSettingToolStripMenuItem"),
+                    Sub(dialog) Find(Of Button)(dialog, "DefaultButton").PerformClick())
+                Assert.That(window.IsEdited, [Is].True)
+            End Sub)
+        ' 714 is the question, not the mail account check's message.
+        Assert.That(messages, [Is].EqualTo({question}))
+        Assert.That(question, [Does].EndWith("?"))
+        Assert.That(settings.BACnetSetting.Baudrate, [Is].EqualTo(9600))
+    End Sub
+
+    <Test>
+    Public Sub CheckBeforeOutput_TreeDisplayAndDefOutput_FocusTheFirstProblemThenGoOn()
+        Dim messages As New List(Of String)
+        Dim folder As String = NewFolder("SfcCheck")
+        Dim path As String = IO.Path.Combine(folder, "Check.msf")
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.TSC1) With {.SystemModelNo = 1}
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
+                    Dim server As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
+                    Dim treeDisplay As Action =
+                        Sub()
+                            tabs.SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
+                            messages.Clear()
+                            AnsweringMessages(messages, Sub() Click(window, "OperationTreeDisplayToolStripMenuItem"))
+                        End Sub
+                    ' The touch screen check: no building name, then the two servers' default address.
+                    treeDisplay()
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem").RowHeaders(0).Caption)}))
+                    Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("SystemTabPage"))
+                    Type(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem"), 0, 0, "Tower")
+                    treeDisplay()
+                    Assert.That(messages.Single(), [Does].Contain(server.RowHeaders(0, server.ActivePosition.Row).Caption))
+                    Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("ServerTabPage"))
+                    Type(server, server.ActivePosition.Column, server.ActivePosition.Row, "127.0.0.2")
+                    ' Checked: the zone name tree opens, and closing it leaves both windows usable.
+                    tabs.SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
+                    messages.Clear()
+                    OnDialog(Of ZoneNameDialog)(messages, Sub() Click(window, "OperationTreeDisplayToolStripMenuItem"), Sub(tree) Click(tree, "FileExitToolStripMenuItem"))
+                    Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                    Assert.That(window.Enabled AndAlso owner.Enabled, [Is].True)
+                    ' DEF output: save (226), the folder (the file's), the same check, the files, then the upload question.
+                    Dim answered As Boolean = False
+                    Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                        AddHandler timer.Tick,
+                            Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToArray()
+                                    If f.GetType().Name = "DialogForm" AndAlso Not answered Then
+                                        answered = True
+                                        AnswerFileDialog(f, Nothing, "OK")
+                                    ElseIf TypeOf f Is CheckDialog Then
+                                        f.Close()
+                                    End If
+                                Next
+                            End Sub
+                        timer.Start()
+                        AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"))
+                    End Using
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
+                End Using
+            End Using
+            Assert.That(IO.File.Exists(IO.Path.Combine(folder, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
+            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Tower"))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub UsbOutput_WritesTheUploadFilesToTheChosenDrive()
+        Dim messages As New List(Of String)
+        Dim folder As String = NewFolder("SfcUsb")
+        Dim drive As String = NewFolder("SfcDrive")
+        Dim path As String = IO.Path.Combine(folder, "Usb.msf")
+        ' The BACnet system with a BACnet server shows USB output.
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 15, .ServerType = Midarel.ServerTypes.BACnet}
+        settings.SystemSetting.BuildingName = "Tower"
+        For no As Integer = 0 To settings.ServerSettings.Length - 1
+            settings.ServerSettings(no).IPAddress = "127.0.0." & (no + 1)
+        Next
+        Try
+            Using owner As New Form()
+                owner.Show()
+                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
+                    Assert.That(Item(window, "FileUsbOutputToolStripMenuItem").Available, [Is].True)
+                    Assert.That(Item(window, "FileAllFileOutputToolStripMenuItem").Available, [Is].False)
+                    ' No removable drive here: the drive list gets the folder as the user's drive.
+                    OnDialog(Of DriveSelectDialog)(messages, Sub() Click(window, "FileUsbOutputToolStripMenuItem"),
+                        Sub(dialog)
+                            Dim list As ListView = Find(Of ListView)(dialog, "DriveListView")
+                            list.Items.Add(New ListViewItem(drive) With {.Tag = drive, .Selected = True})
+                            Find(Of Button)(dialog, "OkActionButton").Enabled = True
+                            Find(Of Button)(dialog, "OkActionButton").PerformClick()
+                        End Sub)
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Usb.msf"), window.MessageManager.GetMessage(3)}))
+                End Using
+            End Using
+            Dim upload As String = IO.Path.Combine(drive, Midarel.SFC.Manager.BnifUsbDataManager.RootFolderName, Midarel.SFC.Manager.BnifUsbDataManager.UploadFolderName)
+            Assert.That(IO.File.Exists(IO.Path.Combine(upload, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
+            Assert.That(IO.File.Exists(path), [Is].True)
+        Finally
+            Directory.Delete(folder, True)
+            Directory.Delete(drive, True)
+        End Try
+    End Sub
+
+End Class
