@@ -194,37 +194,43 @@ Public Class SfcConfigurationDialogTests
     End Sub
 
     <Test>
-    Public Sub UsbOutput_WritesTheUploadFilesToTheChosenDrive()
-        Dim messages As New List(Of String)
+    Public Sub UsbAndAllFileOutput_WriteTheUploadFilesToTheChosenDrive()
         Dim folder As String = NewFolder("SfcUsb")
         Dim drive As String = NewFolder("SfcDrive")
-        Dim path As String = IO.Path.Combine(folder, "Usb.msf")
-        ' The BACnet system with a BACnet server shows USB output.
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 15, .ServerType = Midarel.ServerTypes.BACnet}
-        settings.SystemSetting.BuildingName = "Tower"
-        For no As Integer = 0 To settings.ServerSettings.Length - 1
-            settings.ServerSettings(no).IPAddress = "127.0.0." & (no + 1)
-        Next
-        Try
-            Using owner As New Form()
-                owner.Show()
-                Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
-                    Assert.That(Item(window, "FileUsbOutputToolStripMenuItem").Available, [Is].True)
-                    Assert.That(Item(window, "FileAllFileOutputToolStripMenuItem").Available, [Is].False)
-                    ' No removable drive here: the drive list gets the folder as the user's drive.
-                    OnDialog(Of DriveSelectDialog)(messages, Sub() Click(window, "FileUsbOutputToolStripMenuItem"),
-                        Sub(dialog)
-                            Dim list As ListView = Find(Of ListView)(dialog, "DriveListView")
-                            list.Items.Add(New ListViewItem(drive) With {.Tag = drive, .Selected = True})
-                            Find(Of Button)(dialog, "OkActionButton").Enabled = True
-                            Find(Of Button)(dialog, "OkActionButton").PerformClick()
-                        End Sub)
-                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Usb.msf"), window.MessageManager.GetMessage(3)}))
+        Dim upload As String = IO.Path.Combine(drive, Midarel.SFC.Manager.BnifUsbDataManager.RootFolderName, Midarel.SFC.Manager.BnifUsbDataManager.UploadFolderName)
+        Dim output As Action(Of Midarel.Entity.Settings, Boolean, String) =
+            Sub(settings, isSecretMode, itemName)
+                Dim messages As New List(Of String)
+                Dim path As String = IO.Path.Combine(folder, itemName & ".msf")
+                settings.SystemSetting.BuildingName = "Tower"
+                For no As Integer = 0 To settings.ServerSettings.Length - 1
+                    settings.ServerSettings(no).IPAddress = "127.0.0." & (no + 1)
+                Next
+                Using owner As New Form()
+                    owner.Show()
+                    Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path, isSecretMode)
+                        For Each name As String In {"FileUsbOutputToolStripMenuItem", "FileAllFileOutputToolStripMenuItem"}
+                            Assert.That(Item(window, name).Available, [Is].EqualTo(name = itemName), name)
+                        Next
+                        ' No removable drive here: the drive list gets the folder as the user's drive.
+                        OnDialog(Of DriveSelectDialog)(messages, Sub() Click(window, itemName),
+                            Sub(dialog)
+                                Find(Of ListView)(dialog, "DriveListView").Items.Add(New ListViewItem(drive) With {.Tag = drive, .Selected = True})
+                                Find(Of Button)(dialog, "OkActionButton").Enabled = True
+                                Find(Of Button)(dialog, "OkActionButton").PerformClick()
+                            End Sub)
+                        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, itemName & ".msf"), window.MessageManager.GetMessage(3)}))
+                    End Using
                 End Using
-            End Using
-            Dim upload As String = IO.Path.Combine(drive, Midarel.SFC.Manager.BnifUsbDataManager.RootFolderName, Midarel.SFC.Manager.BnifUsbDataManager.UploadFolderName)
-            Assert.That(IO.File.Exists(IO.Path.Combine(upload, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
-            Assert.That(IO.File.Exists(path), [Is].True)
+                Assert.That(IO.File.Exists(IO.Path.Combine(upload, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
+            End Sub
+        Try
+            ' The BACnet system with a BACnet server shows USB output: the definition files only.
+            output(New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 15, .ServerType = Midarel.ServerTypes.BACnet}, False, "FileUsbOutputToolStripMenuItem")
+            Assert.That(IO.File.Exists(IO.Path.Combine(upload, Midarel.SFC.Manager.BnifUsbDataManager.SettingFileName)), [Is].False)
+            ' FMC with the foreign controller server shows all-file output in secret mode: the settings file too.
+            output(New Midarel.Entity.Settings(Midarel.SystemTypes.FMC) With {.SystemModelNo = 4, .ServerType = Midarel.ServerTypes.LANTALIA_LINK_FOR_FMC_FOREIGN_CONTROLLER}, True, "FileAllFileOutputToolStripMenuItem")
+            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(IO.Path.Combine(upload, Midarel.SFC.Manager.BnifUsbDataManager.SettingFileName)).SystemType, [Is].EqualTo(Midarel.SystemTypes.FMC))
         Finally
             Directory.Delete(folder, True)
             Directory.Delete(drive, True)

@@ -174,10 +174,12 @@ Public Module WindowDriver
     ''' <summary>
     ''' Opens the system configuration window as MainWindow does for a settings file of the system
     ''' and model (new when filePath is empty): the model default and sheet setting from the managers,
-    ''' then Startup and Show. Messages shown meanwhile are answered OK and kept.
+    ''' then Startup and Show. Messages shown meanwhile are answered OK and kept. isSecretMode is the
+    ''' main window's secret mode (entered with its password) that it hands on.
     ''' </summary>
-    Public Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "") As SystemConfigurationWindow
+    Public Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "", Optional ByVal isSecretMode As Boolean = False) As SystemConfigurationWindow
         Dim window As New SystemConfigurationWindow()
+        window.IsSecretMode = isSecretMode
         window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
         window.FilePath = filePath
         window.Settings = settings
