@@ -51,6 +51,7 @@ Public Class SfcConfigurationDialogTests
                                        Find(Of TextBox)(dialog, "txtDemandName").Text = name
                                        Find(Of Button)(dialog, "btnOK").PerformClick()
                                    End Sub
+                Assert.That(Item(window, "OperationFilteringToolStripMenuItem").Available, [Is].True)
                 OnDialog(Of TenantSettingDialog)(messages,
                     Sub() Click(window, "OperationFilteringToolStripMenuItem"),
                     Sub(tenant)
@@ -117,12 +118,13 @@ Public Class SfcConfigurationDialogTests
     <Test>
     Public Sub BACnetSettingDefault_AsksItsOwnQuestionThenPutsTheDefaultsBack()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 7, .ServerType = Midarel.ServerTypes.Touch080}
         settings.BACnetSetting.Baudrate = 19200
         Dim question As String = Nothing
         WithWindow(settings, messages,
             Sub(window)
                 question = window.MessageManager.GetMessage(714)
+                Assert.That(Item(window, "ToolBACnetSettingToolStripMenuItem").Available, [Is].True)
                 OnDialog(Of BACnetSettingDialog)(messages, Sub() Click(window, "ToolBACnetSettingToolStripMenuItem"),
                     Sub(dialog) Find(Of Button)(dialog, "DefaultButton").PerformClick())
                 Assert.That(window.IsEdited, [Is].True)
@@ -138,7 +140,7 @@ Public Class SfcConfigurationDialogTests
         Dim messages As New List(Of String)
         Dim folder As String = NewFolder("SfcCheck")
         Dim path As String = IO.Path.Combine(folder, "Check.msf")
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.TSC1) With {.SystemModelNo = 1}
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Compliant) With {.SystemModelNo = 1}
         Try
             Using owner As New Form()
                 owner.Show()
@@ -151,7 +153,8 @@ Public Class SfcConfigurationDialogTests
                             messages.Clear()
                             AnsweringMessages(messages, Sub() Click(window, "OperationTreeDisplayToolStripMenuItem"))
                         End Sub
-                    ' The touch screen check: no building name, then the two servers' default address.
+                    Assert.That(Item(window, "OperationTreeDisplayToolStripMenuItem").Available, [Is].True)
+                    ' The compliant check: no building name, then the two servers' default address.
                     treeDisplay()
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem").RowHeaders(0).Caption)}))
                     Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("SystemTabPage"))
