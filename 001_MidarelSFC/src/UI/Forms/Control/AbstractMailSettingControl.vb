@@ -46,6 +46,8 @@ Namespace UI.Forms.Control
             PasswordTextBox.MaxLength = 64
             PasswordTextBox.UseSystemPasswordChar = True
             Controls.Add(AuthenticationLayout)
+            ' ダイアログのパネルの幅に合わせる（高さは行の数で決まる）
+            Me.Dock = DockStyle.Top
             AddHandler PopIpAddressTextBox.FieldChanged, Sub(s, e) OnEdited()
             AddHandler PopPortNumberNumericUpDown.ValueChanged, Sub(s, e) OnEdited()
             AddHandler AccountTextBox.TextChanged, Sub(s, e) OnEdited()
