@@ -81,6 +81,7 @@ Public Class SfcConfigurationDialogTests
         Dim folder As String = NewFolder("SfcMail")
         Dim path As String = IO.Path.Combine(folder, "Mail.msf")
         Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Dim accountShown As Boolean = False
         Try
             Using owner As New Form()
                 owner.Show()
@@ -89,6 +90,8 @@ Public Class SfcConfigurationDialogTests
                     Assert.That(Item(window, "OperationTccLinkToolStripMenuItem").Available, [Is].True)
                     OnDialog(Of MailSettingDialog)(messages, Sub() Click(window, "OperationMailToolStripMenuItem"),
                         Sub(dialog)
+                            Dim account As Control = Find(Of Control)(dialog, "AccountTextBox")
+                            accountShown = account.Right <= account.Parent.ClientSize.Width
                             Find(Of TextBox)(dialog, "MailAddressTextBox").Text = "alarm@example.com"
                             Find(Of Control)(dialog, "SmtpIpAddressTextBox").Text = "127.0.0.1"
                             Find(Of Button)(dialog, "OKActionButton").PerformClick()
@@ -100,6 +103,8 @@ Public Class SfcConfigurationDialogTests
                             grid.Rows(0).Cells(2).Value = "3"
                             Find(Of Button)(dialog, "btnOK").PerformClick()
                         End Sub)
+                    ' The authentication rows lie inside the dialog, where they can be typed into.
+                    Assert.That(accountShown, [Is].True)
                     Assert.That(window.IsEdited, [Is].True)
                     AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Mail.msf")}))
