@@ -1,4 +1,4 @@
-﻿Public Class ZoneNameDialog
+Public Class ZoneNameDialog
 
 #Region " Define "
     ''' <summary>
