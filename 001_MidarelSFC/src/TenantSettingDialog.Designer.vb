@@ -113,6 +113,7 @@ Partial Class TenantSettingDialog
         '
         'TreeEditToolStripMenuItem
         '
+        Me.TreeEditToolStripMenuItem.Enabled = False
         Me.TreeEditToolStripMenuItem.Name = "TreeEditToolStripMenuItem"
         Me.TreeEditToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
         Me.TreeEditToolStripMenuItem.Text = "編集"
@@ -124,6 +125,7 @@ Partial Class TenantSettingDialog
         '
         'TreeDeleteToolStripMenuItem
         '
+        Me.TreeDeleteToolStripMenuItem.Enabled = False
         Me.TreeDeleteToolStripMenuItem.Name = "TreeDeleteToolStripMenuItem"
         Me.TreeDeleteToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
         Me.TreeDeleteToolStripMenuItem.Text = "削除"
