@@ -46,6 +46,8 @@ Namespace UI.Forms.Control
             PasswordTextBox.MaxLength = 64
             PasswordTextBox.UseSystemPasswordChar = True
             Controls.Add(AuthenticationLayout)
+            ' ダイアログのパネルの幅に合わせる（高さは行の数で決まる）
+            Me.Dock = DockStyle.Top
             AddHandler PopIpAddressTextBox.FieldChanged, Sub(s, e) OnEdited()
             AddHandler PopPortNumberNumericUpDown.ValueChanged, Sub(s, e) OnEdited()
             AddHandler AccountTextBox.TextChanged, Sub(s, e) OnEdited()
@@ -118,7 +120,7 @@ Namespace UI.Forms.Control
             For Each box As TextBox In New TextBox() {AccountTextBox, PasswordTextBox}
                 If box.Text.Length = 0 OrElse System.Text.RegularExpressions.Regex.IsMatch(box.Text, InvalidIdPassCharacters) Then
                     box.Focus()
-                    Throw New ApplicationException(MessageManager.GetMessage(714))
+                    Throw New ApplicationException(MessageManager.GetMessage(715))
                 End If
             Next
         End Sub
