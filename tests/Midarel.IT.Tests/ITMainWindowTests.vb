@@ -163,15 +163,7 @@ Public Class ITMainWindowTests
     <Test>
     Public Sub HelpAbout_PasswordTurnsOnSecretMode()
         Dim messages As New List(Of String)
-        AnsweringMessages(messages, Sub() Click(_window, "HelpAboutToolStripMenuItem"),
-            Sub(splash)
-                Dim range As Rectangle = DirectCast(splash, SplashWindow).ClickableRange
-                GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(splash, {New MouseEventArgs(MouseButtons.Left, 1, range.X + 1, range.Y + 1, 0)})
-            End Sub,
-            Sub(dialog)
-                dialog.Controls("PasswordTextBox").Text = "PASSWORD_PLACEHOLDER"
-                DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()
-            End Sub)
+        AnsweringMessages(messages, Sub() Click(_window, "HelpAboutToolStripMenuItem"), PasswordSteps("PASSWORD_PLACEHOLDER"))
         Assert.That(messages, [Is].Empty)
         Assert.That(_window.IsSecretMode, [Is].True)
         Assert.That(Item(_window, "ToolLanguageToolStripMenuItem").Available, [Is].True)

@@ -12,23 +12,7 @@ Imports PSC.Framework.Net.Scripts
 ''' </summary>
 <TestFixture>
 Public Class OperationControllerTests
-
-    Private _folder As String
-    Private _data As String
-    Private _device As ControllerDevice.ControllerServer
-
-    <SetUp>
-    Public Sub SetUp()
-        _folder = NewFolder("octest")
-        _data = Path.Combine(_folder, "device")
-        _device = StartController(_data)
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        _device.Close()
-        Directory.Delete(_folder, True)
-    End Sub
+    Inherits ControllerFixture
 
     Private Function NewServer(ByVal operation As OperationTypes, ByVal groups As TruncateGroup) As ServerEntity
         Dim server As New ServerEntity("127.0.0.1")

@@ -6,7 +6,8 @@ Imports Midarel.SFC
 
 ''' <summary>
 ''' The operations and dialogs of MidarelSFC's system configuration window (check before output,
-''' zone name tree, USB output, mail / TCC-LINK / BACnet setting, tenant setting), under Xvfb.
+''' zone name tree, USB output, mail / TCC-LINK / BACnet setting, tenant setting, level names,
+''' server addresses), under Xvfb.
 ''' </summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationDialogTests
@@ -192,6 +193,7 @@ Public Class SfcConfigurationDialogTests
                         AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"))
                     End Using
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
+                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
                 End Using
             End Using
             Assert.That(IO.File.Exists(IO.Path.Combine(folder, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
@@ -243,6 +245,107 @@ Public Class SfcConfigurationDialogTests
             Directory.Delete(folder, True)
             Directory.Delete(drive, True)
         End Try
+    End Sub
+
+    Private Shared Function MailDialog(ByVal settings As Midarel.Entity.Settings) As MailSettingDialog
+        Dim dialog As New MailSettingDialog()
+        dialog.SystemDefault = New Midarel.SFC.Entity.SystemModelDefault With {.IsSupportedMulthSendAuthentication = True}
+        dialog.Settings = settings
+        Return dialog
+    End Function
+
+    Private Shared Sub FillMail(ByVal form As Form, ByVal account As String)
+        Find(Of TextBox)(form, "MailAddressTextBox").Text = "alarm@example.com"
+        Find(Of Control)(form, "SmtpIpAddressTextBox").Text = "127.0.0.1"
+        Find(Of ComboBox)(form, "AuthenticationComboBox").SelectedIndex = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp
+        Find(Of Control)(form, "PopIpAddressTextBox").Text = "127.0.0.2"
+        Find(Of TextBox)(form, "AccountTextBox").Text = account
+        Find(Of TextBox)(form, "PasswordTextBox").Text = "secret"
+        Find(Of Button)(form, "OKActionButton").PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub MailSettingDialog_AccountWithSpace_ShowsMessage715AndKeepsSettings()
+        Dim settings As New Midarel.Entity.Settings()
+        Dim messages As New List(Of String)
+        Using dialog As MailSettingDialog = MailDialog(settings)
+            ' The check fails and the dialog stays open; Cancel then asks (712) before closing.
+            Assert.That(Drive(dialog, messages,
+                              Sub(f)
+                                  FillMail(f, "user 01")
+                                  Find(Of Button)(f, "CancelActionButton").PerformClick()
+                              End Sub), [Is].EqualTo(DialogResult.Cancel))
+            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(715), dialog.MessageManager.GetMessage(712)}))
+        End Using
+        Assert.That(settings.MailSetting.AccountID, [Is].Empty)
+        Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.None))
+    End Sub
+
+    <Test>
+    Public Sub TccLinkSettingDialog_SameAddressTwice_ShowsMessage2112ThenOkStoresAddresses()
+        Dim settings As New Midarel.Entity.Settings()
+        settings.TccLinkSetting = New Midarel.Entity.TccLinkSetting(Midarel.GroupSettingType.Normal)
+        Dim messages As New List(Of String)
+        Using dialog As New TccLinkSettingDialog()
+            dialog.Settings = settings
+            Dim result As DialogResult = Drive(dialog, messages,
+                Sub(f)
+                    Dim grid As DataGridView = Find(Of DataGridView)(f, "ChildGridView")
+                    grid.Rows(0).Cells(1).Value = True
+                    grid.Rows(1).Cells(1).Value = True
+                    grid.Rows(1).Cells(2).Value = "1"
+                    Find(Of Button)(f, "btnOK").PerformClick()
+                    ' After the message the second child gets its own address.
+                    grid.Rows(1).Cells(2).Value = "5"
+                    Find(Of Button)(f, "btnOK").PerformClick()
+                End Sub)
+            Assert.That(result, [Is].EqualTo(DialogResult.OK))
+            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(2112, 1)}))
+        End Using
+        Assert.That(settings.TccLinkSetting.Children(1).Enabled, [Is].True)
+        Assert.That(settings.TccLinkSetting.Children(1).Address, [Is].EqualTo(5))
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_IpAddressOfAnotherServer_IsRefused()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
+                Dim typeIp As Action(Of Integer, String) = Sub(row, text) AnsweringMessages(messages, Sub() Type(sheet, 1, row, text))
+                typeIp(9, "127.000.0.005")
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                ' Typed with leading zeros, stored plain.
+                Assert.That(settings.ServerSettings(0).IPAddress, [Is].EqualTo("127.0.0.5"))
+                typeIp(10, "127.0.0.5")
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
+                Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub SystemConfigurationWindow_LevelNameOk_RelabelsZoneListAndIndoorHeader()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Using owner As New Form()
+            owner.Show()
+            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+                AnsweringMessages(messages, Sub() Item(window, "OperationLevelToolStripMenuItem").PerformClick(),
+                                  Sub(dialog)
+                                      Find(Of TextBox)(dialog, "txtZone1Name").Text = "Storey"
+                                      Find(Of Button)(dialog, "btnOK").PerformClick()
+                                  End Sub)
+                Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+                Assert.That(settings.LevelSetting.Levels(0).Name, [Is].EqualTo("Storey"))
+                Assert.That(window.IsEdited, [Is].True)
+                Assert.That(Find(Of ComboBox)(window, "cmbZoneName").GetItemText(Find(Of ComboBox)(window, "cmbZoneName").Items(0)), [Is].EqualTo("Storey"))
+                Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").ColumnHeaders(9, 0).Caption,
+                            [Is].EqualTo(window.MessageManager.GetMessage(Midarel.MessageCodes.AirConditionerCaption1, "Storey")))
+            End Using
+        End Using
     End Sub
 
 End Class

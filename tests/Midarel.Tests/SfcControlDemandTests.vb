@@ -18,14 +18,7 @@ Public Class SfcControlDemandTests
     <SetUp>
     Public Sub StartMainWindow()
         _path = IO.Path.Combine(IO.Path.GetTempPath(), "SfcControlDemandTests-" & Guid.NewGuid().ToString("N") & ".msf")
-        Dim parameter As New Parameter()
-        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-        parameter.ProjectEntity.Frequency = 50
-        parameter.ProjectEntity.Customer = "Europe"
-        _main = New MainWindow()
-        _main.Parameter = parameter
-        _main.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
-        _main.Show()
+        _main = NewMainWindow()
     End Sub
 
     <TearDown>
@@ -37,20 +30,6 @@ Public Class SfcControlDemandTests
         _main.Dispose()
         IO.File.Delete(_path)
     End Sub
-
-    ''' <summary>File > New in the main window: the system and model chosen in the system select dialog.</summary>
-    Private Function CreateNew(ByVal systemType As Midarel.SystemTypes, ByVal modelName As String) As SystemConfigurationWindow
-        Dim messages As New List(Of String)
-        AnsweringMessages(messages, Sub() Find(Of Button)(_main, "CreateButton").PerformClick(),
-            Sub(dialog)
-                Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(systemType)
-                Dim models As ComboBox = Find(Of ComboBox)(dialog, "ModelNameComboBox")
-                models.SelectedIndex = models.FindStringExact(modelName)
-                Find(Of Button)(dialog, "OKActionButton").PerformClick()
-            End Sub)
-        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
-        Return Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
-    End Function
 
     ''' <summary>Writes a settings file of the system and model, prepared by prepare, and opens it from the main window's recent files.</summary>
     Private Function OpenFile(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal serverType As Midarel.ServerTypes, ByVal prepare As Action(Of Midarel.Entity.Settings)) As SystemConfigurationWindow
@@ -88,17 +67,6 @@ Public Class SfcControlDemandTests
         Return New SFC.Manager.SettingManager().Read(_path)
     End Function
 
-    Private Shared Sub SelectTab(ByVal window As Form, ByVal tabControl As String, ByVal page As String)
-        Find(Of TabControl)(window, tabControl).SelectedTab = Find(Of TabPage)(window, page)
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Selects whole rows as a click on the row header does.</summary>
-    Private Shared Sub SelectRow(ByVal sheet As SettingSheet, ByVal row As Integer)
-        sheet.ActivePosition = New Position(0, row)
-        sheet.UIReSelection(New Range(0, row, sheet.MaxColumns - 1, row))
-    End Sub
-
     Private Shared Sub AddIndoorUnits(ByVal settings As Midarel.Entity.Settings, ByVal ParamArray names() As String)
         For i As Integer = 0 To names.Length - 1
             settings.ZoneSetting.Add(New Midarel.Entity.IndoorSetting With {.UnitName = names(i), .ModelID = i + 1})
@@ -108,7 +76,7 @@ Public Class SfcControlDemandTests
     <Test>
     Public Sub ControlCommunication_NewBacnetTouch_RowsAreAddedEditedSavedAndReopened()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
         SelectTab(window, "tabSetting", "ControlCommunicationTabPage")
         ' New gives the controller's objects and the control priorities.
         Dim objects As SettingSheet = Find(Of SettingSheet)(window, "ControlObjectSheet")
@@ -124,7 +92,7 @@ Public Class SfcControlDemandTests
                 Find(Of Button)(window, "ControlLinkAddButton").PerformClick()
                 Type(Find(Of SettingSheet)(window, "ControlLinkSheet"), 0, 0, "192.168.001.020")
                 Type(Find(Of SettingSheet)(window, "ControlLinkSheet"), 1, 0, "5")
-                SelectRow(Find(Of SettingSheet)(window, "ControlLinkSheet"), 1)
+                SelectRows(Find(Of SettingSheet)(window, "ControlLinkSheet"), 1)
                 Find(Of Button)(window, "ControlLinkDeleteButton").PerformClick()
                 SelectTab(window, "ControlCommunicationTabControl", "ControlPartnerTabPage")
                 Find(Of Button)(window, "ControlPartnerAddButton").PerformClick()
@@ -148,11 +116,6 @@ Public Class SfcControlDemandTests
         Assert.That(Find(Of SettingSheet)(window, "ControlLinkSheet").GetText(0, 0), [Is].EqualTo("192.168.1.20"))
         Assert.That(Find(Of SettingSheet)(window, "ControlObjectSheet").GetText(2, 0), [Is].EqualTo("Head office"))
         Assert.That(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet").GetText(1, 0), [Is].EqualTo("10.0.0.8"))
-    End Sub
-
-    ''' <summary>Presses a key on the control as the user does.</summary>
-    Private Shared Sub PressKey(ByVal control As Control, ByVal key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {New KeyEventArgs(key)})
     End Sub
 
     <Test>
@@ -240,7 +203,7 @@ Public Class SfcControlDemandTests
     <Test>
     Public Sub DigitalIOEquipment_NewCopyMultiCopyDeleteAndEdit_AreSaved()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.WirelessDIO, "TSC128")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.WirelessDIO, "TSC128")
         SelectTab(window, "tabSetting", "DigitalIOEquipmentTabPage")
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtDigitalIOEquipment")
         AnsweringMessages(messages,
@@ -249,9 +212,9 @@ Public Class SfcControlDemandTests
                 Type(sheet, 4, 0, "Pump 1")
                 Type(sheet, 15, 0, "0.8")
                 Type(sheet, 16, 0, "12")
-                SelectRow(sheet, 0)
+                SelectRows(sheet, 0)
                 Click(window, "OperationDigitalIOEquipmentCopyToolStripMenuItem")
-                SelectRow(sheet, 1)
+                SelectRows(sheet, 1)
             End Sub)
         ' Multi copy: the count is typed into the copy dialog.
         AnsweringMessages(messages, Sub() Click(window, "OperationDigitalIOEquipmentMultiCopyToolStripMenuItem"),
@@ -261,7 +224,7 @@ Public Class SfcControlDemandTests
             End Sub)
         AnsweringMessages(messages,
             Sub()
-                SelectRow(sheet, 2)
+                SelectRows(sheet, 2)
                 Click(window, "OperationDigitalIOEquipmentDeleteToolStripMenuItem")
             End Sub)
         ' Only the delete asks.
@@ -276,7 +239,7 @@ Public Class SfcControlDemandTests
 
     <Test>
     Public Sub SystemEventPriority_AnsweredYes_GoesToTheNewFilesControlObjects()
-        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
         Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.PriorityOfEvent, "5"), DialogResult.Yes)
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(MessageCodes.ChangePriority)}))
@@ -286,7 +249,7 @@ Public Class SfcControlDemandTests
     <Test>
     Public Sub Demand_NewTouchCT_ADemandChannelOnTheInterfacePageBringsTheTabBack()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(Midarel.SystemTypes.TSC1, "TSC1 CT")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.TSC1, "TSC1 CT")
         Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
         AnsweringMessages(messages,

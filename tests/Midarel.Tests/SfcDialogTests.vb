@@ -11,19 +11,11 @@ Imports PSC.Framework.Net.Scripts
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcDialogTests
 
-    ''' <summary>The SFC password the code checks against.</summary>
-    Private Const Password As String = "PASSWORD_PLACEHOLDER"
-
-    Private Shared Sub EnterPassword(ByVal dialog As Form, ByVal text As String)
-        dialog.Controls("PasswordTextBox").Text = text
-        DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()
-    End Sub
-
     <Test>
     Public Sub PasswordDialog_WrongPassword_ShowsMessage1601AndIsNotOk()
         Dim messages As New List(Of String)
         Using dialog As New PasswordDialog()
-            Dim result As DialogResult = Drive(dialog, messages, Sub(f) EnterPassword(f, "wrong"))
+            Dim result As DialogResult = Drive(dialog, messages, PasswordSteps("wrong").Last())
             Assert.That(result, [Is].Not.EqualTo(DialogResult.OK))
             Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(1601)}))
             Assert.That(messages(0), [Is].Not.Empty)

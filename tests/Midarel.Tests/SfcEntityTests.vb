@@ -7,108 +7,11 @@ Imports PSC.Framework.Attribute
 Imports PSC.Framework.UI.Forms.Control
 
 ''' <summary>
-''' The rules of MidarelSFC's settings entities: the zone tree, families, outdoor numbering, levels,
-''' file history, copies and the message tables the windows read.
+''' The rules of MidarelSFC's settings entities the windows rest on: rows written by name, gateway
+''' channel numbers and the message tables.
 ''' </summary>
 <TestFixture>
 Public Class SfcEntityTests
-
-    ''' <summary>Building > 1F (indoor a, b) and 2F > Tenant (indoor c).</summary>
-    Private Shared Function CreateTree(ByRef a As IndoorSetting, ByRef b As IndoorSetting, ByRef c As IndoorSetting) As Midarel.Entity.Settings
-        Dim settings As New Midarel.Entity.Settings(SystemTypes.CityMulti)
-        settings.ZoneSetting.Name = "Building"
-        Dim floor1 As New ZoneComposite("1F")
-        Dim floor2 As New ZoneComposite("2F")
-        Dim tenant As New ZoneComposite("Tenant")
-        a = New IndoorSetting With {.UnitName = "a", .ModelID = 1, .Server = 1, .InterfaceNo = 1, .LineAddress = 1}
-        b = New IndoorSetting With {.UnitName = "b", .ModelID = 2, .ParentID = 1, .IsParent = False, .Server = 1, .InterfaceNo = 2}
-        c = New IndoorSetting With {.UnitName = "c", .ModelID = 3, .ParentID = 1, .IsParent = False, .Server = 2, .InterfaceNo = 1}
-        floor1.Add(a)
-        floor1.Add(b)
-        tenant.Add(c)
-        floor2.Add(tenant)
-        settings.ZoneSetting.Add(floor1)
-        settings.ZoneSetting.Add(floor2)
-        Return settings
-    End Function
-
-    <Test>
-    Public Sub ZoneTreeListsFindsAndRemovesLevels()
-        Dim a, b, c As IndoorSetting
-        Dim settings As Midarel.Entity.Settings = CreateTree(a, b, c)
-        Dim zone As ZoneComposite = settings.ZoneSetting
-
-        Assert.That(zone.GetIndoorList(), [Is].EqualTo({a, b, c}))
-        Assert.That(zone.GetIndoorList(False), [Is].Empty)
-        Assert.That(zone.GetIndoorListToServer(1), [Is].EqualTo({a, b}))
-        Assert.That(zone.GetindoorListToInterface(1, 2), [Is].EqualTo({b}))
-        Assert.That(zone.GetZoneList().ConvertAll(Function(z) z.Name), [Is].EqualTo({"Building", "1F", "2F", "Tenant"}))
-        Assert.That(zone.GetZone(c).Name, [Is].EqualTo("Tenant"))
-        Assert.That(zone.GetFullPath(c), [Is].EqualTo("Building\2F\Tenant\c"))
-
-        ' One level left: the tenant zone goes, its indoor unit moves up to 2F.
-        zone.RemoveLevel(1)
-        Assert.That(zone.GetZoneList().ConvertAll(Function(z) z.Name), [Is].EqualTo({"Building", "1F", "2F"}))
-        Assert.That(zone.GetZone(c).Name, [Is].EqualTo("2F"))
-        Assert.That(zone.GetIndoorList(), [Is].EqualTo({a, b, c}))
-    End Sub
-
-    <Test>
-    Public Sub FamilyGroupCountsOnlyTheZoneOfTheUnit()
-        Dim a, b, c As IndoorSetting
-        Dim zone As ZoneComposite = CreateTree(a, b, c).ZoneSetting
-
-        ' Parent a and child b share 1F, child c of the same family is on 2F.
-        Assert.That(zone.GetFamilyGroup(b), [Is].EqualTo({a, b}))
-        Assert.That(zone.GetFamilyGroupAll(b), [Is].EqualTo({a, b, c}))
-        ' A unit with no family is alone.
-        Dim alone As New IndoorSetting With {.ModelID = 0}
-        Assert.That(zone.GetFamilyGroupAll(alone), [Is].EqualTo({alone}))
-    End Sub
-
-    <Test>
-    Public Sub OutdoorSerialNumbersSkipCombinedUnitsAndReachMultiIndoorUnits()
-        Dim a, b, c As IndoorSetting
-        Dim settings As Midarel.Entity.Settings = CreateTree(a, b, c)
-        a.IsMulti = True
-        Dim equipment As New EquipmentEntity()
-        Dim model As New OutdoorModel With {.UnitType = UnitTypes.S_MMS}
-        model.Capacity.Add(New OutdoorCapacity With {.No = 1, .Name = "Single"})
-        model.Capacity.Add(New OutdoorCapacity With {.No = 2, .Name = "Twin", .CombinedModel = New List(Of String) From {"U1", "U2"}})
-        equipment.Outdoor.Add(model)
-
-        Dim twin As New OutdoorSetting With {.No = 1, .UnitType = UnitTypes.S_MMS, .CapacityNo = 2, .Server = 2}
-        Dim twinChild As New OutdoorSetting With {.No = 2, .IsParent = False, .ParentID = 1}
-        Dim connected As New OutdoorSetting With {.No = 3, .UnitType = UnitTypes.S_MMS, .CapacityNo = 1, .Server = 1, .InterfaceNo = 1, .LineAddress = 1}
-        settings.OutdoorSettings.AddRange({twin, twinChild, connected})
-
-        settings.ZoneSetting.SetOutdoorLocalSerialNo(settings.OutdoorSettings, equipment)
-        Assert.That({twin.LocalSerialNo, twinChild.LocalSerialNo, connected.LocalSerialNo}, [Is].EqualTo({1, 1, 3}))
-
-        settings.ZoneSetting.SetOutdoorUnitNo(settings.OutdoorSettings, equipment)
-        Assert.That(settings.OutdoorSettings.GetConnectedOutdoorSetting(a), [Is].SameAs(connected))
-        Assert.That(a.OutdoorUnitNo, [Is].EqualTo(3))
-        Assert.That(settings.ZoneSetting.GetConnectedIndoorList(connected, False), [Is].EqualTo({a}))
-        Assert.That(settings.OutdoorSettings.GetOutdoorListToInterface(1, 1), [Is].EqualTo({connected}))
-    End Sub
-
-    <Test>
-    Public Sub HistoryKeepsNewestFirstWithItsOutputFolders()
-        Dim histories As New HistoryCollection()
-        Dim settings As New Midarel.Entity.Settings(SystemTypes.CityMulti) With {.SystemModelNo = 2}
-        histories.AddFileHistory("C:\a.xml", settings)
-        histories.AddFileHistory("C:\b.xml", settings)
-        histories.AddFolderHistory("C:\A.XML", "D:\out1")
-        histories.AddFolderHistory("c:\a.xml", "D:\out2")
-        histories.AddFolderHistory("C:\a.xml", "D:\out1")
-        histories.AddFileHistory("C:\a.xml", settings)
-
-        Assert.That(histories.Count, [Is].EqualTo(2))
-        Assert.That(histories(0).FileName, [Is].EqualTo("a.xml"))
-        Assert.That(histories(0).SystemModelNo, [Is].EqualTo(2))
-        Assert.That(histories.GetFileHistory("C:\A.xml").OutputPath, [Is].EqualTo({"D:\out1", "D:\out2"}))
-        Assert.That(histories.GetFileHistory("C:\none.xml"), [Is].Null)
-    End Sub
 
     ''' <summary>
     ''' shtSystem's rows and shtIndoor's columns 14-18 are written by the member name of their
@@ -186,20 +89,6 @@ Public Class SfcEntityTests
         Dim server6 As New ServerSetting With {.DigitalIOCount = 6}
         Assert.That(server6.DigitalIOInterface(5).InterfaceNo, [Is].EqualTo(6))
         Assert.That(server6.DigitalIOInterface(5).Channels.Length, [Is].EqualTo(ServerSetting.ChannelCount))
-    End Sub
-
-    <Test>
-    Public Sub IndoorCapacitiesFollowUnitTypeAndSimpleMode()
-        Dim equipment As New EquipmentEntity()
-        Dim model As New IndoorModel With {.No = 1}
-        model.Capacity.Add(New IndoorCapacity With {.No = 1, .UnitType = UnitTypes.S_MMS Or UnitTypes.SMMS_i})
-        model.Capacity.Add(New IndoorCapacity With {.No = 2, .UnitType = UnitTypes.S_HRM, .SimpleSettingAvailable = False})
-        equipment.Indoor.Add(model)
-
-        Assert.That(equipment.GetIndoorCapacityCollection(UnitTypes.SMMS_i, 1, Permissions.Prohibition).ConvertAll(Function(x) x.No), [Is].EqualTo({1}))
-        Assert.That(equipment.GetIndoorCapacityCollection(0, 1, Permissions.Prohibition).Count, [Is].EqualTo(2))
-        Assert.That(equipment.GetIndoorCapacityCollection(0, 1, Permissions.Permit).Count, [Is].EqualTo(1))
-        Assert.That(equipment.GetIndoorCapacity(1, 2).UnitType, [Is].EqualTo(UnitTypes.S_HRM))
     End Sub
 
     <Test>

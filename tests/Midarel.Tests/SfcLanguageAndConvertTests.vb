@@ -13,23 +13,11 @@ Imports Midarel.SFC.Entity
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcLanguageAndConvertTests
 
-    ''' <summary>The main window as Startup makes it (the project's frequency and customer).</summary>
-    Private Shared Function StartMainWindow() As MainWindow
-        Dim window As New MainWindow()
-        window.Parameter = New Parameter()
-        window.Parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-        window.Parameter.ProjectEntity.Frequency = 50
-        window.Parameter.ProjectEntity.Customer = "Europe"
-        window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
-        window.Show()
-        Return window
-    End Function
-
     <Test>
     Public Sub ModelList_UnitTypeColumn_NamesTheUnitType()
         Dim list As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
         Try
-            Using window As MainWindow = StartMainWindow()
+            Using window As MainWindow = NewMainWindow()
                 Dim messages As List(Of String) = ChoosingFile(list, Sub() Click(window, "ToolTemplateModelListToolStripMenuItem"))
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(3)}))
             End Using
@@ -55,7 +43,7 @@ Public Class SfcLanguageAndConvertTests
         Dim unconvertible As New List(Of String)
         Dim messages As New List(Of String)
         Try
-            Using window As MainWindow = StartMainWindow()
+            Using window As MainWindow = NewMainWindow()
                 AnsweringMessages(messages,
                     Sub() Click(window, "ToolDataConvertToolStripMenuItem"),
                     Sub(dialog As Form)

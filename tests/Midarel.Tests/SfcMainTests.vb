@@ -151,15 +151,7 @@ Public Class SfcMainTests
                 prepare(settings)
                 manager.Write(path, settings)
             End If
-            Dim parameter As New Parameter()
-            parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-            parameter.ProjectEntity.Frequency = 50
-            parameter.ProjectEntity.Customer = "Europe"
-            parameter.ProjectEntity.HistoryCollection.AddFileHistory(path, manager.Read(path))
-            Using window As New MainWindow()
-                window.Parameter = parameter
-                window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
-                Assert.That(CloseMessages(Sub() window.Show()), [Is].Empty)
+            Using window As MainWindow = NewMainWindow(path)
                 act(window, path)
             End Using
         Finally
@@ -232,20 +224,13 @@ Public Class SfcMainTests
         WithMainWindow(Midarel.SystemTypes.CM, 1,
             Sub(window, path)
                 ' The system select dialog: choose CM there and press OK.
-                Dim messages As New List(Of String)
-                AnsweringMessages(messages, Sub() Find(Of Button)(window, "CreateButton").PerformClick(),
-                                  Sub(dialog)
-                                      Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(Midarel.SystemTypes.CM)
-                                      Find(Of Button)(dialog, "OKActionButton").PerformClick()
-                                  End Sub)
-                Assert.That(messages, [Is].Empty)
-                CheckOpened(Sub(opened)
-                                Assert.That(opened.FilePath, [Is].Empty)
-                                Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
-                                Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
-                                Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
-                                Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
-                            End Sub)
+                Using opened As SystemConfigurationWindow = CreateNew(window, Midarel.SystemTypes.CM)
+                    Assert.That(opened.FilePath, [Is].Empty)
+                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
+                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
+                    Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
+                    Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
+                End Using
                 ' A new file is not a history entry.
                 Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(1))
             End Sub)
@@ -310,15 +295,7 @@ Public Class SfcMainTests
                 Dim messages As New List(Of String)
                 Dim version As String = Nothing
                 AnsweringMessages(messages, Sub() Click(window, "HelpVersionToolStripMenuItem"),
-                    Sub(splash)
-                        version = splash.Controls("VersionLabel").Text
-                        Dim range As Rectangle = DirectCast(splash, SplashWindow).ClickableRange
-                        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(splash, {New MouseEventArgs(MouseButtons.Left, 1, range.X + 1, range.Y + 1, 0)})
-                    End Sub,
-                    Sub(dialog)
-                        dialog.Controls("PasswordTextBox").Text = "PASSWORD_PLACEHOLDER"
-                        DirectCast(dialog.Controls("OkActionButton"), Button).PerformClick()
-                    End Sub)
+                                  PasswordSteps("PASSWORD_PLACEHOLDER", Sub(splash) version = splash.Controls("VersionLabel").Text))
                 Assert.That(messages, [Is].Empty)
                 Assert.That(version, [Is].EqualTo("Version " & GetType(SplashWindow).Assembly.GetName().Version.ToString(3)))
                 Assert.That(window.IsSecretMode, [Is].True)

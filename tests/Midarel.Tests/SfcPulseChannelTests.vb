@@ -20,16 +20,8 @@ Public Class SfcPulseChannelTests
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcPulseChannelTests.msf")
         Dim messages As New List(Of String)
         Try
-            Dim parameter As New SFC.Entity.Parameter()
-            parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-            Using main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()}
-                CloseMessages(Sub() main.Show())
-                AnsweringMessages(messages, Sub() Find(Of Button)(main, "CreateButton").PerformClick(),
-                    Sub(dialog)
-                        Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(Midarel.SystemTypes.FloorStandingCommercial)
-                        Find(Of Button)(dialog, "OKActionButton").PerformClick()
-                    End Sub)
-                Using window As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+            Using main As MainWindow = NewMainWindow()
+                Using window As SystemConfigurationWindow = CreateNew(main, Midarel.SystemTypes.FloorStandingCommercial)
                     Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ServerTabPage")
                     Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
                     Assert.That(servers.Rows(14).Hidden, [Is].False)

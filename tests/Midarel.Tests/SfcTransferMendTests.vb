@@ -11,17 +11,12 @@ Imports Midarel.SFC.Manager
 ''' </summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcTransferMendTests
+    Inherits ControllerFixture
 
-    Private _folder As String
-    Private _data As String
-    Private _device As ControllerDevice.ControllerServer
     Private _settingPath As String
 
     <SetUp>
     Public Sub SetUp()
-        _folder = NewFolder("sfcmend")
-        _data = Path.Combine(_folder, "device")
-        _device = StartController(_data)
         ' A Picoss FX setting that remembers the controller's address, and its definition files.
         Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_FX) With {.SystemModelNo = 1}
         settings.ControllerSetting.IPAddress = "127.0.0.1"
@@ -29,12 +24,6 @@ Public Class SfcTransferMendTests
         Call New SettingManager().Write(_settingPath, settings)
         Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetSystemModelDefault(SystemTypes.Picoss_FX, 1, True)
         Call New FileManagerFactory().GetFileManager(modelDefault, settings, New Midarel.Entity.EquipmentEntity()).OutputFiles(Path.Combine(_folder, "out"))
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        _device.Close()
-        Directory.Delete(_folder, True)
     End Sub
 
     ''' <summary>The upload window as MainWindow opens it, with the parameter Startup makes.</summary>
@@ -86,6 +75,7 @@ Public Class SfcTransferMendTests
         Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(1505)}))
         Dim held As String = Path.Combine(_data, "groups", "Setting")
         Assert.That(IO.File.ReadAllText(Path.Combine(held, "setting.txt")), Does.Contain("DefNo=2").And.Contain("Outline=second"))
+        Assert.That(IO.File.Exists(Path.Combine(held, "plant.msf")))
         Assert.That(Directory.Exists(Path.Combine(held, "history")), [Is].False)
     End Sub
 

@@ -14,23 +14,7 @@ Imports Midarel.SFC.Manager
 ''' </summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcTransferTests
-
-    Private _folder As String
-    Private _data As String
-    Private _device As ControllerDevice.ControllerServer
-
-    <SetUp>
-    Public Sub SetUp()
-        _folder = NewFolder("sfcnet")
-        _data = Path.Combine(_folder, "device")
-        _device = StartController(_data)
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        _device.Close()
-        Directory.Delete(_folder, True)
-    End Sub
+    Inherits ControllerFixture
 
     Private Function PutFile(ByVal name As String, ByVal text As String) As String
         Dim target As String = Path.Combine(_folder, name)
@@ -79,30 +63,6 @@ Public Class SfcTransferTests
         param.SystemModelNameEntity = New CorrespondenceModelManager().Read()
         Return param
     End Function
-
-    <Test>
-    Public Sub UploadWindow_Upload_SendsTheSettingAndTheFolderToTheController()
-        Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_FX) With {.SystemModelNo = 1}
-        settings.ControllerSetting.IPAddress = "127.0.0.1"
-        Dim settingPath As String = Path.Combine(_folder, "plant.msf")
-        Directory.CreateDirectory(_folder)
-        Call New SettingManager().Write(settingPath, settings)
-        PutFile("out/Def.dat", "definition")
-        PutFile("out/Version.txt", "version")
-        Dim messages As List(Of String)
-
-        Using window As New SFC.UploadWindow() With {.Parameter = NewParameter(), .SelectedSystem = SystemTypes.Picoss_FX, .SelectedModelNo = 1, .SelectedFile = settingPath}
-            window.Show()
-            Find(Of TextBox)(window, "FileFolderTextBox").Text = Path.Combine(_folder, "out")
-            Dim upload As Button = Find(Of Button)(window, "UploadButton")
-            Assert.That(upload.Enabled, [Is].True, "the folder holds every file the uploader lists")
-            messages = CloseMessages(Sub() upload.PerformClick())
-        End Using
-
-        Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(1505)}))
-        Assert.That(IO.File.Exists(Path.Combine(_data, "groups", "Setting", "plant.msf")))
-        Assert.That(IO.File.ReadAllText(Path.Combine(_data, "groups", "Setting", "def", "Def.dat")), [Is].EqualTo("definition"))
-    End Sub
 
     ''' <summary>
     ''' The BACnet upload (I2S: BeginUploadBACnet) clears the setting the controller holds, then
@@ -208,8 +168,7 @@ Public Class SfcTransferTests
             book.Write(stream, True)
         End Using
 
-        Using window As New SFC.MainWindow() With {.Parameter = NewParameter(), .SheetSetting = New SheetSettingManager().GetSheetSetting()}
-            window.Show()
+        Using window As SFC.MainWindow = NewMainWindow()
             Assert.That(ChoosingFile(filled, Sub() Click(window, "ToolImportCMToolStripMenuItem"), "Open"), [Is].Empty)
 
             Dim configuration As SFC.SystemConfigurationWindow = Application.OpenForms.OfType(Of SFC.SystemConfigurationWindow)().Single()

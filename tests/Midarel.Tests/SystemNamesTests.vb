@@ -12,18 +12,11 @@ Public Class SystemNamesTests
 
     <Test>
     Public Sub MainWindow_EachSystemOfNew_OpensSavesAndReopens()
-        Dim parameter As New Parameter()
-        parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-        parameter.ProjectEntity.Frequency = 50
-        parameter.ProjectEntity.Customer = "Europe"
         Dim failures As New List(Of String)
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SystemNamesTests-" & Guid.NewGuid().ToString("N") & ".msf")
-        Using window As New MainWindow()
-            window.Parameter = parameter
-            window.SheetSetting = New SFC.Manager.SheetSettingManager().GetSheetSetting()
-            window.Show()
+        Using window As MainWindow = NewMainWindow()
             Dim systems As New List(Of Integer)
-            Using dialog As New SystemSelectDialog() With {.Parameter = parameter}
+            Using dialog As New SystemSelectDialog() With {.Parameter = window.Parameter}
                 dialog.Show()
                 For Each entry As PSC.Framework.Globalization.Localizer.ResourceItem In Find(Of ComboBox)(dialog, "SystemTypeComboBox").Items
                     systems.Add(CInt(entry.Value))

@@ -7,36 +7,10 @@ Imports Midarel.SFC
 Imports Midarel.SFC.UI.Forms.Control
 
 ''' <summary>
-''' The tests' one copy of the helpers that drive MidarelSFC's windows under Xvfb: controls and menu
-''' items by name, message boxes answered while a step runs, modal dialogs driven step by step, the
-''' system configuration window opened as MainWindow opens it, and the controller stand-in.
+''' MidarelSFC's own part of the helpers (the shared part is WindowDriver.Common.vb): cells typed,
+''' file dialogs answered, the system configuration window opened as MainWindow opens it.
 ''' </summary>
-Public Module WindowDriver
-
-    ''' <summary>The control of the name on form (searched through its children).</summary>
-    Public Function Find(Of T As Control)(ByVal form As Control, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
-    ''' <summary>A member the designer made (a Friend WithEvents field) of the window.</summary>
-    Public Function Member(Of T)(ByVal window As Form, ByVal name As String) As T
-        Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), T)
-    End Function
-
-    ''' <summary>A menu or tool strip item of the window (a Friend WithEvents field).</summary>
-    Public Function Item(ByVal window As Form, ByVal name As String) As ToolStripItem
-        Return Member(Of ToolStripItem)(window, name)
-    End Function
-
-    ''' <summary>A menu item of the window (a Friend WithEvents field).</summary>
-    Public Function MenuItem(ByVal window As Form, ByVal name As String) As ToolStripMenuItem
-        Return DirectCast(Item(window, name), ToolStripMenuItem)
-    End Function
-
-    ''' <summary>Clicks the menu or tool strip item of the window.</summary>
-    Public Sub Click(ByVal window As Form, ByVal name As String)
-        Item(window, name).PerformClick()
-    End Sub
+Partial Public Module WindowDriver
 
     ''' <summary>Types text into a cell as the user does.</summary>
     Public Sub Type(ByVal sheet As SettingSheet, ByVal column As Integer, ByVal row As Integer, ByVal text As String)
@@ -44,58 +18,6 @@ Public Module WindowDriver
         sheet.EditState = True
         sheet.ActiveCell.Text = text
         sheet.EditState = False
-    End Sub
-
-    ''' <summary>Whether form is a message box (Mono's MessageBoxForm).</summary>
-    Public Function IsMessage(ByVal form As Form) As Boolean
-        Return form.GetType().Name = "MessageBoxForm"
-    End Function
-
-    ''' <summary>The text a message box shows.</summary>
-    Public Function MessageText(ByVal box As Form) As String
-        Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-    End Function
-
-    ''' <summary>
-    ''' Runs act while each message box shown is answered OK and its text kept in messages; each
-    ''' dialog step runs once on the next other modal dialog opened (a dialog the last step opens
-    ''' gets the next step).
-    ''' </summary>
-    Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, ByVal ParamArray dialogSteps() As Action(Of Form))
-        Answering(messages, act, DialogResult.OK, dialogSteps)
-    End Sub
-
-    ''' <summary>Closes each message box shown while work runs (with answer if given); returns their texts.</summary>
-    Public Function CloseMessages(ByVal work As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
-        Dim messages As New List(Of String)
-        Answering(messages, work, answer, {})
-        Return messages
-    End Function
-
-    Private Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
-        Dim pending As New Queue(Of Action(Of Form))(dialogSteps)
-        Dim acted As New HashSet(Of Form)
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each top As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                        If Not top.Visible Then Continue For
-                        If IsMessage(top) Then
-                            messages.Add(MessageText(top))
-                            If answer = DialogResult.None Then
-                                top.Close()
-                            Else
-                                top.DialogResult = answer
-                            End If
-                        ElseIf top.Modal AndAlso pending.Count > 0 AndAlso acted.Add(top) Then
-                            Dim stepToRun As Action(Of Form) = pending.Dequeue()
-                            top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
     End Sub
 
     ''' <summary>
@@ -139,39 +61,6 @@ Public Module WindowDriver
     End Function
 
     ''' <summary>
-    ''' Shows form modally. The first step runs on form once it is up, each further step on the next
-    ''' modal form opened above it; a message box is answered OK (so a dialog asking before it closes
-    ''' can close) and its text kept in messages. Returns the form's result.
-    ''' </summary>
-    Public Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal ParamArray steps() As Action(Of Form)) As DialogResult
-        Dim pending As New Queue(Of Action(Of Form))(steps)
-        Dim acted As New HashSet(Of Form)
-        Dim ticks As Integer = 0
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    ticks += 1
-                    Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
-                    If open.Length = 0 Then Return
-                    Dim top As Form = open(open.Length - 1)
-                    If IsMessage(top) Then
-                        messages.Add(MessageText(top))
-                        top.DialogResult = DialogResult.OK
-                    ElseIf pending.Count > 0 AndAlso Not acted.Contains(top) AndAlso (acted.Count > 0 OrElse top Is form) Then
-                        acted.Add(top)
-                        Dim stepToRun As Action(Of Form) = pending.Dequeue()
-                        top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
-                    ElseIf ticks > 100 Then
-                        ' Never leave a test hanging on a modal window.
-                        top.Close()
-                    End If
-                End Sub
-            timer.Start()
-            Return form.ShowDialog()
-        End Using
-    End Function
-
-    ''' <summary>
     ''' Opens the system configuration window as MainWindow does for a settings file of the system
     ''' and model (new when filePath is empty): the model default and sheet setting from the managers,
     ''' then Startup and Show. Messages shown meanwhile are answered OK and kept. isSecretMode is the
@@ -208,22 +97,62 @@ Public Module WindowDriver
         End Using
     End Sub
 
-    ''' <summary>A new empty folder under the temporary folder (the caller deletes it).</summary>
-    Public Function NewFolder(ByVal prefix As String) As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Return folder
+    ''' <summary>
+    ''' The main window as Startup makes it (the model table, project 50 Hz / Europe, with the
+    ''' settings file historyPath in its recent files when given), shown with no message.
+    ''' </summary>
+    Public Function NewMainWindow(Optional ByVal historyPath As String = Nothing) As MainWindow
+        Dim parameter As New Midarel.SFC.Entity.Parameter()
+        parameter.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
+        parameter.ProjectEntity.Frequency = 50
+        parameter.ProjectEntity.Customer = "Europe"
+        If historyPath IsNot Nothing Then parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyPath, New Midarel.SFC.Manager.SettingManager().Read(historyPath))
+        Dim main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting()}
+        Assert.That(CloseMessages(Sub() main.Show()), [Is].Empty)
+        Return main
     End Function
 
     ''' <summary>
-    ''' Starts the controller stand-in on 127.0.0.1 with its files under data, on the tests' app
-    ''' setting ControllerPort (plus offset).
+    ''' File > New in the main window: the system (and model, when given) chosen in the system select
+    ''' dialog, no message; the configuration window it opens.
     ''' </summary>
-    Public Function StartController(ByVal data As String, Optional ByVal offset As Integer = 0) As ControllerDevice.ControllerServer
-        Dim device As New ControllerDevice.ControllerServer(data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")) + offset)
-        device.Start()
-        Return device
+    Public Function CreateNew(ByVal main As MainWindow, ByVal system As Midarel.SystemTypes, Optional ByVal model As String = Nothing) As SystemConfigurationWindow
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() Find(Of Button)(main, "CreateButton").PerformClick(),
+            Sub(dialog)
+                Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = CInt(system)
+                If model IsNot Nothing Then
+                    Dim models As ComboBox = Find(Of ComboBox)(dialog, "ModelNameComboBox")
+                    models.SelectedIndex = models.FindStringExact(model)
+                End If
+                Find(Of Button)(dialog, "OKActionButton").PerformClick()
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Return Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
     End Function
+
+    ''' <summary>Selects the tab page of the window's tab control as the user does.</summary>
+    Public Sub SelectTab(ByVal window As Form, ByVal tabControl As String, ByVal page As String)
+        Find(Of TabControl)(window, tabControl).SelectedTab = Find(Of TabPage)(window, page)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Selects whole rows of a sheet as a click on their row header does.</summary>
+    Public Sub SelectRows(ByVal sheet As Sheet, ByVal first As Integer, Optional ByVal last As Integer = -1)
+        sheet.ActivePosition = New Position(0, first)
+        sheet.UIReSelection(New Range(String.Format("{0}:{1}", first + 1, If(last < 0, first, last) + 1)))
+    End Sub
+
+    ''' <summary>A click on a cell (the sheet's CellClick, as the mouse raises it).</summary>
+    Public Sub ClickCell(ByVal sheet As Sheet, ByVal column As Integer, ByVal row As Integer)
+        sheet.ActivePosition = New Position(column, row)
+        GetType(Sheet).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New ClickEventArgs(column, row)})
+    End Sub
+
+    ''' <summary>Presses a key on the control as the user does.</summary>
+    Public Sub PressKey(ByVal control As Control, ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {New KeyEventArgs(key)})
+    End Sub
 
 End Module
 
