@@ -193,7 +193,8 @@ Public Class SfcConfigurationDialogTests
                         AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"))
                     End Using
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
-                    Assert.That(window.Parameter.ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
+                    ' The folder is kept in the history of the parameter file written at once.
+                    Assert.That(New Midarel.SFC.Manager.ParameterManager().Read().ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
                 End Using
             End Using
             Assert.That(IO.File.Exists(IO.Path.Combine(folder, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)

@@ -254,4 +254,40 @@ Public Class SfcConfigurationWindowTests
             End Sub)
     End Sub
 
+    <Test>
+    Public Sub Window_OutdoorNewCopyDelete_ChangeTheOutdoorUnits()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        WithWindow(settings, messages,
+            Sub(window)
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
+                Click(window, "tsbOutdoorNew")
+                Type(sheet, 5, 0, "OU-1")
+                Click(window, "tsbOutdoorCopy")
+                Assert.AreEqual({"OU-1", "OU-2"}, settings.OutdoorSettings.Select(Function(o) o.UnitName).ToArray())
+                SelectRows(sheet, 0, 0)
+                Click(window, "tsbOutdoorDelete")
+                Assert.AreEqual("OU-2", settings.OutdoorSettings.Single().UnitName)
+                Assert.AreEqual(1, sheet.MaxRows)
+            End Sub)
+        Assert.AreEqual(1, messages.Count, "only the delete confirmation: " & String.Join(" / ", messages))
+    End Sub
+
+    <Test>
+    Public Sub Window_ZoneNames_NewTypedAndCopiedNamesCountUp()
+        Dim messages As New List(Of String)
+        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        WithWindow(settings, messages,
+            Sub(window)
+                Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtZoneNameSetting")
+                Click(window, "tsbZoneNameNew")
+                Type(sheet, 1, sheet.MaxRows - 1, "Floor 7")
+                Click(window, "tsbZoneNameCopy")
+            End Sub)
+        Assert.IsEmpty(messages, String.Join(" / ", messages))
+        Dim names As String() = settings.ZoneNameSetting.FloorNames.Select(Function(n) n.Name).ToArray()
+        Assert.AreEqual({"Floor 7", "Floor 8"}, names.Skip(names.Length - 2).ToArray())
+    End Sub
+
 End Class
