@@ -3,53 +3,78 @@ Imports System.Reflection
 Imports System.Threading
 Imports GrapeCity.Win.ElTabelleSheet
 Imports Midarel.SFC
+Imports Midarel.SFC.Entity
 Imports Midarel.SFC.UI.Forms.Control
 
 ''' <summary>
-''' MidarelSFC's configuration window as File > New opens it, tab by tab: zones and indoor units,
-''' outdoor model, interface setting page, system tab; edits saved and read back from the file.
+''' MidarelSFC's configuration window opened by the main window (File > New, or a file from the
+''' recent files), tab by tab: zones and indoor units, outdoor model, interface setting page, system
+''' tab, control communication, control indoor, demand and digital I/O equipment; edits saved and
+''' read back from the file.
 ''' </summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationWindowTests
 
+    Private _main As MainWindow
     Private _path As String
 
     <SetUp>
-    Public Sub SetUp()
-        _path = IO.Path.Combine(IO.Path.GetTempPath(), "SfcConfigurationWindowTests-" & Guid.NewGuid().ToString("N") & ".msf")
+    Public Sub StartMainWindow()
+        _path = IO.Path.Combine(IO.Path.GetTempPath(), "SfcControlDemandTests-" & Guid.NewGuid().ToString("N") & ".msf")
+        _main = NewMainWindow()
     End Sub
 
     <TearDown>
-    Public Sub TearDown()
+    Public Sub CloseWindows()
+        For Each window As SystemConfigurationWindow In Application.OpenForms.OfType(Of SystemConfigurationWindow)().ToArray()
+            window.IsEdited = False
+            window.Dispose()
+        Next
+        _main.Dispose()
         IO.File.Delete(_path)
     End Sub
 
-    ''' <summary>
-    ''' The main window as Startup makes it, then File > New with the system (and model, when given)
-    ''' chosen in the system select dialog: the configuration window it opens. act runs on it; it is
-    ''' closed unsaved afterwards.
-    ''' </summary>
-    Private Shared Sub WithNewWindow(ByVal system As Midarel.SystemTypes, ByVal act As Action(Of SystemConfigurationWindow), Optional ByVal model As String = Nothing, Optional ByVal secretMode As Boolean = False)
-        Using main As MainWindow = NewMainWindow()
-            ' Secret mode as the main window has it after its password dialog passed.
-            main.IsSecretMode = secretMode
-            Dim window As SystemConfigurationWindow = CreateNew(main, system, model)
-            Try
-                act(window)
-            Finally
-                window.IsEdited = False
-                window.Dispose()
-            End Try
-        End Using
-    End Sub
+    ''' <summary>Writes a settings file of the system and model, prepared by prepare, and opens it from the main window's recent files.</summary>
+    Private Function OpenFile(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal serverType As Midarel.ServerTypes, ByVal prepare As Action(Of Midarel.Entity.Settings)) As SystemConfigurationWindow
+        Dim settings As New Midarel.Entity.Settings(systemType) With {.SystemModelNo = modelNo, .ServerType = serverType, .Frequency = 50, .Customer = "Europe"}
+        prepare(settings)
+        Call New SFC.Manager.SettingManager().Write(_path, settings)
+        _main.Parameter.ProjectEntity.HistoryCollection.AddFileHistory(_path, settings)
+        Return Reopen()
+    End Function
 
-    ''' <summary>File > Save to the test's path (the path a Save As dialog would give), answering the overwrite question.</summary>
+    ''' <summary>Closes the configuration window and opens the saved file again from the main window's recent files.</summary>
+    Private Function Reopen() As SystemConfigurationWindow
+        For Each window As SystemConfigurationWindow In Application.OpenForms.OfType(Of SystemConfigurationWindow)().ToArray()
+            window.Dispose()
+        Next
+        _main.Hide()
+        _main.Show()
+        Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(_main, "FileRecentUseToolStripMenuItem").DropDownItems(0).PerformClick(), DialogResult.OK)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Return Application.OpenForms.OfType(Of SystemConfigurationWindow)().Single()
+    End Function
+
+    ''' <summary>File > Save as (the file dialog answered with the test's path).</summary>
     Private Function SaveAs(ByVal window As SystemConfigurationWindow) As Midarel.Entity.Settings
-        window.FilePath = _path
-        Dim messages As List(Of String) = CloseMessages(Sub() Click(window, "FileSaveToolStripMenuItem"), DialogResult.OK)
-        Assert.That(window.IsEdited, [Is].False, String.Join(Environment.NewLine, messages))
+        Dim messages As List(Of String) = ChoosingFile(_path, Sub() Click(window, "FileNewSaveToolStripMenuItem"))
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
         Return New SFC.Manager.SettingManager().Read(_path)
     End Function
+
+    ''' <summary>File > Save to the file the window opened (its overwrite question answered OK).</summary>
+    Private Function Save(ByVal window As SystemConfigurationWindow) As Midarel.Entity.Settings
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, IO.Path.GetFileName(_path))}))
+        Return New SFC.Manager.SettingManager().Read(_path)
+    End Function
+
+    Private Shared Sub AddIndoorUnits(ByVal settings As Midarel.Entity.Settings, ByVal ParamArray names() As String)
+        For i As Integer = 0 To names.Length - 1
+            settings.ZoneSetting.Add(New Midarel.Entity.IndoorSetting With {.UnitName = names(i), .ModelID = i + 1})
+        Next
+    End Sub
 
     ''' <summary>
     ''' Chiller: child zones are added from the tree's menu, renamed and deleted; units are added
@@ -58,64 +83,62 @@ Public Class SfcConfigurationWindowTests
     ''' </summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
-        WithNewWindow(Midarel.SystemTypes.Chiller,
-            Sub(window)
-                Dim messages As New List(Of String)
-                SelectTab(window, "tabSetting", "IndoorTabPage")
-                Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
-                For Each name As String In {"North", "South", "East"}
-                    tree.SelectedNode = tree.Nodes(0)
-                    ' The new zone's label is open for editing: the name is typed into it.
-                    Click(window, "ZoneAppendToolStripMenuItem")
-                    tree.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).Text = name
-                    tree.SelectedNode.EndEdit(False)
-                Next
-                ' The third zone is deleted again (right click > Delete, answered OK).
-                Assert.That(CloseMessages(Sub() Click(window, "ZoneDeleteToolStripMenuItem"), DialogResult.OK), [Is].EqualTo({String.Format(window.MessageManager.GetMessage(204), "East")}))
-                tree.SelectedNode = tree.Nodes(0).Nodes(0)
-                Click(window, "OperationIndoorNewToolStripMenuItem")
-                Type(sheet, 8, 0, "Room1")
-                SelectRows(sheet, 0)
-                Click(window, "OperationIndoorCopyToolStripMenuItem")
-                SelectRows(sheet, 0)
-                AnsweringMessages(messages, Sub() Click(window, "OperationIndoorMultiCopyToolStripMenuItem"),
-                    Sub(dialog)
-                        Find(Of NumericUpDown)(dialog, "nudUnitCount").Value = 2
-                        Find(Of Button)(dialog, "btnOK").PerformClick()
-                    End Sub)
-                Assert.That(Enumerable.Range(0, sheet.MaxRows).Select(Function(r) sheet.GetText(8, r)), [Is].EqualTo({"Room1", "Room2", "Room2", "Room3"}))
-                SelectRows(sheet, 1)
-                AnsweringMessages(messages, Sub() Click(window, "OperationIndoorDeleteToolStripMenuItem"))
-                ' Column 7 opens the indoor model dialog; its choice is the unit's model.
-                AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 0),
-                    Sub(dialog)
-                        Find(Of RadioButton)(dialog, "SMMSRadioButton").Checked = True
-                        Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 1)
-                        Find(Of Button)(dialog, "btnOK").PerformClick()
-                        If dialog.Visible Then dialog.Close()
-                    End Sub)
-                Assert.That(sheet.GetText(7, 0), [Is].EqualTo("IU-C091"))
-                ' Ctrl+V on column 7 looks the copied model name up.
-                Clipboard.SetText("IU-W071")
-                sheet.ActivePosition = New Position(7, 2)
-                PressKey(sheet, Keys.Control Or Keys.V)
-                Assert.That(sheet.GetText(7, 2), [Is].EqualTo("IU-W071"))
-                ' The last two rows dragged onto the second zone.
-                SelectRows(sheet, 1, 2)
-                Dim target As TreeNode = tree.Nodes(0).Nodes(1)
-                Dim at As Point = tree.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
-                Dim data As New DataObject(New PSC.Framework.UI.Forms.Control.DragDropRangeItem(sheet, sheet.GetSelectedRows()))
-                GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, {New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
-                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.DeleteIndoor)}))
-
-                Dim saved As Midarel.Entity.Settings = SaveAs(window)
-                Dim zones As List(Of Midarel.Entity.ZoneComposite) = saved.ZoneSetting.Children.OfType(Of Midarel.Entity.ZoneComposite)().ToList()
-                Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "South"}))
-                Assert.That(zones(0).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room1"}))
-                Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
-                Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim messages As New List(Of String)
+        SelectTab(window, "tabSetting", "IndoorTabPage")
+        Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        For Each name As String In {"North", "South", "East"}
+            tree.SelectedNode = tree.Nodes(0)
+            ' The new zone's label is open for editing: the name is typed into it.
+            Click(window, "ZoneAppendToolStripMenuItem")
+            tree.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).Text = name
+            tree.SelectedNode.EndEdit(False)
+        Next
+        ' The third zone is deleted again (right click > Delete, answered OK).
+        Assert.That(CloseMessages(Sub() Click(window, "ZoneDeleteToolStripMenuItem"), DialogResult.OK), [Is].EqualTo({String.Format(window.MessageManager.GetMessage(204), "East")}))
+        tree.SelectedNode = tree.Nodes(0).Nodes(0)
+        Click(window, "OperationIndoorNewToolStripMenuItem")
+        Type(sheet, 8, 0, "Room1")
+        SelectRows(sheet, 0)
+        Click(window, "OperationIndoorCopyToolStripMenuItem")
+        SelectRows(sheet, 0)
+        AnsweringMessages(messages, Sub() Click(window, "OperationIndoorMultiCopyToolStripMenuItem"),
+            Sub(dialog)
+                Find(Of NumericUpDown)(dialog, "nudUnitCount").Value = 2
+                Find(Of Button)(dialog, "btnOK").PerformClick()
             End Sub)
+        Assert.That(Enumerable.Range(0, sheet.MaxRows).Select(Function(r) sheet.GetText(8, r)), [Is].EqualTo({"Room1", "Room2", "Room2", "Room3"}))
+        SelectRows(sheet, 1)
+        AnsweringMessages(messages, Sub() Click(window, "OperationIndoorDeleteToolStripMenuItem"))
+        ' Column 7 opens the indoor model dialog; its choice is the unit's model.
+        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 0),
+            Sub(dialog)
+                Find(Of RadioButton)(dialog, "SMMSRadioButton").Checked = True
+                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 1)
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+                If dialog.Visible Then dialog.Close()
+            End Sub)
+        Assert.That(sheet.GetText(7, 0), [Is].EqualTo("IU-C091"))
+        ' Ctrl+V on column 7 looks the copied model name up.
+        Clipboard.SetText("IU-W071")
+        sheet.ActivePosition = New Position(7, 2)
+        PressKey(sheet, Keys.Control Or Keys.V)
+        Assert.That(sheet.GetText(7, 2), [Is].EqualTo("IU-W071"))
+        ' The last two rows dragged onto the second zone.
+        SelectRows(sheet, 1, 2)
+        Dim target As TreeNode = tree.Nodes(0).Nodes(1)
+        Dim at As Point = tree.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+        Dim data As New DataObject(New PSC.Framework.UI.Forms.Control.DragDropRangeItem(sheet, sheet.GetSelectedRows()))
+        GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, {New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.DeleteIndoor)}))
+
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim zones As List(Of Midarel.Entity.ZoneComposite) = saved.ZoneSetting.Children.OfType(Of Midarel.Entity.ZoneComposite)().ToList()
+        Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "South"}))
+        Assert.That(zones(0).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room1"}))
+        Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
+        Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
     End Sub
 
     ''' <summary>
@@ -124,34 +147,33 @@ Public Class SfcConfigurationWindowTests
     ''' </summary>
     <Test>
     Public Sub Chiller_SecretMode_OtherTabListsCustomUnits()
-        WithNewWindow(Midarel.SystemTypes.Chiller,
-            Sub(window)
-                SelectTab(window, "tabSetting", "IndoorTabPage")
-                Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
-                tree.SelectedNode = tree.Nodes(0)
-                Click(window, "ZoneAppendToolStripMenuItem")
-                tree.SelectedNode.EndEdit(False)
-                Click(window, "OperationIndoorNewToolStripMenuItem")
-                Click(window, "OperationIndoorNewToolStripMenuItem")
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
-                Type(sheet, 8, 1, "Lab")
-                Dim messages As New List(Of String)
-                AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
-                    Sub(dialog)
-                        Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
-                        Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
-                        Find(Of Button)(dialog, "btnOK").PerformClick()
-                        If dialog.Visible Then dialog.Close()
-                    End Sub)
-                SelectTab(window, "tabSetting", "OtherTabPage")
-                Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
-                Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Lab"}))
-                Type(custom, 4, 0, "No")
-                Dim saved As Midarel.Entity.Settings = SaveAs(window)
-                Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
-                Assert.That(messages, [Is].Empty)
-                Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
-            End Sub, secretMode:=True)
+        _main.IsSecretMode = True
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        SelectTab(window, "tabSetting", "IndoorTabPage")
+        Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
+        tree.SelectedNode = tree.Nodes(0)
+        Click(window, "ZoneAppendToolStripMenuItem")
+        tree.SelectedNode.EndEdit(False)
+        Click(window, "OperationIndoorNewToolStripMenuItem")
+        Click(window, "OperationIndoorNewToolStripMenuItem")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        Type(sheet, 8, 1, "Lab")
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
+            Sub(dialog)
+                Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
+                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+                If dialog.Visible Then dialog.Close()
+            End Sub)
+        SelectTab(window, "tabSetting", "OtherTabPage")
+        Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
+        Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Lab"}))
+        Type(custom, 4, 0, "No")
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
+        Assert.That(messages, [Is].Empty)
+        Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
     End Sub
 
     ''' <summary>
@@ -161,36 +183,30 @@ Public Class SfcConfigurationWindowTests
     ''' </summary>
     <Test>
     Public Sub Chiller_OutdoorModelChosenInTheDialog_IsCopiedSavedAndReopened()
-        WithNewWindow(Midarel.SystemTypes.Chiller,
-            Sub(window)
-                Dim messages As New List(Of String)
-                SelectTab(window, "tabSetting", "OutdoorTabPage")
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
-                Click(window, "OperationOutdoorNewToolStripMenuItem")
-                Dim listed As New List(Of String)
-                AnsweringMessages(messages, Sub() ClickCell(sheet, 3, 0),
-                    Sub(dialog)
-                        Find(Of RadioButton)(dialog, "EtcRadioButton").Checked = True
-                        Dim list As SettingSheet = Find(Of SettingSheet)(dialog, "shtOutdoor")
-                        listed.AddRange(Enumerable.Range(0, list.MaxRows).Select(Function(r) list.GetText(0, r)))
-                        list.ActivePosition = New Position(0, 1)
-                        Find(Of Button)(dialog, "btnOK").PerformClick()
-                        If dialog.Visible Then dialog.Close()
-                    End Sub)
-                Assert.That(listed, [Is].EqualTo({"OU-080", "OU-160"}))
-                Assert.That({sheet.GetText(3, 0), sheet.GetText(4, 0), sheet.GetText(6, 0)}, [Is].EqualTo({"OU-160", "OU-080", "1"}))
-                SelectRows(sheet, 0)
-                Click(window, "OperationOutdoorCopyToolStripMenuItem")
-                Assert.That(messages, [Is].Empty)
-
-                Dim saved As Midarel.Entity.Settings = SaveAs(window)
-                Assert.That(saved.OutdoorSettings.Select(Function(o) o.CombinatedModel & "/" & o.ModelName & "/" & o.ModelNo & "/" & o.CapacityNo), [Is].EqualTo({"OU-160/OU-080/1/2", "OU-160/OU-080/1/2"}))
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim messages As New List(Of String)
+        SelectTab(window, "tabSetting", "OutdoorTabPage")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
+        Click(window, "OperationOutdoorNewToolStripMenuItem")
+        Dim listed As New List(Of String)
+        AnsweringMessages(messages, Sub() ClickCell(sheet, 3, 0),
+            Sub(dialog)
+                Find(Of RadioButton)(dialog, "EtcRadioButton").Checked = True
+                Dim list As SettingSheet = Find(Of SettingSheet)(dialog, "shtOutdoor")
+                listed.AddRange(Enumerable.Range(0, list.MaxRows).Select(Function(r) list.GetText(0, r)))
+                list.ActivePosition = New Position(0, 1)
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+                If dialog.Visible Then dialog.Close()
             End Sub)
-        Dim reopened As New List(Of String)
-        Dim settings As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(_path)
-        Dim messagesOnOpen As New List(Of String)
-        WithWindow(settings, messagesOnOpen, Sub(window) reopened.Add(Find(Of SettingSheet)(window, "shtOutdoor").GetText(3, 1)))
-        Assert.That(reopened, [Is].EqualTo({"OU-160"}))
+        Assert.That(listed, [Is].EqualTo({"OU-080", "OU-160"}))
+        Assert.That({sheet.GetText(3, 0), sheet.GetText(4, 0), sheet.GetText(6, 0)}, [Is].EqualTo({"OU-160", "OU-080", "1"}))
+        SelectRows(sheet, 0)
+        Click(window, "OperationOutdoorCopyToolStripMenuItem")
+        Assert.That(messages, [Is].Empty)
+
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Assert.That(saved.OutdoorSettings.Select(Function(o) o.CombinatedModel & "/" & o.ModelName & "/" & o.ModelNo & "/" & o.CapacityNo), [Is].EqualTo({"OU-160/OU-080/1/2", "OU-160/OU-080/1/2"}))
+        Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 1), [Is].EqualTo("OU-160"))
     End Sub
 
     ''' <summary>
@@ -200,35 +216,27 @@ Public Class SfcConfigurationWindowTests
     ''' </summary>
     <Test>
     Public Sub Chiller_InterfaceSettingPage_ShowsTheWebConvertersChannelsAndKeepsTheirFunction()
-        WithNewWindow(Midarel.SystemTypes.Chiller,
-            Sub(window)
-                SelectTab(window, "tabSetting", "ServerTabPage")
-                Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
-                Type(servers, 5, 0, "1")
-                Type(servers, 6, 0, "1")
-                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
-                Dim combo As ComboBox = Find(Of ComboBox)(window, "cmbServer")
-                Assert.That(combo.Items.Cast(Of Object)().Select(Function(o) o.ToString()), [Is].EqualTo({window.Settings.WebServerSetting.MasterName}))
-                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
-                Dim pulse As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingPulse")
-                Assert.That(Enumerable.Range(0, dio.MaxRows).Count(Function(r) Not dio.Rows(r).Hidden), [Is].EqualTo(8))
-                Assert.That(Enumerable.Range(0, pulse.MaxRows).Count(Function(r) Not pulse.Rows(r).Hidden), [Is].EqualTo(8))
-                Assert.That(dio.Parent, [Is].Not.Null)
-                Type(dio, 0, 2, "Demand")
-                Type(dio, 1, 2, "Inverted")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        SelectTab(window, "tabSetting", "ServerTabPage")
+        Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+        Type(servers, 5, 0, "1")
+        Type(servers, 6, 0, "1")
+        SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+        Dim combo As ComboBox = Find(Of ComboBox)(window, "cmbServer")
+        Assert.That(combo.Items.Cast(Of Object)().Select(Function(o) o.ToString()), [Is].EqualTo({window.Settings.WebServerSetting.MasterName}))
+        Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+        Dim pulse As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingPulse")
+        Assert.That(Enumerable.Range(0, dio.MaxRows).Count(Function(r) Not dio.Rows(r).Hidden), [Is].EqualTo(8))
+        Assert.That(Enumerable.Range(0, pulse.MaxRows).Count(Function(r) Not pulse.Rows(r).Hidden), [Is].EqualTo(8))
+        Assert.That(dio.Parent, [Is].Not.Null)
+        Type(dio, 0, 2, "Demand")
+        Type(dio, 1, 2, "Inverted")
 
-                Dim saved As Midarel.Entity.Settings = SaveAs(window)
-                Dim channel As Midarel.Entity.Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
-                Assert.That({channel.IOFunction, CType(channel.SignalLogic, Integer)}, [Is].EqualTo({Midarel.IOFunctions.Demand, 1}))
-            End Sub)
-        Dim shown As New List(Of String)
-        WithWindow(New SFC.Manager.SettingManager().Read(_path), New List(Of String),
-            Sub(window)
-                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
-                shown.Add(dio.GetText(0, 2))
-                shown.Add(dio.GetText(1, 2))
-            End Sub)
-        Assert.That(shown, [Is].EqualTo({"Demand", "Inverted"}))
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim channel As Midarel.Entity.Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
+        Assert.That({channel.IOFunction, CType(channel.SignalLogic, Integer)}, [Is].EqualTo({Midarel.IOFunctions.Demand, 1}))
+        dio = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingDio")
+        Assert.That({dio.GetText(0, 2), dio.GetText(1, 2)}, [Is].EqualTo({"Demand", "Inverted"}))
     End Sub
 
     ''' <summary>
@@ -237,21 +245,19 @@ Public Class SfcConfigurationWindowTests
     ''' </summary>
     <Test>
     Public Sub Standard_SystemTab_StoresControllerNoAndChecksTheDailyReportDate()
-        WithNewWindow(Midarel.SystemTypes.Standard,
-            Sub(window)
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
-                Type(sheet, 0, SystemSettingRows.ControllerNo, "2")
-                ' Cancel to "enter the date again?" puts the held date back.
-                Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.DailyReport, "tomorrow"), DialogResult.Cancel)
-                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.IsSetDefaultDay)}))
-                Assert.That(sheet.Rows(SystemSettingRows.DailyReport).ErrorText, [Is].Empty)
-                Assert.That(window.Settings.SystemSetting.DailyReport, [Is].EqualTo(Date.MinValue))
-                Assert.That(CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.DailyReport, "2026/12/01")), [Is].Empty)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Standard)
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
+        Type(sheet, 0, SystemSettingRows.ControllerNo, "2")
+        ' Cancel to "enter the date again?" puts the held date back.
+        Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.DailyReport, "tomorrow"), DialogResult.Cancel)
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.IsSetDefaultDay)}))
+        Assert.That(sheet.Rows(SystemSettingRows.DailyReport).ErrorText, [Is].Empty)
+        Assert.That(window.Settings.SystemSetting.DailyReport, [Is].EqualTo(Date.MinValue))
+        Assert.That(CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.DailyReport, "2026/12/01")), [Is].Empty)
 
-                Dim saved As Midarel.Entity.Settings = SaveAs(window)
-                Assert.That(saved.SystemSetting.ControllerNo, [Is].EqualTo(Midarel.ControllerNoTypes.No2))
-                Assert.That(saved.SystemSetting.DailyReport, [Is].EqualTo(New Date(2026, 12, 1)))
-            End Sub)
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Assert.That(saved.SystemSetting.ControllerNo, [Is].EqualTo(Midarel.ControllerNoTypes.No2))
+        Assert.That(saved.SystemSetting.DailyReport, [Is].EqualTo(New Date(2026, 12, 1)))
     End Sub
 
     <Test>
@@ -288,6 +294,205 @@ Public Class SfcConfigurationWindowTests
         Assert.IsEmpty(messages, String.Join(" / ", messages))
         Dim names As String() = settings.ZoneNameSetting.FloorNames.Select(Function(n) n.Name).ToArray()
         Assert.AreEqual({"Floor 7", "Floor 8"}, names.Skip(names.Length - 2).ToArray())
+    End Sub
+
+    <Test>
+    Public Sub ControlCommunication_NewBacnetTouch_RowsAreAddedEditedSavedAndReopened()
+        Dim messages As New List(Of String)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        SelectTab(window, "tabSetting", "ControlCommunicationTabPage")
+        ' New gives the controller's objects and the control priorities.
+        Dim objects As SettingSheet = Find(Of SettingSheet)(window, "ControlObjectSheet")
+        Dim priorities As SettingSheet = Find(Of SettingSheet)(window, "ControlPrioritySheet")
+        Assert.That(objects.MaxRows, [Is].EqualTo(12))
+        Assert.That(priorities.MaxRows, [Is].EqualTo(7))
+        AnsweringMessages(messages,
+            Sub()
+                Type(objects, 2, 0, "Head office")
+                Type(priorities, 1, 4, "2")
+                SelectTab(window, "ControlCommunicationTabControl", "ControlLinkTabPage")
+                Find(Of Button)(window, "ControlLinkAddButton").PerformClick()
+                Find(Of Button)(window, "ControlLinkAddButton").PerformClick()
+                Type(Find(Of SettingSheet)(window, "ControlLinkSheet"), 0, 0, "192.168.001.020")
+                Type(Find(Of SettingSheet)(window, "ControlLinkSheet"), 1, 0, "5")
+                SelectRows(Find(Of SettingSheet)(window, "ControlLinkSheet"), 1)
+                Find(Of Button)(window, "ControlLinkDeleteButton").PerformClick()
+                SelectTab(window, "ControlCommunicationTabControl", "ControlPartnerTabPage")
+                Find(Of Button)(window, "ControlPartnerAddButton").PerformClick()
+                Type(Find(Of SettingSheet)(window, "ControlPartnerSheet"), 0, 0, "10.0.0.7")
+                Type(Find(Of SettingSheet)(window, "ControlPartnerSheet"), 1, 0, "Annex")
+                SelectTab(window, "ControlCommunicationTabControl", "ControlForeignDeviceTabPage")
+                Find(Of Button)(window, "ControlForeignDeviceAddButton").PerformClick()
+                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 0, 0, "3")
+                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 1, 0, "10.0.0.8")
+            End Sub)
+        ' Only the delete asks (286).
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(286)}))
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Assert.That(saved.ControlObjects(0).Name, [Is].EqualTo("Head office"))
+        Assert.That(saved.ControlPriorities(4).Priority, [Is].EqualTo(2))
+        Assert.That(saved.LinkControllers.Select(Function(l) l.IPAddress & "/" & l.IndoorInputNo1), [Is].EqualTo({"192.168.1.20/5"}))
+        Assert.That(saved.CommunicationPartners.Select(Function(p) p.IPAddress & "/" & p.Name), [Is].EqualTo({"10.0.0.7/Annex"}))
+        Assert.That(saved.ForeignDevices.Select(Function(d) d.SystemNo & "/" & d.IPAddress), [Is].EqualTo({"3/10.0.0.8"}))
+        ' Opened again, the sheets show the file's rows.
+        window = Reopen()
+        Assert.That(Find(Of SettingSheet)(window, "ControlLinkSheet").GetText(0, 0), [Is].EqualTo("192.168.1.20"))
+        Assert.That(Find(Of SettingSheet)(window, "ControlObjectSheet").GetText(2, 0), [Is].EqualTo("Head office"))
+        Assert.That(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet").GetText(1, 0), [Is].EqualTo("10.0.0.8"))
+    End Sub
+
+    <Test>
+    Public Sub ControlIndoor_SetReleaseAndMode_AreSavedForTheIndoorUnits()
+        Dim window As SystemConfigurationWindow = OpenFile(Midarel.SystemTypes.BACnet, 7, Midarel.ServerTypes.Touch080,
+            Sub(settings)
+                AddIndoorUnits(settings, "Hall", "Office")
+                settings.ServerSettings(0).DigitalIOCount = 1
+                settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
+                settings.ServerSettings(0).DigitalIOInterface(0).Channels(1).IOFunction = Midarel.IOFunctions.FireAlarm
+            End Sub)
+        Dim messages As New List(Of String)
+        SelectTab(window, "tabSetting", "ControlIndoorTabPage")
+        Dim demand As SettingSheet = Find(Of SettingSheet)(window, "ControlDemandSheet")
+        Dim fire As SettingSheet = Find(Of SettingSheet)(window, "ControlFireAlarmSheet")
+        Dim mode As SettingSheet = Find(Of SettingSheet)(window, "ControlModeSheet")
+        ' One row per indoor unit, one column per channel of the tab's function.
+        Assert.That(demand.MaxRows, [Is].EqualTo(2))
+        Assert.That(demand.MaxColumns, [Is].EqualTo(2))
+        ' The buttons' captions come from the control resource (the designer's Japanese has no glyphs in Mono's font).
+        Assert.That({Find(Of Button)(window, "ControlSetupActionButton").Text, Find(Of Button)(window, "ControlReleaseActionButton").Text}, [Is].EqualTo({"Set", "Release"}))
+        AnsweringMessages(messages,
+            Sub()
+                SelectTab(window, "ControlIndoorTabControl", "ControlDemandTabPage")
+                Find(Of ComboBox)(window, "ControlLevelComboBox").SelectedValue = 2
+                demand.ActivePosition = New Position(1, 1)
+                Find(Of Button)(window, "ControlSetupActionButton").PerformClick()
+                SelectTab(window, "ControlIndoorTabControl", "ControlFireAlarmTabPage")
+                fire.UIReSelection(New Range(1, 0, 1, 1))
+                Find(Of Button)(window, "ControlSetupActionButton").PerformClick()
+                fire.UIReSelection(New Range(1, 0, 1, 0))
+                Find(Of Button)(window, "ControlReleaseActionButton").PerformClick()
+                SelectTab(window, "ControlIndoorTabControl", "ControlModeTabPage")
+                mode.ActivePosition = New Position(2, 0)
+                PressKey(mode, Keys.Space)
+                Type(mode, 7, 0, "24")
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(demand.GetText(1, 1), [Is].EqualTo("2"))
+        Dim saved As Midarel.Entity.Settings = Save(window)
+        Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
+        Dim demandNo As Integer = saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio)
+        Assert.That(units.Select(Function(u) u.DemandChannel & "/" & u.DemandLevel), [Is].EqualTo({"0/-1", demandNo & "/2"}))
+        Assert.That(units.Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
+        Assert.That(units(0).ControlLink.Mode.OperationMode, [Is].EqualTo(2))
+        Assert.That(units(0).ControlLink.Mode.HeatSetTemperature, [Is].EqualTo(24.0))
+    End Sub
+
+    <Test>
+    Public Sub Demand_DemandChannel_ShowsTheDemandTabsWhoseLevelsAreSaved()
+        Dim window As SystemConfigurationWindow = OpenFile(Midarel.SystemTypes.TSC1, 2, Midarel.ServerTypes.TypeCT,
+            Sub(settings)
+                AddIndoorUnits(settings, "Hall", "Office")
+                settings.OutdoorSettings.Add(New Midarel.Entity.OutdoorSetting With {.No = 1, .UnitName = "Roof"})
+                settings.ServerSettings(0).DigitalIOCount = 1
+                settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
+            End Sub)
+        Dim messages As New List(Of String)
+        SelectTab(window, "tabSetting", "DemandTabPage")
+        Dim indoor As SettingSheet = Find(Of SettingSheet)(window, "DemandIndoorSheet")
+        Dim outdoor As SettingSheet = Find(Of SettingSheet)(window, "DemandOutdoorSheet")
+        Assert.That(indoor.MaxRows, [Is].EqualTo(2))
+        Assert.That(indoor.Columns(5).Hidden, [Is].False)
+        Assert.That({Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, Find(Of Button)(window, "DemandOutdoorReleaseActionButton").Text}, [Is].EqualTo({"Set", "Release"}))
+        AnsweringMessages(messages,
+            Sub()
+                indoor.ActivePosition = New Position(0, 0)
+                Find(Of ComboBox)(window, "DemandIndoorComboBox").SelectedValue = 3
+                Find(Of Button)(window, "DemandIndoorSetupActionButton").PerformClick()
+                indoor.ActivePosition = New Position(0, 1)
+                Find(Of Button)(window, "DemandIndoorSetupActionButton").PerformClick()
+                Find(Of Button)(window, "DemandIndoorReleaseActionButton").PerformClick()
+                SelectTab(window, "DemandTabControl", "DemandOutdoorTabPage")
+                outdoor.ActivePosition = New Position(0, 0)
+                Find(Of ComboBox)(window, "DemandOutdoorComboBox").SelectedValue = 60
+                Find(Of Button)(window, "DemandOutdoorSetupActionButton").PerformClick()
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(indoor.GetText(5, 0), [Is].EqualTo("Demand level 3"))
+        Dim saved As Midarel.Entity.Settings = Save(window)
+        Assert.That(saved.ZoneSetting.GetIndoorList().Select(Function(u) u.DemandLevel), [Is].EqualTo({3, -1}))
+        Assert.That(saved.OutdoorSettings(0).DemandLevel, [Is].EqualTo(60))
+    End Sub
+
+    <Test>
+    Public Sub DigitalIOEquipment_NewCopyMultiCopyDeleteAndEdit_AreSaved()
+        Dim messages As New List(Of String)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.WirelessDIO, "TSC128")
+        SelectTab(window, "tabSetting", "DigitalIOEquipmentTabPage")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtDigitalIOEquipment")
+        AnsweringMessages(messages,
+            Sub()
+                Click(window, "OperationDigitalIOEquipmentNewToolStripMenuItem")
+                Type(sheet, 4, 0, "Pump 1")
+                Type(sheet, 15, 0, "0.8")
+                Type(sheet, 16, 0, "12")
+                SelectRows(sheet, 0)
+                Click(window, "OperationDigitalIOEquipmentCopyToolStripMenuItem")
+                SelectRows(sheet, 1)
+            End Sub)
+        ' Multi copy: the count is typed into the copy dialog.
+        AnsweringMessages(messages, Sub() Click(window, "OperationDigitalIOEquipmentMultiCopyToolStripMenuItem"),
+            Sub(dialog)
+                Find(Of NumericUpDown)(dialog, "nudUnitCount").Text = "2"
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+            End Sub)
+        AnsweringMessages(messages,
+            Sub()
+                SelectRows(sheet, 2)
+                Click(window, "OperationDigitalIOEquipmentDeleteToolStripMenuItem")
+            End Sub)
+        ' Only the delete asks.
+        Assert.That(messages.Count, [Is].EqualTo(1))
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Assert.That(saved.DigitalIOEquipmentSettings.Select(Function(d) d.EquipmentName), [Is].EqualTo({"Pump 1", "Pump 2", "Pump 4"}))
+        Assert.That(saved.DigitalIOEquipmentSettings(0).PowerFactor, [Is].EqualTo(0.8))
+        Assert.That(saved.DigitalIOEquipmentSettings(0).EquipmentNumber, [Is].EqualTo(12))
+        window = Reopen()
+        Assert.That(Find(Of SettingSheet)(window, "shtDigitalIOEquipment").GetText(4, 2), [Is].EqualTo("Pump 4"))
+    End Sub
+
+    <Test>
+    Public Sub SystemEventPriority_AnsweredYes_GoesToTheNewFilesControlObjects()
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
+        Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.PriorityOfEvent, "5"), DialogResult.Yes)
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(MessageCodes.ChangePriority)}))
+        Assert.That(window.Settings.ControlObjects.Select(Function(o) o.EventPriority).Distinct(), [Is].EqualTo({5}))
+    End Sub
+
+    <Test>
+    Public Sub Demand_NewTouchCT_ADemandChannelOnTheInterfacePageBringsTheTabBack()
+        Dim messages As New List(Of String)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.TSC1, "TSC1 CT")
+        Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
+        AnsweringMessages(messages,
+            Sub()
+                ' The server's DIO count on Server Setting, then the first channel's function on the interface page.
+                Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 9, "1")
+                SelectTab(window, "tabSetting", "ServerTabPage")
+                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+                dio.ActivePosition = New Position(0, 0)
+                dio.EditState = True
+                dio.ActiveCell.Value = CInt(Midarel.IOFunctions.Demand)
+                dio.EditState = False
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        ' The page taken off at start has its control resource too: levels to choose, captions.
+        Assert.That(Find(Of ComboBox)(window, "DemandIndoorComboBox").Items.Count, [Is].EqualTo(4))
+        Assert.That(Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, [Is].EqualTo("Set"))
+        Assert.That(SaveAs(window).ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
     End Sub
 
 End Class
