@@ -22,13 +22,6 @@ Partial Public Module WindowDriver
         Return window
     End Function
 
-    ''' <summary>Opens the main window (OpenWindow), runs act on it and closes it.</summary>
-    Public Sub WithWindow(ByVal messages As List(Of String), ByVal act As Action(Of MainWindow))
-        Using window As MainWindow = OpenWindow(messages)
-            AnsweringMessages(messages, Sub() act(window))
-        End Using
-    End Sub
-
     ''' <summary>
     ''' Runs act with the controller stand-in started on a new data folder (act gets the folder),
     ''' then stops it and removes the folder.

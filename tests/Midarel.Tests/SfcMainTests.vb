@@ -4,9 +4,12 @@ Imports System.Reflection
 Imports System.Threading
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
+Imports NPOI.HSSF.UserModel
+Imports PSC.Framework.Globalization.Localizer
 
 ''' <summary>
-''' MidarelSFC's start window and what it opens: system select, model editor, engineer file.
+''' MidarelSFC's start window and what it opens: system select, model editor, engineer file, the
+''' recent files, templates and the model list, data convert, initialization and version.
 ''' </summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcMainTests
@@ -44,7 +47,7 @@ Public Class SfcMainTests
         settings.SystemModelNo = modelNo
         settings.Frequency = 50
         settings.Customer = "Europe"
-        Call New SFC.Manager.SettingManager().Write(path, settings)
+        Call New Midarel.SFC.Manager.SettingManager().Write(path, settings)
         Return path
     End Function
 
@@ -106,34 +109,6 @@ Public Class SfcMainTests
             End Using
         Finally
             IO.File.Delete(path)
-        End Try
-    End Sub
-
-    <Test>
-    Public Sub DataConvertDialog_Convert_WritesTheDestinationModelsFile()
-        Dim source As String = WriteSetting(Midarel.SystemTypes.CM, 1)
-        Dim destination As String = source & ".out.msf"
-        Try
-            Using dialog As New DataConvertDialog()
-                dialog.Parameter = New Parameter()
-                dialog.Parameter.SystemModelNameEntity = New SFC.Manager.CorrespondenceModelManager().Read()
-                dialog.Show()
-                Find(Of TextBox)(dialog, "SourceFilePathTextBox").Text = source
-                ' The file chooses the source system and model; the destination follows the system.
-                Assert.That(Find(Of ComboBox)(dialog, "SourceSystemComboBox").SelectedValue, [Is].EqualTo(CInt(Midarel.SystemTypes.CM)))
-                Dim models As ComboBox = Find(Of ComboBox)(dialog, "DestinationModelComboBox")
-                models.SelectedIndex = models.FindStringExact("CM (2nd)")
-                Find(Of TextBox)(dialog, "DestinationFilePathTextBox").Text = destination
-                Dim messages As List(Of String) = CloseMessages(Sub() Find(Of Button)(dialog, "ConvertActionButton").PerformClick())
-                Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(2102)}))
-                Assert.That(dialog.IsConverted, [Is].True)
-            End Using
-            Dim converted As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(destination)
-            Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
-            Assert.That(converted.Customer, [Is].EqualTo("Europe"))
-        Finally
-            IO.File.Delete(source)
-            IO.File.Delete(destination)
         End Try
     End Sub
 
@@ -301,6 +276,68 @@ Public Class SfcMainTests
                 Assert.That(window.IsSecretMode, [Is].True)
                 Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
             End Sub)
+    End Sub
+
+    <Test>
+    Public Sub ModelList_UnitTypeColumn_NamesTheUnitType()
+        Dim list As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        Try
+            Using window As MainWindow = NewMainWindow()
+                Dim messages As List(Of String) = ChoosingFile(list, Sub() Click(window, "ToolTemplateModelListToolStripMenuItem"))
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(3)}))
+            End Using
+            Using stream As New FileStream(list, FileMode.Open, FileAccess.Read)
+                Dim book As New HSSFWorkbook(stream)
+                Assert.That(book.GetSheet("Indoor").GetRow(1).GetCell(4).StringCellValue, [Is].EqualTo("SMMS"))
+                Assert.That(book.GetSheet("Outdoor").GetRow(1).GetCell(0).StringCellValue, [Is].EqualTo("SMMS"))
+            End Using
+        Finally
+            IO.File.Delete(list)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub DataConvert_EveryDestinationSystem_HasAModelToConvertTo()
+        Dim source As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Dim destination As String = source & ".out.msf"
+        Dim sourceSystem As Object = Nothing
+        Dim isConverted As Boolean = False
+        Dim unconvertible As New List(Of String)
+        Dim messages As New List(Of String)
+        Try
+            Using window As MainWindow = NewMainWindow()
+                AnsweringMessages(messages,
+                    Sub() Click(window, "ToolDataConvertToolStripMenuItem"),
+                    Sub(dialog As Form)
+                        Find(Of TextBox)(dialog, "SourceFilePathTextBox").Text = source
+                        ' The file chooses the source system and model.
+                        sourceSystem = Find(Of ComboBox)(dialog, "SourceSystemComboBox").SelectedValue
+                        Dim systems As ComboBox = Find(Of ComboBox)(dialog, "DestinationSystemComboBox")
+                        Dim models As ComboBox = Find(Of ComboBox)(dialog, "DestinationModelComboBox")
+                        For Each system As ResourceItem In DirectCast(systems.DataSource, List(Of ResourceItem))
+                            systems.SelectedValue = system.Value
+                            If models.SelectedValue Is Nothing Then unconvertible.Add(system.Content)
+                        Next
+                        systems.SelectedValue = CInt(Midarel.SystemTypes.Picoss_GX)
+                        models.SelectedIndex = models.FindStringExact("GX terminal")
+                        Find(Of TextBox)(dialog, "DestinationFilePathTextBox").Text = destination
+                        Find(Of Button)(dialog, "ConvertActionButton").PerformClick()
+                        isConverted = DirectCast(dialog, DataConvertDialog).IsConverted
+                        dialog.Close()
+                    End Sub)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(2102)}))
+            End Using
+            Assert.That(sourceSystem, [Is].EqualTo(CInt(Midarel.SystemTypes.CM)))
+            Assert.That(isConverted, [Is].True)
+            Assert.That(unconvertible, [Is].Empty)
+            Dim converted As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(destination)
+            Assert.That(converted.SystemType, [Is].EqualTo(Midarel.SystemTypes.Picoss_GX))
+            Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
+            Assert.That(converted.Customer, [Is].EqualTo("Europe"))
+        Finally
+            IO.File.Delete(source)
+            IO.File.Delete(destination)
+        End Try
     End Sub
 
 End Class
