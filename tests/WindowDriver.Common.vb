@@ -3,10 +3,7 @@ Imports System.Configuration
 Imports System.IO
 Imports System.Reflection
 
-''' <summary>
-''' The helpers both test projects share (linked into each): controls and menu items by name,
-''' message boxes answered while a step runs, modal dialogs driven step by step, the controller stand-in.
-''' </summary>
+''' <summary>The helpers both test projects share (linked into each).</summary>
 Partial Public Module WindowDriver
 
     ''' <summary>The control of the name on form (searched through its children).</summary>
@@ -44,11 +41,7 @@ Partial Public Module WindowDriver
         Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
     End Function
 
-    ''' <summary>
-    ''' Runs act while each message box shown is answered OK and its text kept in messages; each
-    ''' dialog step runs once on the next other modal dialog opened (a dialog the last step opens
-    ''' gets the next step).
-    ''' </summary>
+    ''' <summary>Runs act answering message boxes OK (texts kept); each step runs on the next modal dialog.</summary>
     Public Sub AnsweringMessages(ByVal messages As List(Of String), ByVal act As Action, ByVal ParamArray dialogSteps() As Action(Of Form))
         Answering(messages, act, DialogResult.OK, dialogSteps)
     End Sub
@@ -86,11 +79,7 @@ Partial Public Module WindowDriver
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Shows form modally. The first step runs on form once it is up, each further step on the next
-    ''' modal form opened above it; a message box is answered OK (so a dialog asking before it closes
-    ''' can close) and its text kept in messages. Returns the form's result.
-    ''' </summary>
+    ''' <summary>Shows form modally, each step on the next modal form; message boxes answered OK. Returns its result.</summary>
     Public Function Drive(ByVal form As Form, ByVal messages As List(Of String), ByVal ParamArray steps() As Action(Of Form)) As DialogResult
         Dim pending As New Queue(Of Action(Of Form))(steps)
         Dim acted As New HashSet(Of Form)
@@ -126,20 +115,14 @@ Partial Public Module WindowDriver
         Return folder
     End Function
 
-    ''' <summary>
-    ''' Starts the controller stand-in on 127.0.0.1 with its files under data, on the tests' app
-    ''' setting ControllerPort (plus offset).
-    ''' </summary>
+    ''' <summary>Starts the controller stand-in on 127.0.0.1 on the tests' ControllerPort (plus offset).</summary>
     Public Function StartController(ByVal data As String, Optional ByVal offset As Integer = 0) As ControllerDevice.ControllerServer
         Dim device As New ControllerDevice.ControllerServer(data, Integer.Parse(ConfigurationManager.AppSettings("ControllerPort")) + offset)
         device.Start()
         Return device
     End Function
 
-    ''' <summary>
-    ''' The dialog steps of the splash window's password (Help): a click in the splash's clickable
-    ''' range (after onSplash, when given), then password typed into the password dialog and OK.
-    ''' </summary>
+    ''' <summary>Dialog steps of the splash's password: a click in its range (after onSplash), the password and OK.</summary>
     Public Function PasswordSteps(ByVal password As String, Optional ByVal onSplash As Action(Of Form) = Nothing) As Action(Of Form)()
         Return {Sub(splash)
                     If onSplash IsNot Nothing Then onSplash(splash)
@@ -154,10 +137,7 @@ Partial Public Module WindowDriver
 
 End Module
 
-''' <summary>
-''' A fixture whose every test has the controller stand-in started (StartController) on a new
-''' temporary folder, its files under _data; stopped and the folder removed after the test.
-''' </summary>
+''' <summary>A fixture whose every test has the controller stand-in started on a new folder (_data).</summary>
 Public MustInherit Class ControllerFixture
 
     Protected _folder As String

@@ -7,9 +7,7 @@ Imports Midarel.Entity
 Imports Midarel.IT
 Imports Midarel.IT.Measurement
 
-''' <summary>
-''' MidarelIT のダイアログ: 警告、復元・アップグレードのフォルダ確認、進捗（残り時間、キャンセル）、言語の保存。
-''' </summary>
+''' <summary>MidarelIT のダイアログ: 警告、フォルダ確認、進捗、言語の保存。</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class ITDialogTests
 
@@ -31,9 +29,7 @@ Public Class ITDialogTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' CheckFolder の例外メッセージ。通れば Nothing。
-    ''' </summary>
+    ''' <summary>CheckFolder の例外メッセージ。通れば Nothing。</summary>
     Private Function CheckFolderMessage(ByVal dialog As Form, ByVal folder As String) As String
         Try
             dialog.GetType().GetMethod("CheckFolder", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {folder})
@@ -44,10 +40,7 @@ Public Class ITDialogTests
         End Try
     End Function
 
-    ''' <summary>
-    ''' Startup: a second MidarelIT exits while the first runs. Mono names another managed process
-    ''' after its executable, so both run under a copy of the runtime named MidarelIT (README).
-    ''' </summary>
+    ''' <summary>A second MidarelIT exits while the first runs (both under a runtime copy named MidarelIT, README).</summary>
     <Test>
     Public Sub SecondInstance_ExitsWhileTheFirstRuns()
         Dim runtime As String = Path.Combine(_folder, "MidarelIT")

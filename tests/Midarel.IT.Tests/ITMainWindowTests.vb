@@ -9,11 +9,7 @@ Imports System.Text
 Imports System.Threading
 Imports Midarel.IT
 
-''' <summary>
-''' MidarelIT の MainWindow: 起動時の選択、システム・機種による有効/無効（機種の既定アドレスと Ping）、実行とツールの操作、
-''' 応答が途中で切れるダウンロード、シークレットモード。
-''' データは実行フォルダの CorrespondenceModel.xml / SystemModelDefault.xml / Bms.xml / Resources\en\MainWindow.xml。
-''' </summary>
+''' <summary>MidarelIT の MainWindow: 起動時の選択、システム・機種による有効/無効、実行とツール、シークレットモード。</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class ITMainWindowTests
 
@@ -107,11 +103,7 @@ Public Class ITMainWindowTests
         Assert.That(text, Does.Contain("Sent = 4, Received = 4, Lost = 0 (0% loss)"))
     End Sub
 
-    ''' <summary>
-    ''' Execute (setting, GX server): the trend question (206) and the warning are answered, the
-    ''' progress dialog follows the operation on the controller to its end (405); the setting,
-    ''' layout and trend groups go, the others stay.
-    ''' </summary>
+    ''' <summary>Execute (setting, GX server) through the progress dialog: the setting, layout and trend groups go.</summary>
     <Test>
     Public Sub Execute_Setting_DeletesTheSettingGroupsThroughTheProgressDialog()
         WithController(
@@ -161,10 +153,7 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
-    ''' <summary>
-    ''' Help > About: a click in the splash's range asks the password; the right one turns secret
-    ''' mode on (the language menu and the debug window show).
-    ''' </summary>
+    ''' <summary>Help > About: the right password turns secret mode on.</summary>
     <Test>
     Public Sub HelpAbout_PasswordTurnsOnSecretMode()
         Dim messages As New List(Of String)
@@ -187,10 +176,7 @@ Public Class ITMainWindowTests
         Assert.That(Find(Of Button)(_window, "PingButton").Enabled, [Is].True)
     End Sub
 
-    ''' <summary>
-    ''' Tool > Search object log download from a controller whose connection drops half way
-    ''' through the file (the reply ends before its Content-Length): the operation fails (406).
-    ''' </summary>
+    ''' <summary>Search object log download whose reply ends before its Content-Length fails (406).</summary>
     <Test>
     Public Sub Download_ReplyCutShort_Fails()
         Dim folder As String = NewFolder("itcut")
@@ -211,10 +197,7 @@ Public Class ITMainWindowTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Answers each request on its own connection: a download announces 1000 bytes, sends 10 and
-    ''' closes; anything else answers "OK".
-    ''' </summary>
+    ''' <summary>A download announces 1000 bytes, sends 10 and closes; anything else answers "OK".</summary>
     Private Shared Sub Serve(ByVal listener As TcpListener)
         Do
             Dim client As TcpClient

@@ -6,10 +6,7 @@ Imports Midarel.Entity
 Imports Midarel.IT.Controller
 Imports PSC.Framework.Net.Scripts
 
-''' <summary>
-''' MidarelIT's OperationController against the controller stand-in on 127.0.0.1 (port: app
-''' setting ControllerPort of the tests) with a temporary data folder.
-''' </summary>
+''' <summary>MidarelIT's OperationController against the controller stand-in on 127.0.0.1.</summary>
 <TestFixture>
 Public Class OperationControllerTests
     Inherits ControllerFixture
@@ -34,9 +31,7 @@ Public Class OperationControllerTests
         Return folder
     End Function
 
-    ''' <summary>
-    ''' Runs begin and waits for the last state (Completed or Failed); returns every state event.
-    ''' </summary>
+    ''' <summary>Runs begin and waits for the last state; returns every state event.</summary>
     Private Function Run(ByVal begin As Action(Of OperationController, ServerEntity), ByVal server As ServerEntity,
                          Optional ByVal prepare As Action(Of OperationController) = Nothing) As List(Of ProcessStateChangedEventArgs)
         Dim states As New List(Of ProcessStateChangedEventArgs)
@@ -105,9 +100,7 @@ Public Class OperationControllerTests
         Assert.That(DeviceFile(_data, "groups/Trend1/day.trd"), [Is].EqualTo("t1"))
     End Sub
 
-    ''' <summary>
-    ''' As ProgressDialog does when the same-version question is answered No.
-    ''' </summary>
+    ''' <summary>As ProgressDialog does when the same-version question is answered No.</summary>
     <Test>
     Public Sub Cancel_AtCheckUpgradeVersion_EndsCanceledThenFailed()
         PutFile(_data, "versions.txt", "ROM=1.0" & vbLf & "WEB=2.0")

@@ -4,10 +4,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Midarel.IT
 
-''' <summary>
-''' MidarelIT's own part of the helpers (the shared part is WindowDriver.Common.vb): the main window
-''' opened as Startup opens it, the stand-in's files, the warning dialog confirmed.
-''' </summary>
+''' <summary>MidarelIT's own helpers (the shared part is WindowDriver.Common.vb).</summary>
 Partial Public Module WindowDriver
 
     ''' <summary>Opens the main window as Startup does (after the splash). Messages shown meanwhile are answered OK and kept.</summary>
@@ -22,10 +19,7 @@ Partial Public Module WindowDriver
         Return window
     End Function
 
-    ''' <summary>
-    ''' Runs act with the controller stand-in started on a new data folder (act gets the folder),
-    ''' then stops it and removes the folder.
-    ''' </summary>
+    ''' <summary>Runs act with the controller stand-in started on a new data folder, then stops it.</summary>
     Public Sub WithController(ByVal act As Action(Of String))
         Dim data As String = NewFolder("device")
         Dim device As ControllerDevice.ControllerServer = StartController(data)

@@ -4,18 +4,11 @@ Imports System.Reflection
 Imports System.Threading
 Imports Midarel.SFC
 
-''' <summary>
-''' The operations and dialogs of MidarelSFC's system configuration window (check before output,
-''' zone name tree, USB output, mail / TCC-LINK / BACnet setting, tenant setting, level names,
-''' server addresses), under Xvfb.
-''' </summary>
+''' <summary>The system configuration window's operations and dialogs.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationDialogTests
 
-    ''' <summary>
-    ''' Runs act while message boxes are answered OK (their texts kept in messages) and stepToRun
-    ''' runs once on the first dialog of type T shown.
-    ''' </summary>
+    ''' <summary>Runs act answering message boxes OK; stepToRun runs once on the first dialog of type T shown.</summary>
     Private Shared Sub OnDialog(Of T As Form)(ByVal messages As List(Of String), ByVal act As Action, ByVal stepToRun As Action(Of T))
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,

@@ -6,12 +6,7 @@ Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 Imports Midarel.SFC.UI.Forms.Control
 
-''' <summary>
-''' MidarelSFC's configuration window opened by the main window (File > New, or a file from the
-''' recent files), tab by tab: zones and indoor units, outdoor model, interface setting page, system
-''' tab, control communication, control indoor, demand and digital I/O equipment; edits saved and
-''' read back from the file.
-''' </summary>
+''' <summary>MidarelSFC's configuration window opened from the main window, tab by tab, edits saved and read back.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcConfigurationWindowTests
 
@@ -76,11 +71,7 @@ Public Class SfcConfigurationWindowTests
         Next
     End Sub
 
-    ''' <summary>
-    ''' Chiller: child zones are added from the tree's menu, renamed and deleted; units are added
-    ''' (new, copy, multi copy), one deleted, models chosen in the indoor model dialog from column 7
-    ''' and by Ctrl+V, and units dragged to a second zone; the saved file keeps zones and units.
-    ''' </summary>
+    ''' <summary>Chiller: zones and indoor units edited from the tree and the indoor sheet are saved.</summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
         Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
@@ -141,10 +132,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
     End Sub
 
-    ''' <summary>
-    ''' Secret mode: a unit given a custom model in the indoor model dialog is listed on the Other
-    ''' tab, where its file write setting is edited and saved.
-    ''' </summary>
+    ''' <summary>Secret mode: a custom unit is listed on the Other tab, its file write setting saved.</summary>
     <Test>
     Public Sub Chiller_SecretMode_OtherTabListsCustomUnits()
         _main.IsSecretMode = True
@@ -176,11 +164,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
     End Sub
 
-    ''' <summary>
-    ''' Outdoor model: the select dialog lists the model names; the choice gives the row its model,
-    ''' model name (the first combined model) and model No., which a copy keeps and the saved file
-    ''' holds, and a reopened file shows.
-    ''' </summary>
+    ''' <summary>Outdoor model chosen in the dialog: copied, saved and shown again when reopened.</summary>
     <Test>
     Public Sub Chiller_OutdoorModelChosenInTheDialog_IsCopiedSavedAndReopened()
         Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
@@ -209,11 +193,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 1), [Is].EqualTo("OU-160"))
     End Sub
 
-    ''' <summary>
-    ''' Interface setting page of a web-based system (Chiller): the server combo lists the web
-    ''' converter, whose digital I/O and pulse interfaces (counts typed on the server sheet) the
-    ''' page shows; a channel's function and logic are saved and shown again when reopened.
-    ''' </summary>
+    ''' <summary>Interface setting page (Chiller): the web converter's channels are saved and shown again.</summary>
     <Test>
     Public Sub Chiller_InterfaceSettingPage_ShowsTheWebConvertersChannelsAndKeepsTheirFunction()
         Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
@@ -239,10 +219,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That({dio.GetText(0, 2), dio.GetText(1, 2)}, [Is].EqualTo({"Demand", "Inverted"}))
     End Sub
 
-    ''' <summary>
-    ''' System tab (Standard): the Controller No. is stored; a Daily report that is no date gives
-    ''' the code's messages (not a date, enter again?) and keeps the date; a date is stored.
-    ''' </summary>
+    ''' <summary>System tab (Standard): Controller No. stored; a Daily report that is no date is refused.</summary>
     <Test>
     Public Sub Standard_SystemTab_StoresControllerNoAndChecksTheDailyReportDate()
         Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Standard)

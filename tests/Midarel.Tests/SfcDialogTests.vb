@@ -5,9 +5,7 @@ Imports System.Threading
 Imports Midarel.SFC
 Imports PSC.Framework.Net.Scripts
 
-''' <summary>
-''' MidarelSFC's splash, version/password route and debug window, run under Xvfb.
-''' </summary>
+''' <summary>MidarelSFC's splash, password and debug window.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcDialogTests
 

@@ -6,17 +6,11 @@ Imports Midarel.SFC.Entity
 Imports PSC.Framework.Attribute
 Imports PSC.Framework.UI.Forms.Control
 
-''' <summary>
-''' The rules of MidarelSFC's settings entities the windows rest on: rows written by name, gateway
-''' channel numbers and the message tables.
-''' </summary>
+''' <summary>The rules of MidarelSFC's settings entities the windows rest on.</summary>
 <TestFixture>
 Public Class SfcEntityTests
 
-    ''' <summary>
-    ''' shtSystem's rows and shtIndoor's columns 14-18 are written by the member name of their
-    ''' enum (SystemConfigurationWindow.8/11): every row in those ranges needs its property.
-    ''' </summary>
+    ''' <summary>Rows and columns the window writes by enum member name need their property.</summary>
     <Test>
     Public Sub RowsWrittenByNameHaveTheirProperties()
         Dim rows As New List(Of Midarel.SFC.SystemSettingRows)
@@ -64,10 +58,7 @@ Public Class SfcEntityTests
         Assert.That(indoor.GeneralChannel, [Is].EqualTo(18))
     End Sub
 
-    ''' <summary>
-    ''' The settings window numbers gateway channels ((server * 4 + interface) * 8 + channel + 1,
-    ''' SystemConfigurationWindow.23) and compares the units' channels with the sheets' numbers.
-    ''' </summary>
+    ''' <summary>Gateway channel numbers follow the window's formula and never repeat.</summary>
     <Test>
     Public Sub InterfaceChannelNumbersFollowTheWindowsFormula()
         Dim settings As New Midarel.Entity.Settings()

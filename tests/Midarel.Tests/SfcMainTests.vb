@@ -7,10 +7,7 @@ Imports Midarel.SFC.Entity
 Imports NPOI.HSSF.UserModel
 Imports PSC.Framework.Globalization.Localizer
 
-''' <summary>
-''' MidarelSFC's start window and what it opens: system select, model editor, engineer file, the
-''' recent files, templates and the model list, data convert, initialization and version.
-''' </summary>
+''' <summary>MidarelSFC's start window and what it opens.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcMainTests
 
@@ -112,11 +109,7 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Runs act on the main window as Startup makes it (no message at start), with one setting
-    ''' file of the system's model in the history; prepare may change the file first. The window
-    ''' closes and the file goes afterwards.
-    ''' </summary>
+    ''' <summary>Runs act on the main window with one setting file of the system's model in its history.</summary>
     Private Shared Sub WithMainWindow(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal act As Action(Of MainWindow, String), Optional ByVal prepare As Action(Of Midarel.Entity.Settings) = Nothing)
         Dim path As String = WriteSetting(systemType, modelNo)
         Try
@@ -235,10 +228,7 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Tool > Initialization starts the Initializer beside the program with "/nosplash" (here a
-    ''' script in its place that writes down its arguments).
-    ''' </summary>
+    ''' <summary>Tool > Initialization starts the Initializer with "/nosplash" (a script in its place).</summary>
     <Test>
     Public Sub MainWindow_Initialization_StartsTheInitializerWithNoSplash()
         Dim initializer As String = IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "MidarelIT.exe")
@@ -259,10 +249,7 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Help > Version shows the splash with the version; a click in its range asks the password,
-    ''' and the right one turns secret mode on (the language menu shows).
-    ''' </summary>
+    ''' <summary>Help > Version: the right password turns secret mode on (the language menu shows).</summary>
     <Test>
     Public Sub MainWindow_HelpVersion_PasswordTurnsOnSecretMode()
         WithMainWindow(Midarel.SystemTypes.CM, 1,

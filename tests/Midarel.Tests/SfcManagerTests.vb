@@ -6,10 +6,7 @@ Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 Imports PSC.Framework.Util
 
-''' <summary>
-''' MidarelSFC's managers and utilities: the added model list, the network rules, zone names
-''' and the control mode the windows rest on.
-''' </summary>
+''' <summary>MidarelSFC's managers and utilities the windows rest on.</summary>
 <TestFixture>
 Public Class SfcManagerTests
 

@@ -3,18 +3,11 @@ Imports System.Threading
 Imports Midarel.SFC
 Imports Midarel.SFC.UI.Forms.Control
 
-''' <summary>
-''' MidarelSFC's interface setting page: pulse channel edits of a system whose page shows the
-''' compliant controller, from File > New to the saved file and back.
-''' </summary>
+''' <summary>Compliant commercial: a pulse channel is saved in the compliant controller and shown again.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcPulseChannelTests
 
-    ''' <summary>
-    ''' File > New, FloorStandingCommercial: the compliant controller's Modbus count is typed on the
-    ''' server sheet, its pulse channels show on the interface setting page; a channel's function,
-    ''' pulse constant and name are saved into the compliant controller and shown again when reopened.
-    ''' </summary>
+    ''' <summary>Compliant commercial: a pulse channel is saved in the compliant controller and shown again.</summary>
     <Test>
     Public Sub CompliantCommercial_PulseChannel_IsSavedInTheCompliantControllerAndReopened()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SfcPulseChannelTests.msf")

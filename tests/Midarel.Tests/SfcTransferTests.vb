@@ -8,11 +8,7 @@ Imports Midarel.SFC.Controller
 Imports Midarel.SFC.Entity
 Imports Midarel.SFC.Manager
 
-''' <summary>
-''' MidarelSFC's talks with the controller: upload (the address the chosen file remembers, the
-''' overwrite choice and the file states, the ROM check), setting download, pulse download
-''' (OperationController) and the address search, against the controller stand-in on 127.0.0.1.
-''' </summary>
+''' <summary>MidarelSFC's talks with the controller stand-in on 127.0.0.1.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcTransferTests
     Inherits ControllerFixture
@@ -28,9 +24,7 @@ Public Class SfcTransferTests
         Return New ServerEntity() With {.Address = "127.0.0.1", .SystemType = CType(1, SystemTypes), .ServerType = CType(0, ServerTypes)}
     End Function
 
-    ''' <summary>
-    ''' Runs begin and waits for the last state; returns the StatusChanged event types in order.
-    ''' </summary>
+    ''' <summary>Runs begin and waits for the last state; returns the StatusChanged event types.</summary>
     Private Shared Function Run(ByVal begin As Action(Of OperationController), ByRef last As ProcessStateChangedEventArgs) As List(Of Integer)
         Dim events As New List(Of Integer)
         Dim finished As New ManualResetEvent(False)
@@ -65,10 +59,7 @@ Public Class SfcTransferTests
         Return param
     End Function
 
-    ''' <summary>
-    ''' The BACnet upload (I2S: BeginUploadBACnet) clears the setting the controller holds, then
-    ''' sends the setting and the folder.
-    ''' </summary>
+    ''' <summary>The BACnet upload clears the setting the controller holds, then sends the new one.</summary>
     <Test>
     Public Sub UploadWindow_BACnetUpload_ReplacesTheSettingTheControllerHolds()
         Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_I2S) With {.SystemModelNo = 1}
@@ -151,10 +142,7 @@ Public Class SfcTransferTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' The Excel template import as the main window runs it (Tool > Import > CM): the file is
-    ''' chosen, ProcessProgressDialog follows the import, the settings open in the configuration window.
-    ''' </summary>
+    ''' <summary>Tool > Import > CM: the imported settings open in the configuration window.</summary>
     <Test>
     Public Sub MainWindowImport_ProgressDialog_OpensTheImportedSettings()
         Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True)
@@ -198,11 +186,7 @@ Public Class SfcTransferTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' The upload window as MainWindow opens it (the parameter Startup makes), with a Picoss FX
-    ''' setting that remembers the controller's address chosen (as its browse button does) and the
-    ''' folder of its definition files.
-    ''' </summary>
+    ''' <summary>The upload window as MainWindow opens it, with a Picoss FX setting remembering the address.</summary>
     Private Function ChosenUploadWindow() As SFC.UploadWindow
         Dim settings As New Midarel.Entity.Settings(SystemTypes.Picoss_FX) With {.SystemModelNo = 1}
         settings.ControllerSetting.IPAddress = "127.0.0.1"
@@ -226,10 +210,7 @@ Public Class SfcTransferTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Picoss FX lets the user choose Overwrite with an outline: the controller keeps no history of
-    ''' the setting it held. The file list shows each file's state.
-    ''' </summary>
+    ''' <summary>Picoss FX overwrite with an outline; the file list shows each file's state.</summary>
     <Test>
     Public Sub Overwrite_ReachesTheController_AndTheListShowsTheStates()
         Directory.CreateDirectory(Path.Combine(_data, "groups", "Setting"))
@@ -253,10 +234,7 @@ Public Class SfcTransferTests
         Assert.That(Directory.Exists(Path.Combine(held, "history")), [Is].False)
     End Sub
 
-    ''' <summary>
-    ''' A controller whose ROM is older than the program that wrote the definition files refuses
-    ''' the upload (confirm_rom_version): message 1507, the setting is not applied.
-    ''' </summary>
+    ''' <summary>A ROM older than the definition files refuses the upload: message 1507.</summary>
     <Test>
     Public Sub OlderRom_EndsWith1507()
         Directory.CreateDirectory(_data)

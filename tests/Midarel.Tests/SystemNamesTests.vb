@@ -3,10 +3,7 @@ Imports System.Threading
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 
-''' <summary>
-''' Every system File > New offers: a new settings file opens in the configuration window, is saved
-''' there and opens again from the recent files.
-''' </summary>
+''' <summary>Every system File > New offers opens, saves and reopens.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SystemNamesTests
 

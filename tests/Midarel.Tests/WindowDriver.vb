@@ -6,10 +6,7 @@ Imports GrapeCity.Win.ElTabelleSheet
 Imports Midarel.SFC
 Imports Midarel.SFC.UI.Forms.Control
 
-''' <summary>
-''' MidarelSFC's own part of the helpers (the shared part is WindowDriver.Common.vb): cells typed,
-''' file dialogs answered, the system configuration window opened as MainWindow opens it.
-''' </summary>
+''' <summary>MidarelSFC's own helpers (the shared part is WindowDriver.Common.vb).</summary>
 Partial Public Module WindowDriver
 
     ''' <summary>Types text into a cell as the user does.</summary>
@@ -20,11 +17,7 @@ Partial Public Module WindowDriver
         sheet.EditState = False
     End Sub
 
-    ''' <summary>
-    ''' Answers an open file dialog (Mono's dialog form): filePath (if any) goes into its editable
-    ''' file name box, then its button of that caption is pressed (a folder dialog: "OK" on the
-    ''' folder it opened in).
-    ''' </summary>
+    ''' <summary>Answers Mono's file dialog: filePath into its name box, then the button of that caption.</summary>
     Public Sub AnswerFileDialog(ByVal dialog As Form, ByVal filePath As String, Optional ByVal button As String = "Save")
         Dim all As New List(Of Control)
         Dim pending As New Stack(Of Control)(dialog.Controls.Cast(Of Control)())
@@ -41,10 +34,7 @@ Partial Public Module WindowDriver
         all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
-    ''' <summary>
-    ''' Runs work while the first file or folder dialog that opens is answered (AnswerFileDialog)
-    ''' and message boxes are closed; returns the message texts.
-    ''' </summary>
+    ''' <summary>Runs work answering the first file dialog and closing message boxes; returns their texts.</summary>
     Public Function ChoosingFile(ByVal filePath As String, ByVal work As Action, Optional ByVal button As String = "Save") As List(Of String)
         Dim answered As Boolean = False
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -60,12 +50,7 @@ Partial Public Module WindowDriver
         End Using
     End Function
 
-    ''' <summary>
-    ''' Opens the system configuration window as MainWindow does for a settings file of the system
-    ''' and model (new when filePath is empty): the model default and sheet setting from the managers,
-    ''' then Startup and Show. Messages shown meanwhile are answered OK and kept. isSecretMode is the
-    ''' main window's secret mode (entered with its password) that it hands on.
-    ''' </summary>
+    ''' <summary>Opens the system configuration window as MainWindow does; messages are answered OK and kept.</summary>
     Public Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "", Optional ByVal isSecretMode As Boolean = False) As SystemConfigurationWindow
         Dim window As New SystemConfigurationWindow()
         window.IsSecretMode = isSecretMode
@@ -97,10 +82,7 @@ Partial Public Module WindowDriver
         End Using
     End Sub
 
-    ''' <summary>
-    ''' The main window as Startup makes it (the model table, project 50 Hz / Europe, with the
-    ''' settings file historyPath in its recent files when given), shown with no message.
-    ''' </summary>
+    ''' <summary>The main window as Startup makes it (50 Hz / Europe, historyPath in its recent files).</summary>
     Public Function NewMainWindow(Optional ByVal historyPath As String = Nothing) As MainWindow
         Dim parameter As New Midarel.SFC.Entity.Parameter()
         parameter.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
@@ -112,10 +94,7 @@ Partial Public Module WindowDriver
         Return main
     End Function
 
-    ''' <summary>
-    ''' File > New in the main window: the system (and model, when given) chosen in the system select
-    ''' dialog, no message; the configuration window it opens.
-    ''' </summary>
+    ''' <summary>File > New: the system (and model) chosen in the system select dialog; returns the window.</summary>
     Public Function CreateNew(ByVal main As MainWindow, ByVal system As Midarel.SystemTypes, Optional ByVal model As String = Nothing) As SystemConfigurationWindow
         Dim messages As New List(Of String)
         AnsweringMessages(messages, Sub() Find(Of Button)(main, "CreateButton").PerformClick(),
@@ -156,10 +135,7 @@ Partial Public Module WindowDriver
 
 End Module
 
-''' <summary>
-''' For the whole run the user's data folder (Parameter.xml) is a temporary one, so no test reads
-''' or changes the user's own.
-''' </summary>
+''' <summary>The user's data folder (Parameter.xml) is a temporary one for the whole run.</summary>
 <SetUpFixture>
 Public Class DataHome
 
