@@ -38,16 +38,6 @@ Public Class ITMainWindowTests
     End Function
 
     <Test>
-    Public Sub Start_SelectsBmsDefaultSystemWithItsDefaultModelAndAddress()
-        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").Items.Count, [Is].EqualTo(16))
-        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").SelectedValue, [Is].EqualTo(CInt(SystemTypes.Picoss_GX)))
-        Assert.That(Find(Of ComboBox)(_window, "TargetSystemModelComboBox").Text, [Is].EqualTo("GX server"))
-        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
-        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].True)
-        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
-    End Sub
-
-    <Test>
     Public Sub Utility_LocksAddressExceptTrendClient_AndOffersDownloadOnly()
         SelectSystem(SystemTypes.Utility)
         Assert.That(Find(Of ComboBox)(_window, "TargetSystemModelComboBox").Text, [Is].EqualTo("Trend client"))
@@ -60,24 +50,6 @@ Public Class ITMainWindowTests
 
         SelectSystem(SystemTypes.Utility, "Web client")
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Enabled, [Is].False)
-    End Sub
-
-    <Test>
-    Public Sub GxWithoutZServer_DisablesExecuteBackupAndIcon()
-        SelectSystem(SystemTypes.Picoss_GX, "GX terminal")
-        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("..."))
-        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
-        Assert.That(Item(_window, "ToolFullBackupToolStripMenuItem").Enabled, [Is].False)
-        Assert.That(DirectCast(Find(Of Control)(_window, "IconCheckBox"), CheckBox).Enabled, [Is].False)
-        Assert.That(Find(Of Control)(_window, "TrendGroupBox").Enabled, [Is].False)
-    End Sub
-
-    <Test>
-    Public Sub IncompleteAddress_DisablesPingAndExecute()
-        Find(Of Control)(_window, "IpAddressNetworkBox").Text = "127.0.0"
-        CallPrivate("IpAddressNetworkBox_Validated", Find(Of Control)(_window, "IpAddressNetworkBox"), EventArgs.Empty)
-        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].False)
-        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
     End Sub
 
     <Test>
@@ -165,15 +137,29 @@ Public Class ITMainWindowTests
         debug.Dispose()
     End Sub
 
-    ''' <summary>A model without a default address empties the box: PING goes off, and on again with the next model's address.</summary>
+    ''' <summary>Start state; a model without a default address turns PING, Execute and backup off; an incomplete address too.</summary>
     <Test>
     Public Sub ModelChange_TheAddressItSetsDecidesPing()
-        Dim model As ComboBox = Find(Of ComboBox)(_window, "TargetSystemModelComboBox")
-        model.SelectedIndex = model.FindStringExact("GX terminal")
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").Items.Count, [Is].EqualTo(16))
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").SelectedValue, [Is].EqualTo(CInt(SystemTypes.Picoss_GX)))
+        Assert.That(Find(Of ComboBox)(_window, "TargetSystemModelComboBox").Text, [Is].EqualTo("GX server"))
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
+        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].True)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
+        SelectSystem(SystemTypes.Picoss_GX, "GX terminal")
         Assert.That(Find(Of Button)(_window, "PingButton").Enabled, [Is].False)
-        model.SelectedIndex = model.FindStringExact("GX server")
+        Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("..."))
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
+        Assert.That(Item(_window, "ToolFullBackupToolStripMenuItem").Enabled, [Is].False)
+        Assert.That(DirectCast(Find(Of Control)(_window, "IconCheckBox"), CheckBox).Enabled, [Is].False)
+        Assert.That(Find(Of Control)(_window, "TrendGroupBox").Enabled, [Is].False)
+        SelectSystem(SystemTypes.Picoss_GX, "GX server")
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
         Assert.That(Find(Of Button)(_window, "PingButton").Enabled, [Is].True)
+        Find(Of Control)(_window, "IpAddressNetworkBox").Text = "127.0.0"
+        CallPrivate("IpAddressNetworkBox_Validated", Find(Of Control)(_window, "IpAddressNetworkBox"), EventArgs.Empty)
+        Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].False)
+        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
     End Sub
 
     ''' <summary>Search object log download whose reply ends before its Content-Length fails (406).</summary>
