@@ -94,14 +94,19 @@ Public Class SfcConfigurationDialogTests
                         Sub(dialog)
                             Dim grid As DataGridView = Find(Of DataGridView)(dialog, "ChildGridView")
                             grid.Rows(0).Cells(1).Value = True
+                            grid.Rows(1).Cells(1).Value = True
+                            grid.Rows(1).Cells(2).Value = "1"
+                            Find(Of Button)(dialog, "btnOK").PerformClick()
+                            ' After the message (2112) the second child gets its own address.
                             grid.Rows(0).Cells(2).Value = "3"
+                            grid.Rows(1).Cells(2).Value = "5"
                             Find(Of Button)(dialog, "btnOK").PerformClick()
                         End Sub)
                     ' The authentication rows lie inside the dialog, where they can be typed into.
                     Assert.That(accountShown, [Is].True)
                     Assert.That(window.IsEdited, [Is].True)
                     AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
-                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Mail.msf")}))
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(2112, 1), window.MessageManager.GetMessage(226, "Mail.msf")}))
                 End Using
             End Using
             Dim saved As Midarel.Entity.Settings = New Midarel.SFC.Manager.SettingManager().Read(path)
@@ -109,6 +114,8 @@ Public Class SfcConfigurationDialogTests
             Assert.That(saved.MailSetting.SmtpServer.IPAddress, [Is].EqualTo("127.0.0.1"))
             Assert.That(saved.TccLinkSetting.Children(0).Enabled, [Is].True)
             Assert.That(saved.TccLinkSetting.Children(0).Address, [Is].EqualTo(3))
+            Assert.That(saved.TccLinkSetting.Children(1).Enabled, [Is].True)
+            Assert.That(saved.TccLinkSetting.Children(1).Address, [Is].EqualTo(5))
         Finally
             Directory.Delete(folder, True)
         End Try
@@ -273,31 +280,6 @@ Public Class SfcConfigurationDialogTests
         End Using
         Assert.That(settings.MailSetting.AccountID, [Is].Empty)
         Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.None))
-    End Sub
-
-    <Test>
-    Public Sub TccLinkSettingDialog_SameAddressTwice_ShowsMessage2112ThenOkStoresAddresses()
-        Dim settings As New Midarel.Entity.Settings()
-        settings.TccLinkSetting = New Midarel.Entity.TccLinkSetting(Midarel.GroupSettingType.Normal)
-        Dim messages As New List(Of String)
-        Using dialog As New TccLinkSettingDialog()
-            dialog.Settings = settings
-            Dim result As DialogResult = Drive(dialog, messages,
-                Sub(f)
-                    Dim grid As DataGridView = Find(Of DataGridView)(f, "ChildGridView")
-                    grid.Rows(0).Cells(1).Value = True
-                    grid.Rows(1).Cells(1).Value = True
-                    grid.Rows(1).Cells(2).Value = "1"
-                    Find(Of Button)(f, "btnOK").PerformClick()
-                    ' After the message the second child gets its own address.
-                    grid.Rows(1).Cells(2).Value = "5"
-                    Find(Of Button)(f, "btnOK").PerformClick()
-                End Sub)
-            Assert.That(result, [Is].EqualTo(DialogResult.OK))
-            Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(2112, 1)}))
-        End Using
-        Assert.That(settings.TccLinkSetting.Children(1).Enabled, [Is].True)
-        Assert.That(settings.TccLinkSetting.Children(1).Address, [Is].EqualTo(5))
     End Sub
 
     <Test>
