@@ -260,15 +260,23 @@ Public Class SfcConfigurationWindowTests
     Public Sub Window_ZoneNames_NewTypedAndCopiedNamesCountUp()
         Dim messages As New List(Of String)
         Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Dim refused As String = Nothing
         WithWindow(settings, messages,
             Sub(window)
                 Find(Of TabControl)(window, "tabSetting").SelectedTab = Find(Of TabPage)(window, "ZoneTabPage")
                 Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtZoneNameSetting")
                 Click(window, "tsbZoneNameNew")
                 Type(sheet, 1, sheet.MaxRows - 1, "Floor 7")
+                ' A typed name with an excluded character is refused.
+                Dim changing As Integer = 0
+                AddHandler sheet.ValueChanging, Sub(s, e) changing += 1
+                Type(sheet, 1, sheet.MaxRows - 1, "Floor/7")
+                refused = window.MessageManager.GetMessage(208, sheet.ColumnHeaders(1).Caption)
+                Assert.AreEqual("Floor 7", sheet.GetValue(New Position(1, sheet.MaxRows - 1)))
+                Assert.AreEqual(0, changing)
                 Click(window, "tsbZoneNameCopy")
             End Sub)
-        Assert.IsEmpty(messages, String.Join(" / ", messages))
+        Assert.AreEqual({refused}, messages)
         Dim names As String() = settings.ZoneNameSetting.FloorNames.Select(Function(n) n.Name).ToArray()
         Assert.AreEqual({"Floor 7", "Floor 8"}, names.Skip(names.Length - 2).ToArray())
     End Sub
@@ -470,6 +478,28 @@ Public Class SfcConfigurationWindowTests
         Assert.That(Find(Of ComboBox)(window, "DemandIndoorComboBox").Items.Count, [Is].EqualTo(4))
         Assert.That(Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, [Is].EqualTo("Set"))
         Assert.That(SaveAs(window).ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
+    End Sub
+
+    <Test>
+    Public Sub CompliantCommercial_PulseChannel_IsSavedInTheCompliantControllerAndReopened()
+        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.FloorStandingCommercial)
+        SelectTab(window, "tabSetting", "ServerTabPage")
+        Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+        Assert.That(servers.Rows(14).Hidden, [Is].False)
+        Type(servers, 6, 14, "1")
+        SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+        Dim pulse As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingPulse")
+        Assert.That(Enumerable.Range(0, pulse.MaxRows).Count(Function(r) Not pulse.Rows(r).Hidden), [Is].EqualTo(8))
+        Type(pulse, 0, 2, "Pulse")
+        Type(pulse, 1, 2, "12.5")
+        Type(pulse, 2, 2, "Meter A")
+        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Assert.That(window.IsEdited, [Is].False)
+        Dim channel As Midarel.Entity.Channel = saved.CompliantSetting.PulseInterface(0).Channels(2)
+        Assert.That({CObj(saved.CompliantSetting.PulseCount), channel.IOFunction, channel.PulseConstants, channel.DisplayName},
+                    [Is].EqualTo({CObj(1), Midarel.IOFunctions.Pulse, 12.5, "Meter A"}))
+        pulse = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingPulse")
+        Assert.That({pulse.GetText(0, 2), pulse.GetText(1, 2), pulse.GetText(2, 2), pulse.Rows(8).Hidden.ToString()}, [Is].EqualTo({"Pulse", "12.5", "Meter A", "True"}))
     End Sub
 
 End Class
