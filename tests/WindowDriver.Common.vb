@@ -108,6 +108,13 @@ Partial Public Module WindowDriver
         End Using
     End Function
 
+    ''' <summary>Writes a file of the stand-in's data (name relative to data, with "/").</summary>
+    Public Sub PutFile(ByVal data As String, ByVal name As String, ByVal text As String)
+        Dim target As String = Path.Combine(data, name)
+        Directory.CreateDirectory(Path.GetDirectoryName(target))
+        IO.File.WriteAllText(target, text)
+    End Sub
+
     ''' <summary>A new empty folder under the temporary folder (the caller deletes it).</summary>
     Public Function NewFolder(ByVal prefix As String) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N"))

@@ -92,7 +92,6 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
-    ''' <summary>Tool > Search object log download writes the controller's search logs into the backup folder given.</summary>
     <Test>
     Public Sub SearchObjectLogDownload_WritesTheLogsIntoTheFolderGiven()
         WithController(
@@ -110,7 +109,6 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
-    ''' <summary>Tool > Delete controller backup, once the warning is confirmed, deletes the controller's backup and nothing else.</summary>
     <Test>
     Public Sub DeleteControllerBackup_DeletesOnlyTheBackup()
         WithController(
@@ -125,7 +123,6 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
-    ''' <summary>Help > About: the right password turns secret mode on.</summary>
     <Test>
     Public Sub HelpAbout_PasswordTurnsOnSecretMode()
         Dim messages As New List(Of String)

@@ -31,13 +31,6 @@ Partial Public Module WindowDriver
         End Try
     End Sub
 
-    ''' <summary>Writes a file of the stand-in's data (name relative to data, with "/").</summary>
-    Public Sub PutFile(ByVal data As String, ByVal name As String, ByVal text As String)
-        Dim target As String = Path.Combine(data, name)
-        Directory.CreateDirectory(Path.GetDirectoryName(target))
-        IO.File.WriteAllText(target, text)
-    End Sub
-
     ''' <summary>The text of a file of the stand-in's data; Nothing when it is not there.</summary>
     Public Function DeviceFile(ByVal data As String, ByVal name As String) As String
         Dim target As String = Path.Combine(data, name)

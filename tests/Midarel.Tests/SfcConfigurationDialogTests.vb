@@ -2,7 +2,11 @@ Imports System.Collections.Generic
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports Midarel
+Imports Midarel.Entity
 Imports Midarel.SFC
+Imports Midarel.SFC.Manager
+Imports Midarel.SFC.UI.Forms.Control
 
 ''' <summary>The system configuration window's operations and dialogs.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
@@ -33,10 +37,10 @@ Public Class SfcConfigurationDialogTests
     <Test>
     Public Sub TenantSetting_AddRenameAndAssignAZone_ReachTheSettings()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         settings.ZoneSetting.Name = "Main building"
-        settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 1"))
-        settings.ZoneSetting.Add(New Midarel.Entity.ZoneComposite("Floor 2"))
+        settings.ZoneSetting.Add(New ZoneComposite("Floor 1"))
+        settings.ZoneSetting.Add(New ZoneComposite("Floor 2"))
         Dim shown As New List(Of String)
         WithWindow(settings, messages,
             Sub(window)
@@ -74,7 +78,7 @@ Public Class SfcConfigurationDialogTests
         Dim messages As New List(Of String)
         Dim folder As String = NewFolder("SfcMail")
         Dim path As String = IO.Path.Combine(folder, "Mail.msf")
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 1}
+        Dim settings As New Settings(SystemTypes.BACnet) With {.SystemModelNo = 1}
         Dim accountShown As Boolean = False
         Try
             Using owner As New Form()
@@ -109,7 +113,7 @@ Public Class SfcConfigurationDialogTests
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(2112, 1), window.MessageManager.GetMessage(226, "Mail.msf")}))
                 End Using
             End Using
-            Dim saved As Midarel.Entity.Settings = New Midarel.SFC.Manager.SettingManager().Read(path)
+            Dim saved As Settings = New SettingManager().Read(path)
             Assert.That(saved.MailSetting.Address, [Is].EqualTo("alarm@example.com"))
             Assert.That(saved.MailSetting.SmtpServer.IPAddress, [Is].EqualTo("127.0.0.1"))
             Assert.That(saved.TccLinkSetting.Children(0).Enabled, [Is].True)
@@ -124,7 +128,7 @@ Public Class SfcConfigurationDialogTests
     <Test>
     Public Sub BACnetSettingDefault_AsksItsOwnQuestionThenPutsTheDefaultsBack()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 7, .ServerType = Midarel.ServerTypes.Touch080}
+        Dim settings As New Settings(SystemTypes.BACnet) With {.SystemModelNo = 7, .ServerType = ServerTypes.Touch080}
         settings.BACnetSetting.Baudrate = 19200
         Dim question As String = Nothing
         WithWindow(settings, messages,
@@ -146,13 +150,13 @@ Public Class SfcConfigurationDialogTests
         Dim messages As New List(Of String)
         Dim folder As String = NewFolder("SfcCheck")
         Dim path As String = IO.Path.Combine(folder, "Check.msf")
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Compliant) With {.SystemModelNo = 1}
+        Dim settings As New Settings(SystemTypes.Compliant) With {.SystemModelNo = 1}
         Try
             Using owner As New Form()
                 owner.Show()
                 Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages, path)
                     Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
-                    Dim server As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
+                    Dim server As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
                     Dim treeDisplay As Action =
                         Sub()
                             tabs.SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
@@ -162,9 +166,9 @@ Public Class SfcConfigurationDialogTests
                     Assert.That(Item(window, "OperationTreeDisplayToolStripMenuItem").Available, [Is].True)
                     ' The compliant check: no building name, then the two servers' default address.
                     treeDisplay()
-                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem").RowHeaders(0).Caption)}))
+                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, Find(Of SettingSheet)(window, "shtSystem").RowHeaders(0).Caption)}))
                     Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("SystemTabPage"))
-                    Type(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtSystem"), 0, 0, "Tower")
+                    Type(Find(Of SettingSheet)(window, "shtSystem"), 0, 0, "Tower")
                     treeDisplay()
                     Assert.That(messages.Single(), [Does].Contain(server.RowHeaders(0, server.ActivePosition.Row).Caption))
                     Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("ServerTabPage"))
@@ -194,11 +198,11 @@ Public Class SfcConfigurationDialogTests
                     End Using
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
                     ' The folder is kept in the history of the parameter file written at once.
-                    Assert.That(New Midarel.SFC.Manager.ParameterManager().Read().ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
+                    Assert.That(New ParameterManager().Read().ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
                 End Using
             End Using
             Assert.That(IO.File.Exists(IO.Path.Combine(folder, PSC.Framework.Util.AppUtils.GetAppSetting("DefNo"))), [Is].True)
-            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Tower"))
+            Assert.That(New SettingManager().Read(path).SystemSetting.BuildingName, [Is].EqualTo("Tower"))
         Finally
             Directory.Delete(folder, True)
         End Try
@@ -208,8 +212,8 @@ Public Class SfcConfigurationDialogTests
     Public Sub UsbAndAllFileOutput_WriteTheUploadFilesToTheChosenDrive()
         Dim folder As String = NewFolder("SfcUsb")
         Dim drive As String = NewFolder("SfcDrive")
-        Dim upload As String = IO.Path.Combine(drive, Midarel.SFC.Manager.BnifUsbDataManager.RootFolderName, Midarel.SFC.Manager.BnifUsbDataManager.UploadFolderName)
-        Dim output As Action(Of Midarel.Entity.Settings, Boolean, String) =
+        Dim upload As String = IO.Path.Combine(drive, BnifUsbDataManager.RootFolderName, BnifUsbDataManager.UploadFolderName)
+        Dim output As Action(Of Settings, Boolean, String) =
             Sub(settings, isSecretMode, itemName)
                 Dim messages As New List(Of String)
                 Dim path As String = IO.Path.Combine(folder, itemName & ".msf")
@@ -237,18 +241,18 @@ Public Class SfcConfigurationDialogTests
             End Sub
         Try
             ' The BACnet system with a BACnet server shows USB output: the definition files only.
-            output(New Midarel.Entity.Settings(Midarel.SystemTypes.BACnet) With {.SystemModelNo = 15, .ServerType = Midarel.ServerTypes.BACnet}, False, "FileUsbOutputToolStripMenuItem")
-            Assert.That(IO.File.Exists(IO.Path.Combine(upload, Midarel.SFC.Manager.BnifUsbDataManager.SettingFileName)), [Is].False)
+            output(New Settings(SystemTypes.BACnet) With {.SystemModelNo = 15, .ServerType = ServerTypes.BACnet}, False, "FileUsbOutputToolStripMenuItem")
+            Assert.That(IO.File.Exists(IO.Path.Combine(upload, BnifUsbDataManager.SettingFileName)), [Is].False)
             ' FMC with the foreign controller server shows all-file output in secret mode: the settings file too.
-            output(New Midarel.Entity.Settings(Midarel.SystemTypes.FMC) With {.SystemModelNo = 4, .ServerType = Midarel.ServerTypes.LANTALIA_LINK_FOR_FMC_FOREIGN_CONTROLLER}, True, "FileAllFileOutputToolStripMenuItem")
-            Assert.That(New Midarel.SFC.Manager.SettingManager().Read(IO.Path.Combine(upload, Midarel.SFC.Manager.BnifUsbDataManager.SettingFileName)).SystemType, [Is].EqualTo(Midarel.SystemTypes.FMC))
+            output(New Settings(SystemTypes.FMC) With {.SystemModelNo = 4, .ServerType = ServerTypes.LANTALIA_LINK_FOR_FMC_FOREIGN_CONTROLLER}, True, "FileAllFileOutputToolStripMenuItem")
+            Assert.That(New SettingManager().Read(IO.Path.Combine(upload, BnifUsbDataManager.SettingFileName)).SystemType, [Is].EqualTo(SystemTypes.FMC))
         Finally
             Directory.Delete(folder, True)
             Directory.Delete(drive, True)
         End Try
     End Sub
 
-    Private Shared Function MailDialog(ByVal settings As Midarel.Entity.Settings) As MailSettingDialog
+    Private Shared Function MailDialog(ByVal settings As Settings) As MailSettingDialog
         Dim dialog As New MailSettingDialog()
         dialog.SystemDefault = New Midarel.SFC.Entity.SystemModelDefault With {.IsSupportedMulthSendAuthentication = True}
         dialog.Settings = settings
@@ -258,7 +262,7 @@ Public Class SfcConfigurationDialogTests
     Private Shared Sub FillMail(ByVal form As Form, ByVal account As String)
         Find(Of TextBox)(form, "MailAddressTextBox").Text = "alarm@example.com"
         Find(Of Control)(form, "SmtpIpAddressTextBox").Text = "127.0.0.1"
-        Find(Of ComboBox)(form, "AuthenticationComboBox").SelectedIndex = Midarel.Entity.MailAuthenticationTypes.PopBeforeSmtp
+        Find(Of ComboBox)(form, "AuthenticationComboBox").SelectedIndex = MailAuthenticationTypes.PopBeforeSmtp
         Find(Of Control)(form, "PopIpAddressTextBox").Text = "127.0.0.2"
         Find(Of TextBox)(form, "AccountTextBox").Text = account
         Find(Of TextBox)(form, "PasswordTextBox").Text = "secret"
@@ -267,7 +271,7 @@ Public Class SfcConfigurationDialogTests
 
     <Test>
     Public Sub MailSettingDialog_AccountWithSpace_ShowsMessage715AndKeepsSettings()
-        Dim settings As New Midarel.Entity.Settings()
+        Dim settings As New Settings()
         Dim messages As New List(Of String)
         Using dialog As MailSettingDialog = MailDialog(settings)
             ' The check fails and the dialog stays open; Cancel then asks (712) before closing.
@@ -279,36 +283,32 @@ Public Class SfcConfigurationDialogTests
             Assert.That(messages, [Is].EqualTo({dialog.MessageManager.GetMessage(715), dialog.MessageManager.GetMessage(712)}))
         End Using
         Assert.That(settings.MailSetting.AccountID, [Is].Empty)
-        Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(Midarel.Entity.MailAuthenticationTypes.None))
+        Assert.That(settings.MailSetting.AuthenticationType, [Is].EqualTo(MailAuthenticationTypes.None))
     End Sub
 
     <Test>
     Public Sub SystemConfigurationWindow_IpAddressOfAnotherServer_IsRefused()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
-                Dim sheet As Midarel.SFC.UI.Forms.Control.SettingSheet = Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtServerSetting")
-                Dim typeIp As Action(Of Integer, String) = Sub(row, text) AnsweringMessages(messages, Sub() Type(sheet, 1, row, text))
-                typeIp(9, "127.000.0.005")
+        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        WithWindow(settings, messages,
+            Sub(window)
+                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+                Type(sheet, 1, 9, "127.000.0.005")
                 Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
                 ' Typed with leading zeros, stored plain.
                 Assert.That(settings.ServerSettings(0).IPAddress, [Is].EqualTo("127.0.0.5"))
-                typeIp(10, "127.0.0.5")
+                Type(sheet, 1, 10, "127.0.0.5")
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.SFC.MessageID.Error_AlreadySettingIpAddress)}))
                 Assert.That(sheet.GetText(1, 10), [Is].Not.EqualTo("127.0.0.5"))
-            End Using
-        End Using
+            End Sub)
     End Sub
 
     <Test>
     Public Sub SystemConfigurationWindow_LevelNameOk_RelabelsZoneListAndIndoorHeader()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        Using owner As New Form()
-            owner.Show()
-            Using window As SystemConfigurationWindow = OpenWindow(owner, settings, messages)
+        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        WithWindow(settings, messages,
+            Sub(window)
                 AnsweringMessages(messages, Sub() Item(window, "OperationLevelToolStripMenuItem").PerformClick(),
                                   Sub(dialog)
                                       Find(Of TextBox)(dialog, "txtZone1Name").Text = "Storey"
@@ -318,10 +318,9 @@ Public Class SfcConfigurationDialogTests
                 Assert.That(settings.LevelSetting.Levels(0).Name, [Is].EqualTo("Storey"))
                 Assert.That(window.IsEdited, [Is].True)
                 Assert.That(Find(Of ComboBox)(window, "cmbZoneName").GetItemText(Find(Of ComboBox)(window, "cmbZoneName").Items(0)), [Is].EqualTo("Storey"))
-                Assert.That(Find(Of Midarel.SFC.UI.Forms.Control.SettingSheet)(window, "shtIndoor").ColumnHeaders(9, 0).Caption,
-                            [Is].EqualTo(window.MessageManager.GetMessage(Midarel.MessageCodes.AirConditionerCaption1, "Storey")))
-            End Using
-        End Using
+                Assert.That(Find(Of SettingSheet)(window, "shtIndoor").ColumnHeaders(9, 0).Caption,
+                            [Is].EqualTo(window.MessageManager.GetMessage(MessageCodes.AirConditionerCaption1, "Storey")))
+            End Sub)
     End Sub
 
 End Class

@@ -2,6 +2,8 @@ Imports System.Collections.Generic
 Imports System.Reflection
 Imports System.Threading
 Imports GrapeCity.Win.ElTabelleSheet
+Imports Midarel
+Imports Midarel.Entity
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 Imports Midarel.SFC.UI.Forms.Control
@@ -30,8 +32,8 @@ Public Class SfcConfigurationWindowTests
     End Sub
 
     ''' <summary>Writes a settings file of the system and model, prepared by prepare, and opens it from the main window's recent files.</summary>
-    Private Function OpenFile(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal serverType As Midarel.ServerTypes, ByVal prepare As Action(Of Midarel.Entity.Settings)) As SystemConfigurationWindow
-        Dim settings As New Midarel.Entity.Settings(systemType) With {.SystemModelNo = modelNo, .ServerType = serverType, .Frequency = 50, .Customer = "Europe"}
+    Private Function OpenFile(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer, ByVal serverType As Midarel.ServerTypes, ByVal prepare As Action(Of Settings)) As SystemConfigurationWindow
+        Dim settings As New Settings(systemType) With {.SystemModelNo = modelNo, .ServerType = serverType, .Frequency = 50, .Customer = "Europe"}
         prepare(settings)
         Call New SFC.Manager.SettingManager().Write(_path, settings)
         _main.Parameter.ProjectEntity.HistoryCollection.AddFileHistory(_path, settings)
@@ -51,30 +53,30 @@ Public Class SfcConfigurationWindowTests
     End Function
 
     ''' <summary>File > Save as (the file dialog answered with the test's path).</summary>
-    Private Function SaveAs(ByVal window As SystemConfigurationWindow) As Midarel.Entity.Settings
+    Private Function SaveAs(ByVal window As SystemConfigurationWindow) As Settings
         Dim messages As List(Of String) = ChoosingFile(_path, Sub() Click(window, "FileNewSaveToolStripMenuItem"))
         Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
         Return New SFC.Manager.SettingManager().Read(_path)
     End Function
 
     ''' <summary>File > Save to the file the window opened (its overwrite question answered OK).</summary>
-    Private Function Save(ByVal window As SystemConfigurationWindow) As Midarel.Entity.Settings
+    Private Function Save(ByVal window As SystemConfigurationWindow) As Settings
         Dim messages As New List(Of String)
         AnsweringMessages(messages, Sub() Click(window, "FileSaveToolStripMenuItem"))
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, IO.Path.GetFileName(_path))}))
         Return New SFC.Manager.SettingManager().Read(_path)
     End Function
 
-    Private Shared Sub AddIndoorUnits(ByVal settings As Midarel.Entity.Settings, ByVal ParamArray names() As String)
+    Private Shared Sub AddIndoorUnits(ByVal settings As Settings, ByVal ParamArray names() As String)
         For i As Integer = 0 To names.Length - 1
-            settings.ZoneSetting.Add(New Midarel.Entity.IndoorSetting With {.UnitName = names(i), .ModelID = i + 1})
+            settings.ZoneSetting.Add(New IndoorSetting With {.UnitName = names(i), .ModelID = i + 1})
         Next
     End Sub
 
     ''' <summary>Chiller: zones and indoor units edited from the tree and the indoor sheet are saved.</summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
         Dim messages As New List(Of String)
         SelectTab(window, "tabSetting", "IndoorTabPage")
         Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
@@ -124,19 +126,18 @@ Public Class SfcConfigurationWindowTests
         GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, {New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.DeleteIndoor)}))
 
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
-        Dim zones As List(Of Midarel.Entity.ZoneComposite) = saved.ZoneSetting.Children.OfType(Of Midarel.Entity.ZoneComposite)().ToList()
+        Dim saved As Settings = SaveAs(window)
+        Dim zones As List(Of ZoneComposite) = saved.ZoneSetting.Children.OfType(Of ZoneComposite)().ToList()
         Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "South"}))
         Assert.That(zones(0).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room1"}))
         Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
         Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
     End Sub
 
-    ''' <summary>Secret mode: a custom unit is listed on the Other tab, its file write setting saved.</summary>
     <Test>
     Public Sub Chiller_SecretMode_OtherTabListsCustomUnits()
         _main.IsSecretMode = True
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
         SelectTab(window, "tabSetting", "IndoorTabPage")
         Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
         tree.SelectedNode = tree.Nodes(0)
@@ -158,16 +159,15 @@ Public Class SfcConfigurationWindowTests
         Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
         Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Lab"}))
         Type(custom, 4, 0, "No")
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
-        Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
+        Dim saved As Settings = SaveAs(window)
+        Dim units As List(Of IndoorSetting) = saved.ZoneSetting.GetIndoorList()
         Assert.That(messages, [Is].Empty)
         Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
     End Sub
 
-    ''' <summary>Outdoor model chosen in the dialog: copied, saved and shown again when reopened.</summary>
     <Test>
     Public Sub Chiller_OutdoorModelChosenInTheDialog_IsCopiedSavedAndReopened()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
         Dim messages As New List(Of String)
         SelectTab(window, "tabSetting", "OutdoorTabPage")
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
@@ -188,7 +188,7 @@ Public Class SfcConfigurationWindowTests
         Click(window, "OperationOutdoorCopyToolStripMenuItem")
         Assert.That(messages, [Is].Empty)
 
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim saved As Settings = SaveAs(window)
         Assert.That(saved.OutdoorSettings.Select(Function(o) o.CombinatedModel & "/" & o.ModelName & "/" & o.ModelNo & "/" & o.CapacityNo), [Is].EqualTo({"OU-160/OU-080/1/2", "OU-160/OU-080/1/2"}))
         Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 1), [Is].EqualTo("OU-160"))
     End Sub
@@ -196,7 +196,7 @@ Public Class SfcConfigurationWindowTests
     ''' <summary>Interface setting page (Chiller): the web converter's channels are saved and shown again.</summary>
     <Test>
     Public Sub Chiller_InterfaceSettingPage_ShowsTheWebConvertersChannelsAndKeepsTheirFunction()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Chiller)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
         SelectTab(window, "tabSetting", "ServerTabPage")
         Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
         Type(servers, 5, 0, "1")
@@ -212,8 +212,8 @@ Public Class SfcConfigurationWindowTests
         Type(dio, 0, 2, "Demand")
         Type(dio, 1, 2, "Inverted")
 
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
-        Dim channel As Midarel.Entity.Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
+        Dim saved As Settings = SaveAs(window)
+        Dim channel As Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
         Assert.That({channel.IOFunction, CType(channel.SignalLogic, Integer)}, [Is].EqualTo({Midarel.IOFunctions.Demand, 1}))
         dio = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingDio")
         Assert.That({dio.GetText(0, 2), dio.GetText(1, 2)}, [Is].EqualTo({"Demand", "Inverted"}))
@@ -222,7 +222,7 @@ Public Class SfcConfigurationWindowTests
     ''' <summary>System tab (Standard): Controller No. stored; a Daily report that is no date is refused.</summary>
     <Test>
     Public Sub Standard_SystemTab_StoresControllerNoAndChecksTheDailyReportDate()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.Standard)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Standard)
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
         Type(sheet, 0, SystemSettingRows.ControllerNo, "2")
         ' Cancel to "enter the date again?" puts the held date back.
@@ -232,7 +232,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(window.Settings.SystemSetting.DailyReport, [Is].EqualTo(Date.MinValue))
         Assert.That(CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.DailyReport, "2026/12/01")), [Is].Empty)
 
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim saved As Settings = SaveAs(window)
         Assert.That(saved.SystemSetting.ControllerNo, [Is].EqualTo(Midarel.ControllerNoTypes.No2))
         Assert.That(saved.SystemSetting.DailyReport, [Is].EqualTo(New Date(2026, 12, 1)))
     End Sub
@@ -240,7 +240,7 @@ Public Class SfcConfigurationWindowTests
     <Test>
     Public Sub Window_OutdoorNewCopyDelete_ChangeTheOutdoorUnits()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         WithWindow(settings, messages,
             Sub(window)
                 Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
@@ -259,7 +259,7 @@ Public Class SfcConfigurationWindowTests
     <Test>
     Public Sub Window_ZoneNames_NewTypedAndCopiedNamesCountUp()
         Dim messages As New List(Of String)
-        Dim settings As New Midarel.Entity.Settings(Midarel.SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
+        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         Dim refused As String = Nothing
         WithWindow(settings, messages,
             Sub(window)
@@ -284,7 +284,7 @@ Public Class SfcConfigurationWindowTests
     <Test>
     Public Sub ControlCommunication_NewBacnetTouch_RowsAreAddedEditedSavedAndReopened()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.BACnet, "BACnet touch 080")
         SelectTab(window, "tabSetting", "ControlCommunicationTabPage")
         ' New gives the controller's objects and the control priorities.
         Dim objects As SettingSheet = Find(Of SettingSheet)(window, "ControlObjectSheet")
@@ -313,7 +313,7 @@ Public Class SfcConfigurationWindowTests
             End Sub)
         ' Only the delete asks (286).
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(286)}))
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim saved As Settings = SaveAs(window)
         Assert.That(saved.ControlObjects(0).Name, [Is].EqualTo("Head office"))
         Assert.That(saved.ControlPriorities(4).Priority, [Is].EqualTo(2))
         Assert.That(saved.LinkControllers.Select(Function(l) l.IPAddress & "/" & l.IndoorInputNo1), [Is].EqualTo({"192.168.1.20/5"}))
@@ -328,7 +328,7 @@ Public Class SfcConfigurationWindowTests
 
     <Test>
     Public Sub ControlIndoor_SetReleaseAndMode_AreSavedForTheIndoorUnits()
-        Dim window As SystemConfigurationWindow = OpenFile(Midarel.SystemTypes.BACnet, 7, Midarel.ServerTypes.Touch080,
+        Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080,
             Sub(settings)
                 AddIndoorUnits(settings, "Hall", "Office")
                 settings.ServerSettings(0).DigitalIOCount = 1
@@ -363,8 +363,8 @@ Public Class SfcConfigurationWindowTests
             End Sub)
         Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
         Assert.That(demand.GetText(1, 1), [Is].EqualTo("2"))
-        Dim saved As Midarel.Entity.Settings = Save(window)
-        Dim units As List(Of Midarel.Entity.IndoorSetting) = saved.ZoneSetting.GetIndoorList()
+        Dim saved As Settings = Save(window)
+        Dim units As List(Of IndoorSetting) = saved.ZoneSetting.GetIndoorList()
         Dim demandNo As Integer = saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio)
         Assert.That(units.Select(Function(u) u.DemandChannel & "/" & u.DemandLevel), [Is].EqualTo({"0/-1", demandNo & "/2"}))
         Assert.That(units.Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
@@ -374,10 +374,10 @@ Public Class SfcConfigurationWindowTests
 
     <Test>
     Public Sub Demand_DemandChannel_ShowsTheDemandTabsWhoseLevelsAreSaved()
-        Dim window As SystemConfigurationWindow = OpenFile(Midarel.SystemTypes.TSC1, 2, Midarel.ServerTypes.TypeCT,
+        Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.TSC1, 2, ServerTypes.TypeCT,
             Sub(settings)
                 AddIndoorUnits(settings, "Hall", "Office")
-                settings.OutdoorSettings.Add(New Midarel.Entity.OutdoorSetting With {.No = 1, .UnitName = "Roof"})
+                settings.OutdoorSettings.Add(New OutdoorSetting With {.No = 1, .UnitName = "Roof"})
                 settings.ServerSettings(0).DigitalIOCount = 1
                 settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
             End Sub)
@@ -403,7 +403,7 @@ Public Class SfcConfigurationWindowTests
             End Sub)
         Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
         Assert.That(indoor.GetText(5, 0), [Is].EqualTo("Demand level 3"))
-        Dim saved As Midarel.Entity.Settings = Save(window)
+        Dim saved As Settings = Save(window)
         Assert.That(saved.ZoneSetting.GetIndoorList().Select(Function(u) u.DemandLevel), [Is].EqualTo({3, -1}))
         Assert.That(saved.OutdoorSettings(0).DemandLevel, [Is].EqualTo(60))
     End Sub
@@ -411,7 +411,7 @@ Public Class SfcConfigurationWindowTests
     <Test>
     Public Sub DigitalIOEquipment_NewCopyMultiCopyDeleteAndEdit_AreSaved()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.WirelessDIO, "TSC128")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.WirelessDIO, "TSC128")
         SelectTab(window, "tabSetting", "DigitalIOEquipmentTabPage")
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtDigitalIOEquipment")
         AnsweringMessages(messages,
@@ -437,7 +437,7 @@ Public Class SfcConfigurationWindowTests
             End Sub)
         ' Only the delete asks.
         Assert.That(messages.Count, [Is].EqualTo(1))
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim saved As Settings = SaveAs(window)
         Assert.That(saved.DigitalIOEquipmentSettings.Select(Function(d) d.EquipmentName), [Is].EqualTo({"Pump 1", "Pump 2", "Pump 4"}))
         Assert.That(saved.DigitalIOEquipmentSettings(0).PowerFactor, [Is].EqualTo(0.8))
         Assert.That(saved.DigitalIOEquipmentSettings(0).EquipmentNumber, [Is].EqualTo(12))
@@ -447,7 +447,7 @@ Public Class SfcConfigurationWindowTests
 
     <Test>
     Public Sub SystemEventPriority_AnsweredYes_GoesToTheNewFilesControlObjects()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.BACnet, "BACnet touch 080")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.BACnet, "BACnet touch 080")
         Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtSystem")
         Dim messages As List(Of String) = CloseMessages(Sub() Type(sheet, 0, SystemSettingRows.PriorityOfEvent, "5"), DialogResult.Yes)
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(MessageCodes.ChangePriority)}))
@@ -457,7 +457,7 @@ Public Class SfcConfigurationWindowTests
     <Test>
     Public Sub Demand_NewTouchCT_ADemandChannelOnTheInterfacePageBringsTheTabBack()
         Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.TSC1, "TSC1 CT")
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.TSC1, "TSC1 CT")
         Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
         AnsweringMessages(messages,
@@ -482,7 +482,7 @@ Public Class SfcConfigurationWindowTests
 
     <Test>
     Public Sub CompliantCommercial_PulseChannel_IsSavedInTheCompliantControllerAndReopened()
-        Dim window As SystemConfigurationWindow = CreateNew(_main, Midarel.SystemTypes.FloorStandingCommercial)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.FloorStandingCommercial)
         SelectTab(window, "tabSetting", "ServerTabPage")
         Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
         Assert.That(servers.Rows(14).Hidden, [Is].False)
@@ -493,9 +493,9 @@ Public Class SfcConfigurationWindowTests
         Type(pulse, 0, 2, "Pulse")
         Type(pulse, 1, 2, "12.5")
         Type(pulse, 2, 2, "Meter A")
-        Dim saved As Midarel.Entity.Settings = SaveAs(window)
+        Dim saved As Settings = SaveAs(window)
         Assert.That(window.IsEdited, [Is].False)
-        Dim channel As Midarel.Entity.Channel = saved.CompliantSetting.PulseInterface(0).Channels(2)
+        Dim channel As Channel = saved.CompliantSetting.PulseInterface(0).Channels(2)
         Assert.That({CObj(saved.CompliantSetting.PulseCount), channel.IOFunction, channel.PulseConstants, channel.DisplayName},
                     [Is].EqualTo({CObj(1), Midarel.IOFunctions.Pulse, 12.5, "Meter A"}))
         pulse = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingPulse")

@@ -2,9 +2,11 @@ Imports System.Collections.Generic
 Imports System.IO
 Imports System.Xml.Serialization
 Imports Midarel.Entity
+Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 Imports PSC.Framework.Attribute
 Imports PSC.Framework.UI.Forms.Control
+Imports PSC.Framework.Util
 
 ''' <summary>The rules of MidarelSFC's settings entities the windows rest on.</summary>
 <TestFixture>
@@ -13,42 +15,42 @@ Public Class SfcEntityTests
     ''' <summary>Rows and columns the window writes by enum member name need their property.</summary>
     <Test>
     Public Sub RowsWrittenByNameHaveTheirProperties()
-        Dim rows As New List(Of Midarel.SFC.SystemSettingRows)
-        Dim ranges As Midarel.SFC.SystemSettingRows(,) = {
-            {Midarel.SFC.SystemSettingRows.Group128Name01, Midarel.SFC.SystemSettingRows.Group128Name08},
-            {Midarel.SFC.SystemSettingRows.WhetherAirPurifierAndIsCopy, Midarel.SFC.SystemSettingRows.WhetherRescueControl},
-            {Midarel.SFC.SystemSettingRows.TaskForForcePileOff, Midarel.SFC.SystemSettingRows.TaskForForcePileOn},
-            {Midarel.SFC.SystemSettingRows.PriorityOfFunctionLock, Midarel.SFC.SystemSettingRows.PriorityOfEmergencyInstruction},
-            {Midarel.SFC.SystemSettingRows.AllowControlSettingByCentralizedControl, Midarel.SFC.SystemSettingRows.WhetherTCPower},
-            {Midarel.SFC.SystemSettingRows.AllowForcePileOffControl + 1, Midarel.SFC.SystemSettingRows.ToEnergySavingControlForThe},
-            {Midarel.SFC.SystemSettingRows.AlarmEmission, Midarel.SFC.SystemSettingRows.AllowedChangeMode},
-            {Midarel.SFC.SystemSettingRows.InterfaceSettingOfDemandControl, Midarel.SFC.SystemSettingRows.ClockBreakWithNoTouchAutomaticallyInReleasingTimer},
-            {Midarel.SFC.SystemSettingRows.ExpansionObjectType, Midarel.SFC.SystemSettingRows.IntervalAroundTheTime}}
+        Dim rows As New List(Of SystemSettingRows)
+        Dim ranges As SystemSettingRows(,) = {
+            {SystemSettingRows.Group128Name01, SystemSettingRows.Group128Name08},
+            {SystemSettingRows.WhetherAirPurifierAndIsCopy, SystemSettingRows.WhetherRescueControl},
+            {SystemSettingRows.TaskForForcePileOff, SystemSettingRows.TaskForForcePileOn},
+            {SystemSettingRows.PriorityOfFunctionLock, SystemSettingRows.PriorityOfEmergencyInstruction},
+            {SystemSettingRows.AllowControlSettingByCentralizedControl, SystemSettingRows.WhetherTCPower},
+            {SystemSettingRows.AllowForcePileOffControl + 1, SystemSettingRows.ToEnergySavingControlForThe},
+            {SystemSettingRows.AlarmEmission, SystemSettingRows.AllowedChangeMode},
+            {SystemSettingRows.InterfaceSettingOfDemandControl, SystemSettingRows.ClockBreakWithNoTouchAutomaticallyInReleasingTimer},
+            {SystemSettingRows.ExpansionObjectType, SystemSettingRows.IntervalAroundTheTime}}
         For i As Integer = 0 To ranges.GetLength(0) - 1
             For row As Integer = ranges(i, 0) To ranges(i, 1)
-                rows.Add(CType(row, Midarel.SFC.SystemSettingRows))
+                rows.Add(CType(row, SystemSettingRows))
             Next
         Next
-        rows.Add(Midarel.SFC.SystemSettingRows.LoadControlMax)
-        rows.Add(Midarel.SFC.SystemSettingRows.LoadControlAccumulationPeriod)
+        rows.Add(SystemSettingRows.LoadControlMax)
+        rows.Add(SystemSettingRows.LoadControlAccumulationPeriod)
         Dim settings As New Midarel.Entity.Settings()
-        For Each row As Midarel.SFC.SystemSettingRows In rows
+        For Each row As SystemSettingRows In rows
             Dim name As String = row.ToString()
             Dim target As Object = settings.SystemSetting
             If name.StartsWith("Group128Name") Then
-                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, "G")
+                ReflectionUtils.SetPropertyValue(name, target, "G")
             ElseIf name = "InterfaceSettingOfDemandControl" OrElse name.StartsWith("ClockBreak") Then
-                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, True)
+                ReflectionUtils.SetPropertyValue(name, target, True)
             Else
-                PSC.Framework.Util.ReflectionUtils.SetPropertyValue(name, target, 1)
+                ReflectionUtils.SetPropertyValue(name, target, 1)
             End If
         Next
-        For Each row As Midarel.SFC.SystemSettingRows In {Midarel.SFC.SystemSettingRows.Baudrate, Midarel.SFC.SystemSettingRows.DataLength, Midarel.SFC.SystemSettingRows.StopBit, Midarel.SFC.SystemSettingRows.Parity}
-            PSC.Framework.Util.ReflectionUtils.SetPropertyValue(row.ToString(), settings.BACnetSetting, 1)
+        For Each row As SystemSettingRows In {SystemSettingRows.Baudrate, SystemSettingRows.DataLength, SystemSettingRows.StopBit, SystemSettingRows.Parity}
+            ReflectionUtils.SetPropertyValue(row.ToString(), settings.BACnetSetting, 1)
         Next
         Dim indoor As New IndoorSetting()
         For column As Integer = 14 To 18
-            PSC.Framework.Util.ReflectionUtils.SetPropertyValue(CType(column, Midarel.SFC.IndoorSettingColumns).ToString(), indoor, column)
+            ReflectionUtils.SetPropertyValue(CType(column, IndoorSettingColumns).ToString(), indoor, column)
         Next
 
         Assert.That(settings.SystemSetting.Group128Name08, [Is].EqualTo("G"))
@@ -90,14 +92,14 @@ Public Class SfcEntityTests
             If String.IsNullOrEmpty(manager.GetMessage(id)) Then missing.Add(id.ToString())
         Next
         Dim keys As New HashSet(Of String)
-        For Each id As Midarel.SFC.MessageID In [Enum].GetValues(GetType(Midarel.SFC.MessageID))
+        For Each id As MessageID In [Enum].GetValues(GetType(MessageID))
             If String.IsNullOrEmpty(manager.GetMessage(id)) Then missing.Add(id.ToString())
             Dim key As Object = ValueAttribute.GetValueAttribute(id)
             ' The windows add each key to one dictionary: a repeated key would throw there.
             If key IsNot Nothing Then Assert.That(keys.Add(CStr(key)), [Is].True, CStr(key))
         Next
         For no As Integer = 0 To Midarel.Entity.Settings.MaxGateway
-            If String.IsNullOrEmpty(manager.GetMessage(Midarel.SFC.MessageID.Title_TitleForServerTabPage + no)) Then missing.Add("Server " & no)
+            If String.IsNullOrEmpty(manager.GetMessage(MessageID.Title_TitleForServerTabPage + no)) Then missing.Add("Server " & no)
         Next
         Assert.That(missing, [Is].Empty)
         ' One text per id: a second entry would silently replace the first.

@@ -2,6 +2,7 @@ Imports System.Collections.Generic
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports Midarel
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 Imports NPOI.HSSF.UserModel
@@ -18,9 +19,9 @@ Public Class SfcMainTests
     <Test>
     Public Sub SystemSelectDialog_ChosenSystemAndModel_GiveModelNoAndServerType()
         Dim parameter As New Parameter()
-        parameter.SystemModelNameEntity.Models.Add(Model(Midarel.SystemTypes.Picoss_GX, 1, "GX", Midarel.ServerTypes.None, True))
-        parameter.SystemModelNameEntity.Models.Add(Model(Midarel.SystemTypes.BACnet, 1, "MCS", Midarel.ServerTypes.None))
-        parameter.SystemModelNameEntity.Models.Add(Model(Midarel.SystemTypes.BACnet, 2, "MSS", Midarel.ServerTypes.Bac5100If, True))
+        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.Picoss_GX, 1, "GX", ServerTypes.None, True))
+        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.BACnet, 1, "MCS", ServerTypes.None))
+        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.BACnet, 2, "MSS", ServerTypes.Bac5100If, True))
         Using dialog As New SystemSelectDialog()
             dialog.Parameter = parameter
             dialog.Show()
@@ -28,13 +29,13 @@ Public Class SfcMainTests
             Dim models As ComboBox = Find(Of ComboBox)(dialog, "ModelNameComboBox")
             ' One model only: the list is locked.
             Assert.That(models.Enabled, [Is].False)
-            systems.SelectedValue = CInt(Midarel.SystemTypes.BACnet)
+            systems.SelectedValue = CInt(SystemTypes.BACnet)
             ' The system's default model is chosen first.
             Assert.That(models.Text, [Is].EqualTo("MSS"))
             Find(Of Button)(dialog, "OKActionButton").PerformClick()
-            Assert.That(dialog.SystemType, [Is].EqualTo(Midarel.SystemTypes.BACnet))
+            Assert.That(dialog.SystemType, [Is].EqualTo(SystemTypes.BACnet))
             Assert.That(dialog.SystemModelNo, [Is].EqualTo(2))
-            Assert.That(dialog.ServerType, [Is].EqualTo(Midarel.ServerTypes.Bac5100If))
+            Assert.That(dialog.ServerType, [Is].EqualTo(ServerTypes.Bac5100If))
         End Using
     End Sub
 
@@ -61,10 +62,10 @@ Public Class SfcMainTests
                 row.Cells("Name").Value = "CM renamed"
                 window.Save()
             End Using
-            Dim model As CorrespondenceModel = parameter.SystemModelNameEntity.GetCorrespondenceModel(Midarel.SystemTypes.CM, 2)
+            Dim model As CorrespondenceModel = parameter.SystemModelNameEntity.GetCorrespondenceModel(SystemTypes.CM, 2)
             Assert.That(model.ModelName, [Is].EqualTo("CM renamed"))
             Assert.That(model.DefaultSetting.Convertion, [Is].EqualTo(ConvertionUses.Source Or ConvertionUses.Destination))
-            Assert.That(New SFC.Manager.CorrespondenceModelManager().Read().GetCorrespondenceModel(Midarel.SystemTypes.CM, 2).ModelName, [Is].EqualTo("CM renamed"))
+            Assert.That(New SFC.Manager.CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.CM, 2).ModelName, [Is].EqualTo("CM renamed"))
         Finally
             IO.File.WriteAllText(SFC.Manager.CorrespondenceModelManager.FilePath, original)
         End Try
@@ -89,7 +90,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub EngineerFileMainWindow_SettingFile_IsListedAndWrittenAsText()
-        Dim path As String = WriteSetting(Midarel.SystemTypes.CM, 2)
+        Dim path As String = WriteSetting(SystemTypes.CM, 2)
         Try
             Using window As New EngineerFileMainWindow()
                 window.Show()
@@ -136,7 +137,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub MainWindow_HistoryDoubleClick_OpensTheFileInTheConfigurationWindow()
-        WithMainWindow(Midarel.SystemTypes.CM, 2,
+        WithMainWindow(SystemTypes.CM, 2,
             Sub(window, path)
                 Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
                 Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
@@ -153,7 +154,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub MainWindow_DeleteAllHistory_Confirmed_EmptiesTheRecentFiles()
-        WithMainWindow(Midarel.SystemTypes.CM, 1,
+        WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
                 Dim messages As List(Of String) = CloseMessages(Sub() Click(window, "ToolHistoryDeleteAllToolStripMenuItem"), DialogResult.OK)
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(102)}))
@@ -164,7 +165,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub MainWindow_FileOfAnotherRegion_IsRefusedWithMessage111()
-        WithMainWindow(Midarel.SystemTypes.CM, 1,
+        WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
                 Dim messages As List(Of String) = CloseMessages(Sub() MenuItem(window, "FileRecentUseToolStripMenuItem").DropDownItems(0).PerformClick())
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(111)}))
@@ -175,7 +176,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub MainWindow_ModelMenu_SetsFrequencyAndCustomerOfTheProject()
-        WithMainWindow(Midarel.SystemTypes.CM, 1,
+        WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
                 ' The saved 50 Hz / Europe is checked at start.
                 Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].True)
@@ -189,12 +190,12 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub MainWindow_New_OpensTheChosenSystemsDefaultModelInTheConfigurationWindow()
-        WithMainWindow(Midarel.SystemTypes.CM, 1,
+        WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
                 ' The system select dialog: choose CM there and press OK.
-                Using opened As SystemConfigurationWindow = CreateNew(window, Midarel.SystemTypes.CM)
+                Using opened As SystemConfigurationWindow = CreateNew(window, SystemTypes.CM)
                     Assert.That(opened.FilePath, [Is].Empty)
-                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(Midarel.SystemTypes.CM))
+                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(SystemTypes.CM))
                     Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
                     Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
                     Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
@@ -208,7 +209,7 @@ Public Class SfcMainTests
     Public Sub MainWindow_InitializerMissing_DisablesTheInitializationItem()
         ' The tests' Initializer (MidarelIT.exe) is not beside them.
         Assert.That(IO.File.Exists(IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "MidarelIT.exe")), [Is].False)
-        WithMainWindow(Midarel.SystemTypes.CM, 1, Sub(window, path) Assert.That(MenuItem(window, "ToolInitializationToolStripMenuItem").Enabled, [Is].False))
+        WithMainWindow(SystemTypes.CM, 1, Sub(window, path) Assert.That(MenuItem(window, "ToolInitializationToolStripMenuItem").Enabled, [Is].False))
     End Sub
 
     ''' <summary>Tool > Template > CM copies CM's template to the file chosen, then says so (3).</summary>
@@ -216,11 +217,11 @@ Public Class SfcMainTests
     Public Sub MainWindow_TemplateOutput_CopiesTheSystemsTemplate()
         Dim folder As String = NewFolder("sfctemplate")
         Try
-            WithMainWindow(Midarel.SystemTypes.CM, 1,
+            WithMainWindow(SystemTypes.CM, 1,
                 Sub(window, path)
                     Dim target As String = IO.Path.Combine(folder, "cm.xls")
                     Assert.That(ChoosingFile(target, Sub() Click(window, "ToolTemplateCMToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(3)}))
-                    Dim template As String = New SFC.Manager.SystemModelDefaultManager().GetDefaultWithUpdateNo(Midarel.SystemTypes.CM, Midarel.ServerTypes.None, 0, True).GetAddressFullPath()
+                    Dim template As String = New SFC.Manager.SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True).GetAddressFullPath()
                     Assert.That(IO.File.ReadAllBytes(target), [Is].EqualTo(IO.File.ReadAllBytes(template)))
                 End Sub)
         Finally
@@ -237,7 +238,7 @@ Public Class SfcMainTests
         IO.File.WriteAllText(initializer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & arguments & "'" & vbLf)
         Process.Start("chmod", "+x """ & initializer & """").WaitForExit()
         Try
-            WithMainWindow(Midarel.SystemTypes.CM, 1, Sub(window, path) Assert.That(CloseMessages(Sub() Click(window, "ToolInitializationToolStripMenuItem")), [Is].Empty))
+            WithMainWindow(SystemTypes.CM, 1, Sub(window, path) Assert.That(CloseMessages(Sub() Click(window, "ToolInitializationToolStripMenuItem")), [Is].Empty))
             Dim timeout As DateTime = DateTime.Now.AddSeconds(10)
             Do While Not (IO.File.Exists(arguments) AndAlso New IO.FileInfo(arguments).Length > 0) AndAlso DateTime.Now < timeout
                 Thread.Sleep(100)
@@ -249,10 +250,9 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>Help > Version: the right password turns secret mode on (the language menu shows).</summary>
     <Test>
     Public Sub MainWindow_HelpVersion_PasswordTurnsOnSecretMode()
-        WithMainWindow(Midarel.SystemTypes.CM, 1,
+        WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
                 Dim messages As New List(Of String)
                 Dim version As String = Nothing
@@ -285,7 +285,7 @@ Public Class SfcMainTests
 
     <Test>
     Public Sub DataConvert_EveryDestinationSystem_HasAModelToConvertTo()
-        Dim source As String = WriteSetting(Midarel.SystemTypes.CM, 1)
+        Dim source As String = WriteSetting(SystemTypes.CM, 1)
         Dim destination As String = source & ".out.msf"
         Dim sourceSystem As Object = Nothing
         Dim isConverted As Boolean = False
@@ -305,7 +305,7 @@ Public Class SfcMainTests
                             systems.SelectedValue = system.Value
                             If models.SelectedValue Is Nothing Then unconvertible.Add(system.Content)
                         Next
-                        systems.SelectedValue = CInt(Midarel.SystemTypes.Picoss_GX)
+                        systems.SelectedValue = CInt(SystemTypes.Picoss_GX)
                         models.SelectedIndex = models.FindStringExact("GX terminal")
                         Find(Of TextBox)(dialog, "DestinationFilePathTextBox").Text = destination
                         Find(Of Button)(dialog, "ConvertActionButton").PerformClick()
@@ -314,11 +314,11 @@ Public Class SfcMainTests
                     End Sub)
                 Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(2102)}))
             End Using
-            Assert.That(sourceSystem, [Is].EqualTo(CInt(Midarel.SystemTypes.CM)))
+            Assert.That(sourceSystem, [Is].EqualTo(CInt(SystemTypes.CM)))
             Assert.That(isConverted, [Is].True)
             Assert.That(unconvertible, [Is].Empty)
             Dim converted As Midarel.Entity.Settings = New SFC.Manager.SettingManager().Read(destination)
-            Assert.That(converted.SystemType, [Is].EqualTo(Midarel.SystemTypes.Picoss_GX))
+            Assert.That(converted.SystemType, [Is].EqualTo(SystemTypes.Picoss_GX))
             Assert.That(converted.SystemModelNo, [Is].EqualTo(2))
             Assert.That(converted.Customer, [Is].EqualTo("Europe"))
         Finally

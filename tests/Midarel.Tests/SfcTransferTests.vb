@@ -13,13 +13,6 @@ Imports Midarel.SFC.Manager
 Public Class SfcTransferTests
     Inherits ControllerFixture
 
-    Private Function PutFile(ByVal name As String, ByVal text As String) As String
-        Dim target As String = Path.Combine(_folder, name)
-        Directory.CreateDirectory(Path.GetDirectoryName(target))
-        IO.File.WriteAllText(target, text)
-        Return target
-    End Function
-
     Private Shared Function NewServer() As ServerEntity
         Return New ServerEntity() With {.Address = "127.0.0.1", .SystemType = CType(1, SystemTypes), .ServerType = CType(0, ServerTypes)}
     End Function
@@ -66,9 +59,9 @@ Public Class SfcTransferTests
         settings.ServerSettings(0).IPAddress = "127.0.0.1"
         Dim settingPath As String = Path.Combine(_folder, "plant.msf")
         Call New SettingManager().Write(settingPath, settings)
-        PutFile("out/Def.dat", "definition")
-        PutFile("out/Version.txt", "version")
-        PutFile("device/groups/Setting/old.msf", "old")
+        PutFile(_folder, "out/Def.dat", "definition")
+        PutFile(_folder, "out/Version.txt", "version")
+        PutFile(_folder, "device/groups/Setting/old.msf", "old")
         Dim messages As List(Of String)
 
         Using window As New SFC.UploadWindow() With {.Parameter = NewParameter(), .SelectedSystem = SystemTypes.Picoss_I2S, .SelectedModelNo = 1, .SelectedFile = settingPath}
@@ -119,7 +112,7 @@ Public Class SfcTransferTests
 
     <Test>
     Public Sub PulseCheckWindow_Start_ReadsTheMetersIntoTheSheetAndTheFile()
-        PutFile("device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200")
+        PutFile(_folder, "device/pulse.txt", "1" & vbTab & "Main" & vbTab & "1200")
         Dim output As String = Path.Combine(_folder, "pulse.xls")
 
         Using window As New SFC.PulseCheckWindow() With {.Parameter = NewParameter()}

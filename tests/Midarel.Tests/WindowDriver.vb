@@ -4,6 +4,7 @@ Imports System.IO
 Imports System.Reflection
 Imports GrapeCity.Win.ElTabelleSheet
 Imports Midarel.SFC
+Imports Midarel.SFC.Manager
 Imports Midarel.SFC.UI.Forms.Control
 
 ''' <summary>MidarelSFC's own helpers (the shared part is WindowDriver.Common.vb).</summary>
@@ -54,11 +55,11 @@ Partial Public Module WindowDriver
     Public Function OpenWindow(ByVal owner As Form, ByVal settings As Midarel.Entity.Settings, ByVal messages As List(Of String), Optional ByVal filePath As String = "", Optional ByVal isSecretMode As Boolean = False) As SystemConfigurationWindow
         Dim window As New SystemConfigurationWindow()
         window.IsSecretMode = isSecretMode
-        window.SystemDefault = New Midarel.SFC.Manager.SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
+        window.SystemDefault = New SystemModelDefaultManager().GetSystemModelDefault(settings.SystemType, settings.SystemModelNo, True)
         window.FilePath = filePath
         window.Settings = settings
-        window.Parameter = New Midarel.SFC.Entity.Parameter() With {.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()}
-        window.SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
+        window.Parameter = New Midarel.SFC.Entity.Parameter() With {.SystemModelNameEntity = New CorrespondenceModelManager().Read()}
+        window.SheetSetting = New SheetSettingManager().GetSheetSetting(settings.SystemType, settings.ServerType)
         AnsweringMessages(messages,
             Sub()
                 window.Startup()
@@ -85,11 +86,11 @@ Partial Public Module WindowDriver
     ''' <summary>The main window as Startup makes it (50 Hz / Europe, historyPath in its recent files).</summary>
     Public Function NewMainWindow(Optional ByVal historyPath As String = Nothing) As MainWindow
         Dim parameter As New Midarel.SFC.Entity.Parameter()
-        parameter.SystemModelNameEntity = New Midarel.SFC.Manager.CorrespondenceModelManager().Read()
+        parameter.SystemModelNameEntity = New CorrespondenceModelManager().Read()
         parameter.ProjectEntity.Frequency = 50
         parameter.ProjectEntity.Customer = "Europe"
-        If historyPath IsNot Nothing Then parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyPath, New Midarel.SFC.Manager.SettingManager().Read(historyPath))
-        Dim main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New Midarel.SFC.Manager.SheetSettingManager().GetSheetSetting()}
+        If historyPath IsNot Nothing Then parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyPath, New SettingManager().Read(historyPath))
+        Dim main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New SheetSettingManager().GetSheetSetting()}
         Assert.That(CloseMessages(Sub() main.Show()), [Is].Empty)
         Return main
     End Function
