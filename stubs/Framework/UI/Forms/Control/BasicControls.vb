@@ -13,6 +13,19 @@ Namespace Global.PSC.Framework.UI.Forms.Control
 
     Public Class BasicComboBox
         Inherits ComboBox
+
+        ''' <summary>
+        ''' 項目の高さ。描画が Normal の時は Windows と同じく文字の高さのままです（Mono は設定値で
+        ''' リストを描き、文字より低い項目は空の行に見えます）。
+        ''' </summary>
+        Public Shadows Property ItemHeight() As Integer
+            Get
+                Return MyBase.ItemHeight
+            End Get
+            Set(ByVal value As Integer)
+                If DrawMode <> DrawMode.Normal Then MyBase.ItemHeight = value
+            End Set
+        End Property
     End Class
 
     Public Class BasicGroupBox

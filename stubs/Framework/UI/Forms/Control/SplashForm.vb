@@ -28,7 +28,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             Me.FormBorderStyle = FormBorderStyle.None
             Me.StartPosition = FormStartPosition.CenterScreen
             Me.ShowInTaskbar = False
-            Me.BackgroundImageLayout = ImageLayout.Stretch
+            ' 背景画像は既定の配置（Tile）: Mono は Stretch の背景の上の透明なラベルを描きません。
         End Sub
 
 #Region " Properties "
