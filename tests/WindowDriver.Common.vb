@@ -53,7 +53,8 @@ Partial Public Module WindowDriver
         Return messages
     End Function
 
-    Private Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
+    ''' <summary>Runs act answering message boxes (answer, or closed); each step runs on the next modal form (or the next form isStepForm picks).</summary>
+    Public Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form), Optional ByVal isStepForm As Func(Of Form, Boolean) = Nothing)
         Dim pending As New Queue(Of Action(Of Form))(dialogSteps)
         Dim acted As New HashSet(Of Form)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -68,7 +69,7 @@ Partial Public Module WindowDriver
                             Else
                                 top.DialogResult = answer
                             End If
-                        ElseIf top.Modal AndAlso pending.Count > 0 AndAlso acted.Add(top) Then
+                        ElseIf If(isStepForm Is Nothing, top.Modal, isStepForm(top)) AndAlso pending.Count > 0 AndAlso acted.Add(top) Then
                             Dim stepToRun As Action(Of Form) = pending.Dequeue()
                             top.BeginInvoke(New MethodInvoker(Sub() stepToRun(top)))
                         End If

@@ -14,24 +14,7 @@ Public Class SfcConfigurationDialogTests
 
     ''' <summary>Runs act answering message boxes OK; stepToRun runs once on the first dialog of type T shown.</summary>
     Private Shared Sub OnDialog(Of T As Form)(ByVal messages As List(Of String), ByVal act As Action, ByVal stepToRun As Action(Of T))
-        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each top As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
-                        If IsMessage(top) Then
-                            messages.Add(MessageText(top))
-                            top.DialogResult = DialogResult.OK
-                        ElseIf TypeOf top Is T AndAlso stepToRun IsNot Nothing Then
-                            Dim dialog As T = DirectCast(top, T)
-                            Dim once As Action(Of T) = stepToRun
-                            stepToRun = Nothing
-                            top.BeginInvoke(New MethodInvoker(Sub() once(dialog)))
-                        End If
-                    Next
-                End Sub
-            timer.Start()
-            act()
-        End Using
+        Answering(messages, act, DialogResult.OK, {Sub(dialog) stepToRun(DirectCast(dialog, T))}, Function(form) TypeOf form Is T)
     End Sub
 
     <Test>

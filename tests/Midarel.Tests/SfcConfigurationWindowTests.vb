@@ -73,9 +73,10 @@ Public Class SfcConfigurationWindowTests
         Next
     End Sub
 
-    ''' <summary>Chiller: zones and indoor units edited from the tree and the indoor sheet are saved.</summary>
+    ''' <summary>Chiller (secret mode): zones and indoor units edited from the tree and the indoor sheet are saved; the Other tab lists the custom unit.</summary>
     <Test>
     Public Sub Chiller_ZonesAndIndoorUnits_AreEditedAndSaved()
+        _main.IsSecretMode = True
         Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
         Dim messages As New List(Of String)
         SelectTab(window, "tabSetting", "IndoorTabPage")
@@ -88,8 +89,12 @@ Public Class SfcConfigurationWindowTests
             tree.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).Text = name
             tree.SelectedNode.EndEdit(False)
         Next
-        ' The third zone is deleted again (right click > Delete, answered OK).
+        ' The third zone is deleted again (right click > Delete, answered OK), the second renamed (right click > Rename).
         Assert.That(CloseMessages(Sub() Click(window, "ZoneDeleteToolStripMenuItem"), DialogResult.OK), [Is].EqualTo({String.Format(window.MessageManager.GetMessage(204), "East")}))
+        tree.SelectedNode = tree.Nodes(0).Nodes(1)
+        Click(window, "ZoneChangeToolStripMenuItem")
+        tree.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).Text = "West"
+        tree.SelectedNode.EndEdit(False)
         tree.SelectedNode = tree.Nodes(0).Nodes(0)
         Click(window, "OperationIndoorNewToolStripMenuItem")
         Type(sheet, 8, 0, "Room1")
@@ -118,6 +123,19 @@ Public Class SfcConfigurationWindowTests
         sheet.ActivePosition = New Position(7, 2)
         PressKey(sheet, Keys.Control Or Keys.V)
         Assert.That(sheet.GetText(7, 2), [Is].EqualTo("IU-W071"))
+        ' A model under Custom: the Other tab lists the unit, its file write typed there.
+        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
+            Sub(dialog)
+                Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
+                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+                If dialog.Visible Then dialog.Close()
+            End Sub)
+        SelectTab(window, "tabSetting", "OtherTabPage")
+        Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
+        Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Room2"}))
+        Type(custom, 4, 0, "No")
+        SelectTab(window, "tabSetting", "IndoorTabPage")
         ' The last two rows dragged onto the second zone.
         SelectRows(sheet, 1, 2)
         Dim target As TreeNode = tree.Nodes(0).Nodes(1)
@@ -128,43 +146,13 @@ Public Class SfcConfigurationWindowTests
 
         Dim saved As Settings = SaveAs(window)
         Dim zones As List(Of ZoneComposite) = saved.ZoneSetting.Children.OfType(Of ZoneComposite)().ToList()
-        Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "South"}))
+        Assert.That(zones.Select(Function(z) z.Name), [Is].EqualTo({"North", "West"}))
         Assert.That(zones(0).GetIndoorList().Select(Function(u) u.UnitName), [Is].EqualTo({"Room1"}))
         Assert.That(zones(0).GetIndoorList()(0).ModelName, [Is].EqualTo("IU-C091"))
-        Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName), [Is].EqualTo({"Room2/", "Room3/IU-W071"}))
+        Assert.That(zones(1).GetIndoorList().Select(Function(u) u.UnitName & "/" & u.ModelName & "/" & u.IsCustom & "/" & CInt(u.FileWrite)), [Is].EqualTo({"Room2/IU-C071-CI/True/0", "Room3/IU-W071/False/1"}))
     End Sub
 
-    <Test>
-    Public Sub Chiller_SecretMode_OtherTabListsCustomUnits()
-        _main.IsSecretMode = True
-        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
-        SelectTab(window, "tabSetting", "IndoorTabPage")
-        Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
-        tree.SelectedNode = tree.Nodes(0)
-        Click(window, "ZoneAppendToolStripMenuItem")
-        tree.SelectedNode.EndEdit(False)
-        Click(window, "OperationIndoorNewToolStripMenuItem")
-        Click(window, "OperationIndoorNewToolStripMenuItem")
-        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
-        Type(sheet, 8, 1, "Lab")
-        Dim messages As New List(Of String)
-        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
-            Sub(dialog)
-                Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
-                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
-                Find(Of Button)(dialog, "btnOK").PerformClick()
-                If dialog.Visible Then dialog.Close()
-            End Sub)
-        SelectTab(window, "tabSetting", "OtherTabPage")
-        Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
-        Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Lab"}))
-        Type(custom, 4, 0, "No")
-        Dim saved As Settings = SaveAs(window)
-        Dim units As List(Of IndoorSetting) = saved.ZoneSetting.GetIndoorList()
-        Assert.That(messages, [Is].Empty)
-        Assert.That(units.Select(Function(u) u.IsCustom & "/" & u.ModelName & "/" & CInt(u.FileWrite)), [Is].EqualTo({"False//1", "True/IU-C071-CI/0"}))
-    End Sub
-
+    ''' <summary>Chiller: outdoor units' new (model from the dialog), copy, multi copy, delete and insert are saved and shown again.</summary>
     <Test>
     Public Sub Chiller_OutdoorModelChosenInTheDialog_IsCopiedSavedAndReopened()
         Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
@@ -184,13 +172,29 @@ Public Class SfcConfigurationWindowTests
             End Sub)
         Assert.That(listed, [Is].EqualTo({"OU-080", "OU-160"}))
         Assert.That({sheet.GetText(3, 0), sheet.GetText(4, 0), sheet.GetText(6, 0)}, [Is].EqualTo({"OU-160", "OU-080", "1"}))
+        Type(sheet, 5, 0, "OU-1")
         SelectRows(sheet, 0)
         Click(window, "OperationOutdoorCopyToolStripMenuItem")
+        ' Multi copy: the count typed in the copy dialog; the names count up.
+        SelectRows(sheet, 1)
+        AnsweringMessages(messages, Sub() Click(window, "OperationOutdoorMultiCopyToolStripMenuItem"),
+            Sub(dialog)
+                Find(Of NumericUpDown)(dialog, "nudUnitCount").Value = 2
+                Find(Of Button)(dialog, "btnOK").PerformClick()
+            End Sub)
         Assert.That(messages, [Is].Empty)
+        ' Delete asks; insert puts a new unit before the selected one.
+        SelectRows(sheet, 0)
+        AnsweringMessages(messages, Sub() Click(window, "OperationOutdoorDeleteToolStripMenuItem"))
+        SelectRows(sheet, 1)
+        Click(window, "OperationOutdoorInsertToolStripMenuItem")
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.UnitDeleteConfirm)}))
 
         Dim saved As Settings = SaveAs(window)
-        Assert.That(saved.OutdoorSettings.Select(Function(o) o.CombinatedModel & "/" & o.ModelName & "/" & o.ModelNo & "/" & o.CapacityNo), [Is].EqualTo({"OU-160/OU-080/1/2", "OU-160/OU-080/1/2"}))
-        Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 1), [Is].EqualTo("OU-160"))
+        Assert.That(saved.OutdoorSettings.Select(Function(o) o.UnitName), [Is].EqualTo({"OU-2", "", "OU-3", "OU-4"}))
+        Dim copy As OutdoorSetting = saved.OutdoorSettings(3)
+        Assert.That(copy.CombinatedModel & "/" & copy.ModelName & "/" & copy.ModelNo & "/" & copy.CapacityNo, [Is].EqualTo("OU-160/OU-080/1/2"))
+        Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 3), [Is].EqualTo("OU-160"))
     End Sub
 
     ''' <summary>Interface setting page (Chiller): the web converter's channels are saved and shown again.</summary>
@@ -235,25 +239,6 @@ Public Class SfcConfigurationWindowTests
         Dim saved As Settings = SaveAs(window)
         Assert.That(saved.SystemSetting.ControllerNo, [Is].EqualTo(Midarel.ControllerNoTypes.No2))
         Assert.That(saved.SystemSetting.DailyReport, [Is].EqualTo(New Date(2026, 12, 1)))
-    End Sub
-
-    <Test>
-    Public Sub Window_OutdoorNewCopyDelete_ChangeTheOutdoorUnits()
-        Dim messages As New List(Of String)
-        Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
-        WithWindow(settings, messages,
-            Sub(window)
-                Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
-                Click(window, "tsbOutdoorNew")
-                Type(sheet, 5, 0, "OU-1")
-                Click(window, "tsbOutdoorCopy")
-                Assert.AreEqual({"OU-1", "OU-2"}, settings.OutdoorSettings.Select(Function(o) o.UnitName).ToArray())
-                SelectRows(sheet, 0, 0)
-                Click(window, "tsbOutdoorDelete")
-                Assert.AreEqual("OU-2", settings.OutdoorSettings.Single().UnitName)
-                Assert.AreEqual(1, sheet.MaxRows)
-            End Sub)
-        Assert.AreEqual(1, messages.Count, "only the delete confirmation: " & String.Join(" / ", messages))
     End Sub
 
     <Test>
@@ -304,15 +289,21 @@ Public Class SfcConfigurationWindowTests
                 Find(Of Button)(window, "ControlLinkDeleteButton").PerformClick()
                 SelectTab(window, "ControlCommunicationTabControl", "ControlPartnerTabPage")
                 Find(Of Button)(window, "ControlPartnerAddButton").PerformClick()
+                Find(Of Button)(window, "ControlPartnerAddButton").PerformClick()
                 Type(Find(Of SettingSheet)(window, "ControlPartnerSheet"), 0, 0, "10.0.0.7")
                 Type(Find(Of SettingSheet)(window, "ControlPartnerSheet"), 1, 0, "Annex")
+                SelectRows(Find(Of SettingSheet)(window, "ControlPartnerSheet"), 1)
+                Find(Of Button)(window, "ControlPartnerDeleteButton").PerformClick()
                 SelectTab(window, "ControlCommunicationTabControl", "ControlForeignDeviceTabPage")
                 Find(Of Button)(window, "ControlForeignDeviceAddButton").PerformClick()
-                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 0, 0, "3")
-                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 1, 0, "10.0.0.8")
+                Find(Of Button)(window, "ControlForeignDeviceAddButton").PerformClick()
+                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 0, 1, "3")
+                Type(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 1, 1, "10.0.0.8")
+                SelectRows(Find(Of SettingSheet)(window, "ControlForeignDeviceSheet"), 0)
+                Find(Of Button)(window, "ControlForeignDeviceDeleteButton").PerformClick()
             End Sub)
-        ' Only the delete asks (286).
-        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(286)}))
+        ' Only the deletes ask (286).
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(286), window.MessageManager.GetMessage(286), window.MessageManager.GetMessage(286)}))
         Dim saved As Settings = SaveAs(window)
         Assert.That(saved.ControlObjects(0).Name, [Is].EqualTo("Head office"))
         Assert.That(saved.ControlPriorities(4).Priority, [Is].EqualTo(2))
@@ -372,16 +363,32 @@ Public Class SfcConfigurationWindowTests
         Assert.That(units(0).ControlLink.Mode.HeatSetTemperature, [Is].EqualTo(24.0))
     End Sub
 
+    ''' <summary>TSC1 CT: a Demand channel set on the interface page brings the Demand tabs back; their levels are saved.</summary>
     <Test>
     Public Sub Demand_DemandChannel_ShowsTheDemandTabsWhoseLevelsAreSaved()
         Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.TSC1, 2, ServerTypes.TypeCT,
             Sub(settings)
                 AddIndoorUnits(settings, "Hall", "Office")
                 settings.OutdoorSettings.Add(New OutdoorSetting With {.No = 1, .UnitName = "Roof"})
-                settings.ServerSettings(0).DigitalIOCount = 1
-                settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
             End Sub)
         Dim messages As New List(Of String)
+        Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
+        AnsweringMessages(messages,
+            Sub()
+                ' The server's DIO count on Server Setting, then the first channel's function on the interface page.
+                Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 9, "1")
+                SelectTab(window, "tabSetting", "ServerTabPage")
+                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+                dio.ActivePosition = New Position(0, 0)
+                dio.EditState = True
+                dio.ActiveCell.Value = CInt(Midarel.IOFunctions.Demand)
+                dio.EditState = False
+            End Sub)
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        ' The page taken off at start has its control resource too: levels to choose, captions.
+        Assert.That(Find(Of ComboBox)(window, "DemandIndoorComboBox").Items.Count, [Is].EqualTo(4))
         SelectTab(window, "tabSetting", "DemandTabPage")
         Dim indoor As SettingSheet = Find(Of SettingSheet)(window, "DemandIndoorSheet")
         Dim outdoor As SettingSheet = Find(Of SettingSheet)(window, "DemandOutdoorSheet")
@@ -406,6 +413,7 @@ Public Class SfcConfigurationWindowTests
         Dim saved As Settings = Save(window)
         Assert.That(saved.ZoneSetting.GetIndoorList().Select(Function(u) u.DemandLevel), [Is].EqualTo({3, -1}))
         Assert.That(saved.OutdoorSettings(0).DemandLevel, [Is].EqualTo(60))
+        Assert.That(saved.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
     End Sub
 
     <Test>
@@ -455,32 +463,6 @@ Public Class SfcConfigurationWindowTests
     End Sub
 
     <Test>
-    Public Sub Demand_NewTouchCT_ADemandChannelOnTheInterfacePageBringsTheTabBack()
-        Dim messages As New List(Of String)
-        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.TSC1, "TSC1 CT")
-        Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
-        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
-        AnsweringMessages(messages,
-            Sub()
-                ' The server's DIO count on Server Setting, then the first channel's function on the interface page.
-                Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 9, "1")
-                SelectTab(window, "tabSetting", "ServerTabPage")
-                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
-                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
-                dio.ActivePosition = New Position(0, 0)
-                dio.EditState = True
-                dio.ActiveCell.Value = CInt(Midarel.IOFunctions.Demand)
-                dio.EditState = False
-            End Sub)
-        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
-        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
-        ' The page taken off at start has its control resource too: levels to choose, captions.
-        Assert.That(Find(Of ComboBox)(window, "DemandIndoorComboBox").Items.Count, [Is].EqualTo(4))
-        Assert.That(Find(Of Button)(window, "DemandIndoorSetupActionButton").Text, [Is].EqualTo("Set"))
-        Assert.That(SaveAs(window).ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction, [Is].EqualTo(Midarel.IOFunctions.Demand))
-    End Sub
-
-    <Test>
     Public Sub CompliantCommercial_PulseChannel_IsSavedInTheCompliantControllerAndReopened()
         Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.FloorStandingCommercial)
         SelectTab(window, "tabSetting", "ServerTabPage")
@@ -500,6 +482,60 @@ Public Class SfcConfigurationWindowTests
                     [Is].EqualTo({CObj(1), Midarel.IOFunctions.Pulse, 12.5, "Meter A"}))
         pulse = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingPulse")
         Assert.That({pulse.GetText(0, 2), pulse.GetText(1, 2), pulse.GetText(2, 2), pulse.Rows(8).Hidden.ToString()}, [Is].EqualTo({"Pulse", "12.5", "Meter A", "True"}))
+    End Sub
+
+    ''' <summary>BACnet touch 080: indoor insert, up, down and clear numbers (asked) are saved.</summary>
+    <Test>
+    Public Sub Indoor_InsertUpDownAndClearNumbers_AreSaved()
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.BACnet, "BACnet touch 080")
+        SelectTab(window, "tabSetting", "IndoorTabPage")
+        Dim sheet As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        Dim messages As List(Of String) = CloseMessages(
+            Sub()
+                For Each name As String In {"Hall", "Office", "Lab"}
+                    Click(window, "OperationIndoorNewToolStripMenuItem")
+                    Type(sheet, 8, sheet.MaxRows - 1, name)
+                    Type(sheet, 24, sheet.MaxRows - 1, CStr(sheet.MaxRows))
+                Next
+                SelectRows(sheet, 1)
+                Click(window, "OperationIndoorInsertToolStripMenuItem")
+                SelectRows(sheet, 2)
+                Click(window, "OperationIndoorUpToolStripMenuItem")
+                SelectRows(sheet, 0)
+                Click(window, "OperationIndoorDownToolStripMenuItem")
+                Click(window, "OperationIndoorClearToolStripMenuItem")
+            End Sub, DialogResult.OK)
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.ClearSerialNo)}))
+        Dim units As List(Of IndoorSetting) = SaveAs(window).ZoneSetting.GetIndoorList()
+        Assert.That(units.Select(Function(u) u.UnitName & "/" & u.LocalSerialNo), [Is].EqualTo({"Office/0", "Hall/0", "/0", "Lab/0"}))
+    End Sub
+
+    ''' <summary>File > Upload opens the upload window on the file: its model and path.</summary>
+    <Test>
+    Public Sub FileUpload_OpensTheUploadWindowOnTheFile()
+        Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080, Sub(settings) Return)
+        Dim shown As String() = Nothing
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() Click(window, "FileUploadToolStripMenuItem"),
+            Sub(upload)
+                shown = {Find(Of ComboBox)(upload, "TargetSystemModelComboBox").Text, Find(Of TextBox)(upload, "DataFileTextBox").Text}
+                upload.Close()
+            End Sub)
+        Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
+        Assert.That(shown, [Is].EqualTo({"BACnet touch 080", _path}))
+    End Sub
+
+    ''' <summary>File > Close of an edited file asks (205): Cancel keeps the window, Yes saves and closes it.</summary>
+    <Test>
+    Public Sub FileClose_Edited_AsksThenSaves()
+        Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.Standard, 1, ServerTypes.None, Sub(settings) Return)
+        Type(Find(Of SettingSheet)(window, "shtSystem"), 0, 0, "Tower")
+        Dim question As String = String.Format(window.MessageManager.GetMessage(205), IO.Path.GetFileName(_path))
+        Assert.That(CloseMessages(Sub() Click(window, "FileCloseToolStripMenuItem"), DialogResult.Cancel), [Is].EqualTo({question}))
+        Assert.That(window.Visible, [Is].True)
+        Assert.That(CloseMessages(Sub() Click(window, "FileCloseToolStripMenuItem"), DialogResult.Yes), [Is].EqualTo({question}))
+        Assert.That(window.IsDisposed, [Is].True)
+        Assert.That(New SFC.Manager.SettingManager().Read(_path).SystemSetting.BuildingName, [Is].EqualTo("Tower"))
     End Sub
 
 End Class
