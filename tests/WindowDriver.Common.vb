@@ -53,7 +53,8 @@ Partial Public Module WindowDriver
         Return messages
     End Function
 
-    Private Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
+    ''' <summary>Runs act giving answer to each message box (texts kept); each step runs on the next modal dialog.</summary>
+    Public Sub Answering(ByVal messages As List(Of String), ByVal act As Action, ByVal answer As DialogResult, ByVal dialogSteps() As Action(Of Form))
         Dim pending As New Queue(Of Action(Of Form))(dialogSteps)
         Dim acted As New HashSet(Of Form)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}

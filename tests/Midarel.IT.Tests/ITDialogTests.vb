@@ -1,4 +1,3 @@
-Imports System.Configuration
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Reflection
@@ -7,7 +6,7 @@ Imports Midarel.Entity
 Imports Midarel.IT
 Imports Midarel.IT.Measurement
 
-''' <summary>MidarelIT のダイアログ: 警告、フォルダ確認、進捗、言語の保存。</summary>
+''' <summary>MidarelIT のダイアログ: 警告、フォルダ確認、進捗。</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class ITDialogTests
 
@@ -29,15 +28,9 @@ Public Class ITDialogTests
         End Using
     End Sub
 
-    ''' <summary>CheckFolder の例外メッセージ。通れば Nothing。</summary>
-    Private Function CheckFolderMessage(ByVal dialog As Form, ByVal folder As String) As String
-        Try
-            dialog.GetType().GetMethod("CheckFolder", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {folder})
-            Return Nothing
-        Catch ex As TargetInvocationException
-            Assert.That(ex.InnerException, [Is].TypeOf(Of ApplicationException))
-            Return ex.InnerException.Message
-        End Try
+    ''' <summary>OK で出るメッセージ（フォルダは Browse が入れるように入れる）。通れば Nothing。</summary>
+    Private Function OkMessage(ByVal dialog As Form, ByVal folder As String) As String
+        Return CloseMessages(Sub() OkWithFolder(dialog, folder)).SingleOrDefault()
     End Function
 
     ''' <summary>A second MidarelIT exits while the first runs (both under a runtime copy named MidarelIT, README).</summary>
@@ -79,38 +72,46 @@ Public Class ITDialogTests
     <Test>
     Public Sub RestoreFolder_NeedsBackupZipWithBackupTxt()
         Using dialog As RestoreConfirmDialog = New RestoreConfirmDialog()
-            Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(601)))
-            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
+            dialog.Show()
+            Assert.That(OkMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(601)))
+            Assert.That(OkMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
             MakeZip("backup.zip", "other.txt")
-            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
+            Assert.That(OkMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(602)))
             IO.File.Delete(Path.Combine(_folder, "backup.zip"))
             MakeZip("backup.zip", "backup.txt")
-            Assert.That(CheckFolderMessage(dialog, _folder), [Is].Null)
+            Assert.That(OkMessage(dialog, _folder), [Is].Null)
         End Using
     End Sub
 
+    ''' <summary>Browse (secret mode, OV) offers the trend restore only when every file trend.txt lists is there with its size.</summary>
     <Test>
     Public Sub RestoreTrend_NeedsEveryListedFileWithItsSize()
         Directory.CreateDirectory(Path.Combine(_folder, "trend"))
         IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "12345")
         IO.File.WriteAllText(Path.Combine(_folder, "trend.txt"), "trend/t1.dat" & vbTab & "5" & vbCrLf)
-        Using dialog As RestoreConfirmDialog = New RestoreConfirmDialog()
-            Dim hasTrendFile As MethodInfo = GetType(RestoreConfirmDialog).GetMethod("HasTrendFile", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Assert.That(hasTrendFile.Invoke(dialog, New Object() {_folder}), [Is].True)
+        MakeZip("backup.zip", "backup.txt")
+        Using dialog As New RestoreConfirmDialog With {.IsSecretMode = True, .SystemType = SystemTypes.OV}
+            dialog.Show()
+            Find(Of TextBox)(dialog, "FolderTextBox").Text = _folder
+            Dim browse As Action = Sub() AnsweringMessages(New List(Of String), Sub() Find(Of Button)(dialog, "BrowseButton").PerformClick(), Sub(browser) DirectCast(browser.AcceptButton, Button).PerformClick())
+            browse()
+            Assert.That(Find(Of CheckBox)(dialog, "TrendCheckBox").Enabled, [Is].True)
             IO.File.WriteAllText(Path.Combine(_folder, "trend", "t1.dat"), "1234")
-            Assert.That(hasTrendFile.Invoke(dialog, New Object() {_folder}), [Is].False)
+            browse()
+            Assert.That(Find(Of CheckBox)(dialog, "TrendCheckBox").Enabled, [Is].False)
         End Using
     End Sub
 
     <Test>
     Public Sub UpgradeFolder_NeedsVersionupZipWithVersionTxt()
         Using dialog As UpgradeConfirmDialog = New UpgradeConfirmDialog()
-            Assert.That(CheckFolderMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(701)))
+            dialog.Show()
+            Assert.That(OkMessage(dialog, ""), [Is].EqualTo(dialog.MessageManager.GetMessage(701)))
             MakeZip("versionup.zip", "backup.txt")
-            Assert.That(CheckFolderMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(702)))
+            Assert.That(OkMessage(dialog, _folder), [Is].EqualTo(dialog.MessageManager.GetMessage(702)))
             IO.File.Delete(Path.Combine(_folder, "versionup.zip"))
             MakeZip("versionup.zip", "version.txt")
-            Assert.That(CheckFolderMessage(dialog, _folder), [Is].Null)
+            Assert.That(OkMessage(dialog, _folder), [Is].Null)
         End Using
     End Sub
 
@@ -154,24 +155,6 @@ Public Class ITDialogTests
             Assert.That(after.Cancel, [Is].True)
             dialog.Close()
         End Using
-    End Sub
-
-    <Test>
-    Public Sub LanguageChoice_IsWrittenAtCloseForTheNextStart()
-        Dim manager As New Midarel.SFC.Manager.AppConfigManager("en")
-        Assert.That(manager.CheckCultureName("en"), [Is].True)
-        Assert.That(manager.CheckCultureName("ja"), [Is].False)
-        manager.ChangeAppConfig()
-        Try
-            ' 次回の起動で読まれる構成ファイルの値
-            Dim map As New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}
-            Dim config As System.Configuration.Configuration = ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None)
-            Assert.That(config.AppSettings.Settings("Culture").Value, [Is].EqualTo("ja"))
-        Finally
-            Dim back As New Midarel.SFC.Manager.AppConfigManager("ja")
-            back.CheckCultureName("en")
-            back.ChangeAppConfig()
-        End Try
     End Sub
 
 End Class

@@ -1,10 +1,8 @@
-Imports System.ComponentModel
 Imports System.Configuration
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports System.Text
 Imports System.Threading
 Imports Midarel.IT
@@ -33,8 +31,25 @@ Public Class ITMainWindowTests
         Application.DoEvents()
     End Sub
 
-    Private Function CallPrivate(ByVal name As String, ByVal ParamArray args() As Object) As Object
-        Return GetType(MainWindow).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_window, args)
+    ''' <summary>Ticks the folder option with a new folder under data; returns the folder.</summary>
+    Private Function UseFolder(ByVal data As String) As String
+        Dim folder As String = Path.Combine(data, "local")
+        Directory.CreateDirectory(folder)
+        Find(Of CheckBox)(_window, "BackupFolderCheckBox").Checked = True
+        Find(Of TextBox)(_window, "BackupFolderTextBox").Text = folder
+        Return folder
+    End Function
+
+    ''' <summary>A new folder under data holding versionup.zip with version.txt of the versions given.</summary>
+    Private Function UpgradeFolder(ByVal data As String, ByVal versions As String) As String
+        Dim folder As String = Path.Combine(data, "local")
+        Directory.CreateDirectory(folder)
+        Using archive As ZipArchive = ZipFile.Open(Path.Combine(folder, "versionup.zip"), ZipArchiveMode.Create)
+            Using writer As New StreamWriter(archive.CreateEntry("version.txt").Open())
+                writer.Write(versions)
+            End Using
+        End Using
+        Return folder
     End Function
 
     <Test>
@@ -52,27 +67,142 @@ Public Class ITMainWindowTests
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Enabled, [Is].False)
     End Sub
 
+    ''' <summary>Execute in Delete mode: nothing ticked keeps Execute off; the ticked groups go, the others stay.</summary>
     <Test>
-    Public Sub DeleteMode_NeedsSomethingTicked()
-        DirectCast(Find(Of Control)(_window, "DeleteRadioButton"), RadioButton).Checked = True
-        Assert.That(Find(Of Control)(_window, "DeleteGroupBox").Enabled, [Is].True)
-        For Each box As CheckBox In Find(Of Control)(_window, "DeleteFlowLayoutPanel").Controls.OfType(Of CheckBox)()
-            box.Checked = False
-        Next
-        DirectCast(Find(Of Control)(_window, "TrendCheckBox"), CheckBox).Checked = False
-        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
-        DirectCast(Find(Of Control)(_window, "AlarmCheckBox"), CheckBox).Checked = True
-        Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
+    Public Sub DeleteMode_Execute_DeletesTheTickedGroups()
+        WithController(
+            Sub(data)
+                PutFile(data, "groups/Alarm/alarm.log", "a")
+                PutFile(data, "groups/Report/day.rpt", "r")
+                DirectCast(Find(Of Control)(_window, "DeleteRadioButton"), RadioButton).Checked = True
+                Assert.That(Find(Of Control)(_window, "DeleteGroupBox").Enabled, [Is].True)
+                For Each box As CheckBox In Find(Of Control)(_window, "DeleteFlowLayoutPanel").Controls.OfType(Of CheckBox)()
+                    box.Checked = False
+                Next
+                DirectCast(Find(Of Control)(_window, "TrendCheckBox"), CheckBox).Checked = False
+                Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
+                DirectCast(Find(Of Control)(_window, "AlarmCheckBox"), CheckBox).Checked = True
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(_window, "ExecuteToolStripButton"), AddressOf ConfirmWarning)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
+                Assert.That(DeviceFile(data, "groups/Alarm/alarm.log"), [Is].Null)
+                Assert.That(DeviceFile(data, "groups/Report/day.rpt"), [Is].EqualTo("r"))
+            End Sub)
     End Sub
 
     <Test>
-    Public Sub Ping_ReportsFourRepliesAndStatistics()
-        Dim e As New DoWorkEventArgs("127.0.0.1")
-        CallPrivate("PingBackgroundWorker_DoWork", Member(Of BackgroundWorker)(_window, "PingBackgroundWorker"), e)
-        Dim text As String = e.Result.ToString()
+    Public Sub Ping_ShowsFourRepliesAndStatistics()
+        Dim messages As List(Of String) = CloseMessages(
+            Sub()
+                Find(Of Button)(_window, "PingButton").PerformClick()
+                Do Until _window.Enabled
+                    Application.DoEvents()
+                    Thread.Sleep(50)
+                Loop
+            End Sub)
+        Dim text As String = messages.Single()
         Assert.That(text, Does.StartWith("Pinging 127.0.0.1:"))
         Assert.That(text.Split(New String() {"Reply from 127.0.0.1"}, StringSplitOptions.None).Length - 1, [Is].EqualTo(4))
         Assert.That(text, Does.Contain("Sent = 4, Received = 4, Lost = 0 (0% loss)"))
+    End Sub
+
+    ''' <summary>Tool > Initialize system (GX server): its groups go and the controller takes the program's language.</summary>
+    <Test>
+    Public Sub InitializeSystem_DeletesTheGroupsAndSendsTheLanguage()
+        WithController(
+            Sub(data)
+                PutFile(data, "groups/Groups/g.dat", "g")
+                PutFile(data, "groups/Script/main.scr", "s")
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(_window, "ToolInitializeSystemToolStripMenuItem"), AddressOf ConfirmWarning)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
+                Assert.That(DeviceFile(data, "groups/Groups/g.dat"), [Is].Null)
+                Assert.That(DeviceFile(data, "groups/Script/main.scr"), [Is].EqualTo("s"))
+                Assert.That(DeviceFile(data, "language.txt"), [Is].EqualTo("en"))
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > Full backup (no folder) writes backup.zip into the all-users backup folder; Tool > Restore, browsing from that default folder, puts the data back.</summary>
+    <Test>
+    Public Sub FullBackup_ThenRestore_PutsTheDataBack()
+        Dim folder As String = Path.Combine(PSC.Framework.Util.AppUtils.GetAllUsersAppDataPath(), "backup")
+        WithController(
+            Sub(data)
+                Try
+                    PutFile(data, "versions.txt", "ROM=1.0")
+                    PutFile(data, "groups/Script/main.scr", "one")
+                    Dim messages As New List(Of String)
+                    AnsweringMessages(messages, Sub() Click(_window, "ToolFullBackupToolStripMenuItem"), AddressOf ConfirmWarning)
+                    Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(folder, "backup.zip"))
+                        Assert.That(archive.GetEntry("backup.txt"), [Is].Not.Null)
+                    End Using
+
+                    PutFile(data, "groups/Script/main.scr", "two")
+                    AnsweringMessages(messages, Sub() Click(_window, "ToolRestoreToolStripMenuItem"),
+                        Sub(dialog)
+                            Find(Of Button)(dialog, "BrowseButton").PerformClick()
+                            Find(Of Button)(dialog, "OkActionButton").PerformClick()
+                        End Sub,
+                        Sub(browser) DirectCast(browser.AcceptButton, Button).PerformClick(),
+                        AddressOf ConfirmWarning)
+                    Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405), _window.MessageManager.GetMessage(405)}))
+                    Assert.That(DeviceFile(data, "groups/Script/main.scr"), [Is].EqualTo("one"))
+                Finally
+                    If Directory.Exists(folder) Then Directory.Delete(folder, True)
+                End Try
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > Upgrade with a newer ROM: the controller's versions change and the message names them.</summary>
+    <Test>
+    Public Sub Upgrade_NewerRom_ChangesTheVersions()
+        WithController(
+            Sub(data)
+                PutFile(data, "versions.txt", "ROM=1.0")
+                Dim folder As String = UpgradeFolder(data, "ROM=1.1")
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(_window, "ToolUpgradeToolStripMenuItem"), Sub(dialog) OkWithFolder(dialog, folder), AddressOf ConfirmWarning)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405) & vbNewLine & _window.MessageManager.GetMessage(705, "1.0", "1.1")}))
+                Assert.That(DeviceFile(data, "versions.txt").Trim(), [Is].EqualTo("ROM=1.1"))
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > Upgrade with a version the controller has: No to the question (704) leaves it as it was, with no error shown.</summary>
+    <Test>
+    Public Sub Upgrade_SameVersionAnsweredNo_ChangesNothing()
+        WithController(
+            Sub(data)
+                PutFile(data, "versions.txt", "ROM=1.0" & vbLf & "WEB=2.0")
+                Dim folder As String = UpgradeFolder(data, "ROM=1.1" & vbLf & "WEB=2.0")
+                Dim messages As New List(Of String)
+                Answering(messages, Sub() Click(_window, "ToolUpgradeToolStripMenuItem"), DialogResult.No, {Sub(dialog) OkWithFolder(dialog, folder), AddressOf ConfirmWarning})
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(704)}))
+                Assert.That(DeviceFile(data, "versions.txt"), [Is].EqualTo("ROM=1.0" & vbLf & "WEB=2.0"))
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > Download (Utility, trend client) writes the controller's download files into the folder given.</summary>
+    <Test>
+    Public Sub Download_WritesTheFilesIntoTheFolderGiven()
+        WithController(
+            Sub(data)
+                PutFile(data, "download/trend.csv", "d")
+                SelectSystem(SystemTypes.Utility)
+                Dim folder As String = UseFolder(data)
+                Dim messages As List(Of String) = CloseMessages(Sub() Click(_window, "ToolDownloadToolStripMenuItem"), DialogResult.OK)
+                Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
+                Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(folder, "download.zip"))
+                    Assert.That(archive.GetEntry("trend.csv"), [Is].Not.Null)
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>With no controller at the address, an operation fails (406).</summary>
+    <Test>
+    Public Sub NoControllerAtTheAddress_Fails()
+        Dim messages As New List(Of String)
+        AnsweringMessages(messages, Sub() Click(_window, "ToolDeleteControllerBackupToolStripMenuItem"), AddressOf ConfirmWarning)
+        Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(406)}))
     End Sub
 
     ''' <summary>Execute (setting, GX server) through the progress dialog: the setting, layout and trend groups go.</summary>
@@ -97,10 +227,7 @@ Public Class ITMainWindowTests
         WithController(
             Sub(data)
                 PutFile(data, "searchlog/object.log", "o")
-                Dim folder As String = Path.Combine(data, "local")
-                Directory.CreateDirectory(folder)
-                Find(Of CheckBox)(_window, "BackupFolderCheckBox").Checked = True
-                Find(Of TextBox)(_window, "BackupFolderTextBox").Text = folder
+                Dim folder As String = UseFolder(data)
                 Dim messages As List(Of String) = CloseMessages(Sub() Click(_window, "ToolSearchObjectLogDownloadToolStripMenuItem"), DialogResult.OK)
                 Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(405)}))
                 Using archive As ZipArchive = ZipFile.OpenRead(Path.Combine(folder, "searchlog.zip"))
@@ -123,15 +250,28 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
+    ''' <summary>Help > About's password turns on secret mode; Tool > Language's choice is written at close for the next start.</summary>
     <Test>
-    Public Sub HelpAbout_PasswordTurnsOnSecretMode()
-        Dim messages As New List(Of String)
-        AnsweringMessages(messages, Sub() Click(_window, "HelpAboutToolStripMenuItem"), PasswordSteps("PASSWORD_PLACEHOLDER"))
-        Assert.That(messages, [Is].Empty)
-        Assert.That(_window.IsSecretMode, [Is].True)
-        Assert.That(Item(_window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
-        Dim debug As DebugWindow = Application.OpenForms.OfType(Of DebugWindow)().Single()
-        debug.Dispose()
+    Public Sub HelpAbout_PasswordOpensLanguage_WhoseChoiceIsWrittenAtClose()
+        Dim configFile As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Dim saved As String = IO.File.ReadAllText(configFile)
+        Try
+            Dim messages As New List(Of String)
+            AnsweringMessages(messages, Sub() Click(_window, "HelpAboutToolStripMenuItem"), PasswordSteps("PASSWORD_PLACEHOLDER"))
+            Assert.That(messages, [Is].Empty)
+            Assert.That(_window.IsSecretMode, [Is].True)
+            Assert.That(Item(_window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
+            Application.OpenForms.OfType(Of DebugWindow)().Single().Dispose()
+            AnsweringMessages(messages, Sub() Click(_window, "ToolLanguageEnglishToolStripMenuItem"))
+            Assert.That(messages, [Is].Empty)
+            AnsweringMessages(messages, Sub() Click(_window, "ToolLanguageJapaneseToolStripMenuItem"))
+            AnsweringMessages(messages, Sub() _window.Close())
+            Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(105), _window.MessageManager.GetMessage(101)}))
+            Dim map As New ExeConfigurationFileMap With {.ExeConfigFilename = configFile}
+            Assert.That(ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None).AppSettings.Settings("Culture").Value, [Is].EqualTo("ja"))
+        Finally
+            IO.File.WriteAllText(configFile, saved)
+        End Try
     End Sub
 
     ''' <summary>Start state; a model without a default address turns PING, Execute and backup off; an incomplete address too.</summary>
@@ -154,7 +294,6 @@ Public Class ITMainWindowTests
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
         Assert.That(Find(Of Button)(_window, "PingButton").Enabled, [Is].True)
         Find(Of Control)(_window, "IpAddressNetworkBox").Text = "127.0.0"
-        CallPrivate("IpAddressNetworkBox_Validated", Find(Of Control)(_window, "IpAddressNetworkBox"), EventArgs.Empty)
         Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].False)
         Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].False)
     End Sub

@@ -43,4 +43,11 @@ Partial Public Module WindowDriver
         Find(Of Button)(dialog, "WarningOkButton").PerformClick()
     End Sub
 
+    ''' <summary>Sets a folder dialog's folder as its Browse does, then clicks OK.</summary>
+    Public Sub OkWithFolder(ByVal dialog As Form, ByVal folder As String)
+        Find(Of TextBox)(dialog, "FolderTextBox").Text = folder
+        Find(Of Button)(dialog, "OkActionButton").Enabled = True
+        Find(Of Button)(dialog, "OkActionButton").PerformClick()
+    End Sub
+
 End Module
