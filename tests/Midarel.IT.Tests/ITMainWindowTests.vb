@@ -134,7 +134,7 @@ Public Class ITMainWindowTests
         debug.Dispose()
     End Sub
 
-    ''' <summary>Start state; a model without a default address turns PING, Execute and backup off; an incomplete address too.</summary>
+    ''' <summary>Start state, its menu items in the language's resource; a model without a default address turns PING, Execute and backup off; an incomplete address too.</summary>
     <Test>
     Public Sub ModelChange_TheAddressItSetsDecidesPing()
         Assert.That(Find(Of ComboBox)(_window, "TargetSystemComboBox").Items.Count, [Is].EqualTo(16))
@@ -143,6 +143,7 @@ Public Class ITMainWindowTests
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("127.0.0.1"))
         Assert.That(Find(Of Control)(_window, "PingButton").Enabled, [Is].True)
         Assert.That(Item(_window, "ExecuteToolStripButton").Enabled, [Is].True)
+        Assert.That(Item(_window, "ToolDeleteControllerBackupToolStripMenuItem").Text, [Is].EqualTo("Delete Controller Backup"))
         SelectSystem(SystemTypes.Picoss_GX, "GX terminal")
         Assert.That(Find(Of Button)(_window, "PingButton").Enabled, [Is].False)
         Assert.That(Find(Of Control)(_window, "IpAddressNetworkBox").Text, [Is].EqualTo("..."))

@@ -47,6 +47,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
         ''' </summary>
         Public Sub Load()
             For Each ctl As System.Windows.Forms.Control In _controls
+                If TypeOf ctl Is ToolStrip Then LoadItems(DirectCast(ctl, ToolStrip).Items)
                 Dim item As ControlResourceItem = _resource.FindByName(ctl.Name)
                 If item Is Nothing Then
                     Continue For
@@ -62,6 +63,15 @@ Namespace Global.PSC.Framework.UI.Forms.Control
                     list.ValueMember = "Value"
                     list.DataSource = New List(Of ResourceItem)(item.Items)
                 End If
+            Next
+        End Sub
+
+        ''' <summary>リソースのテキストを同じ名前のメニュー・ツールバー項目（ドロップダウンの子孫を含む）に設定します。</summary>
+        Private Sub LoadItems(ByVal items As ToolStripItemCollection)
+            For Each tsi As ToolStripItem In items
+                Dim item As ControlResourceItem = _resource.FindByName(tsi.Name)
+                If item IsNot Nothing AndAlso item.Text IsNot Nothing Then tsi.Text = item.Text
+                If TypeOf tsi Is ToolStripDropDownItem Then LoadItems(DirectCast(tsi, ToolStripDropDownItem).DropDownItems)
             Next
         End Sub
 
