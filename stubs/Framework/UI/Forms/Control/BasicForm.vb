@@ -164,7 +164,10 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             End If
             Dim loaded As CultureEntity = New Serialization.XmlFileSerializer(Of CultureEntity)().Deserialize(path)
             CultureEntity.ControlResource = loaded.ControlResource
-            Dim mgr As New ControlManager(ChildControls)
+            ' フォーム自身（フォームの名前の項目）はタイトルです。
+            Dim controls As List(Of System.Windows.Forms.Control) = ChildControls
+            controls.Insert(0, Me)
+            Dim mgr As New ControlManager(controls)
             mgr.Resource = CultureEntity.ControlResource
             mgr.Load()
         End Sub
