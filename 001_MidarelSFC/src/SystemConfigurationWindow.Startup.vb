@@ -43,7 +43,7 @@ Partial Public Class SystemConfigurationWindow
                 Next
             End If
 
-            'ゾーンツリー（ルート選択で室内機シートを表示。チャンネル項目の設定が選択中のゾーンを使う）
+            'ゾーンツリー（ツリーを表示する機種はルート選択で室内機シートを表示。チャンネル項目の設定が選択中のゾーンを使う）
             SetZoneTree()
 
             'シートの値設定
@@ -64,6 +64,8 @@ Partial Public Class SystemConfigurationWindow
             ChangeInterfaceVisible()
             ChangeChannelItem()
             Call New OutdoorSheets(shtOutdoor, Settings).SetValue()
+            'ツリーを表示しない機種には AfterSelect が来ないので、室内機シートはルート（建物）の室内機で表示する
+            ShowIndoorSetting(Settings.ZoneSetting)
             Call New DigitalIOEquipmentSheets(shtDigitalIOEquipment, Settings).SetValue()
             ChangeControlCommunicationSheets()
             '制御（室内）は最初に開いた時に作成する

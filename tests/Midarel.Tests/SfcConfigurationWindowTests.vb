@@ -370,6 +370,14 @@ Public Class SfcConfigurationWindowTests
         Assert.That(units.Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
         Assert.That(units(0).ControlLink.Mode.OperationMode, [Is].EqualTo(2))
         Assert.That(units(0).ControlLink.Mode.HeatSetTemperature, [Is].EqualTo(24.0))
+        ' Opened again, the fire-alarm cells are kept, and saved again.
+        window = Reopen()
+        SelectTab(window, "tabSetting", "ControlIndoorTabPage")
+        fire = Find(Of SettingSheet)(window, "ControlFireAlarmSheet")
+        Assert.That({fire(1, 0).Value, fire(1, 1).Value}, [Is].EqualTo({False, True}))
+        ' Unedited, File > Save rewrites the file without asking.
+        Click(window, "FileSaveToolStripMenuItem")
+        Assert.That(New SFC.Manager.SettingManager().Read(_path).ZoneSetting.GetIndoorList().Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
     End Sub
 
     <Test>
@@ -382,6 +390,9 @@ Public Class SfcConfigurationWindowTests
                 settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
             End Sub)
         Dim messages As New List(Of String)
+        ' Opened from the recent files, the Indoor tab (no zone tree for TSC1) lists the file's units.
+        Dim units As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        Assert.That(Enumerable.Range(0, units.MaxRows).Select(Function(r) units.GetText(8, r)), [Is].EqualTo({"Hall", "Office"}))
         SelectTab(window, "tabSetting", "DemandTabPage")
         Dim indoor As SettingSheet = Find(Of SettingSheet)(window, "DemandIndoorSheet")
         Dim outdoor As SettingSheet = Find(Of SettingSheet)(window, "DemandOutdoorSheet")

@@ -32,7 +32,8 @@ Namespace Sheets
         Private Function ServerRows() As List(Of KeyValuePair(Of Integer, ServerSetting))
             Dim rows As New List(Of KeyValuePair(Of Integer, ServerSetting))
             If Me.Settings.WebServerSetting IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(WebRow, Me.Settings.WebServerSetting))
-            If Me.Settings.GatawayServerSettings IsNot Nothing Then
+            ' BACnet のゲートウェイはサーバの行に出る
+            If Me.Settings.GatawayServerSettings IsNot Nothing AndAlso Me.Settings.GatawayServerSettings IsNot Me.Settings.ServerSettings Then
                 For i As Integer = 0 To Math.Min(Me.Settings.GatawayServerSettings.Length, ServerRow - GatewayRow) - 1
                     If Me.Settings.GatawayServerSettings(i) IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(GatewayRow + i, Me.Settings.GatawayServerSettings(i)))
                 Next
@@ -83,7 +84,7 @@ Namespace Sheets
             Dim shown As New HashSet(Of Integer)
             shown.Add(WebRow)
             For i As Integer = 0 To Me.Settings.SystemSetting.GatewayCount - 1
-                shown.Add(GatewayRow + i)
+                If Me.Settings.GatawayServerSettings IsNot Me.Settings.ServerSettings Then shown.Add(GatewayRow + i)
             Next
             For i As Integer = 0 To UsedServerCount() - 1
                 shown.Add(ServerRow + i)
