@@ -361,6 +361,14 @@ Public Class SfcConfigurationWindowTests
         Assert.That(units.Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
         Assert.That(units(0).ControlLink.Mode.OperationMode, [Is].EqualTo(2))
         Assert.That(units(0).ControlLink.Mode.HeatSetTemperature, [Is].EqualTo(24.0))
+        ' Opened again, the fire-alarm cells are kept, and saved again.
+        window = Reopen()
+        SelectTab(window, "tabSetting", "ControlIndoorTabPage")
+        fire = Find(Of SettingSheet)(window, "ControlFireAlarmSheet")
+        Assert.That({fire(1, 0).Value, fire(1, 1).Value}, [Is].EqualTo({False, True}))
+        ' Unedited, File > Save rewrites the file without asking.
+        Click(window, "FileSaveToolStripMenuItem")
+        Assert.That(New SFC.Manager.SettingManager().Read(_path).ZoneSetting.GetIndoorList().Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
     End Sub
 
     ''' <summary>TSC1 CT: a Demand channel set on the interface page brings the Demand tabs back; their levels are saved.</summary>
@@ -372,6 +380,9 @@ Public Class SfcConfigurationWindowTests
                 settings.OutdoorSettings.Add(New OutdoorSetting With {.No = 1, .UnitName = "Roof"})
             End Sub)
         Dim messages As New List(Of String)
+        ' Opened from the recent files, the Indoor tab (no zone tree for TSC1) lists the file's units.
+        Dim units As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        Assert.That(Enumerable.Range(0, units.MaxRows).Select(Function(r) units.GetText(8, r)), [Is].EqualTo({"Hall", "Office"}))
         Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
         AnsweringMessages(messages,
