@@ -21,7 +21,7 @@ Public Class UploadProgressDialog
         Try
             Select Case e.State
                 Case ProcessState.Started
-                    TransferLabel.Text = String.Format(MessageManager.GetMessage(1507, e.Message))
+                    TransferLabel.Text = String.Format(MessageManager.GetMessage(1508, e.Message))
                 Case ProcessState.Failed
                     Dim messageId As Integer = 1506
                     If Not e.Exception Is Nothing Then

@@ -12,33 +12,6 @@ Imports PSC.Framework.Globalization.Localizer
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SfcMainTests
 
-    Private Shared Function Model(ByVal systemType As Midarel.SystemTypes, ByVal no As Integer, ByVal name As String, ByVal serverType As Midarel.ServerTypes, Optional ByVal isDefault As Boolean = False) As CorrespondenceModel
-        Return New CorrespondenceModel With {.SystemType = systemType, .No = no, .ModelName = name, .TargetServerType = serverType, .IsDefault = isDefault}
-    End Function
-
-    <Test>
-    Public Sub SystemSelectDialog_ChosenSystemAndModel_GiveModelNoAndServerType()
-        Dim parameter As New Parameter()
-        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.Picoss_GX, 1, "GX", ServerTypes.None, True))
-        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.BACnet, 1, "MCS", ServerTypes.None))
-        parameter.SystemModelNameEntity.Models.Add(Model(SystemTypes.BACnet, 2, "MSS", ServerTypes.Bac5100If, True))
-        Using dialog As New SystemSelectDialog()
-            dialog.Parameter = parameter
-            dialog.Show()
-            Dim systems As ComboBox = Find(Of ComboBox)(dialog, "SystemTypeComboBox")
-            Dim models As ComboBox = Find(Of ComboBox)(dialog, "ModelNameComboBox")
-            ' One model only: the list is locked.
-            Assert.That(models.Enabled, [Is].False)
-            systems.SelectedValue = CInt(SystemTypes.BACnet)
-            ' The system's default model is chosen first.
-            Assert.That(models.Text, [Is].EqualTo("MSS"))
-            Find(Of Button)(dialog, "OKActionButton").PerformClick()
-            Assert.That(dialog.SystemType, [Is].EqualTo(SystemTypes.BACnet))
-            Assert.That(dialog.SystemModelNo, [Is].EqualTo(2))
-            Assert.That(dialog.ServerType, [Is].EqualTo(ServerTypes.Bac5100If))
-        End Using
-    End Sub
-
     Private Shared Function WriteSetting(ByVal systemType As Midarel.SystemTypes, ByVal modelNo As Integer) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".msf")
         Dim settings As New Midarel.Entity.Settings(systemType)
@@ -164,6 +137,96 @@ Public Class SfcMainTests
     End Sub
 
     <Test>
+    Public Sub MainWindow_DeleteSelectedHistory_RemovesOnlyTheSelectedFile()
+        Dim first As String = WriteSetting(SystemTypes.CM, 1)
+        Dim second As String = WriteSetting(SystemTypes.CM, 2)
+        Try
+            Using window As MainWindow = NewMainWindow(first, second)
+                Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
+                Dim kept As String = recent.DropDownItems(1).Text.Substring(3)
+                SelectRows(Find(Of GrapeCity.Win.ElTabelleSheet.Sheet)(window, "HistorySheet"), 0)
+                ' Tool > History delete > Selected, confirmed.
+                MenuItem(window, "ToolHistoryDeleteToolStripMenuItem").ShowDropDown()
+                Dim messages As List(Of String) = CloseMessages(Sub() Click(window, "ToolHistoryDeleteSelectToolStripMenuItem"), DialogResult.OK)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(102)}))
+                Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & kept}))
+            End Using
+        Finally
+            IO.File.Delete(first)
+            IO.File.Delete(second)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MainWindow_Open_OpensTheChosenFileAndListsIt()
+        WithMainWindow(SystemTypes.CM, 1,
+            Sub(window, listed)
+                Dim path As String = WriteSetting(SystemTypes.CM, 2)
+                Try
+                    Assert.That(ChoosingFile(path, Sub() Click(window, "FileOpenToolStripMenuItem"), "Open"), [Is].Empty)
+                    CheckOpened(Sub(opened)
+                                    Assert.That(opened.FilePath, [Is].EqualTo(path))
+                                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
+                                End Sub)
+                    ' The main window lists the file when it shows again.
+                    window.Hide()
+                    window.Show()
+                    Assert.That(MenuItem(window, "FileRecentUseToolStripMenuItem").DropDownItems(0).Text, [Is].EqualTo("&1 " & IO.Path.GetFileName(path)))
+                Finally
+                    IO.File.Delete(path)
+                End Try
+            End Sub)
+    End Sub
+
+    ''' <summary>Tool > USB download writes the download request to the chosen drive and removes the upload files there.</summary>
+    <Test>
+    Public Sub MainWindow_UsbDownload_WritesTheDownloadRequest()
+        Dim drive As String = NewFolder("SfcDrive")
+        Dim root As String = IO.Path.Combine(drive, SFC.Manager.BnifUsbDataManager.RootFolderName)
+        PutFile(drive, "BNIF/upload/Def.dat", "old")
+        Try
+            Using window As MainWindow = NewMainWindow()
+                Dim messages As New List(Of String)
+                ' No removable drive here: the drive list gets the folder as the user's drive.
+                AnsweringMessages(messages, Sub() Click(window, "ToolUsbDownloadStripMenuItem"),
+                    Sub(dialog)
+                        Find(Of ListView)(dialog, "DriveListView").Items.Add(New ListViewItem(drive) With {.Tag = drive, .Selected = True})
+                        Find(Of Button)(dialog, "OkActionButton").Enabled = True
+                        Find(Of Button)(dialog, "OkActionButton").PerformClick()
+                    End Sub)
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(3)}))
+            End Using
+            Assert.That(IO.File.ReadAllText(IO.Path.Combine(root, "download.txt")), Does.StartWith("SystemType="))
+            Assert.That(IO.Directory.Exists(IO.Path.Combine(root, "upload")), [Is].False)
+        Finally
+            IO.Directory.Delete(drive, True)
+        End Try
+    End Sub
+
+    ''' <summary>Tool > update model xml: another program's file is refused (112); the models of the file taken serve the next File > New at once.</summary>
+    <Test>
+    Public Sub MainWindow_UpdateModelXml_TheAddedModelsServeTheNextNewFile()
+        Dim folder As String = NewFolder("sfcmodels")
+        Dim chosen As String = IO.Path.Combine(folder, "models.xml")
+        Dim models As String = SFC.Manager.UpdateSettingFileManager.GetModelListPath()
+        Try
+            Using window As MainWindow = NewMainWindow()
+                IO.File.WriteAllText(chosen, "<ModelList Program=""OtherProgram"" Frequency=""50"" Customer=""Europe"" />")
+                Assert.That(ChoosingFile(chosen, Sub() Click(window, "ToolUpdateModelToolStripMenuItem"), "Open"), [Is].EqualTo({window.MessageManager.GetMessage(112)}))
+                IO.File.WriteAllText(chosen, "<ModelList Program=""MidarelSFC"" Frequency=""50"" Customer=""Europe""><EquipmentEntity><Indoor><IndoorModel><No>1</No><Name>Added</Name></IndoorModel></Indoor></EquipmentEntity></ModelList>")
+                Assert.That(ChoosingFile(chosen, Sub() Click(window, "ToolUpdateModelToolStripMenuItem"), "Open"), [Is].EqualTo({window.MessageManager.GetMessage(113)}))
+                Using opened As SystemConfigurationWindow = CreateNew(window, SystemTypes.CM)
+                    Assert.That(opened.Parameter.EquipmentEntity.GetIndoorModel(1).Name, [Is].EqualTo("Added"))
+                End Using
+            End Using
+        Finally
+            IO.File.Delete(models)
+            IO.File.Delete(models & ".bak")
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Test>
     Public Sub MainWindow_FileOfAnotherRegion_IsRefusedWithMessage111()
         WithMainWindow(SystemTypes.CM, 1,
             Sub(window, path)
@@ -185,23 +248,6 @@ Public Class SfcMainTests
                 Assert.That(window.Parameter.ProjectEntity.Customer, [Is].EqualTo("Korea"))
                 Assert.That(MenuItem(window, "ToolFrequency50HzEuropeModelToolStripMenuItem").Checked, [Is].False)
                 Assert.That(MenuItem(window, "ToolFrequency60HzKoreaModelToolStripMenuItem").Checked, [Is].True)
-            End Sub)
-    End Sub
-
-    <Test>
-    Public Sub MainWindow_New_OpensTheChosenSystemsDefaultModelInTheConfigurationWindow()
-        WithMainWindow(SystemTypes.CM, 1,
-            Sub(window, path)
-                ' The system select dialog: choose CM there and press OK.
-                Using opened As SystemConfigurationWindow = CreateNew(window, SystemTypes.CM)
-                    Assert.That(opened.FilePath, [Is].Empty)
-                    Assert.That(opened.Settings.SystemType, [Is].EqualTo(SystemTypes.CM))
-                    Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(1))
-                    Assert.That(opened.Settings.Frequency, [Is].EqualTo(50))
-                    Assert.That(opened.Settings.Customer, [Is].EqualTo("Europe"))
-                End Using
-                ' A new file is not a history entry.
-                Assert.That(window.Parameter.ProjectEntity.HistoryCollection.Count, [Is].EqualTo(1))
             End Sub)
     End Sub
 
@@ -250,19 +296,30 @@ Public Class SfcMainTests
         End Try
     End Sub
 
+    ''' <summary>Help > Version with the password opens Tool > Language; the language chosen is written for the next start when the window closes.</summary>
     <Test>
-    Public Sub MainWindow_HelpVersion_PasswordTurnsOnSecretMode()
-        WithMainWindow(SystemTypes.CM, 1,
-            Sub(window, path)
-                Dim messages As New List(Of String)
-                Dim version As String = Nothing
-                AnsweringMessages(messages, Sub() Click(window, "HelpVersionToolStripMenuItem"),
-                                  PasswordSteps("PASSWORD_PLACEHOLDER", Sub(splash) version = splash.Controls("VersionLabel").Text))
-                Assert.That(messages, [Is].Empty)
-                Assert.That(version, [Is].EqualTo("Version " & GetType(SplashWindow).Assembly.GetName().Version.ToString(3)))
-                Assert.That(window.IsSecretMode, [Is].True)
-                Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
-            End Sub)
+    Public Sub MainWindow_HelpVersionPassword_OpensTheLanguageChoiceForTheNextStart()
+        Dim config As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Dim original As String = IO.File.ReadAllText(config)
+        Try
+            WithMainWindow(SystemTypes.CM, 1,
+                Sub(window, path)
+                    Dim messages As New List(Of String)
+                    Dim version As String = Nothing
+                    AnsweringMessages(messages, Sub() Click(window, "HelpVersionToolStripMenuItem"),
+                                      PasswordSteps("PASSWORD_PLACEHOLDER", Sub(splash) version = splash.Controls("VersionLabel").Text))
+                    Assert.That(messages, [Is].Empty)
+                    Assert.That(version, [Is].EqualTo("Version " & GetType(SplashWindow).Assembly.GetName().Version.ToString(3)))
+                    Assert.That(window.IsSecretMode, [Is].True)
+                    Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
+                    Assert.That(CloseMessages(Sub() Click(window, "ToolLanguageJapaneseToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(110)}))
+                    Assert.That(CloseMessages(Sub() window.Close(), DialogResult.OK), [Is].EqualTo({window.MessageManager.GetMessage(103)}))
+                End Sub)
+            Dim culture As Xml.Linq.XElement = Xml.Linq.XDocument.Load(config).Root.Element("appSettings").Elements("add").Single(Function(x) CStr(x.Attribute("key")) = "Culture")
+            Assert.That(CStr(culture.Attribute("value")), [Is].EqualTo("ja"))
+        Finally
+            IO.File.WriteAllText(config, original)
+        End Try
     End Sub
 
     <Test>

@@ -41,27 +41,6 @@ Public Class SfcManagerTests
     End Function
 
     <Test>
-    Public Sub Equipment_ComesFromTheAdditionalModelListWhenItMatches()
-        Assert.That(New EquipmentManager().GetModel(60, "Korea").GetIndoorCapacity(1, 2).Name, [Is].EqualTo("IU-C091-6"))
-        Assert.Throws(Of ApplicationException)(Sub() Call New EquipmentManager().GetModel(60, "Europe"))
-
-        Dim chosen As String = Path.Combine(_folder, "models.xml")
-        Dim updater As New UpdateSettingFileManager()
-        IO.File.WriteAllText(chosen, "<ModelList Program=""OtherProgram"" Frequency=""60"" Customer=""Europe"" />")
-        Assert.That(updater.CheckTargetModelListFile(chosen), [Is].False)
-        IO.File.WriteAllText(chosen, "<ModelList Program=""MidarelSFC"" Frequency=""60"" Customer=""Europe""><EquipmentEntity><Indoor><IndoorModel><No>1</No><Name>Added</Name></IndoorModel></Indoor></EquipmentEntity></ModelList>")
-        Assert.That(updater.CheckTargetModelListFile(chosen), [Is].True)
-        Try
-            updater.UpdateModelListFile(chosen)
-            Dim manager As New EquipmentManager()
-            Assert.That(manager.HasAdditionalModel AndAlso manager.AdditionalFrequency = 60 AndAlso manager.AdditionalCustomer = "Europe", [Is].True)
-            Assert.That(manager.GetModel(60, "Europe").GetIndoorModel(1).Name, [Is].EqualTo("Added"))
-        Finally
-            IO.File.Delete(UpdateSettingFileManager.GetModelListPath())
-        End Try
-    End Sub
-
-    <Test>
     Public Sub Addresses_FollowTheNetworkRules()
         Assert.That(SFC.Utility.StringUtility.CheckValidSubnetMask("255.255.255.0"), [Is].True)
         Assert.That(SFC.Utility.StringUtility.CheckValidSubnetMask("255.0.255.0"), [Is].False)

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports Midarel.SFC
 Imports Midarel.SFC.Entity
 
-''' <summary>Every system File > New offers opens, saves and reopens.</summary>
+''' <summary>Every system File > New offers opens (its default model, the project's frequency and customer), saves and reopens.</summary>
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class SystemNamesTests
 
@@ -25,15 +25,25 @@ Public Class SystemNamesTests
                 Try
                     ' File > New: choose the system in the system select dialog and press OK.
                     Dim messages As New List(Of String)
+                    Dim isLocked As Boolean
+                    Dim histories As Integer = window.Parameter.ProjectEntity.HistoryCollection.Count
                     AnsweringMessages(messages, Sub() Find(Of Button)(window, "CreateButton").PerformClick(),
                         Sub(dialog)
                             Find(Of ComboBox)(dialog, "SystemTypeComboBox").SelectedValue = system
+                            isLocked = Not Find(Of ComboBox)(dialog, "ModelNameComboBox").Enabled
                             Find(Of Button)(dialog, "OKActionButton").PerformClick()
                         End Sub)
                     Dim created As SystemConfigurationWindow = Application.OpenForms.OfType(Of SystemConfigurationWindow)().SingleOrDefault()
                     If messages.Count > 0 OrElse created Is Nothing Then
                         failures.Add(name & " New: " & String.Join(" / ", messages))
                         Continue For
+                    End If
+                    ' The system's default model is chosen first; a system of one model locks the list.
+                    Dim models As List(Of CorrespondenceModel) = window.Parameter.SystemModelNameEntity.GetCorrespondenceModelCollection(CType(system, Midarel.SystemTypes)).ToList()
+                    Dim expected As CorrespondenceModel = If(models.FirstOrDefault(Function(m) m.IsDefault), models(0))
+                    If created.FilePath <> String.Empty OrElse created.Settings.SystemModelNo <> expected.No OrElse isLocked <> (models.Count = 1) _
+                        OrElse created.Settings.Frequency <> 50 OrElse created.Settings.Customer <> "Europe" OrElse window.Parameter.ProjectEntity.HistoryCollection.Count <> histories Then
+                        failures.Add(String.Format("{0} New: model {1}, locked {2}, {3} Hz {4}", name, created.Settings.SystemModelNo, isLocked, created.Settings.Frequency, created.Settings.Customer))
                     End If
                     Dim server As Midarel.ServerTypes = created.Settings.ServerType
                     Dim modelNo As Integer = created.Settings.SystemModelNo

@@ -83,13 +83,15 @@ Partial Public Module WindowDriver
         End Using
     End Sub
 
-    ''' <summary>The main window as Startup makes it (50 Hz / Europe, historyPath in its recent files).</summary>
-    Public Function NewMainWindow(Optional ByVal historyPath As String = Nothing) As MainWindow
+    ''' <summary>The main window as Startup makes it (50 Hz / Europe, historyPaths in its recent files).</summary>
+    Public Function NewMainWindow(ByVal ParamArray historyPaths() As String) As MainWindow
         Dim parameter As New Midarel.SFC.Entity.Parameter()
         parameter.SystemModelNameEntity = New CorrespondenceModelManager().Read()
         parameter.ProjectEntity.Frequency = 50
         parameter.ProjectEntity.Customer = "Europe"
-        If historyPath IsNot Nothing Then parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyPath, New SettingManager().Read(historyPath))
+        For Each historyPath As String In historyPaths
+            parameter.ProjectEntity.HistoryCollection.AddFileHistory(historyPath, New SettingManager().Read(historyPath))
+        Next
         Dim main As New MainWindow() With {.Parameter = parameter, .SheetSetting = New SheetSettingManager().GetSheetSetting()}
         Assert.That(CloseMessages(Sub() main.Show()), [Is].Empty)
         Return main

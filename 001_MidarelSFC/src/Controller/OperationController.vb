@@ -38,7 +38,7 @@ Namespace Controller
 
         ''' <summary>
         ''' BACnet 系のアップロード. State: the additional files, whether the setting part is skipped
-        ''' (TruncateGroup tells the controller what to delete first).
+        ''' (TruncateGroup tells the controller what to delete once the ROM took the package).
         ''' </summary>
         Public Sub BeginUploadBACnet(ByVal folder As String, ByVal server As ServerEntity)
             Dim values As Dictionary(Of String, String) = UploadValues(folder, server)

@@ -14,33 +14,32 @@ Namespace Manager
 
         Private Const FileName As String = "Equipment.xml"
 
-        Private ReadOnly _additional As XElement
-
-        Public Sub New()
-            Dim path As String = UpdateSettingFileManager.GetModelListPath()
-            If IO.File.Exists(path) Then
-                _additional = XDocument.Load(path).Root
-            End If
-        End Sub
+        ''' <summary>追加機種の機器情報（機種定義ファイルの更新がすぐ効くよう、聞かれるたびに読む）</summary>
+        Private ReadOnly Property Additional As XElement
+            Get
+                Dim path As String = UpdateSettingFileManager.GetModelListPath()
+                Return If(IO.File.Exists(path), XDocument.Load(path).Root, Nothing)
+            End Get
+        End Property
 
         ''' <summary>追加機種の機器情報があれば True</summary>
         Public ReadOnly Property HasAdditionalModel As Boolean
             Get
-                Return _additional IsNot Nothing
+                Return Additional IsNot Nothing
             End Get
         End Property
 
         ''' <summary>追加機種の周波数（50/60）</summary>
         Public ReadOnly Property AdditionalFrequency As Integer
             Get
-                Return CInt(_additional.Attribute("Frequency"))
+                Return CInt(Additional.Attribute("Frequency"))
             End Get
         End Property
 
         ''' <summary>追加機種の仕向け</summary>
         Public ReadOnly Property AdditionalCustomer As String
             Get
-                Return CStr(_additional.Attribute("Customer"))
+                Return CStr(Additional.Attribute("Customer"))
             End Get
         End Property
 
@@ -48,8 +47,8 @@ Namespace Manager
         ''' 周波数と仕向けの機器情報（追加機種が優先）。無ければ ApplicationException。
         ''' </summary>
         Public Function GetModel(ByVal frequency As Integer, ByVal customer As String) As Midarel.Entity.EquipmentEntity
-            If Me.HasAdditionalModel AndAlso Matches(_additional, frequency, customer) Then
-                Return ToEntity(_additional)
+            If Me.HasAdditionalModel AndAlso Matches(Additional, frequency, customer) Then
+                Return ToEntity(Additional)
             End If
             Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
             For Each element As XElement In document.Root.Elements("Equipment")
