@@ -47,8 +47,9 @@ Namespace Manager
         ''' 周波数と仕向けの機器情報（追加機種が優先）。無ければ ApplicationException。
         ''' </summary>
         Public Function GetModel(ByVal frequency As Integer, ByVal customer As String) As Midarel.Entity.EquipmentEntity
-            If Me.HasAdditionalModel AndAlso Matches(Additional, frequency, customer) Then
-                Return ToEntity(Additional)
+            Dim additionalModel As XElement = Me.Additional
+            If additionalModel IsNot Nothing AndAlso Matches(additionalModel, frequency, customer) Then
+                Return ToEntity(additionalModel)
             End If
             Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
             For Each element As XElement In document.Root.Elements("Equipment")
