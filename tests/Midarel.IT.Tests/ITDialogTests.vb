@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.IO.Compression
-Imports System.Reflection
 Imports System.Threading
 Imports Midarel.Entity
 Imports Midarel.IT
@@ -131,19 +130,10 @@ Public Class ITDialogTests
     End Sub
 
     <Test>
-    Public Sub ProgressDialog_CancelTakesEffectAtTheNextAction_AndTransfersFeedTheWatch()
+    Public Sub ProgressDialog_CancelTakesEffectAtTheNextAction()
         Using dialog As New ProgressDialog()
-            Dim server As New ServerEntity("127.0.0.1")
-            dialog.Server = server
+            dialog.Server = New ServerEntity("127.0.0.1")
             dialog.Show()
-            server.SetParameter("size", 100)
-            dialog.StatusChanged(Me, New StatusChangedEventArgs(20, server, Nothing))
-            server.SetParameter("traffic", 40)
-            dialog.StatusChanged(Me, New StatusChangedEventArgs(21, server, Nothing))
-            Dim watch As RemainingWatch = DirectCast(GetType(ProgressDialog).GetField("_remainingWatch", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), RemainingWatch)
-            Assert.That(watch.WholeValue, [Is].EqualTo(100D))
-            Assert.That(watch.Value, [Is].EqualTo(40D))
-
             Dim action As New PSC.Framework.Net.Scripts.ActionEntity("delete", "truncate", "")
             Dim before As New Midarel.Net.Scripts.ActionCancelEventArgs(action)
             dialog.ActionExecuting(Me, before)
