@@ -335,9 +335,11 @@ Public Class SettingDownloadWindow
                     Me.DownloadSettings = setting
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Case CommandReceiveState.ReceivedError
-                    ' The error is logged and a generic message is shown; this dialog stays open
-                    ' so the download can be tried again.
+                    ' The error is logged and a generic message is shown (the controller's own refusal,
+                    ' such as no setting file, shows its text); this dialog stays open so the download
+                    ' can be tried again.
                     Midarel.Common.Trace.Write(e.Exception)
+                    If TypeOf e.Exception Is ApplicationException Then Throw e.Exception
                     Me.ShowMessage(MessageID.Error, MessageBoxIcon.Error)
                 Case Else
                     '処理なし

@@ -35,17 +35,8 @@ Namespace Entity
 #Region "サーバとインターフェース"
         ''' <summary>サーバ（0 はメイン、1 ～ MaxGateway はゲートウェイ）</summary>
         Public Property ServerSettings As ServerSetting() = CreateServers(MaxGateway + 1, 0, "Server")
-        ''' <summary>ゲートウェイ変換部（BACnet ではサーバ：インターフェース設定と制御（室内）のチャンネルを、火災報知の確認もここで探す）</summary>
-        Public Property GatawayServerSettings As ServerSetting()
-            Get
-                If SystemType = SystemTypes.BACnet Then Return ServerSettings
-                Return _gatawayServerSettings
-            End Get
-            Set(ByVal value As ServerSetting())
-                _gatawayServerSettings = value
-            End Set
-        End Property
-        Private _gatawayServerSettings As ServerSetting() = CreateServers(MaxGateway, 1, "Gateway")
+        ''' <summary>ゲートウェイ変換部</summary>
+        Public Property GatawayServerSettings As ServerSetting() = CreateServers(MaxGateway, 1, "Gateway")
         ''' <summary>インテリジェントサーバ（0 ～ MaxGateway）</summary>
         Public Property IntelligentServerSettings As ServerSetting() = CreateServers(MaxGateway + 1, 0, "Server")
         ''' <summary>Web 変換部</summary>

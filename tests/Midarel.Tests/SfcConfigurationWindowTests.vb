@@ -175,6 +175,10 @@ Public Class SfcConfigurationWindowTests
         Type(sheet, 5, 0, "OU-1")
         SelectRows(sheet, 0)
         Click(window, "OperationOutdoorCopyToolStripMenuItem")
+        ' Two units of the combined OU-160 (no child rows): the copy keeps its own line address when the first unit's changes.
+        Dim own As String = sheet.GetText(2, 1)
+        Type(sheet, 2, 0, "5")
+        Assert.That({sheet.GetText(2, 0), sheet.GetText(2, 1)}, [Is].EqualTo({"5", own}))
         ' Multi copy: the count typed in the copy dialog; the names count up.
         SelectRows(sheet, 1)
         AnsweringMessages(messages, Sub() Click(window, "OperationOutdoorMultiCopyToolStripMenuItem"),
@@ -316,11 +320,23 @@ Public Class SfcConfigurationWindowTests
         Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080,
             Sub(settings)
                 AddIndoorUnits(settings, "Hall", "Office")
-                settings.ServerSettings(0).DigitalIOCount = 1
-                settings.ServerSettings(0).DigitalIOInterface(0).Channels(0).IOFunction = Midarel.IOFunctions.Demand
-                settings.ServerSettings(0).DigitalIOInterface(0).Channels(1).IOFunction = Midarel.IOFunctions.FireAlarm
+                settings.SystemSetting.GatewayCount = 1
             End Sub)
         Dim messages As New List(Of String)
+        ' BACnet's DIO is its gateways': Gateway1's DIO count on Server Setting, then its first two channels' functions on the interface page.
+        AnsweringMessages(messages,
+            Sub()
+                Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 1, "1")
+                SelectTab(window, "tabSetting", "ServerTabPage")
+                SelectTab(window, "tabServer", "InterfaceSettingTabPage")
+                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+                For Each channel As Integer In {0, 1}
+                    dio.ActivePosition = New Position(0, channel)
+                    dio.EditState = True
+                    dio.ActiveCell.Value = CInt(If(channel = 0, Midarel.IOFunctions.Demand, Midarel.IOFunctions.FireAlarm))
+                    dio.EditState = False
+                Next
+            End Sub)
         SelectTab(window, "tabSetting", "ControlIndoorTabPage")
         Dim demand As SettingSheet = Find(Of SettingSheet)(window, "ControlDemandSheet")
         Dim fire As SettingSheet = Find(Of SettingSheet)(window, "ControlFireAlarmSheet")
@@ -353,6 +369,7 @@ Public Class SfcConfigurationWindowTests
         Dim demandNo As Integer = saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio)
         Assert.That(units.Select(Function(u) u.DemandChannel & "/" & u.DemandLevel), [Is].EqualTo({"0/-1", demandNo & "/2"}))
         Assert.That(units.Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
+        Assert.That(saved.GatawayServerSettings(0).DigitalIOInterface(0).Channels(1).IOFunction, [Is].EqualTo(Midarel.IOFunctions.FireAlarm))
         Assert.That(units(0).ControlLink.Mode.OperationMode, [Is].EqualTo(2))
         Assert.That(units(0).ControlLink.Mode.HeatSetTemperature, [Is].EqualTo(24.0))
         ' Opened again, the fire-alarm cells are kept, and saved again.

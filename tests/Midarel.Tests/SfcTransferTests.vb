@@ -138,7 +138,8 @@ Public Class SfcTransferTests
                 download.PerformClick()
             End Sub)
 
-        Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(SFC.MessageID.Error)}))
+        ' With no setting on the controller, the program's own message names the system and model.
+        Assert.That(messages, [Is].EqualTo({New PSC.Framework.UI.Forms.Control.MessageManager().GetMessage(SFC.MessageID.CannotFoundFile, "Picoss FX - FX")}))
         Using opened As SFC.SystemConfigurationWindow = Application.OpenForms.OfType(Of SFC.SystemConfigurationWindow)().Single()
             Assert.That(opened.FilePath, [Is].EqualTo(Path.Combine(folder, "plant.msf")))
             ' The definition files were read into the setting downloaded.
@@ -170,15 +171,25 @@ Public Class SfcTransferTests
         Assert.That(IO.File.Exists(output), "the history is written at each reading")
     End Sub
 
-    ''' <summary>Tool > Import > CM: the imported settings open in the configuration window.</summary>
+    ''' <summary>Tool > Import > BACnet: the imported settings open in the configuration window, the main server and the gateway each in its own list.</summary>
     <Test>
     Public Sub MainWindowImport_ProgressDialog_OpensTheImportedSettings()
-        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.CM, ServerTypes.None, 0, True)
+        Dim modelDefault As SFC.Entity.SystemModelDefault = New SystemModelDefaultManager().GetDefaultWithUpdateNo(SystemTypes.BACnet, ServerTypes.BACnetMCS, 0, True)
         Dim book As NPOI.HSSF.UserModel.HSSFWorkbook
         Using stream As New FileStream(modelDefault.GetAddressFullPath(), FileMode.Open, FileAccess.Read)
             book = New NPOI.HSSF.UserModel.HSSFWorkbook(stream)
         End Using
         book.GetSheet("System").GetRow(1).GetCell(1).SetCellValue("Imported building")
+        For Each server As String() In {({"ServerSettings", "Main server", "192.0.2.10"}), ({"GatawayServerSettings", "Gateway one", "192.0.2.21"})}
+            Dim sheet As NPOI.SS.UserModel.ISheet = book.GetSheet(server(0))
+            Dim header As NPOI.SS.UserModel.IRow = sheet.GetRow(0)
+            Dim row As NPOI.SS.UserModel.IRow = If(sheet.GetRow(1), sheet.CreateRow(1))
+            For column As Integer = 0 To header.LastCellNum - 1
+                Dim name As String = header.GetCell(column).StringCellValue
+                If name = "Name" Then row.CreateCell(column).SetCellValue(server(1))
+                If name = "IPAddress" Then row.CreateCell(column).SetCellValue(server(2))
+            Next
+        Next
         Dim filled As String = Path.Combine(_folder, "filled.xls")
         Directory.CreateDirectory(_folder)
         Using stream As New FileStream(filled, FileMode.Create, FileAccess.Write)
@@ -186,10 +197,12 @@ Public Class SfcTransferTests
         End Using
 
         Using window As SFC.MainWindow = NewMainWindow()
-            Assert.That(ChoosingFile(filled, Sub() Click(window, "ToolImportCMToolStripMenuItem"), "Open"), [Is].Empty)
+            Assert.That(ChoosingFile(filled, Sub() Click(window, "ToolImportBACToolStripMenuItem"), "Open"), [Is].Empty)
 
             Dim configuration As SFC.SystemConfigurationWindow = Application.OpenForms.OfType(Of SFC.SystemConfigurationWindow)().Single()
             Assert.That(configuration.Settings.SystemSetting.BuildingName, [Is].EqualTo("Imported building"))
+            Assert.That({configuration.Settings.ServerSettings(0).Name, configuration.Settings.ServerSettings(0).IPAddress}, [Is].EqualTo({"Main server", "192.0.2.10"}))
+            Assert.That({configuration.Settings.GatawayServerSettings(0).Name, configuration.Settings.GatawayServerSettings(0).IPAddress}, [Is].EqualTo({"Gateway one", "192.0.2.21"}))
             configuration.Dispose()
         End Using
     End Sub

@@ -108,8 +108,11 @@ Namespace Controller
                     Dim reply As String = RunAction(action, Function(name) values(name), replies, Function() Execute(client, action, values))
 
                     If action.Identifier = "setting_info" Then
-                        ' コントローラの設定ファイル名
+                        ' コントローラの設定ファイル名（無ければダウンロードに進まない）
                         values("File") = ReadValues(reply)("File")
+                        If String.IsNullOrEmpty(values("File")) Then
+                            Throw New ApplicationException(GetMessage("CannotFoundFile"))
+                        End If
                     End If
                 Next
 
@@ -131,9 +134,6 @@ Namespace Controller
                     OnStatusChanged(Global.Midarel.Controller.CommandEventTypes.UploadFinished, server, Nothing)
                     OnProcessStateChanged(ProcessState.Completed, GetMessage("Complete"), Nothing)
                 Case "SettingDownload"
-                    If String.IsNullOrEmpty(values("File")) Then
-                        Throw New InvalidOperationException(GetMessage("CannotFoundFile"))
-                    End If
                     server.SetParameter("SettingFileInfo", values("File"))
                     server.SetParameter("DefFolderName", DefFolderName)
                     OnStatusChanged(Global.Midarel.Controller.CommandReceiveState.ReceiveFinishedLoadSetting, server, Nothing)

@@ -170,12 +170,14 @@ Namespace Sheets
 
         ''' <summary>
         ''' The channels of every server's digital I/O (and pulse) interfaces, each with its
-        ''' unique number (the value the units' channel properties hold).
+        ''' unique number (the value the units' channel properties hold). BACnet's are its
+        ''' gateways', numbered as its channel check numbers them.
         ''' </summary>
         Protected Function AllChannels(ByVal withPulse As Boolean) As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
             Dim list As New List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
-            For server As Integer = 0 To Me.Settings.ServerSettings.Length - 1
-                Dim setting As Midarel.Entity.ServerSetting = Me.Settings.ServerSettings(server)
+            Dim servers() As Midarel.Entity.ServerSetting = If(Me.Settings.SystemType = SystemTypes.BACnet, Me.Settings.GatawayServerSettings, Me.Settings.ServerSettings)
+            For server As Integer = 0 To servers.Length - 1
+                Dim setting As Midarel.Entity.ServerSetting = servers(server)
                 AddChannels(list, server, setting.DigitalIOInterface, IFFunctions.Dio)
                 If withPulse Then AddChannels(list, server, setting.PulseInterface, IFFunctions.PulseKWH)
             Next

@@ -24,7 +24,7 @@ Namespace Sheets
         ''' (Nothing when there is none): the part of the settings the window's pulse channel
         ''' edits go to for the system (controller, compliant controller, intelligent servers),
         ''' the web converter or the gateways the server combo lists for a web-based system,
-        ''' else the servers.
+        ''' BACnet's gateways (where its channel check looks), else the servers.
         ''' </summary>
         Friend Shared Function GatewayServer(ByVal settings As Midarel.Entity.Settings, ByVal gatewayNo As Integer) As ServerSetting
             Select Case settings.SystemType
@@ -38,7 +38,7 @@ Namespace Sheets
                 Case SystemTypes.TAE_200
                     If settings.SystemSetting.IntegrationServer <> Permissions.Permission Then Return settings.WebServerSetting
                     Return ItemAt(settings.GatawayServerSettings, gatewayNo)
-                Case SystemTypes.FMC
+                Case SystemTypes.FMC, SystemTypes.BACnet
                     Return ItemAt(settings.GatawayServerSettings, gatewayNo)
             End Select
             Return ItemAt(settings.ServerSettings, gatewayNo)

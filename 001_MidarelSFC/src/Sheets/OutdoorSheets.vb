@@ -387,7 +387,7 @@ Namespace Sheets
 
         ''' <summary>
         ''' Gives the rows of a combined model's children, after the parent row, the parent's value
-        ''' in the column.
+        ''' in the column; the rows stop at the first that is not a child (a unit of its own).
         ''' </summary>
         ''' <param name="column">The column.</param>
         ''' <param name="row">The parent's row.</param>
@@ -397,6 +397,8 @@ Namespace Sheets
             Me.Sheet.BeginOperation()
             Try
                 For child As Integer = row + 1 To Math.Min(row + childCount, Me.Sheet.MaxRows - 1)
+                    Dim unit As OutdoorSetting = TryCast(Me.Sheet.Rows(child).Tag, OutdoorSetting)
+                    If unit Is Nothing OrElse unit.IsParent Then Exit For
                     Me.Sheet.SetValue(column, child, value)
                 Next
             Finally

@@ -32,8 +32,7 @@ Namespace Sheets
         Private Function ServerRows() As List(Of KeyValuePair(Of Integer, ServerSetting))
             Dim rows As New List(Of KeyValuePair(Of Integer, ServerSetting))
             If Me.Settings.WebServerSetting IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(WebRow, Me.Settings.WebServerSetting))
-            ' BACnet のゲートウェイはサーバの行に出る
-            If Me.Settings.GatawayServerSettings IsNot Nothing AndAlso Me.Settings.GatawayServerSettings IsNot Me.Settings.ServerSettings Then
+            If Me.Settings.GatawayServerSettings IsNot Nothing Then
                 For i As Integer = 0 To Math.Min(Me.Settings.GatawayServerSettings.Length, ServerRow - GatewayRow) - 1
                     If Me.Settings.GatawayServerSettings(i) IsNot Nothing Then rows.Add(New KeyValuePair(Of Integer, ServerSetting)(GatewayRow + i, Me.Settings.GatawayServerSettings(i)))
                 Next
@@ -84,7 +83,7 @@ Namespace Sheets
             Dim shown As New HashSet(Of Integer)
             shown.Add(WebRow)
             For i As Integer = 0 To Me.Settings.SystemSetting.GatewayCount - 1
-                If Me.Settings.GatawayServerSettings IsNot Me.Settings.ServerSettings Then shown.Add(GatewayRow + i)
+                shown.Add(GatewayRow + i)
             Next
             For i As Integer = 0 To UsedServerCount() - 1
                 shown.Add(ServerRow + i)
