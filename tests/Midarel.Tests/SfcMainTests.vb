@@ -22,64 +22,68 @@ Public Class SfcMainTests
         Return path
     End Function
 
+    ''' <summary>Tool > model editor (after 114): a renamed model is saved and serves the program; a table that no longer reads is put back (1901).</summary>
     <Test>
-    Public Sub ModelEditorMainWindow_RenamedModel_IsSavedAndKeepsItsConvertionSetting()
-        Dim original As String = IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath)
-        Dim parameter As New Parameter()
+    Public Sub MainWindow_ModelEditor_SavesTheRenamedModelAndPutsBackATableThatDoesNotRead()
+        Dim table As String = SFC.Manager.CorrespondenceModelManager.FilePath
+        Dim original As String = IO.File.ReadAllText(table)
+        Dim saved As String = Nothing
         Try
-            Using window As New ModelEditorMainWindow()
-                window.Parameter = parameter
-                window.Show()
-                Dim grid As DataGridView = Find(Of DataGridView)(window, "ModelGridView")
-                Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("SystemType").Value) = "CM" AndAlso CStr(r.Cells("No").Value) = "2")
-                row.Cells("Name").Value = "CM renamed"
-                window.Save()
+            Using window As MainWindow = NewMainWindow()
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(window, "ToolModelEditorToolStripMenuItem"),
+                    Sub(editor)
+                        Dim grid As DataGridView = Find(Of DataGridView)(editor, "ModelGridView")
+                        grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("SystemType").Value) = "CM" AndAlso CStr(r.Cells("No").Value) = "2").Cells("Name").Value = "CM renamed"
+                        Find(Of Button)(editor, "SaveActionButton").PerformClick()
+                        saved = IO.File.ReadAllText(table)
+                        grid.Rows(0).Cells("SystemType").Value = "NoSuchSystem"
+                        Find(Of Button)(editor, "SaveActionButton").PerformClick()
+                        editor.Close()
+                    End Sub)
+                Assert.That(messages.Take(2), [Is].EqualTo({window.MessageManager.GetMessage(114), window.MessageManager.GetMessage(3)}))
+                Assert.That(messages(2), Does.StartWith("The model table could not be read"))
+                Dim model As CorrespondenceModel = window.Parameter.SystemModelNameEntity.GetCorrespondenceModel(SystemTypes.CM, 2)
+                Assert.That(model.ModelName, [Is].EqualTo("CM renamed"))
+                Assert.That(model.DefaultSetting.Convertion, [Is].EqualTo(ConvertionUses.Source Or ConvertionUses.Destination))
             End Using
-            Dim model As CorrespondenceModel = parameter.SystemModelNameEntity.GetCorrespondenceModel(SystemTypes.CM, 2)
-            Assert.That(model.ModelName, [Is].EqualTo("CM renamed"))
-            Assert.That(model.DefaultSetting.Convertion, [Is].EqualTo(ConvertionUses.Source Or ConvertionUses.Destination))
+            Assert.That(IO.File.ReadAllText(table), [Is].EqualTo(saved))
             Assert.That(New SFC.Manager.CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.CM, 2).ModelName, [Is].EqualTo("CM renamed"))
         Finally
-            IO.File.WriteAllText(SFC.Manager.CorrespondenceModelManager.FilePath, original)
+            IO.File.WriteAllText(table, original)
         End Try
     End Sub
 
+    ''' <summary>Tool > engineer file: Open lists a setting file, Output writes it as indented text; a file that is not a setting file gets 2.</summary>
     <Test>
-    Public Sub ModelEditorMainWindow_UnknownSystemType_RestoresTheTable()
-        Dim original As String = IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath)
-        Try
-            Using window As New ModelEditorMainWindow()
-                window.Parameter = New Parameter()
-                window.Show()
-                Find(Of DataGridView)(window, "ModelGridView").Rows(0).Cells("SystemType").Value = "NoSuchSystem"
-                Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(Sub() window.Save())
-                Assert.That(ex.Message, Does.StartWith("The model table could not be read"))
-            End Using
-            Assert.That(IO.File.ReadAllText(SFC.Manager.CorrespondenceModelManager.FilePath), [Is].EqualTo(original))
-        Finally
-            IO.File.WriteAllText(SFC.Manager.CorrespondenceModelManager.FilePath, original)
-        End Try
-    End Sub
-
-    <Test>
-    Public Sub EngineerFileMainWindow_SettingFile_IsListedAndWrittenAsText()
+    Public Sub MainWindow_EngineerFile_ListsTheSettingFileAndWritesItAsText()
         Dim path As String = WriteSetting(SystemTypes.CM, 2)
+        Dim output As String = path & ".txt"
+        Dim couldOutput As Boolean = True
         Try
-            Using window As New EngineerFileMainWindow()
-                window.Show()
-                Assert.That(Find(Of Button)(window, "OutputActionButton").Enabled, [Is].False)
-                window.OpenFile(path)
-                Dim text As String = window.MakeText()
-                Assert.That(text, Does.StartWith("Settings" & Environment.NewLine))
-                Assert.That(text, Does.Contain(Environment.NewLine & "  SystemType = CM" & Environment.NewLine))
-                Assert.That(text, Does.Contain(Environment.NewLine & "  SystemModelNo = 2" & Environment.NewLine))
-                Assert.That(Find(Of Button)(window, "OutputActionButton").Enabled, [Is].True)
-                ' Not a setting file: message 2.
-                Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(Sub() window.OpenFile(SFC.Manager.CorrespondenceModelManager.FilePath))
-                Assert.That(ex.Message, [Is].EqualTo(window.MessageManager.GetMessage(2)))
+            Using window As MainWindow = NewMainWindow()
+                Dim messages As New List(Of String)
+                AnsweringMessages(messages, Sub() Click(window, "ToolEngineerFileToolStripMenuItem"),
+                    Sub(engineer)
+                        couldOutput = Find(Of Button)(engineer, "OutputActionButton").Enabled
+                        Find(Of Button)(engineer, "OpenActionButton").PerformClick()
+                        Find(Of Button)(engineer, "OutputActionButton").PerformClick()
+                        Find(Of Button)(engineer, "OpenActionButton").PerformClick()
+                        engineer.Close()
+                    End Sub,
+                    Sub(dialog) AnswerFileDialog(dialog, path, "Open"),
+                    Sub(dialog) AnswerFileDialog(dialog, output),
+                    Sub(dialog) AnswerFileDialog(dialog, SFC.Manager.CorrespondenceModelManager.FilePath, "Open"))
+                Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(3), window.MessageManager.GetMessage(2)}))
             End Using
+            Assert.That(couldOutput, [Is].False)
+            Dim text As String = IO.File.ReadAllText(output)
+            Assert.That(text, Does.StartWith("Settings" & Environment.NewLine))
+            Assert.That(text, Does.Contain(Environment.NewLine & "  SystemType = CM" & Environment.NewLine))
+            Assert.That(text, Does.Contain(Environment.NewLine & "  SystemModelNo = 2" & Environment.NewLine))
         Finally
             IO.File.Delete(path)
+            IO.File.Delete(output)
         End Try
     End Sub
 
