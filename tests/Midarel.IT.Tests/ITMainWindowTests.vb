@@ -250,7 +250,7 @@ Public Class ITMainWindowTests
             End Sub)
     End Sub
 
-    ''' <summary>Help > About's password turns on secret mode; Tool > Language's choice is written at close for the next start.</summary>
+    ''' <summary>Help > About's password turns on secret mode; Tool > Language's choice is written at File > Exit for the next start.</summary>
     <Test>
     Public Sub HelpAbout_PasswordOpensLanguage_WhoseChoiceIsWrittenAtClose()
         Dim configFile As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
@@ -265,8 +265,12 @@ Public Class ITMainWindowTests
             AnsweringMessages(messages, Sub() Click(_window, "ToolLanguageEnglishToolStripMenuItem"))
             Assert.That(messages, [Is].Empty)
             AnsweringMessages(messages, Sub() Click(_window, "ToolLanguageJapaneseToolStripMenuItem"))
-            AnsweringMessages(messages, Sub() _window.Close())
-            Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(105), _window.MessageManager.GetMessage(101)}))
+            Assert.That(messages, [Is].EqualTo({_window.MessageManager.GetMessage(105)}))
+            ' File > Exit asks (101): Cancel keeps the window; OK closes it and writes the language.
+            Assert.That(CloseMessages(Sub() Click(_window, "FileExitToolStripMenuItem"), DialogResult.Cancel), [Is].EqualTo({_window.MessageManager.GetMessage(101)}))
+            Assert.That(_window.Visible, [Is].True)
+            Assert.That(CloseMessages(Sub() Click(_window, "FileExitToolStripMenuItem"), DialogResult.OK), [Is].EqualTo({_window.MessageManager.GetMessage(101)}))
+            Assert.That(_window.IsDisposed, [Is].True)
             Dim map As New ExeConfigurationFileMap With {.ExeConfigFilename = configFile}
             Assert.That(ConfigurationManager.OpenMappedExeConfiguration(map, ConfigurationUserLevel.None).AppSettings.Settings("Culture").Value, [Is].EqualTo("ja"))
         Finally

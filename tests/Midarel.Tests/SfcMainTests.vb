@@ -300,7 +300,7 @@ Public Class SfcMainTests
         End Try
     End Sub
 
-    ''' <summary>Help > Version with the password opens Tool > Language; the language chosen is written for the next start when the window closes.</summary>
+    ''' <summary>Help > Version with the password opens Tool > Language; the language chosen is written for the next start at File > Exit.</summary>
     <Test>
     Public Sub MainWindow_HelpVersionPassword_OpensTheLanguageChoiceForTheNextStart()
         Dim config As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
@@ -317,7 +317,12 @@ Public Class SfcMainTests
                     Assert.That(window.IsSecretMode, [Is].True)
                     Assert.That(MenuItem(window, "ToolLanguageToolStripMenuItem").Available, [Is].True)
                     Assert.That(CloseMessages(Sub() Click(window, "ToolLanguageJapaneseToolStripMenuItem")), [Is].EqualTo({window.MessageManager.GetMessage(110)}))
-                    Assert.That(CloseMessages(Sub() window.Close(), DialogResult.OK), [Is].EqualTo({window.MessageManager.GetMessage(103)}))
+                    ' File > Exit asks (103): Cancel keeps the window; OK closes it and writes the language and the recent files.
+                    Assert.That(CloseMessages(Sub() Click(window, "FileExitToolStripMenuItem"), DialogResult.Cancel), [Is].EqualTo({window.MessageManager.GetMessage(103)}))
+                    Assert.That(window.Visible, [Is].True)
+                    Assert.That(CloseMessages(Sub() Click(window, "FileExitToolStripMenuItem"), DialogResult.OK), [Is].EqualTo({window.MessageManager.GetMessage(103)}))
+                    Assert.That(window.IsDisposed, [Is].True)
+                    Assert.That(New SFC.Manager.ParameterManager().Read().ProjectEntity.HistoryCollection.GetFileHistory(path), [Is].Not.Null)
                 End Sub)
             Dim culture As Xml.Linq.XElement = Xml.Linq.XDocument.Load(config).Root.Element("appSettings").Elements("add").Single(Function(x) CStr(x.Attribute("key")) = "Culture")
             Assert.That(CStr(culture.Attribute("value")), [Is].EqualTo("ja"))
