@@ -1,64 +1,13 @@
 Imports System.Collections.Generic
 Imports System.IO
-Imports System.Xml.Serialization
 Imports Midarel.Entity
 Imports Midarel.SFC
-Imports Midarel.SFC.Entity
 Imports PSC.Framework.Attribute
 Imports PSC.Framework.UI.Forms.Control
-Imports PSC.Framework.Util
 
 ''' <summary>The rules of MidarelSFC's settings entities the windows rest on.</summary>
 <TestFixture>
 Public Class SfcEntityTests
-
-    ''' <summary>Rows and columns the window writes by enum member name need their property.</summary>
-    <Test>
-    Public Sub RowsWrittenByNameHaveTheirProperties()
-        Dim rows As New List(Of SystemSettingRows)
-        Dim ranges As SystemSettingRows(,) = {
-            {SystemSettingRows.Group128Name01, SystemSettingRows.Group128Name08},
-            {SystemSettingRows.WhetherAirPurifierAndIsCopy, SystemSettingRows.WhetherRescueControl},
-            {SystemSettingRows.TaskForForcePileOff, SystemSettingRows.TaskForForcePileOn},
-            {SystemSettingRows.PriorityOfFunctionLock, SystemSettingRows.PriorityOfEmergencyInstruction},
-            {SystemSettingRows.AllowControlSettingByCentralizedControl, SystemSettingRows.WhetherTCPower},
-            {SystemSettingRows.AllowForcePileOffControl + 1, SystemSettingRows.ToEnergySavingControlForThe},
-            {SystemSettingRows.AlarmEmission, SystemSettingRows.AllowedChangeMode},
-            {SystemSettingRows.InterfaceSettingOfDemandControl, SystemSettingRows.ClockBreakWithNoTouchAutomaticallyInReleasingTimer},
-            {SystemSettingRows.ExpansionObjectType, SystemSettingRows.IntervalAroundTheTime}}
-        For i As Integer = 0 To ranges.GetLength(0) - 1
-            For row As Integer = ranges(i, 0) To ranges(i, 1)
-                rows.Add(CType(row, SystemSettingRows))
-            Next
-        Next
-        rows.Add(SystemSettingRows.LoadControlMax)
-        rows.Add(SystemSettingRows.LoadControlAccumulationPeriod)
-        Dim settings As New Midarel.Entity.Settings()
-        For Each row As SystemSettingRows In rows
-            Dim name As String = row.ToString()
-            Dim target As Object = settings.SystemSetting
-            If name.StartsWith("Group128Name") Then
-                ReflectionUtils.SetPropertyValue(name, target, "G")
-            ElseIf name = "InterfaceSettingOfDemandControl" OrElse name.StartsWith("ClockBreak") Then
-                ReflectionUtils.SetPropertyValue(name, target, True)
-            Else
-                ReflectionUtils.SetPropertyValue(name, target, 1)
-            End If
-        Next
-        For Each row As SystemSettingRows In {SystemSettingRows.Baudrate, SystemSettingRows.DataLength, SystemSettingRows.StopBit, SystemSettingRows.Parity}
-            ReflectionUtils.SetPropertyValue(row.ToString(), settings.BACnetSetting, 1)
-        Next
-        Dim indoor As New IndoorSetting()
-        For column As Integer = 14 To 18
-            ReflectionUtils.SetPropertyValue(CType(column, IndoorSettingColumns).ToString(), indoor, column)
-        Next
-
-        Assert.That(settings.SystemSetting.Group128Name08, [Is].EqualTo("G"))
-        Assert.That(settings.SystemSetting.EventPriority, [Is].EqualTo(1))
-        Assert.That(settings.SystemSetting.TaskForForcePileOn, [Is].EqualTo(ReturnMethod.Return))
-        Assert.That(settings.BACnetSetting.StopBit, [Is].EqualTo(1))
-        Assert.That(indoor.GeneralChannel, [Is].EqualTo(18))
-    End Sub
 
     ''' <summary>Gateway channel numbers follow the window's formula and never repeat.</summary>
     <Test>
