@@ -109,14 +109,18 @@ Public Class SfcConfigurationWindowTests
         Assert.That(Enumerable.Range(0, sheet.MaxRows).Select(Function(r) sheet.GetText(8, r)), [Is].EqualTo({"Room1", "Room2", "Room2", "Room3"}))
         SelectRows(sheet, 1)
         AnsweringMessages(messages, Sub() Click(window, "OperationIndoorDeleteToolStripMenuItem"))
-        ' Column 7 opens the indoor model dialog; its choice is the unit's model.
-        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 0),
-            Sub(dialog)
-                Find(Of RadioButton)(dialog, "SMMSRadioButton").Checked = True
-                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 1)
-                Find(Of Button)(dialog, "btnOK").PerformClick()
-                If dialog.Visible Then dialog.Close()
-            End Sub)
+        ' Column 7 opens the indoor model dialog; its choice (a radio button's list, a row of it) is the unit's model.
+        Dim chooseModel As Action(Of Integer, String, Integer) =
+            Sub(row, radio, listRow)
+                AnsweringMessages(messages, Sub() ClickCell(sheet, 7, row),
+                    Sub(dialog)
+                        Find(Of RadioButton)(dialog, radio).Checked = True
+                        Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, listRow)
+                        Find(Of Button)(dialog, "btnOK").PerformClick()
+                        If dialog.Visible Then dialog.Close()
+                    End Sub)
+            End Sub
+        chooseModel(0, "SMMSRadioButton", 1)
         Assert.That(sheet.GetText(7, 0), [Is].EqualTo("IU-C091"))
         ' Ctrl+V on column 7 looks the copied model name up.
         Clipboard.SetText("IU-W071")
@@ -124,13 +128,7 @@ Public Class SfcConfigurationWindowTests
         PressKey(sheet, Keys.Control Or Keys.V)
         Assert.That(sheet.GetText(7, 2), [Is].EqualTo("IU-W071"))
         ' A model under Custom: the Other tab lists the unit, its file write typed there.
-        AnsweringMessages(messages, Sub() ClickCell(sheet, 7, 1),
-            Sub(dialog)
-                Find(Of RadioButton)(dialog, "CustomRadioButton").Checked = True
-                Find(Of SettingSheet)(dialog, "shtIndoor").ActivePosition = New Position(0, 0)
-                Find(Of Button)(dialog, "btnOK").PerformClick()
-                If dialog.Visible Then dialog.Close()
-            End Sub)
+        chooseModel(1, "CustomRadioButton", 0)
         SelectTab(window, "tabSetting", "OtherTabPage")
         Dim custom As SettingSheet = Find(Of SettingSheet)(window, "shtCustom")
         Assert.That(Enumerable.Range(0, custom.MaxRows).Select(Function(r) custom.GetText(3, r)), [Is].EqualTo({"Room2"}))
