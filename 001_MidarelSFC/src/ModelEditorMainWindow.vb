@@ -86,7 +86,7 @@ Partial Public Class ModelEditorMainWindow
 
     ''' <summary>
     ''' 一覧の内容で対応表を書き換え、読み直します。
-    ''' 読み直せない内容（システム種別の誤りなど）なら元の対応表に戻し、メッセージ 1901 を返します。
+    ''' 読み直せない内容（システム種別の誤りなど）や既定値の無い機種があれば元の対応表に戻し、メッセージ 1901 を返します。
     ''' </summary>
     Public Sub Save()
         Me.ModelGridView.EndEdit()
@@ -120,7 +120,12 @@ Partial Public Class ModelEditorMainWindow
         _document.Save(_filePath)
 
         Try
-            Parameter.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
+            Dim table As Entity.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
+            '既定値（SystemModelDefault.xml）の無い機種は新規作成で作れない
+            For Each model As Entity.CorrespondenceModel In table.Models
+                Call New Manager.SystemModelDefaultManager().GetSystemModelDefault(model.SystemType, model.No, True)
+            Next
+            Parameter.SystemModelNameEntity = table
         Catch ex As Exception
             System.IO.File.WriteAllText(_filePath, original)
             Throw New ApplicationException(MessageManager.GetMessage(1901, ex.Message), ex)

@@ -335,12 +335,15 @@ Public Class SettingDownloadWindow
                     Me.DownloadSettings = setting
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Case CommandReceiveState.ReceivedError
-                    ' The error is logged and a generic message is shown (the controller's own refusal,
-                    ' such as no setting file, shows its text); this dialog stays open so the download
-                    ' can be tried again.
+                    ' The error is logged; only the program's own check (no setting file) shows its
+                    ' text, the controller's refusals and connection errors the generic message. This
+                    ' dialog stays open so the download can be tried again.
                     Midarel.Common.Trace.Write(e.Exception)
-                    If TypeOf e.Exception Is ApplicationException Then Throw e.Exception
-                    Me.ShowMessage(MessageID.Error, MessageBoxIcon.Error)
+                    If TypeOf e.Exception Is ApplicationException Then
+                        Me.ShowApplicationException(e.Exception)
+                    Else
+                        Me.ShowMessage(MessageID.Error, MessageBoxIcon.Error)
+                    End If
                 Case Else
                     '処理なし
             End Select

@@ -35,10 +35,10 @@ Partial Public Class SystemConfigurationWindow
 
             'サーバ名称及びIPアドレスの検証
             Dim gatewayCount As Integer = Settings.SystemSetting.GatewayCount
-            ' ServerSettings is indexed from 1 to GatewayCount, so a GatewayCount of 0 skips the
-            ' network checks entirely.
+            ' Gateway n is on row n of the server sheet (GatawayServerSettings(n - 1)), so a
+            ' GatewayCount of 0 skips the network checks entirely.
             For serverIndex As Integer = 1 To gatewayCount
-                Dim serverSetting As Midarel.Entity.ServerSetting = Settings.ServerSettings(serverIndex)
+                Dim serverSetting As Midarel.Entity.ServerSetting = Settings.GatawayServerSettings(serverIndex - 1)
                 If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, serverSetting.Name, Settings.SystemType) Then
                     Me.SetSheetFocus(0, 1, Me.shtServerSetting)
                     Throw New ApplicationException(String.Format(MessageManager.GetMessage(208, New String() {MessageManager.GetMessage(289, New String() {MessageManager.GetMessage(237)})}), Me.shtServerSetting.RowHeaders(0, 1).Caption))
@@ -205,7 +205,7 @@ Partial Public Class SystemConfigurationWindow
             ' Two limits apply per gateway: the total from ConstUtility.GetMaxIndoor, and a fixed
             ' cap of 64 indoor units on each relay interface.
             For serverTypeInterfaceIndex As Integer = 1 To serverTypeCount
-                Dim serverTypeInfo As Midarel.Entity.ServerSetting = Settings.ServerSettings(serverTypeInterfaceIndex)
+                Dim serverTypeInfo As Midarel.Entity.ServerSetting = Settings.GatawayServerSettings(serverTypeInterfaceIndex - 1)
                 If SettingUtility.GetIndoorCount(Settings, Settings.ZoneSetting.GetIndoorListToServer(serverTypeInfo.No)) > ConstUtility.GetMaxIndoor(Settings) Then
                     ' These totals span many rows, so only the tab is selected, not a cell.
                     Me.tabSetting.SelectTab(Me.IndoorTabPage)

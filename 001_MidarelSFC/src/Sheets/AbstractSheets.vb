@@ -169,13 +169,13 @@ Namespace Sheets
 #Region " Channels "
 
         ''' <summary>
-        ''' The channels of every server's digital I/O (and pulse) interfaces, each with its
-        ''' unique number (the value the units' channel properties hold). BACnet's are its
-        ''' gateways', numbered as its channel check numbers them.
+        ''' The channels of the digital I/O (and pulse) interfaces of every server whose channels
+        ''' the interface setting page edits, each with its unique number (the value the units'
+        ''' channel properties hold), numbered as the system's channel check numbers them.
         ''' </summary>
         Protected Function AllChannels(ByVal withPulse As Boolean) As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
             Dim list As New List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
-            Dim servers() As Midarel.Entity.ServerSetting = If(Me.Settings.SystemType = SystemTypes.BACnet, Me.Settings.GatawayServerSettings, Me.Settings.ServerSettings)
+            Dim servers() As Midarel.Entity.ServerSetting = DigitalIOSheets.ChannelServers(Me.Settings)
             For server As Integer = 0 To servers.Length - 1
                 Dim setting As Midarel.Entity.ServerSetting = servers(server)
                 AddChannels(list, server, setting.DigitalIOInterface, IFFunctions.Dio)

@@ -20,28 +20,37 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' The server whose interfaces the interface setting page shows for the gateway number
-        ''' (Nothing when there is none): the part of the settings the window's pulse channel
-        ''' edits go to for the system (controller, compliant controller, intelligent servers),
-        ''' the web converter or the gateways the server combo lists for a web-based system,
-        ''' BACnet's gateways (where its channel check looks), else the servers.
+        ''' The servers whose channels the interface setting page edits for the system, numbered
+        ''' from 0 as the channel checks number them: the part of the settings the window's pulse
+        ''' channel edits go to (controller, compliant controller, intelligent servers), the web
+        ''' converter or the gateways the server combo lists for a web-based system (as its channel
+        ''' check), BACnet's gateways (where its channel check looks), else the servers.
         ''' </summary>
-        Friend Shared Function GatewayServer(ByVal settings As Midarel.Entity.Settings, ByVal gatewayNo As Integer) As ServerSetting
+        Friend Shared Function ChannelServers(ByVal settings As Midarel.Entity.Settings) As ServerSetting()
             Select Case settings.SystemType
                 Case SystemTypes.DC
-                    If settings.CountryType = CountryTypes.China Then Return settings.ControllerSetting
-                    Return ItemAt(settings.IntelligentServerSettings, gatewayNo)
+                    If settings.CountryType = CountryTypes.China Then Return {settings.ControllerSetting}
+                    Return settings.IntelligentServerSettings
                 Case SystemTypes.MiniDc, SystemTypes.Esc
-                    Return settings.ControllerSetting
+                    Return {settings.ControllerSetting}
                 Case SystemTypes.FloorStandingCommercial, SystemTypes.WallMountedCommercial, SystemTypes.CeilingSuspendedCassette, SystemTypes.DuctConcealed
-                    Return settings.CompliantSetting
+                    Return {settings.CompliantSetting}
                 Case SystemTypes.TAE_200
-                    If settings.SystemSetting.IntegrationServer <> Permissions.Permission Then Return settings.WebServerSetting
-                    Return ItemAt(settings.GatawayServerSettings, gatewayNo)
+                    If settings.SystemSetting.IntegrationServer <> Permissions.Permission Then Return {settings.WebServerSetting}
+                    Return settings.GatawayServerSettings
                 Case SystemTypes.FMC, SystemTypes.BACnet
-                    Return ItemAt(settings.GatawayServerSettings, gatewayNo)
+                    Return settings.GatawayServerSettings
             End Select
-            Return ItemAt(settings.ServerSettings, gatewayNo)
+            Return settings.ServerSettings
+        End Function
+
+        ''' <summary>
+        ''' The server of ChannelServers whose interfaces the interface setting page shows for the
+        ''' gateway number (a system's only server for any number; Nothing when there is none).
+        ''' </summary>
+        Friend Shared Function GatewayServer(ByVal settings As Midarel.Entity.Settings, ByVal gatewayNo As Integer) As ServerSetting
+            Dim servers() As ServerSetting = ChannelServers(settings)
+            Return If(servers IsNot Nothing AndAlso servers.Length = 1, servers(0), ItemAt(servers, gatewayNo))
         End Function
 
         Private Shared Function ItemAt(ByVal servers As ServerSetting(), ByVal index As Integer) As ServerSetting
@@ -108,11 +117,11 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' Names the digital channels of every server that have no name after their place ("DIO1 5
-        ''' OUT"); a row shows its channel's name in header column 2.
+        ''' Names the digital channels of every channel server that have no name after their place
+        ''' ("DIO1 5 OUT"); a row shows its channel's name in header column 2.
         ''' </summary>
         Public Sub SetName()
-            For Each server As ServerSetting In Me.Settings.ServerSettings
+            For Each server As ServerSetting In ChannelServers(Me.Settings)
                 For relayIndex As Integer = 0 To server.DigitalIOInterface.Length - 1
                     Dim channels() As Channel = server.DigitalIOInterface(relayIndex).Channels
                     For index As Integer = 0 To channels.Length - 1
@@ -167,7 +176,7 @@ Namespace Sheets
 
         Private Function CountFunction(ByVal ioFunction As IOFunctions) As Integer
             Dim count As Integer = 0
-            For Each server As ServerSetting In Me.Settings.ServerSettings
+            For Each server As ServerSetting In ChannelServers(Me.Settings)
                 For Each relay As RelayInterface In server.DigitalIOInterface
                     For Each channel As Channel In relay.Channels
                         If channel.IOFunction = ioFunction Then count += 1
@@ -245,7 +254,7 @@ Namespace Sheets
         ''' at most (message 3607 with the function).
         ''' </summary>
         Public Sub CheckSameControlLinkFunction()
-            For Each server As ServerSetting In Me.Settings.ServerSettings
+            For Each server As ServerSetting In ChannelServers(Me.Settings)
                 Dim seen As New HashSet(Of IOFunctions)
                 For Each relay As RelayInterface In server.DigitalIOInterface
                     For Each channel As Channel In relay.Channels
