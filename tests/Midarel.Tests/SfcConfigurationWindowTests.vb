@@ -199,7 +199,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(Find(Of SettingSheet)(Reopen(), "shtOutdoor").GetText(3, 3), [Is].EqualTo("OU-160"))
     End Sub
 
-    ''' <summary>Interface setting page (Chiller): the web converter's channels are saved and shown again.</summary>
+    ''' <summary>Interface setting page (Chiller): the web converter's channels are saved and shown again; its fire alarm channel is offered to an indoor unit.</summary>
     <Test>
     Public Sub Chiller_InterfaceSettingPage_ShowsTheWebConvertersChannelsAndKeepsTheirFunction()
         Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.Chiller)
@@ -217,12 +217,27 @@ Public Class SfcConfigurationWindowTests
         Assert.That(dio.Parent, [Is].Not.Null)
         Type(dio, 0, 2, "Demand")
         Type(dio, 1, 2, "Inverted")
+        Type(dio, 0, 0, "Fire alarm")
+        ' A unit of a new zone takes the channel in its "Fire alarm channel" combo.
+        SelectTab(window, "tabSetting", "IndoorTabPage")
+        Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
+        tree.SelectedNode = tree.Nodes(0)
+        Click(window, "ZoneAppendToolStripMenuItem")
+        tree.SelectedNode.EndEdit(False)
+        tree.SelectedNode = tree.Nodes(0).Nodes(0)
+        Click(window, "OperationIndoorNewToolStripMenuItem")
+        Type(Find(Of SettingSheet)(window, "shtIndoor"), 13, 0, "DIO1 1 IN")
 
         Dim saved As Settings = SaveAs(window)
         Dim channel As Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
         Assert.That({channel.IOFunction, CType(channel.SignalLogic, Integer)}, [Is].EqualTo({Midarel.IOFunctions.Demand, 1}))
-        dio = Find(Of SettingSheet)(Reopen(), "shtInterfaceSettingDio")
+        Assert.That(saved.ZoneSetting.GetIndoorList().Single().FireAlarmChannel, [Is].EqualTo(saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio)))
+        window = Reopen()
+        dio = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
         Assert.That({dio.GetText(0, 2), dio.GetText(1, 2)}, [Is].EqualTo({"Demand", "Inverted"}))
+        tree = Find(Of TreeView)(window, "ZoneTreeView")
+        tree.SelectedNode = tree.Nodes(0).Nodes(0)
+        Assert.That(Find(Of SettingSheet)(window, "shtIndoor").GetText(13, 0), [Is].EqualTo("DIO1 1 IN"))
     End Sub
 
     ''' <summary>System tab (Standard): Controller No. stored; a Daily report that is no date is refused.</summary>
@@ -321,20 +336,24 @@ Public Class SfcConfigurationWindowTests
                 settings.SystemSetting.GatewayCount = 1
             End Sub)
         Dim messages As New List(Of String)
-        ' BACnet's DIO is its gateways': Gateway1's DIO count on Server Setting, then its first two channels' functions on the interface page.
+        Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+        ' BACnet's DIO is its gateways': Gateway1's DIO count on Server Setting, then its channels' functions on the interface page (two system alarm outputs on its first two OUT rows).
         AnsweringMessages(messages,
             Sub()
                 Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 1, "1")
                 SelectTab(window, "tabSetting", "ServerTabPage")
                 SelectTab(window, "tabServer", "InterfaceSettingTabPage")
-                Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
-                For Each channel As Integer In {0, 1}
-                    dio.ActivePosition = New Position(0, channel)
+                For Each channel As Tuple(Of Integer, Midarel.IOFunctions) In {Tuple.Create(0, Midarel.IOFunctions.Demand), Tuple.Create(1, Midarel.IOFunctions.FireAlarm), Tuple.Create(4, Midarel.IOFunctions.System_Alarm_Output), Tuple.Create(5, Midarel.IOFunctions.System_Alarm_Output)}
+                    dio.ActivePosition = New Position(0, channel.Item1)
                     dio.EditState = True
-                    dio.ActiveCell.Value = CInt(If(channel = 0, Midarel.IOFunctions.Demand, Midarel.IOFunctions.FireAlarm))
+                    dio.ActiveCell.Value = CInt(channel.Item2)
                     dio.EditState = False
                 Next
             End Sub)
+        ' Gateway1's channels are named after their place; the second system alarm output is refused.
+        Assert.That(dio.RowHeaders(2, 1).Caption, [Is].EqualTo("DIO1 2 IN"))
+        Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(MessageID.Info_BoundSystemAlarmOutput)}))
+        messages.Clear()
         SelectTab(window, "tabSetting", "ControlIndoorTabPage")
         Dim demand As SettingSheet = Find(Of SettingSheet)(window, "ControlDemandSheet")
         Dim fire As SettingSheet = Find(Of SettingSheet)(window, "ControlFireAlarmSheet")
@@ -342,6 +361,7 @@ Public Class SfcConfigurationWindowTests
         ' One row per indoor unit, one column per channel of the tab's function.
         Assert.That(demand.MaxRows, [Is].EqualTo(2))
         Assert.That(demand.MaxColumns, [Is].EqualTo(2))
+        Assert.That(fire.ColumnHeaders(1).Caption, [Is].EqualTo("DIO1 2 IN"))
         ' The buttons' captions come from the control resource (the designer's Japanese has no glyphs in Mono's font).
         Assert.That({Find(Of Button)(window, "ControlSetupActionButton").Text, Find(Of Button)(window, "ControlReleaseActionButton").Text}, [Is].EqualTo({"Set", "Release"}))
         AnsweringMessages(messages,
@@ -378,6 +398,35 @@ Public Class SfcConfigurationWindowTests
         ' Unedited, File > Save rewrites the file without asking.
         Click(window, "FileSaveToolStripMenuItem")
         Assert.That(New SFC.Manager.SettingManager().Read(_path).ZoneSetting.GetIndoorList().Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
+    End Sub
+
+    ''' <summary>BACnet DEF output: the gateway the server sheet's Gateway1 row shows is checked there (its name, then a private address); past it, two system alarm outputs on its channels are refused (3607).</summary>
+    <Test>
+    Public Sub BACnetDefOutput_ChecksTheGatewayRowThenTheSystemAlarmOutputs()
+        Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080,
+            Sub(settings)
+                settings.SystemSetting.BuildingName = "Tower"
+                settings.SystemSetting.GatewayCount = 1
+                ' One unit counted and none set: the checks after these stop at 221.
+                settings.SystemSetting.IndoorUnitCount = 1
+                settings.WebServerSetting.IPAddress = "203.0.113.10"
+                settings.ServerSettings(0).IPAddress = "203.0.113.11"
+                settings.GatawayServerSettings(0).Name = "Gate,1"
+                settings.GatawayServerSettings(0).IPAddress = "10.0.0.21"
+                For Each channel As Integer In {4, 5}
+                    settings.GatawayServerSettings(0).DigitalIOInterface(0).Channels(channel).IOFunction = Midarel.IOFunctions.System_Alarm_Output
+                Next
+            End Sub)
+        Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+        ' File > Output DEF Files: the overwrite question answered OK, the folder dialog with the file's folder; the check's message is the last.
+        Dim defOutput As Func(Of String) = Function() ChoosingFile(Nothing, Sub() Click(window, "FileDefOutputToolStripMenuItem"), "OK", DialogResult.OK).Last()
+        Assert.That(defOutput(), [Is].EqualTo(String.Format(window.MessageManager.GetMessage(208, window.MessageManager.GetMessage(289, window.MessageManager.GetMessage(237))), servers.RowHeaders(0, 1).Caption)))
+        Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(0, 1)))
+        Type(servers, 0, 1, "Gateway one")
+        Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
+        Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 1)))
+        Type(servers, 1, 1, "203.0.113.21")
+        Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(3607, Midarel.IOFunctions.System_Alarm_Output.ToString())))
     End Sub
 
     ''' <summary>TSC1 CT: a Demand channel set on the interface page brings the Demand tabs back; their levels are saved.</summary>

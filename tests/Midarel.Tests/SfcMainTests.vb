@@ -22,12 +22,13 @@ Public Class SfcMainTests
         Return path
     End Function
 
-    ''' <summary>Tool > model editor (after 114): a renamed model is saved and serves the program; a table that no longer reads is put back (1901).</summary>
+    ''' <summary>Tool > model editor (after 114): a renamed model is saved and serves the program; a new model without defaults, and a table that no longer reads, are refused and put back (1901).</summary>
     <Test>
     Public Sub MainWindow_ModelEditor_SavesTheRenamedModelAndPutsBackATableThatDoesNotRead()
         Dim table As String = SFC.Manager.CorrespondenceModelManager.FilePath
         Dim original As String = IO.File.ReadAllText(table)
         Dim saved As String = Nothing
+        Dim refused As String = Nothing
         Try
             Using window As MainWindow = NewMainWindow()
                 Dim messages As New List(Of String)
@@ -37,17 +38,26 @@ Public Class SfcMainTests
                         grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("SystemType").Value) = "CM" AndAlso CStr(r.Cells("No").Value) = "2").Cells("Name").Value = "CM renamed"
                         Find(Of Button)(editor, "SaveActionButton").PerformClick()
                         saved = IO.File.ReadAllText(table)
+                        Dim added As Integer = grid.Rows.Add()
+                        For Each cell As String() In {({"SystemType", "Picoss_GX"}), ({"No", "3"}), ({"Name", "GX three"})}
+                            grid.Rows(added).Cells(cell(0)).Value = cell(1)
+                        Next
+                        Find(Of Button)(editor, "SaveActionButton").PerformClick()
+                        refused = IO.File.ReadAllText(table)
+                        grid.Rows.RemoveAt(added)
                         grid.Rows(0).Cells("SystemType").Value = "NoSuchSystem"
                         Find(Of Button)(editor, "SaveActionButton").PerformClick()
                         editor.Close()
                     End Sub)
                 Assert.That(messages.Take(2), [Is].EqualTo({window.MessageManager.GetMessage(114), window.MessageManager.GetMessage(3)}))
-                Assert.That(messages(2), Does.StartWith("The model table could not be read"))
+                Assert.That(messages(2), Does.Contain("no model default for Picoss_GX No.3"))
+                Assert.That(messages(3), Does.StartWith("The model table could not be read"))
+                Assert.That(window.Parameter.SystemModelNameEntity.GetCorrespondenceModel(SystemTypes.Picoss_GX, 3), [Is].Null)
                 Dim model As CorrespondenceModel = window.Parameter.SystemModelNameEntity.GetCorrespondenceModel(SystemTypes.CM, 2)
                 Assert.That(model.ModelName, [Is].EqualTo("CM renamed"))
                 Assert.That(model.DefaultSetting.Convertion, [Is].EqualTo(ConvertionUses.Source Or ConvertionUses.Destination))
             End Using
-            Assert.That(IO.File.ReadAllText(table), [Is].EqualTo(saved))
+            Assert.That({refused, IO.File.ReadAllText(table)}, [Is].EqualTo({saved, saved}))
             Assert.That(New SFC.Manager.CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.CM, 2).ModelName, [Is].EqualTo("CM renamed"))
         Finally
             IO.File.WriteAllText(table, original)

@@ -35,8 +35,8 @@ Partial Public Module WindowDriver
         all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
-    ''' <summary>Runs work answering the first file dialog and closing message boxes; returns their texts.</summary>
-    Public Function ChoosingFile(ByVal filePath As String, ByVal work As Action, Optional ByVal button As String = "Save") As List(Of String)
+    ''' <summary>Runs work answering the first file dialog and closing message boxes (with answer if given); returns their texts.</summary>
+    Public Function ChoosingFile(ByVal filePath As String, ByVal work As Action, Optional ByVal button As String = "Save", Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
         Dim answered As Boolean = False
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
@@ -47,7 +47,7 @@ Partial Public Module WindowDriver
                     AnswerFileDialog(dialog, filePath, button)
                 End Sub
             timer.Start()
-            Return CloseMessages(work)
+            Return CloseMessages(work, answer)
         End Using
     End Function
 
