@@ -40,8 +40,8 @@ Partial Public Class SystemConfigurationWindow
             For serverIndex As Integer = 1 To gatewayCount
                 Dim serverSetting As Midarel.Entity.ServerSetting = Settings.GatawayServerSettings(serverIndex - 1)
                 If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, serverSetting.Name, Settings.SystemType) Then
-                    Me.SetSheetFocus(0, 1, Me.shtServerSetting)
-                    Throw New ApplicationException(String.Format(MessageManager.GetMessage(208, New String() {MessageManager.GetMessage(289, New String() {MessageManager.GetMessage(237)})}), Me.shtServerSetting.RowHeaders(0, 1).Caption))
+                    Me.SetSheetFocus(0, serverIndex, Me.shtServerSetting)
+                    Throw New ApplicationException(String.Format(MessageManager.GetMessage(208, New String() {MessageManager.GetMessage(289, New String() {MessageManager.GetMessage(237)})}), Me.shtServerSetting.RowHeaders(0, serverIndex).Caption))
                 End If
 
                 ' All three addresses are first checked for parseability. Only after that come the
@@ -49,14 +49,14 @@ Partial Public Class SystemConfigurationWindow
                 ' fields.
                 Dim parsedAddress As IPAddress = Nothing
                 If IPAddress.TryParse(serverSetting.IPAddress, parsedAddress) = False Then
-                    Me.SetSheetFocus(1, 1, Me.shtServerSetting)
-                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption}))
+                    Me.SetSheetFocus(1, serverIndex, Me.shtServerSetting)
+                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, serverIndex).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption}))
                 End If
 
                 parsedAddress = Nothing
                 If IPAddress.TryParse(serverSetting.SubnetMask, parsedAddress) = False Then
-                    Me.SetSheetFocus(2, 1, Me.shtServerSetting)
-                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption}))
+                    Me.SetSheetFocus(2, serverIndex, Me.shtServerSetting)
+                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, serverIndex).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption}))
                 End If
 
                 ' The default gateway is optional. A value that is empty or holds only dots, such
@@ -64,31 +64,31 @@ Partial Public Class SystemConfigurationWindow
                 If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False Then
                     parsedAddress = Nothing
                     If IPAddress.TryParse(serverSetting.DefaultGateway, parsedAddress) = False Then
-                        Me.SetSheetFocus(3, 1, Me.shtServerSetting)
-                        Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption}))
+                        Me.SetSheetFocus(3, serverIndex, Me.shtServerSetting)
+                        Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, serverIndex).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption}))
                     End If
                 End If
 
                 If StringUtility.CheckValidIpAddress(serverSetting.IPAddress) = False Then
-                    Me.SetSheetFocus(1, 1, Me.shtServerSetting)
+                    Me.SetSheetFocus(1, serverIndex, Me.shtServerSetting)
                     Throw New ApplicationException(MessageManager.GetMessage(218))
                 End If
 
                 If StringUtility.CheckValidSubnetMask(serverSetting.SubnetMask) = False Then
-                    Me.SetSheetFocus(2, 1, Me.shtServerSetting)
-                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption}))
+                    Me.SetSheetFocus(2, serverIndex, Me.shtServerSetting)
+                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, serverIndex).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption}))
                 End If
 
                 ' The same rule for an unset gateway applies here, so an empty gateway skips the
                 ' subnet consistency check.
                 If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False AndAlso StringUtility.CheckValidDefaultGateway(serverSetting.IPAddress, serverSetting.SubnetMask, serverSetting.DefaultGateway) = False Then
-                    Me.SetSheetFocus(3, 1, Me.shtServerSetting)
-                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption}))
+                    Me.SetSheetFocus(3, serverIndex, Me.shtServerSetting)
+                    Throw New ApplicationException(MessageManager.GetMessage(209, New String() {String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, serverIndex).Caption, MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption}))
                 End If
 
                 ' A private segment address stops the save for every server type except EC62.
                 If StringUtility.CheckPrivateSegmentAddress(serverSetting.IPAddress) AndAlso Settings.ServerType <> Midarel.ServerTypes.EC62 Then
-                    Me.SetSheetFocus(1, 1, Me.shtServerSetting)
+                    Me.SetSheetFocus(1, serverIndex, Me.shtServerSetting)
                     Throw New ApplicationException(MessageManager.GetMessage(266))
                 End If
             Next

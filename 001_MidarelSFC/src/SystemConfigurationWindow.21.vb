@@ -187,9 +187,9 @@ Partial Public Class SystemConfigurationWindow
 
         'デマンド項目の表示変更はデータの設定で行う
         Me.tabSetting.Controls.Remove(Me.DemandTabPage)
-        For Each serverSetting As Midarel.Entity.ServerSetting In Settings.ServerSettings
-            ' Every digital I/O interface of every server is searched before the controller's
-            ' built-in I/O.
+        For Each serverSetting As Midarel.Entity.ServerSetting In Sheets.DigitalIOSheets.ChannelServers(Settings)
+            ' Every digital I/O interface of every server whose channels the interface page edits
+            ' is searched before the controller's built-in I/O.
             For index As Integer = 0 To serverSetting.DigitalIOCount - 1
                 Dim digitalIOCollection As Midarel.Entity.DigitalIOCollection = serverSetting.DigitalIOInterface(index)
                 If 0 < digitalIOCollection.GetChannelList(IOFunctions.Demand).Length Then

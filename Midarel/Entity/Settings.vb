@@ -41,8 +41,24 @@ Namespace Entity
         Public Property IntelligentServerSettings As ServerSetting() = CreateServers(MaxGateway + 1, 0, "Server")
         ''' <summary>Web 変換部</summary>
         Public Property WebServerSetting As New ServerSetting(0, "Web")
-        ''' <summary>コントローラ</summary>
-        Public Property ControllerSetting As New ServerSetting(0, "Controller")
+        Private _controllerSetting As New ServerSetting(0, "Controller")
+        ''' <summary>
+        ''' コントローラ。タッチスクリーンコントローラ（TSC0/TSC1/TSC128）では ServerSettings(0)：
+        ''' その確認がサーバー設定の 9 行目に示し、チャンネルの確認・DIO の貼り付けが読むコントローラと、
+        ''' デマンドタブ・室内機の TCS-NET が読むサーバは同じもの。
+        ''' </summary>
+        Public Property ControllerSetting As ServerSetting
+            Get
+                Select Case Me.SystemType
+                    Case SystemTypes.TSC0, SystemTypes.TSC1, SystemTypes.TSC128
+                        Return Me.ServerSettings(0)
+                End Select
+                Return _controllerSetting
+            End Get
+            Set(ByVal value As ServerSetting)
+                _controllerSetting = value
+            End Set
+        End Property
         ''' <summary>準拠機種のコントローラ</summary>
         Public Property CompliantSetting As New ServerSetting(0, "Controller")
         Public Property ControllerBuildInSetting As New ControllerBuildInSetting()

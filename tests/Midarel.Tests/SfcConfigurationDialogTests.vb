@@ -147,15 +147,17 @@ Public Class SfcConfigurationDialogTests
                             AnsweringMessages(messages, Sub() Click(window, "OperationTreeDisplayToolStripMenuItem"))
                         End Sub
                     Assert.That(Item(window, "OperationTreeDisplayToolStripMenuItem").Available, [Is].True)
-                    ' The compliant check: no building name, then the two servers' default address.
+                    ' The compliant check: no building name, then the default address the web converter, the server and the compliant controller share.
                     treeDisplay()
                     Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(238, Find(Of SettingSheet)(window, "shtSystem").RowHeaders(0).Caption)}))
                     Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("SystemTabPage"))
                     Type(Find(Of SettingSheet)(window, "shtSystem"), 0, 0, "Tower")
-                    treeDisplay()
-                    Assert.That(messages.Single(), [Does].Contain(server.RowHeaders(0, server.ActivePosition.Row).Caption))
-                    Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("ServerTabPage"))
-                    Type(server, server.ActivePosition.Column, server.ActivePosition.Row, "127.0.0.2")
+                    For Each address As String In {"127.0.0.2", "127.0.0.3"}
+                        treeDisplay()
+                        Assert.That(messages.Single(), [Does].Contain(server.RowHeaders(0, server.ActivePosition.Row).Caption))
+                        Assert.That(tabs.SelectedTab.Name, [Is].EqualTo("ServerTabPage"))
+                        Type(server, server.ActivePosition.Column, server.ActivePosition.Row, address)
+                    Next
                     ' Checked: the zone name tree opens, and closing it leaves both windows usable.
                     tabs.SelectedTab = Find(Of TabPage)(window, "IndoorTabPage")
                     messages.Clear()

@@ -218,7 +218,8 @@ Public Class SfcConfigurationWindowTests
         Type(dio, 0, 2, "Demand")
         Type(dio, 1, 2, "Inverted")
         Type(dio, 0, 0, "Fire alarm")
-        ' A unit of a new zone takes the channel in its "Fire alarm channel" combo.
+        Type(dio, 0, 1, "DC")
+        ' A unit of a new zone takes the channels in its "Fire alarm channel" and "Door lock channel" combos.
         SelectTab(window, "tabSetting", "IndoorTabPage")
         Dim tree As TreeView = Find(Of TreeView)(window, "ZoneTreeView")
         tree.SelectedNode = tree.Nodes(0)
@@ -227,17 +228,42 @@ Public Class SfcConfigurationWindowTests
         tree.SelectedNode = tree.Nodes(0).Nodes(0)
         Click(window, "OperationIndoorNewToolStripMenuItem")
         Type(Find(Of SettingSheet)(window, "shtIndoor"), 13, 0, "DIO1 1 IN")
+        Type(Find(Of SettingSheet)(window, "shtIndoor"), 12, 0, "DIO1 2 IN")
 
         Dim saved As Settings = SaveAs(window)
         Dim channel As Channel = saved.WebServerSetting.DigitalIOInterface(0).Channels(2)
         Assert.That({channel.IOFunction, CType(channel.SignalLogic, Integer)}, [Is].EqualTo({Midarel.IOFunctions.Demand, 1}))
-        Assert.That(saved.ZoneSetting.GetIndoorList().Single().FireAlarmChannel, [Is].EqualTo(saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio)))
+        Dim unit As IndoorSetting = saved.ZoneSetting.GetIndoorList().Single()
+        Assert.That({unit.FireAlarmChannel, unit.DoorLockChannel}, [Is].EqualTo({saved.GetInterfaceUniqueNo(0, 0, 0, Midarel.IFFunctions.Dio), saved.GetInterfaceUniqueNo(0, 0, 1, Midarel.IFFunctions.Dio)}))
         window = Reopen()
         dio = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
         Assert.That({dio.GetText(0, 2), dio.GetText(1, 2)}, [Is].EqualTo({"Demand", "Inverted"}))
         tree = Find(Of TreeView)(window, "ZoneTreeView")
         tree.SelectedNode = tree.Nodes(0).Nodes(0)
-        Assert.That(Find(Of SettingSheet)(window, "shtIndoor").GetText(13, 0), [Is].EqualTo("DIO1 1 IN"))
+        Assert.That({Find(Of SettingSheet)(window, "shtIndoor").GetText(13, 0), Find(Of SettingSheet)(window, "shtIndoor").GetText(12, 0)}, [Is].EqualTo({"DIO1 1 IN", "DIO1 2 IN"}))
+    End Sub
+
+    ''' <summary>TSC1 and Compliant: the fire alarm and DC channels of the controller their channel check walks (server sheet row 9 / 14) are offered to a unit and kept after reopening; a channel that loses its function is cleared from the unit's row.</summary>
+    <TestCase(SystemTypes.TSC1, "TSC1", 9)>
+    <TestCase(SystemTypes.Compliant, "Compliant", 14)>
+    Public Sub ControllerChannels_AreOfferedToTheUnitsAndKept(ByVal system As SystemTypes, ByVal model As String, ByVal controllerRow As Integer)
+        Dim window As SystemConfigurationWindow = CreateNew(_main, system, model)
+        Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, controllerRow, "1")
+        Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
+        Type(dio, 0, 0, "Fire alarm")
+        Type(dio, 0, 1, "DC")
+        SelectTab(window, "tabSetting", "IndoorTabPage")
+        Click(window, "OperationIndoorNewToolStripMenuItem")
+        Dim units As SettingSheet = Find(Of SettingSheet)(window, "shtIndoor")
+        Type(units, 12, 0, "DIO1 2 IN")
+        Type(units, 13, 0, "DIO1 1 IN")
+        Dim unit As IndoorSetting = SaveAs(window).ZoneSetting.GetIndoorList().Single()
+        Assert.That({unit.DoorLockChannel, unit.FireAlarmChannel}, [Is].EqualTo({30002, 30001}))
+        window = Reopen()
+        units = Find(Of SettingSheet)(window, "shtIndoor")
+        Assert.That({units.GetText(12, 0), units.GetText(13, 0)}, [Is].EqualTo({"DIO1 2 IN", "DIO1 1 IN"}))
+        AnsweringMessages(New List(Of String), Sub() Type(Find(Of SettingSheet)(window, "shtInterfaceSettingDio"), 0, 0, "Line"))
+        Assert.That({units.GetText(12, 0), units.GetText(13, 0)}, [Is].EqualTo({"DIO1 2 IN", ""}))
     End Sub
 
     ''' <summary>System tab (Standard): Controller No. stored; a Daily report that is no date is refused.</summary>
@@ -333,7 +359,7 @@ Public Class SfcConfigurationWindowTests
         Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080,
             Sub(settings)
                 AddIndoorUnits(settings, "Hall", "Office")
-                settings.SystemSetting.GatewayCount = 1
+                settings.SystemSetting.GatewayCount = 2
             End Sub)
         Dim messages As New List(Of String)
         Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
@@ -400,19 +426,20 @@ Public Class SfcConfigurationWindowTests
         Assert.That(New SFC.Manager.SettingManager().Read(_path).ZoneSetting.GetIndoorList().Select(Function(u) u.FireAlarmChannel), [Is].EqualTo({0, demandNo + 1}))
     End Sub
 
-    ''' <summary>BACnet DEF output: the gateway the server sheet's Gateway1 row shows is checked there (its name, then a private address); past it, two system alarm outputs on its channels are refused (3607).</summary>
+    ''' <summary>BACnet DEF output: each gateway is checked on its own server sheet row (Gateway1's name, then a private address on Gateway1, then on Gateway2); past them, two system alarm outputs on Gateway1's channels are refused (3607).</summary>
     <Test>
     Public Sub BACnetDefOutput_ChecksTheGatewayRowThenTheSystemAlarmOutputs()
         Dim window As SystemConfigurationWindow = OpenFile(SystemTypes.BACnet, 7, ServerTypes.Touch080,
             Sub(settings)
                 settings.SystemSetting.BuildingName = "Tower"
-                settings.SystemSetting.GatewayCount = 1
+                settings.SystemSetting.GatewayCount = 2
                 ' One unit counted and none set: the checks after these stop at 221.
                 settings.SystemSetting.IndoorUnitCount = 1
                 settings.WebServerSetting.IPAddress = "203.0.113.10"
                 settings.ServerSettings(0).IPAddress = "203.0.113.11"
                 settings.GatawayServerSettings(0).Name = "Gate,1"
                 settings.GatawayServerSettings(0).IPAddress = "10.0.0.21"
+                settings.GatawayServerSettings(1).IPAddress = "10.0.0.22"
                 For Each channel As Integer In {4, 5}
                     settings.GatawayServerSettings(0).DigitalIOInterface(0).Channels(channel).IOFunction = Midarel.IOFunctions.System_Alarm_Output
                 Next
@@ -426,6 +453,9 @@ Public Class SfcConfigurationWindowTests
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
         Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 1)))
         Type(servers, 1, 1, "203.0.113.21")
+        Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
+        Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 2)))
+        Type(servers, 1, 2, "203.0.113.22")
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(3607, Midarel.IOFunctions.System_Alarm_Output.ToString())))
     End Sub
 

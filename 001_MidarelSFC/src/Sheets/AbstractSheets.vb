@@ -169,23 +169,45 @@ Namespace Sheets
 #Region " Channels "
 
         ''' <summary>
-        ''' The channels of the digital I/O (and pulse) interfaces of every server whose channels
-        ''' the interface setting page edits, each with its unique number (the value the units'
-        ''' channel properties hold), numbered as the system's channel check numbers them.
+        ''' The channels of the digital I/O (and pulse) interfaces in use of every server whose
+        ''' channels the interface setting page edits, each with its unique number (the value the
+        ''' units' channel properties hold), numbered as the system's channel check numbers them.
+        ''' A touch screen controller's check walks the built-in I/O (one number an interface), the
+        ''' IO kits, its controller's DIO and the built-in pulse; a compliant system's its compliant
+        ''' controller's DIO (as an IO controller's) and pulse.
         ''' </summary>
         Protected Function AllChannels(ByVal withPulse As Boolean) As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
             Dim list As New List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel))
-            Dim servers() As Midarel.Entity.ServerSetting = DigitalIOSheets.ChannelServers(Me.Settings)
-            For server As Integer = 0 To servers.Length - 1
-                Dim setting As Midarel.Entity.ServerSetting = servers(server)
-                AddChannels(list, server, setting.DigitalIOInterface, IFFunctions.Dio)
-                If withPulse Then AddChannels(list, server, setting.PulseInterface, IFFunctions.PulseKWH)
-            Next
+            Select Case Me.Settings.SystemType
+                Case SystemTypes.TSC0, SystemTypes.TSC1, SystemTypes.TSC128
+                    For Each relay As Midarel.Entity.RelayInterface In Me.Settings.ControllerBuildInSetting.IOInterface
+                        For Each channel As Midarel.Entity.Channel In relay.Channels
+                            list.Add(New KeyValuePair(Of Integer, Midarel.Entity.Channel)(Me.Settings.GetInterfaceUniqueNo(0, 0, relay.InterfaceNo - 1, IFFunctions.ControllerRelay), channel))
+                        Next
+                    Next
+                    For kit As Integer = 0 To Me.Settings.SystemSetting.IOKitCount - 1
+                        AddChannels(list, kit, {Me.Settings.IOKitSettings(kit)}, 1, IFFunctions.IoKitRelay)
+                    Next
+                    Dim controller As Midarel.Entity.ServerSetting = Me.Settings.ControllerSetting
+                    AddChannels(list, 0, controller.DigitalIOInterface, controller.DigitalIOCount, IFFunctions.IoControllerRelay)
+                    If withPulse Then AddChannels(list, 0, Me.Settings.ControllerBuildInSetting.PulseInterface, controller.PulseCount, IFFunctions.PulseKWH)
+                Case SystemTypes.Compliant, SystemTypes.CompliantLarge, SystemTypes.CompliantEX, SystemTypes.CompliantLargeEX
+                    Dim compliant As Midarel.Entity.ServerSetting = Me.Settings.CompliantSetting
+                    AddChannels(list, 0, compliant.DigitalIOInterface, compliant.DigitalIOCount, IFFunctions.IoControllerRelay)
+                    If withPulse Then AddChannels(list, 0, compliant.PulseInterface, compliant.PulseCount, IFFunctions.PulseKWH)
+                Case Else
+                    Dim servers() As Midarel.Entity.ServerSetting = DigitalIOSheets.ChannelServers(Me.Settings)
+                    For server As Integer = 0 To servers.Length - 1
+                        Dim setting As Midarel.Entity.ServerSetting = servers(server)
+                        AddChannels(list, server, setting.DigitalIOInterface, setting.DigitalIOCount, IFFunctions.Dio)
+                        If withPulse Then AddChannels(list, server, setting.PulseInterface, setting.PulseCount, IFFunctions.PulseKWH)
+                    Next
+            End Select
             Return list
         End Function
 
-        Private Sub AddChannels(ByVal list As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel)), ByVal server As Integer, ByVal relays() As Midarel.Entity.RelayInterface, ByVal kind As IFFunctions)
-            For relay As Integer = 0 To relays.Length - 1
+        Private Sub AddChannels(ByVal list As List(Of KeyValuePair(Of Integer, Midarel.Entity.Channel)), ByVal server As Integer, ByVal relays() As Midarel.Entity.RelayInterface, ByVal count As Integer, ByVal kind As IFFunctions)
+            For relay As Integer = 0 To Math.Min(count, relays.Length) - 1
                 Dim channels() As Midarel.Entity.Channel = relays(relay).Channels
                 For channel As Integer = 0 To channels.Length - 1
                     list.Add(New KeyValuePair(Of Integer, Midarel.Entity.Channel)(Me.Settings.GetInterfaceUniqueNo(server, relay, channel, kind), channels(channel)))

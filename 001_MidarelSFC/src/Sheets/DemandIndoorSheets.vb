@@ -84,7 +84,7 @@ Namespace Sheets
         End Function
 
         Friend Shared Function HasDemandChannel(ByVal settings As Midarel.Entity.Settings) As Boolean
-            For Each server As ServerSetting In settings.ServerSettings
+            For Each server As ServerSetting In DigitalIOSheets.ChannelServers(settings)
                 For Each relay As RelayInterface In server.DigitalIOInterface
                     For Each channel As Channel In relay.Channels
                         If channel.IOFunction = IOFunctions.Demand Then Return True

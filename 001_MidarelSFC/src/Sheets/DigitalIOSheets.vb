@@ -22,9 +22,11 @@ Namespace Sheets
         ''' <summary>
         ''' The servers whose channels the interface setting page edits for the system, numbered
         ''' from 0 as the channel checks number them: the part of the settings the window's pulse
-        ''' channel edits go to (controller, compliant controller, intelligent servers), the web
-        ''' converter or the gateways the server combo lists for a web-based system (as its channel
-        ''' check), BACnet's gateways (where its channel check looks), else the servers.
+        ''' channel edits go to (controller, compliant controller, intelligent servers), the compliant
+        ''' controller of the systems whose channel check walks it, the web converter or the gateways
+        ''' the server combo lists for a web-based system (as its channel check), BACnet's gateways
+        ''' (where its channel check looks), else the servers (a touch screen controller's first server
+        ''' is its controller).
         ''' </summary>
         Friend Shared Function ChannelServers(ByVal settings As Midarel.Entity.Settings) As ServerSetting()
             Select Case settings.SystemType
@@ -33,7 +35,8 @@ Namespace Sheets
                     Return settings.IntelligentServerSettings
                 Case SystemTypes.MiniDc, SystemTypes.Esc
                     Return {settings.ControllerSetting}
-                Case SystemTypes.FloorStandingCommercial, SystemTypes.WallMountedCommercial, SystemTypes.CeilingSuspendedCassette, SystemTypes.DuctConcealed
+                Case SystemTypes.FloorStandingCommercial, SystemTypes.WallMountedCommercial, SystemTypes.CeilingSuspendedCassette, SystemTypes.DuctConcealed,
+                     SystemTypes.Compliant, SystemTypes.CompliantLarge, SystemTypes.CompliantEX, SystemTypes.CompliantLargeEX
                     Return {settings.CompliantSetting}
                 Case SystemTypes.TAE_200
                     If settings.SystemSetting.IntegrationServer <> Permissions.Permission Then Return {settings.WebServerSetting}

@@ -38,7 +38,7 @@ Namespace Sheets
         Public Sub SetValue()
             ChangeServerItem()
             ChangeZoneNameItem()
-            SetComboItems(12, ChannelItems(IOFunctions.DoorLock, False))
+            SetComboItems(12, ChannelItems(IOFunctions.DC, False))
             SetComboItems(13, ChannelItems(IOFunctions.FireAlarm, False))
             SetComboItems(19, ChannelItems(IOFunctions.Pulse, True))
             ShowRows(Of IndoorSetting)(Me.Zone.GetIndoorList(), AddressOf WriteRow)
@@ -381,13 +381,16 @@ Namespace Sheets
         End Function
 
         ''' <summary>
-        ''' Lets columns 12, 13 and 19 of a row list the channels of their function.
+        ''' Lets columns 12 (DC), 13 (fire alarm) and 19 (pulse) of a row list the channels of their
+        ''' function, and shows the unit's channels (a channel check may have reset them).
         ''' </summary>
         ''' <param name="row">The row.</param>
         Public Sub ChangeChannelItem(ByVal row As Integer)
-            SetComboItems(12, row, ChannelItems(IOFunctions.DoorLock, False))
+            SetComboItems(12, row, ChannelItems(IOFunctions.DC, False))
             SetComboItems(13, row, ChannelItems(IOFunctions.FireAlarm, False))
             SetComboItems(19, row, ChannelItems(IOFunctions.Pulse, True))
+            Dim indoor As IndoorSetting = TryCast(Me.Sheet.Rows(row).Tag, IndoorSetting)
+            If indoor IsNot Nothing Then WriteRow(row, indoor)
         End Sub
 
         ''' <summary>
@@ -437,7 +440,6 @@ Namespace Sheets
             If Not numbers.Contains(indoor.FireAlarmChannel) Then indoor.FireAlarmChannel = 0
             If Not numbers.Contains(indoor.PowerMeterChannel) Then indoor.PowerMeterChannel = 0
             ChangeChannelItem(row)
-            WriteRow(row, indoor)
         End Sub
 
 #End Region

@@ -48,7 +48,7 @@ Namespace Sheets
             Return rows
         End Function
 
-        ''' <summary>Whether the interface setting page shows the compliant controller's channels (the compliant commercial models).</summary>
+        ''' <summary>Whether the interface setting page shows the compliant controller's channels (the compliant commercial models, Compliant and its large and EX models).</summary>
         Private Function IsCompliantPage() As Boolean
             Return DigitalIOSheets.GatewayServer(Me.Settings, 0) Is Me.Settings.CompliantSetting
         End Function

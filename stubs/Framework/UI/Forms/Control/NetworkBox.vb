@@ -16,6 +16,8 @@ Namespace Global.PSC.Framework.UI.Forms.Control
         Private _autoHeight As Boolean = True
         Private _readOnly As Boolean
         Private _settingText As Boolean
+        ' 3 桁入力で次のフィールドへ移った直後（次のキーまで）
+        Private _jumped As Boolean
 
         ''' <summary>いずれかのフィールドの値が変わった時（Text の設定を含む）に発生します。</summary>
         Public Event FieldChanged As EventHandler(Of NetworkBoxFieldChangedEventArgs)
@@ -161,9 +163,11 @@ Namespace Global.PSC.Framework.UI.Forms.Control
 
         Private Sub Field_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
             Dim index As Integer = IndexOf(sender)
+            Dim jumped As Boolean = _jumped
+            _jumped = False
             If e.KeyChar = "."c Then
-                ' ドットで次のフィールドへ
-                If index < FieldCount - 1 AndAlso _fields(index).Text.Length > 0 Then
+                ' ドットで次のフィールドへ（3 桁入力で移った直後のドットはそのフィールドに留まる）
+                If index < FieldCount - 1 AndAlso _fields(index).Text.Length > 0 AndAlso Not jumped Then
                     _fields(index + 1).Focus()
                     _fields(index + 1).SelectAll()
                 End If
@@ -219,6 +223,7 @@ Namespace Global.PSC.Framework.UI.Forms.Control
             If field.Focused AndAlso field.Text.Length = 3 AndAlso index < FieldCount - 1 Then
                 _fields(index + 1).Focus()
                 _fields(index + 1).SelectAll()
+                _jumped = True
             End If
         End Sub
 
