@@ -8,8 +8,8 @@ Namespace Entity
 
         ''' <summary>内蔵 IO インターフェースの数</summary>
         Public Const IOInterfaceCount As Integer = 2
-        ''' <summary>内蔵パルスインターフェースの数</summary>
-        Public Const PulseInterfaceCount As Integer = 1
+        ''' <summary>内蔵パルスインターフェースの数（タッチスクリーンの確認はコントローラのパルス数ぶん読む）</summary>
+        Public Const PulseInterfaceCount As Integer = ServerSetting.MaxPulseInterface
 
         Public Property IOInterface As RelayInterface() = ServerSetting.CreateInterfaces(IOInterfaceCount, ServerSetting.ChannelCount)
 

@@ -243,12 +243,14 @@ Public Class SfcConfigurationWindowTests
         Assert.That({Find(Of SettingSheet)(window, "shtIndoor").GetText(13, 0), Find(Of SettingSheet)(window, "shtIndoor").GetText(12, 0)}, [Is].EqualTo({"DIO1 1 IN", "DIO1 2 IN"}))
     End Sub
 
-    ''' <summary>TSC1 and Compliant: the fire alarm and DC channels of the controller their channel check walks (server sheet row 9 / 14) are offered to a unit and kept after reopening; a channel that loses its function is cleared from the unit's row.</summary>
+    ''' <summary>TSC1 and Compliant: the fire alarm and DC channels of the controller their channel check walks (server sheet row 9 / 14, two pulse interfaces counted) are offered to a unit and kept after reopening; a channel that loses its function is cleared from the unit's row.</summary>
     <TestCase(SystemTypes.TSC1, "TSC1", 9)>
     <TestCase(SystemTypes.Compliant, "Compliant", 14)>
     Public Sub ControllerChannels_AreOfferedToTheUnitsAndKept(ByVal system As SystemTypes, ByVal model As String, ByVal controllerRow As Integer)
         Dim window As SystemConfigurationWindow = CreateNew(_main, system, model)
-        Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, controllerRow, "1")
+        Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+        Type(servers, ServerSettingColumns.DigitalIOCount, controllerRow, "1")
+        Type(servers, ServerSettingColumns.ModbusCount, controllerRow, "2")
         Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
         Type(dio, 0, 0, "Fire alarm")
         Type(dio, 0, 1, "DC")
