@@ -7,11 +7,11 @@
 Public Enum ZoneNameItems
     Floor = 0
     AirConditionerTable = 0
-    Area = 1
-    ElectricityTally = 1
-    MonthlyReportTenant = 2
-    MonthlyReport = 2
-    Tenant = 3
+    MonthlyReportTenant = 1
+    MonthlyReport = 1
+    Tenant = 2
+    ElectricityTally = 2
+    ManageName = 2
+    Area = 3
     GasTally = 3
-    ManageName = 3
 End Enum

@@ -243,7 +243,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That({Find(Of SettingSheet)(window, "shtIndoor").GetText(13, 0), Find(Of SettingSheet)(window, "shtIndoor").GetText(12, 0)}, [Is].EqualTo({"DIO1 1 IN", "DIO1 2 IN"}))
     End Sub
 
-    ''' <summary>TSC1 and Compliant: the fire alarm and DC channels of the controller their channel check walks (server sheet row 9 / 14, two pulse interfaces counted) are offered to a unit and kept after reopening; a channel that loses its function is cleared from the unit's row.</summary>
+    ''' <summary>TSC1 and Compliant: the fire alarm and DC channels of the controller their channel check walks (server sheet row 9 / 14, two pulse interfaces counted) are offered to a unit and kept after reopening; a channel that loses its function is cleared from the unit's row, as is one past a lowered DIO count; counts past four are refused.</summary>
     <TestCase(SystemTypes.TSC1, "TSC1", 9)>
     <TestCase(SystemTypes.Compliant, "Compliant", 14)>
     Public Sub ControllerChannels_AreOfferedToTheUnitsAndKept(ByVal system As SystemTypes, ByVal model As String, ByVal controllerRow As Integer)
@@ -251,6 +251,10 @@ Public Class SfcConfigurationWindowTests
         Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
         Type(servers, ServerSettingColumns.DigitalIOCount, controllerRow, "1")
         Type(servers, ServerSettingColumns.ModbusCount, controllerRow, "2")
+        ' Counts past the four interfaces a server's channel numbers hold are refused in the cell.
+        Type(servers, ServerSettingColumns.DigitalIOCount, controllerRow, "5")
+        Type(servers, ServerSettingColumns.ModbusCount, controllerRow, "5")
+        Assert.That({servers.GetText(ServerSettingColumns.DigitalIOCount, controllerRow), servers.GetText(ServerSettingColumns.ModbusCount, controllerRow)}, [Is].EqualTo({"1", "2"}))
         Dim dio As SettingSheet = Find(Of SettingSheet)(window, "shtInterfaceSettingDio")
         Type(dio, 0, 0, "Fire alarm")
         Type(dio, 0, 1, "DC")
@@ -266,6 +270,22 @@ Public Class SfcConfigurationWindowTests
         Assert.That({units.GetText(12, 0), units.GetText(13, 0)}, [Is].EqualTo({"DIO1 2 IN", "DIO1 1 IN"}))
         AnsweringMessages(New List(Of String), Sub() Type(Find(Of SettingSheet)(window, "shtInterfaceSettingDio"), 0, 0, "Line"))
         Assert.That({units.GetText(12, 0), units.GetText(13, 0)}, [Is].EqualTo({"DIO1 2 IN", ""}))
+        ' The controller's DIO count lowered, then raised again: the unit's door lock was reset and its row shows it.
+        AnsweringMessages(New List(Of String), Sub() Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, controllerRow, "0"))
+        Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, controllerRow, "1")
+        Assert.That(units.GetText(12, 0), [Is].Empty)
+    End Sub
+
+    ''' <summary>Compliant EX: a Demand channel on the compliant controller (server sheet row 14) brings the Demand tab and its level column.</summary>
+    <Test>
+    Public Sub CompliantEX_DemandChannel_ShowsTheDemandTab()
+        Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.CompliantEX, "CompliantEX")
+        Type(Find(Of SettingSheet)(window, "shtServerSetting"), ServerSettingColumns.DigitalIOCount, 14, "1")
+        Dim tabs As TabControl = Find(Of TabControl)(window, "tabSetting")
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
+        Type(Find(Of SettingSheet)(window, "shtInterfaceSettingDio"), 0, 0, "Demand")
+        Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        Assert.That(Find(Of SettingSheet)(window, "DemandIndoorSheet").Columns(5).Hidden, [Is].False)
     End Sub
 
     ''' <summary>System tab (Standard): Controller No. stored; a Daily report that is no date is refused.</summary>
@@ -305,10 +325,15 @@ Public Class SfcConfigurationWindowTests
                 Assert.AreEqual("Floor 7", sheet.GetValue(New Position(1, sheet.MaxRows - 1)))
                 Assert.AreEqual(0, changing)
                 Click(window, "tsbZoneNameCopy")
+                ' The third list, named after the second level, is the tenants a unit's Tenant column offers.
+                Find(Of ComboBox)(window, "cmbZoneName").SelectedIndex = 2
+                Click(window, "tsbZoneNameNew")
+                Type(sheet, 1, sheet.MaxRows - 1, "Shop")
             End Sub)
         Assert.AreEqual({refused}, messages)
         Dim names As String() = settings.ZoneNameSetting.FloorNames.Select(Function(n) n.Name).ToArray()
         Assert.AreEqual({"Floor 7", "Floor 8"}, names.Skip(names.Length - 2).ToArray())
+        Assert.AreEqual("Shop", settings.ZoneNameSetting.TenantNames.Last().Name)
     End Sub
 
     <Test>
@@ -449,7 +474,7 @@ Public Class SfcConfigurationWindowTests
         Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
         ' File > Output DEF Files: the overwrite question answered OK, the folder dialog with the file's folder; the check's message is the last.
         Dim defOutput As Func(Of String) = Function() ChoosingFile(Nothing, Sub() Click(window, "FileDefOutputToolStripMenuItem"), "OK", DialogResult.OK).Last()
-        Assert.That(defOutput(), [Is].EqualTo(String.Format(window.MessageManager.GetMessage(208, window.MessageManager.GetMessage(289, window.MessageManager.GetMessage(237))), servers.RowHeaders(0, 1).Caption)))
+        Assert.That(defOutput(), [Is].EqualTo(String.Format(window.MessageManager.GetMessage(208, window.MessageManager.GetMessage(289, window.MessageManager.GetMessage(237))), servers.RowHeaders(0, 1).Caption)).And.Contains(servers.RowHeaders(0, 1).Caption))
         Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(0, 1)))
         Type(servers, 0, 1, "Gateway one")
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
