@@ -122,8 +122,9 @@ Partial Public Class ModelEditorMainWindow
         Try
             Dim table As Entity.SystemModelNameEntity = New Manager.CorrespondenceModelManager().Read()
             '既定値（SystemModelDefault.xml）の無い機種は新規作成で作れない
+            Dim defaults As New Manager.SystemModelDefaultManager()
             For Each model As Entity.CorrespondenceModel In table.Models
-                Call New Manager.SystemModelDefaultManager().GetSystemModelDefault(model.SystemType, model.No, True)
+                defaults.GetSystemModelDefault(model.SystemType, model.No, True)
             Next
             Parameter.SystemModelNameEntity = table
         Catch ex As Exception

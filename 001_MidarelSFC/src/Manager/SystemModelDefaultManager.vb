@@ -17,6 +17,9 @@ Namespace Manager
 
         Private Const FileName As String = "SystemModelDefault.xml"
 
+        ' このマネージャが最初の検索で読んだ既定値ファイル
+        Private _document As XDocument
+
         ''' <summary>
         ''' システム種別と機種番号が一致する既定値を返す。
         ''' 無い場合は throwException が True なら例外、False なら Nothing。
@@ -38,8 +41,8 @@ Namespace Manager
         End Function
 
         Private Function Find(ByVal match As Func(Of XElement, Boolean), ByVal throwException As Boolean, ByVal key As String) As Entity.SystemModelDefault
-            Dim document As XDocument = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
-            For Each element As XElement In document.Root.Elements("Model")
+            If _document Is Nothing Then _document = XDocument.Load(Path.Combine(AppUtils.GetAppPath, FileName))
+            For Each element As XElement In _document.Root.Elements("Model")
                 If match(element) Then
                     Dim modelDefault As New Entity.SystemModelDefault
                     ReadProperties(element, modelDefault)
