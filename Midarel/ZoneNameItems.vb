@@ -1,6 +1,6 @@
 ''' <summary>
 ''' ゾーン名称の種類。値が設定画面の cmbZoneName の項目の位置（SelectedIndex）と同じ。
-''' 設定画面の各部分は同じ一覧を別の名前でも呼ぶ（室内機が番号で参照する階・エリア・テナントの
+''' 設定画面の各部分は同じ一覧を別の名前でも呼ぶ（室内機が番号で参照する階・テナント・エリアの
 ''' 一覧を AirConditionerTable・ElectricityTally・GasTally、月報テナントを MonthlyReport、
 ''' 売上算出用の番号を持つテナントを ManageName）。
 ''' </summary>

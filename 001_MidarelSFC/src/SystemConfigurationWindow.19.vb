@@ -30,14 +30,14 @@ Partial Public Class SystemConfigurationWindow
         Dim serverSheet As New ServerSheets(Me.shtServerSetting, Me.Settings)
         serverSheet.Check()
 
-        ' ServerSettings is indexed from 1 to GatewayCount. With a count of 0 the loop does not
-        ' run and no gateway is checked.
+        ' Gateway i is on row i of the server sheet (GatawayServerSettings(i - 1)). With a count
+        ' of 0 the loop does not run and no gateway is checked.
         For i = 1 To Me.Settings.SystemSetting.GatewayCount
-            Dim serverSetting = Me.Settings.ServerSettings(i)
+            Dim serverSetting = Me.Settings.GatawayServerSettings(i - 1)
             ''サーバ名の除外文字
             If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, serverSetting.Name, Me.Settings.SystemType) Then
-                SetSheetFocus(0, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(String.Format(Me.MessageManager.GetMessage(208, Me.MessageManager.GetMessage(289, Me.MessageManager.GetMessage(237))), Me.shtServerSetting.RowHeaders(0, 1).Caption))
+                SetSheetFocus(0, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(String.Format(Me.MessageManager.GetMessage(208, Me.MessageManager.GetMessage(289, Me.MessageManager.GetMessage(237))), Me.shtServerSetting.RowHeaders(0, i).Caption))
             End If
 
             'IPアドレスが有効か
@@ -47,8 +47,8 @@ Partial Public Class SystemConfigurationWindow
             ' These parse checks run before the value checks below. A malformed address therefore
             ' gets message 209 rather than the value-level messages.
             If System.Net.IPAddress.TryParse(ipAddress, ip) = False Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
+                SetSheetFocus(1, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
             End If
 
             'サブネットマスクが有効か
@@ -56,8 +56,8 @@ Partial Public Class SystemConfigurationWindow
             subnetMask = serverSetting.SubnetMask
             ip = Nothing
             If System.Net.IPAddress.TryParse(subnetMask, ip) = False Then
-                SetSheetFocus(2, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
 
             'デフォルトゲートウェイが有効か
@@ -66,33 +66,33 @@ Partial Public Class SystemConfigurationWindow
                 defaultGateWay = serverSetting.DefaultGateway
                 ip = Nothing
                 If System.Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
-                    SetSheetFocus(3, 1, Me.shtServerSetting)
-                    Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+                    SetSheetFocus(3, i, Me.shtServerSetting)
+                    Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
                 End If
             End If
 
             ''IPアドレスの値の精査
             If StringUtility.CheckValidIpAddress(serverSetting.IPAddress) = False Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
+                SetSheetFocus(1, i, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(218))
             End If
 
             ''サブネットマスクの精査
             If StringUtility.CheckValidSubnetMask(serverSetting.SubnetMask) = False Then
-                SetSheetFocus(2, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
 
             ''デフォルトゲートウェイの精査
             If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False _
                 AndAlso StringUtility.CheckValidDefaultGateway(serverSetting.IPAddress, serverSetting.SubnetMask, serverSetting.DefaultGateway) = False Then
-                SetSheetFocus(3, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+                SetSheetFocus(3, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
             End If
 
             ''プライベートアドレスの精査
             If StringUtility.CheckPrivateSegmentAddress(serverSetting.IPAddress) Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
+                SetSheetFocus(1, i, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(266))
             End If
 
@@ -145,14 +145,14 @@ Partial Public Class SystemConfigurationWindow
         serverSheet.Check()
 
 
-        ' ServerSettings is indexed from 1 to GatewayCount. With a count of 0 the loop does not
-        ' run.
+        ' Gateway i is on row i of the server sheet (GatawayServerSettings(i - 1)). With a count
+        ' of 0 the loop does not run.
         For i = 1 To Me.Settings.SystemSetting.GatewayCount
-            Dim serverSetting = Me.Settings.ServerSettings(i)
+            Dim serverSetting = Me.Settings.GatawayServerSettings(i - 1)
             ''サーバ名の除外文字
             If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, serverSetting.Name, Me.Settings.SystemType) Then
-                SetSheetFocus(0, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(String.Format(Me.MessageManager.GetMessage(208, Me.MessageManager.GetMessage(289, Me.MessageManager.GetMessage(237))), Me.shtServerSetting.RowHeaders(0, 1).Caption))
+                SetSheetFocus(0, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(String.Format(Me.MessageManager.GetMessage(208, Me.MessageManager.GetMessage(289, Me.MessageManager.GetMessage(237))), Me.shtServerSetting.RowHeaders(0, i).Caption))
             End If
 
             'IPアドレスが有効か
@@ -160,8 +160,8 @@ Partial Public Class SystemConfigurationWindow
             ipAddress = serverSetting.IPAddress
             Dim ip As System.Net.IPAddress = Nothing
             If System.Net.IPAddress.TryParse(ipAddress, ip) = False Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
+                SetSheetFocus(1, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
             End If
 
             'サブネットマスクが有効か
@@ -169,8 +169,8 @@ Partial Public Class SystemConfigurationWindow
             subnetMask = serverSetting.SubnetMask
             ip = Nothing
             If System.Net.IPAddress.TryParse(subnetMask, ip) = False Then
-                SetSheetFocus(2, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
 
             'デフォルトゲートウェイが有効か
@@ -179,33 +179,33 @@ Partial Public Class SystemConfigurationWindow
                 defaultGateWay = serverSetting.DefaultGateway
                 ip = Nothing
                 If System.Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
-                    SetSheetFocus(3, 1, Me.shtServerSetting)
-                    Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+                    SetSheetFocus(3, i, Me.shtServerSetting)
+                    Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
                 End If
             End If
 
             ''IPアドレスの値の精査
             If StringUtility.CheckValidIpAddress(serverSetting.IPAddress) = False Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
+                SetSheetFocus(1, i, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(218))
             End If
 
             ''サブネットマスクの精査
             If StringUtility.CheckValidSubnetMask(serverSetting.SubnetMask) = False Then
-                SetSheetFocus(2, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
             End If
 
             ''デフォルトゲートウェイの精査
             If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False _
                 AndAlso StringUtility.CheckValidDefaultGateway(serverSetting.IPAddress, serverSetting.SubnetMask, serverSetting.DefaultGateway) = False Then
-                SetSheetFocus(3, 1, Me.shtServerSetting)
-                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, 1).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+                SetSheetFocus(3, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
             End If
 
             ''プライベートアドレスの精査
             If StringUtility.CheckPrivateSegmentAddress(serverSetting.IPAddress) Then
-                SetSheetFocus(1, 1, Me.shtServerSetting)
+                SetSheetFocus(1, i, Me.shtServerSetting)
                 Throw New System.ApplicationException(Me.MessageManager.GetMessage(266))
             End If
         Next

@@ -285,6 +285,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].False)
         Type(Find(Of SettingSheet)(window, "shtInterfaceSettingDio"), 0, 0, "Demand")
         Assert.That(tabs.TabPages.ContainsKey("DemandTabPage"), [Is].True)
+        SelectTab(window, "tabSetting", "DemandTabPage")
         Assert.That(Find(Of SettingSheet)(window, "DemandIndoorSheet").Columns(5).Hidden, [Is].False)
     End Sub
 
@@ -484,6 +485,29 @@ Public Class SfcConfigurationWindowTests
         Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 2)))
         Type(servers, 1, 2, "203.0.113.22")
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(3607, Midarel.IOFunctions.System_Alarm_Output.ToString())))
+    End Sub
+
+    ''' <summary>NAS remote and Multi remote DEF output: Gateway2 is checked on its own server sheet row (its name, then a private address).</summary>
+    <TestCase(SystemTypes.NASRemote)>
+    <TestCase(SystemTypes.MultiRemote)>
+    Public Sub RemoteDefOutput_ChecksGateway2OnItsRow(ByVal system As SystemTypes)
+        Dim window As SystemConfigurationWindow = OpenFile(system, 1, ServerTypes.None,
+            Sub(settings)
+                settings.SystemSetting.BuildingName = "Tower"
+                settings.SystemSetting.GatewayCount = 2
+                settings.WebServerSetting.IPAddress = "203.0.113.10"
+                settings.ServerSettings(0).IPAddress = "203.0.113.11"
+                settings.GatawayServerSettings(0).IPAddress = "203.0.113.21"
+                settings.GatawayServerSettings(1).Name = "Gate,2"
+                settings.GatawayServerSettings(1).IPAddress = "10.0.0.22"
+            End Sub)
+        Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
+        Dim defOutput As Func(Of String) = Function() ChoosingFile(Nothing, Sub() Click(window, "FileDefOutputToolStripMenuItem"), "OK", DialogResult.OK).Last()
+        Assert.That(defOutput(), [Is].EqualTo(String.Format(window.MessageManager.GetMessage(208, window.MessageManager.GetMessage(289, window.MessageManager.GetMessage(237))), servers.RowHeaders(0, 2).Caption)))
+        Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(0, 2)))
+        Type(servers, 0, 2, "Gateway two")
+        Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
+        Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 2)))
     End Sub
 
     ''' <summary>TSC1 CT: a Demand channel set on the interface page brings the Demand tabs back; their levels are saved.</summary>

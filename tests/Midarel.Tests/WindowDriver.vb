@@ -35,12 +35,15 @@ Partial Public Module WindowDriver
         all.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
-    ''' <summary>Runs work answering the first file dialog and closing message boxes (with answer if given); returns their texts.</summary>
+    ''' <summary>Runs work answering the first file dialog, closing DEF output's upload question unchecked and closing message boxes (with answer if given); returns their texts.</summary>
     Public Function ChoosingFile(ByVal filePath As String, ByVal work As Action, Optional ByVal button As String = "Save", Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
         Dim answered As Boolean = False
         Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick,
                 Sub()
+                    For Each check As CheckDialog In Application.OpenForms.OfType(Of CheckDialog)().Where(Function(f) f.Visible).ToArray()
+                        check.Close()
+                    Next
                     Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
                     If dialog Is Nothing OrElse answered Then Return
                     answered = True
