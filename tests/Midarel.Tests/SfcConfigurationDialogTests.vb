@@ -165,23 +165,7 @@ Public Class SfcConfigurationDialogTests
                     Assert.That(messages, [Is].Empty, String.Join(Environment.NewLine, messages))
                     Assert.That(window.Enabled AndAlso owner.Enabled, [Is].True)
                     ' DEF output: save (226), the folder (the file's), the same check, the files, then the upload question.
-                    Dim answered As Boolean = False
-                    Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
-                        AddHandler timer.Tick,
-                            Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToArray()
-                                    If f.GetType().Name = "DialogForm" AndAlso Not answered Then
-                                        answered = True
-                                        AnswerFileDialog(f, Nothing, "OK")
-                                    ElseIf TypeOf f Is CheckDialog Then
-                                        f.Close()
-                                    End If
-                                Next
-                            End Sub
-                        timer.Start()
-                        AnsweringMessages(messages, Sub() Click(window, "FileDefOutputToolStripMenuItem"))
-                    End Using
-                    Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
+                    Assert.That(ChoosingFile(Nothing, Sub() Click(window, "FileDefOutputToolStripMenuItem"), "OK", DialogResult.OK), [Is].EqualTo({window.MessageManager.GetMessage(226, "Check.msf")}))
                     ' The folder is kept in the history of the parameter file written at once.
                     Assert.That(New ParameterManager().Read().ProjectEntity.HistoryCollection.GetFileHistory(path).OutputPath, [Is].EqualTo({folder}))
                 End Using
