@@ -11,9 +11,92 @@ Partial Public Class SystemConfigurationWindow
     ''' チラーリモコン連動内容のチェックを行います。
     ''' </summary>
     Private Sub CheckChillerRemote()
-        ' マルチリモコン連動と同じシステム設定・サーバー設定のチェック
-        CheckMultiRemoteSystemSettings()
-        CheckMultiRemoteServerSettings()
+        ' The sheet's own Check runs first and may throw before the character checks below.
+        Dim SystemSheet As New SystemSheets(Me.shtSystem, Me.Settings)
+        SystemSheet.Check()
+        ''システム設定の除外文字
+        If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, Me.Settings.SystemSetting.BuildingName, Me.Settings.SystemType) Then
+            SetSheetFocus(0, 0, Me.shtSystem)
+            Throw New System.ApplicationException(Me.MessageManager.GetMessage(208, Me.shtSystem.RowHeaders(0).Caption))
+        End If
+        '2014/09/18 Ⅰ.3.GW台数可変対応 Add star
+        If (Me.Settings.SystemSetting.LocalID.Contains("_")) = True Then
+            SetSheetFocus(0, 75, Me.shtSystem)
+            Throw New System.ApplicationException(Me.MessageManager.GetMessage(2002, Me.shtSystem.RowHeaders(0).Caption))
+        End If
+        '2014/09/18 Ⅰ.3.GW台数可変対応 Add end
+
+        '入力チェック
+        Dim serverSheet As New ServerSheets(Me.shtServerSetting, Me.Settings)
+        serverSheet.Check()
+
+        ' Gateway i is on row i of the server sheet (GatawayServerSettings(i - 1)). With a count
+        ' of 0 the loop does not run and no gateway is checked.
+        For i = 1 To Me.Settings.SystemSetting.GatewayCount
+            Dim serverSetting = Me.Settings.GatawayServerSettings(i - 1)
+            ''サーバ名の除外文字
+            If StringUtility.HasExclusionCharacter(Me.SystemDefault.ExclusionString, serverSetting.Name, Me.Settings.SystemType) Then
+                SetSheetFocus(0, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(String.Format(Me.MessageManager.GetMessage(208, Me.MessageManager.GetMessage(289, Me.MessageManager.GetMessage(237))), Me.shtServerSetting.RowHeaders(0, i).Caption))
+            End If
+
+            'IPアドレスが有効か
+            Dim ipAddress As String = String.Empty
+            ipAddress = serverSetting.IPAddress
+            Dim ip As System.Net.IPAddress = Nothing
+            ' These parse checks run before the value checks below. A malformed address therefore
+            ' gets message 209 rather than the value-level messages.
+            If System.Net.IPAddress.TryParse(ipAddress, ip) = False Then
+                SetSheetFocus(1, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(1).Caption))
+            End If
+
+            'サブネットマスクが有効か
+            Dim subnetMask As String = String.Empty
+            subnetMask = serverSetting.SubnetMask
+            ip = Nothing
+            If System.Net.IPAddress.TryParse(subnetMask, ip) = False Then
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+            End If
+
+            'デフォルトゲートウェイが有効か
+            If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False Then
+                Dim defaultGateWay As String = String.Empty
+                defaultGateWay = serverSetting.DefaultGateway
+                ip = Nothing
+                If System.Net.IPAddress.TryParse(defaultGateWay, ip) = False Then
+                    SetSheetFocus(3, i, Me.shtServerSetting)
+                    Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+                End If
+            End If
+
+            ''IPアドレスの値の精査
+            If StringUtility.CheckValidIpAddress(serverSetting.IPAddress) = False Then
+                SetSheetFocus(1, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(218))
+            End If
+
+            ''サブネットマスクの精査
+            If StringUtility.CheckValidSubnetMask(serverSetting.SubnetMask) = False Then
+                SetSheetFocus(2, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(2).Caption))
+            End If
+
+            ''デフォルトゲートウェイの精査
+            If String.IsNullOrEmpty(serverSetting.DefaultGateway.Replace(".", "")) = False _
+                AndAlso StringUtility.CheckValidDefaultGateway(serverSetting.IPAddress, serverSetting.SubnetMask, serverSetting.DefaultGateway) = False Then
+                SetSheetFocus(3, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(209, String.Format("{0} {1}", Me.shtServerSetting.RowHeaders(0, i).Caption, Me.MessageManager.GetMessage(259)), Me.shtServerSetting.ColumnHeaders(3).Caption))
+            End If
+
+            ''プライベートアドレスの精査
+            If StringUtility.CheckPrivateSegmentAddress(serverSetting.IPAddress) Then
+                SetSheetFocus(1, i, Me.shtServerSetting)
+                Throw New System.ApplicationException(Me.MessageManager.GetMessage(266))
+            End If
+
+        Next
     End Sub
 
 

@@ -487,7 +487,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(3607, Midarel.IOFunctions.System_Alarm_Output.ToString())))
     End Sub
 
-    ''' <summary>NAS remote and Multi remote DEF output: Gateway2 is checked on its own server sheet row (its name, then a private address).</summary>
+    ''' <summary>NAS remote and Multi remote DEF output: Gateway2 is checked on its own server sheet row (its name, then a private address); Multi remote then names the outdoor row without an interface (214).</summary>
     <TestCase(SystemTypes.NASRemote)>
     <TestCase(SystemTypes.MultiRemote)>
     Public Sub RemoteDefOutput_ChecksGateway2OnItsRow(ByVal system As SystemTypes)
@@ -500,6 +500,7 @@ Public Class SfcConfigurationWindowTests
                 settings.GatawayServerSettings(0).IPAddress = "203.0.113.21"
                 settings.GatawayServerSettings(1).Name = "Gate,2"
                 settings.GatawayServerSettings(1).IPAddress = "10.0.0.22"
+                settings.OutdoorSettings.Add(New OutdoorSetting With {.No = 1, .LineAddress = 1, .CombinatedModel = "OU-160"})
             End Sub)
         Dim servers As SettingSheet = Find(Of SettingSheet)(window, "shtServerSetting")
         Dim defOutput As Func(Of String) = Function() ChoosingFile(Nothing, Sub() Click(window, "FileDefOutputToolStripMenuItem"), "OK", DialogResult.OK).Last()
@@ -508,6 +509,12 @@ Public Class SfcConfigurationWindowTests
         Type(servers, 0, 2, "Gateway two")
         Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(266)))
         Assert.That(servers.ActivePosition, [Is].EqualTo(New Position(1, 2)))
+        If system = SystemTypes.MultiRemote Then
+            Dim outdoor As SettingSheet = Find(Of SettingSheet)(window, "shtOutdoor")
+            Type(servers, 1, 2, "203.0.113.22")
+            Assert.That(defOutput(), [Is].EqualTo(window.MessageManager.GetMessage(214, outdoor.ColumnHeaders(1).Caption, 1)))
+            Assert.That(outdoor.ActivePosition, [Is].EqualTo(New Position(1, 0)))
+        End If
     End Sub
 
     ''' <summary>TSC1 CT: a Demand channel set on the interface page brings the Demand tabs back; their levels are saved.</summary>

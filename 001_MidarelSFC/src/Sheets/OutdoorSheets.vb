@@ -249,22 +249,16 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' Checks that every unit has an interface, a model and a name that is not blank, and that
-        ''' line address and local serial No. are unique on an interface.
+        ''' Checks that every unit has a model and a name that is not blank.
         ''' </summary>
         Public Sub Check()
-            Dim addresses As New Dictionary(Of String, Integer)
             For row As Integer = 0 To Me.Sheet.MaxRows - 1
                 Dim outdoor As OutdoorSetting = TryCast(Me.Sheet.Rows(row).Tag, OutdoorSetting)
                 If outdoor Is Nothing Then Continue For
-                If outdoor.InterfaceNo <= 0 Then Throw Inadequate(238, 1, row)
                 If String.IsNullOrEmpty(outdoor.CombinatedModel) Then Throw Inadequate(238, 3, row)
                 If outdoor.UnitName IsNot Nothing AndAlso outdoor.UnitName.Length > 0 AndAlso outdoor.UnitName.Trim().Length = 0 Then
                     Throw Inadequate(238, 5, row)
                 End If
-                Dim key As String = String.Format("{0}/{1}/{2}", outdoor.Server, outdoor.InterfaceNo, outdoor.LineAddress)
-                If addresses.ContainsKey(key) Then Throw Inadequate(3606, 2, row)
-                addresses(key) = row
             Next
         End Sub
 
