@@ -75,11 +75,11 @@ Public Partial Class DataConvertDialog
     ''' <remarks></remarks>
     Private Sub SourceFilePathTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SourceFilePathTextBox.TextChanged
         ' Cleared before the check so the button stays disabled while it runs; if
-        ' CheckSourceFilePath throws, the True below is never reached and the exception goes to
+        ' CheckSourceFilePath throws, the assignment below is never reached and the exception goes to
         ' whatever code set the path text.
         Me.IsSelectedValidSource = False
         CheckSourceFilePath()
-        Me.IsSelectedValidSource = True
+        Me.IsSelectedValidSource = System.IO.File.Exists(Me.SourceFilePathTextBox.Text)
     End Sub
 
     Private Sub SourceBrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SourceBrowseButton.Click
