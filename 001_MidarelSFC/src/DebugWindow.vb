@@ -26,7 +26,7 @@ Public Class DebugWindow
             sb = sb.Replace("\n", ControlChars.CrLf)
 
             If e.Exception IsNot Nothing Then
-                sb.AppendFormat("(HashCode)  0x{0:X}\n", e.Exception.Source.GetHashCode)
+                sb.AppendFormat("(HashCode)  0x{0:X}\n", e.Exception.GetHashCode)
                 sb.AppendFormat("(Source)    {0}\n", e.Exception.Source)
                 sb.AppendFormat("(Name)      {0}\n", e.Exception.TargetSite.Name)
                 sb.AppendFormat("(Exception) {0}\n", e.Exception.Message)

@@ -31,7 +31,7 @@ Public Class DebugWindow
 
             If Not e.Exception Is Nothing Then
 
-                message.AppendFormat("(HashCode)  0x{0:X}\n", e.Exception.Source.GetHashCode)
+                message.AppendFormat("(HashCode)  0x{0:X}\n", e.Exception.GetHashCode)
                 message.AppendFormat("(Source)    {0}\n", e.Exception.Source)
                 message.AppendFormat("(Name)      {0}\n", e.Exception.TargetSite.Name)
                 message.AppendFormat("(Exception) {0}\n", e.Exception.Message)
