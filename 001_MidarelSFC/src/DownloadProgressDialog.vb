@@ -15,7 +15,6 @@ Public Class DownloadProgressDialog
 #End Region
 
     Private Sub ProgressTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgressTimer.Tick
-        Static intPointCount As Integer = 0
         Try
             ProgressTimer.Stop()
             If String.IsNullOrEmpty(MessageLabel.Text) = False Then
@@ -47,7 +46,7 @@ Public Class DownloadProgressDialog
         Try
             Select Case e.State
                 Case ProcessState.Downloading
-                    TransferLabel.Text = String.Format(MessageManager.GetMessage(1905, e.Message))
+                    TransferLabel.Text = MessageManager.GetMessage(1905, e.Message)
 
                 Case ProcessState.Error
                     If Not e.Exception Is Nothing Then
@@ -71,6 +70,7 @@ Public Class DownloadProgressDialog
                 ' Restarting resets the interval, so a new message shows a full 500 ms before dots
                 ' appear.
                 ProgressTimer.Stop()
+                intPointCount = 0
                 MessageLabel.Text = e.Message
                 ' Centers the label; with Width 480 and a label 100 wide, X is 190.
                 MessageLabel.Location = New Point(Convert.ToInt32(Me.Width / 2 - MessageLabel.Width / 2), MessageLabel.Location.Y)
@@ -97,4 +97,5 @@ Public Class DownloadProgressDialog
     End Sub
 
     Private _restartable As Boolean
+    Private intPointCount As Integer = 0
 End Class

@@ -21,7 +21,7 @@ Public Class UploadProgressDialog
         Try
             Select Case e.State
                 Case ProcessState.Started
-                    TransferLabel.Text = String.Format(MessageManager.GetMessage(1508, e.Message))
+                    TransferLabel.Text = MessageManager.GetMessage(1508, e.Message)
                 Case ProcessState.Failed
                     Dim messageId As Integer = 1506
                     If Not e.Exception Is Nothing Then
@@ -82,6 +82,7 @@ Public Class UploadProgressDialog
         ' Static is kept per instance across ticks. It holds 0 to 3, the number of dots appended
         ' on the previous tick.
         Static i As Integer = 0
+        Static shown As String = Nothing
 
         Try
             ' The timer is stopped first and restarted in Finally only while _restartable is true.
@@ -94,6 +95,8 @@ Public Class UploadProgressDialog
                 labelText = MessageLabel.Text
             End If
 
+            ' A message set since the last tick carries no dots of ours.
+            If labelText <> shown Then i = 0
             'すでにドットが追加されている時は一旦削除
             If labelText.Substring(labelText.Length - i).Contains(".") Then
                 ' With i = 2 and "Sending..", the last two characters contain a dot, so the text
@@ -108,6 +111,7 @@ Public Class UploadProgressDialog
                 i = 0
             End If
             MessageLabel.Text = labelText + New String("."c, i)
+            shown = MessageLabel.Text
         Catch ex As Exception
             ShowException(ex)
         Finally
