@@ -104,8 +104,8 @@ Public Partial Class IndoorModelSelectDialog
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub rdoIndoor_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Not DirectCast(sender, RadioButton).Checked Then Return
         Try
-            If Not DirectCast(sender, RadioButton).Checked Then Return
             For Each item As Control In pnlIndoorUnit.Controls
                 If TypeOf item Is System.Windows.Forms.RadioButton Then item.BackColor = DefaultBackColor
             Next
@@ -152,7 +152,8 @@ Public Partial Class IndoorModelSelectDialog
                     End If
                 Next
                 capacities = capacities8
-            ElseIf IndoorNo = 26 Then
+            End If
+            If IndoorNo = 26 Then
                 Dim capacities26 As List(Of IndoorCapacity) = New List(Of IndoorCapacity)()
                 For Each item As IndoorCapacity In capacities
                     ' Model 26 shows only capacities present in DioDictionary, under the
