@@ -93,10 +93,9 @@ Public Class LevelSettingDialog
             ' Unchecking cascades. Setting the next box to False raises its own handler, so
             ' unchecking level 2 also clears levels 3 to 5.
             Dim nextChk As CheckBox = DirectCast(Me.Controls(String.Format("chkZone{0}", zone + 1)), CheckBox)
-            If nextChk Is Nothing Then
-                Exit Sub
+            If nextChk IsNot Nothing Then
+                nextChk.Checked = False
             End If
-            nextChk.Checked = False
         End If
 
         If TypeOf chk.Tag Is LevelEntity Then
