@@ -193,6 +193,7 @@ Partial Public Class MainWindow
 
                 Dim settingManager As New SettingManager
                 Dim settings As Midarel.Entity.Settings = settingManager.Read(History.FilePath)
+                If settings Is Nothing Then Throw New ApplicationException(MessageManager.GetMessage(2))
 
                 Execute(settings, History.FilePath)
             End If

@@ -707,6 +707,9 @@ Partial Public Class MainWindow
                 End If
 
                 Dim settins As Midarel.Entity.Settings = New SettingManager().Read(history.FilePath)
+
+                If settins Is Nothing Then Throw New ApplicationException(MyBase.MessageManager.GetMessage(2))
+
                 Me.Execute(settins, history.FilePath)
 
             End If

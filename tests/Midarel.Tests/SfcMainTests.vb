@@ -129,13 +129,18 @@ Public Class SfcMainTests
                 Dim recent As ToolStripMenuItem = MenuItem(window, "FileRecentUseToolStripMenuItem")
                 Assert.That(recent.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text), [Is].EqualTo({"&1 " & IO.Path.GetFileName(path)}))
                 Dim sheet As Control = Find(Of Control)(window, "HistorySheet")
-                Dim messages As List(Of String) = CloseMessages(
-                    Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)}))
+                Dim doubleClick As Action = Sub() GetType(GrapeCity.Win.ElTabelleSheet.Sheet).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New GrapeCity.Win.ElTabelleSheet.ClickEventArgs(0, 0)})
+                Dim messages As List(Of String) = CloseMessages(doubleClick)
                 Assert.That(messages, [Is].Empty)
                 CheckOpened(Sub(opened)
                                 Assert.That(opened.FilePath, [Is].EqualTo(path))
                                 Assert.That(opened.Settings.SystemModelNo, [Is].EqualTo(2))
                             End Sub)
+                ' A file that no longer reads as settings is named (message 2), from the list and from the recent files.
+                IO.File.WriteAllText(path, "not a setting")
+                Dim unreadable As String() = {window.MessageManager.GetMessage(2)}
+                Assert.That(CloseMessages(doubleClick), [Is].EqualTo(unreadable))
+                Assert.That(CloseMessages(Sub() recent.DropDownItems(0).PerformClick()), [Is].EqualTo(unreadable))
             End Sub)
     End Sub
 
