@@ -7,6 +7,7 @@ Public Class ProcessProgressDialog
     Inherits BaseWindow
 
     Private _processing As Boolean = False
+    Private _animatedText As String = Nothing
 
     Public WriteOnly Property Message() As String
         Set(ByVal value As String)
@@ -54,6 +55,10 @@ Public Class ProcessProgressDialog
             End If
 
             Dim strTemp As String = Me.MessageLabel.Text
+            ' A message set since the last tick carries no dots of ours.
+            If strTemp <> _animatedText Then
+                intDotCount = 0
+            End If
             ' When intDotCount is 0 the tail is empty and nothing is trimmed. Otherwise the dots
             ' added on the last tick are removed: "Saving..." with a count of 3 becomes "Saving".
             If strTemp.Substring(strTemp.Length - intDotCount).Contains(".") Then
@@ -67,6 +72,7 @@ Public Class ProcessProgressDialog
             End If
 
             Me.MessageLabel.Text = strTemp & New String("."c, intDotCount)
+            _animatedText = Me.MessageLabel.Text
             Me.Update()
         Catch ex As Exception
             ShowException(ex)
