@@ -303,8 +303,10 @@ Public Class PulseCheckWindow
         Const TryPingCount As Integer = 4
         Dim sucessCount = 0
         For i As Integer = 1 To TryPingCount
-            Dim ping = New System.Net.NetworkInformation.Ping
-            Dim reply = ping.Send(targetAddress)
+            Dim reply As System.Net.NetworkInformation.PingReply
+            Using ping = New System.Net.NetworkInformation.Ping
+                reply = ping.Send(targetAddress)
+            End Using
             If reply.Status = IPStatus.Success Then
                 resultPing.AppendLine(String.Format(Me.MessageManager.GetMessage(1402), reply.Address, reply.RoundtripTime, reply.Options.Ttl))  'ping成功
                 sucessCount += 1
@@ -606,7 +608,7 @@ Public Class PulseCheckWindow
             AddHandler controller.ProgressChanged, AddressOf dialog.ProgressChanged
             AddHandler controller.StatusChanged, AddressOf StatusChanged
             If Me.IsSecretMode Then
-                If _debug Is Nothing Then
+                If _debug Is Nothing OrElse _debug.IsDisposed Then
                     _debug = New DebugWindow
                     _debug.Show()
                 End If
