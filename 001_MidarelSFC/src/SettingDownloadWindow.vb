@@ -211,8 +211,10 @@ Public Class SettingDownloadWindow
         Dim pinglength As Integer = 4
         Dim successCount As Integer = 0
         For i As Integer = 1 To pinglength
-            Dim pingService As New System.Net.NetworkInformation.Ping
-            Dim reply As System.Net.NetworkInformation.PingReply = pingService.Send(address)
+            Dim reply As System.Net.NetworkInformation.PingReply
+            Using pingService As New System.Net.NetworkInformation.Ping
+                reply = pingService.Send(address)
+            End Using
             If reply.Status = System.Net.NetworkInformation.IPStatus.Success Then
                 '-------------------------
                 '到達完了場合,結果を出力する
@@ -443,7 +445,7 @@ Public Class SettingDownloadWindow
 
             If Me.IsSecretMode Then
                 ' Opens the debug window here if it was not opened in Initialize.
-                If Me._debug Is Nothing Then
+                If Me._debug Is Nothing OrElse Me._debug.IsDisposed Then
                     Me._debug = New DebugWindow()
                     Me._debug.Show()
                 End If
