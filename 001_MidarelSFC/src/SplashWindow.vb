@@ -21,12 +21,27 @@ Public Class SplashWindow
         Dim path As String = System.IO.Path.Combine(PSC.Framework.Util.AppUtils.GetAppPath(), "image", "splash.png")
         ' A missing image file keeps the default background and raises no error.
         If System.IO.File.Exists(path) Then
-            MyBase.BackgroundImage = System.Drawing.Image.FromFile(path)
+            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(path)
+                Me.splashImage = New System.Drawing.Bitmap(img)
+            End Using
+            MyBase.BackgroundImage = Me.splashImage
+            AddHandler Me.Disposed, AddressOf Me.SplashWindow_Disposed
         End If
         ' A line break follows every period, e.g. "A. B" becomes "A." and " B" on two lines within
         ' the label.
         Me.CopyrightLabel.Text = MyBase.Copyright.Replace(".", "." & vbCrLf)
         Me.VersionLabel.Text = String.Format("Version {0}", MyBase.Version)
+    End Sub
+
+    ''' <summary>スプラッシュ画像</summary>
+    Private splashImage As System.Drawing.Image
+
+    ''' <summary>破棄時にスプラッシュ画像を解放します。</summary>
+    Private Sub SplashWindow_Disposed(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Me.splashImage IsNot Nothing Then
+            Me.splashImage.Dispose()
+            Me.splashImage = Nothing
+        End If
     End Sub
 
     ''' <summary>描画時に呼び出されます。</summary>

@@ -15,7 +15,13 @@ Partial Public Class SplashWindow
         ' The image is optional. Without the file, no background image is set.
         Dim splashFilePath As String = System.IO.Path.Combine(AppUtils.GetAppPath, "image", "splash.png")
         If System.IO.File.Exists(splashFilePath) Then
-            Me.BackgroundImage = Image.FromFile(splashFilePath)
+            ' A copy is shown, so the file is not held open; the copy is released with the window.
+            Dim splashImage As Image
+            Using file As Image = Image.FromFile(splashFilePath)
+                splashImage = New Bitmap(file)
+            End Using
+            Me.BackgroundImage = splashImage
+            AddHandler Me.Disposed, Sub(sender, e) splashImage.Dispose()
         End If
         '改行を挿入.
         Me.CopyrightLabel.Text = MyBase.Copyright.Replace(".", "." + vbCrLf)
