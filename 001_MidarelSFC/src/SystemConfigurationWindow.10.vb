@@ -180,11 +180,11 @@ Partial Public Class SystemConfigurationWindow
         If Me.shtInterfaceSettingPulse.ActivePosition.Row >= 0 Then
             '補正係数列の場合 DELまたはBACKSPACEキーが有効
             If Me.shtInterfaceSettingPulse.ActivePosition.Column = 1 AndAlso _
-                    Convert.ToInt32(Me.shtInterfaceSettingPulse(0, Me.shtInterfaceSettingPulse.ActivePosition.Row).Value) <> IOFunctions.Pulse Then
+                    Convert.ToInt32(Me.shtInterfaceSettingPulse(0, Me.shtInterfaceSettingPulse.ActivePosition.Row).Value) = IOFunctions.Pulse Then
                 Select Case e.KeyCode
                     Case System.Windows.Forms.Keys.Back, System.Windows.Forms.Keys.Delete
-                        ' On a row that is not Pulse, Delete and Backspace still clear the pulse
-                        ' constant, even though the cell is locked.
+                        ' On a Pulse row, Delete and Backspace clear the editable pulse
+                        ' constant.
                         Me.shtInterfaceSettingPulse.SetValue(1, Me.shtInterfaceSettingPulse.ActivePosition.Row, Nothing)
                         e.Handled = True
                 End Select
