@@ -234,11 +234,12 @@ Partial Public Class SystemConfigurationWindow
                             ' the source's type, model, capacity and name.
                             If e.OriginalRange.Position.Row <> r Then
                                 Dim typeCode As IndoorSetting = CType(shtIndoor.Rows(r).Tag, IndoorSetting)
+                                Dim targetCustom As Boolean = typeCode.IsCustom OrElse typeCode.IsGeneric
                                 typeCode.UnitType = indoor.UnitType
                                 typeCode.ModelType = indoor.ModelType
                                 typeCode.CapacityNo = indoor.CapacityNo
                                 If f Then
-                                    If typeCode.IsCustom OrElse typeCode.IsGeneric Then
+                                    If targetCustom Then
                                         shtIndoor.SetValue(23, r, 0)
                                     End If
                                 End If
@@ -334,8 +335,8 @@ Partial Public Class SystemConfigurationWindow
             OperationIndoorMultiCopyToolStripMenuItem.Enabled = Not isTree
             OperationIndoorDeleteToolStripMenuItem.Enabled = Not isTree
 
-            ' Renaming and deleting are turned off for ZoneTreeView.TopNode.
-            Dim notTop As Boolean = e.Node IsNot ZoneTreeView.TopNode
+            ' Renaming and deleting are turned off for the root node.
+            Dim notTop As Boolean = e.Node.Parent IsNot Nothing
             OperationIndoorZoneEditToolStripMenuItem.Enabled = notTop
             tsbZoneEdit.Enabled = notTop
             ZoneChangeToolStripMenuItem.Enabled = notTop
