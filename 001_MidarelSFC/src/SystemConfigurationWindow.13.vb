@@ -465,8 +465,11 @@ Partial Public Class SystemConfigurationWindow
                 Return
             End If
             Dim controlSheets As New Sheets.ControlObjectSheets(ControlObjectSheet, Settings)
-            ' Exceptions from this check are shown, but the edit is not cancelled.
+            ' A value rejected by this check is shown and the edit is cancelled.
             controlSheets.CheckChangingValue(e)
+        Catch ex As ApplicationException
+            ShowApplicationException(ex)
+            e.Cancel = True
         Catch ex As Exception
             ShowException(ex)
         End Try
