@@ -244,6 +244,7 @@ Partial Public Class SystemConfigurationWindow
     End Sub
 
     Private Sub shtDigitalIOEquipment_FillingData(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelleSheet.FillingDataEventArgs) Handles shtDigitalIOEquipment.FillingData
+        Dim dblBegun As Boolean = False
         Try
             If Not Me.shtDigitalIOEquipment.Reentrant Then
                 Exit Sub
@@ -266,6 +267,7 @@ Partial Public Class SystemConfigurationWindow
                     dblValue = Me.shtDigitalIOEquipment.GetValue(e.OriginalRange.Position)
 
                     Me.shtDigitalIOEquipment.BeginOperation()
+                    dblBegun = True
                     Me.shtDigitalIOEquipment.IsRunning = True
 
                     ' Fills with the value itself, not a series. The source cell's value is
@@ -281,13 +283,15 @@ Partial Public Class SystemConfigurationWindow
             End Select
 
             ' Leaves the Try block. Finally still runs, so IsRunning is reset and EndOperation
-            ' is called on every path through this handler.
+            ' is called on every path where BeginOperation was called.
             Exit Try
         Catch ex As Exception
             Me.ShowException(ex)
         Finally
-            Me.shtDigitalIOEquipment.IsRunning = False
-            Me.shtDigitalIOEquipment.EndOperation()
+            If dblBegun Then
+                Me.shtDigitalIOEquipment.IsRunning = False
+                Me.shtDigitalIOEquipment.EndOperation()
+            End If
         End Try
     End Sub
 
