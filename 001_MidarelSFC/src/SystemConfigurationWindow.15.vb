@@ -329,7 +329,7 @@ Partial Public Class SystemConfigurationWindow
                     ' Every bit of the outdoor UnitType must also be set in the indoor capacity's
                     ' UnitType. For example, outdoor 0100 with indoor 0110 passes, because 0110
                     ' And 0100 = 0100. Indoor 0010 fails, because the result is 0000.
-                    If (incapacity.UnitType And outConfig.UnitType) <> outConfig.UnitType Then
+                    If incapacity IsNot Nothing AndAlso (incapacity.UnitType And outConfig.UnitType) <> outConfig.UnitType Then
                         SetZoneFocus(zone)
                         SetSheetFocus(7, list.IndexOf(config), Me.shtIndoor)
                         Dim inModel As Midarel.Entity.IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(Convert.ToInt32(config.ModelType))
@@ -340,6 +340,7 @@ Partial Public Class SystemConfigurationWindow
 
                 '型式が存在するかチェック
                 If Parameter.EquipmentEntity.GetIndoorCapacity(config.ModelType, config.CapacityNo) Is Nothing Then
+                    SetZoneFocus(zone)
                     SetSheetFocus(7, list.IndexOf(config), Me.shtIndoor)
                     Throw New ApplicationException(MessageManager.GetMessage(MessageCodes.IndoorCapacityCodeNotFound))
                 End If
