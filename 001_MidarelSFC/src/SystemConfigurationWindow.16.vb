@@ -463,6 +463,7 @@ Partial Public Class SystemConfigurationWindow
 
         ' 室内機シートのチェックを行う
         Dim familyConfirmed As Boolean = False
+        Dim familyAsked As Boolean = False
         For Each zoneComposite As ZoneComposite In Me.Settings.ZoneSetting.GetZoneList
             If StringUtility.HasExclusionCharacter(SystemDefault.ExclusionString, zoneComposite.Name, Me.Settings.SystemType) Then
                 Me.SetZoneFocus(zoneComposite)
@@ -531,7 +532,8 @@ Partial Public Class SystemConfigurationWindow
                         Me.SetZoneFocus(zoneComposite)
                         Me.SetSheetFocus(1, indoorIndex, Me.shtIndoor)
                         Throw New ApplicationException(Me.MessageManager.GetMessage(219))
-                    ElseIf (Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo).UnitType And connectedOutdoor.UnitType) <> connectedOutdoor.UnitType Then
+                    ElseIf Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo) IsNot Nothing _
+                            AndAlso (Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo).UnitType And connectedOutdoor.UnitType) <> connectedOutdoor.UnitType Then
                         Me.SetZoneFocus(zoneComposite)
                         Me.SetSheetFocus(7, indoorIndex, Me.shtIndoor)
                         Dim indoorModelInfo As IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(CType(indoor.ModelType, Integer))
@@ -547,6 +549,7 @@ Partial Public Class SystemConfigurationWindow
                 ' 室内機種の容量が入力されていない場合エラーで条件を満たしていない場合
                 If Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo) Is Nothing Then
                     ' 機種列にカーソルを移動
+                    Me.SetZoneFocus(zoneComposite)
                     Me.SetSheetFocus(7, indoorIndex, Me.shtIndoor)
                     Throw New ApplicationException(Me.MessageManager.GetMessage(284))
                 End If
@@ -594,8 +597,8 @@ Partial Public Class SystemConfigurationWindow
                             family += 1
                         End If
                         ' Once this flag is set it is never cleared. The OK/Cancel
-                        ' confirmation is then asked at the end of this zone and again after
-                        ' every later zone. Cancel raises OperationCanceledException, a
+                        ' confirmation is then asked once, at the end of this zone.
+                        ' Cancel raises OperationCanceledException, a
                         ' different type from the ApplicationException used for validation
                         ' errors.
                         If Not familyConfirmed AndAlso Me.Settings.ZoneSetting.GetFamilyGroup(allIndoor).Count <> Me.Settings.ZoneSetting.GetFamilyGroupAll(allIndoor).Count Then
@@ -613,11 +616,12 @@ Partial Public Class SystemConfigurationWindow
             Next
 
             ' 家族グループの設定に確認が必要な場合は確認メッセージを表示する
-            If familyConfirmed _
+            If familyConfirmed AndAlso Not familyAsked _
                     AndAlso Me.MessageManager.Show(279, MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) <> Windows.Forms.DialogResult.OK Then
                 ' 中断を選択された場合は処理を中断する
                 Throw New OperationCanceledException()
             End If
+            familyAsked = familyConfirmed
 
             ' 室内機シリアルNOの入力チェック
             For index As Integer = 0 To indoorList.Count - 1
