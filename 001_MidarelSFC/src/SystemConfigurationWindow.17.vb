@@ -420,7 +420,7 @@ Partial Public Class SystemConfigurationWindow
                     ' UnitType is tested as bit flags: the indoor capacity must carry every bit of
                     ' the outdoor type. Indoor 6 with outdoor 4 gives 6 And 4 = 4 and passes;
                     ' indoor 6 with outdoor 1 gives 0 and fails.
-                    If Not (Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo).UnitType And outdoor.UnitType) = outdoor.UnitType Then
+                    If Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo) IsNot Nothing AndAlso Not (Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo).UnitType And outdoor.UnitType) = outdoor.UnitType Then
                         SetZoneFocus(zone)
                         SetSheetFocus(7, indoorIndex, shtIndoor)
                         Dim indoorModel As IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(CInt(indoor.ModelType))
@@ -433,6 +433,7 @@ Partial Public Class SystemConfigurationWindow
 
                 '能力が存在しないとエラー
                 If Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo) Is Nothing Then
+                    SetZoneFocus(zone)
                     SetSheetFocus(7, indoorIndex, shtIndoor)
                     Throw New ApplicationException(MessageManager.GetMessage(284))
                 End If
