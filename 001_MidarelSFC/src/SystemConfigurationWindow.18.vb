@@ -303,7 +303,7 @@ Partial Public Class SystemConfigurationWindow
                         End If
 
                         'チェック2.6
-                        If (Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo).UnitType And parentOutdoor.UnitType) <> parentOutdoor.UnitType Then
+                        If Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo) IsNot Nothing AndAlso (Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo).UnitType And parentOutdoor.UnitType) <> parentOutdoor.UnitType Then
                             Me.SetZoneFocus(zone)
                             Me.SetSheetFocus(7, currentIndoorIndex, Me.shtIndoor)
                             Dim indoorModel As Midarel.Entity.IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(indoor.ModelType)
@@ -316,6 +316,7 @@ Partial Public Class SystemConfigurationWindow
 
                     'チェック2.25.2
                     If Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo) Is Nothing Then
+                        Me.SetZoneFocus(zone)
                         Me.SetSheetFocus(7, currentIndoorIndex, Me.shtIndoor)
                         Throw New ApplicationException(MessageManager.GetMessage(284))
 
