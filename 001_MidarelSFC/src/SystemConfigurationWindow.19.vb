@@ -473,7 +473,8 @@ Partial Public Class SystemConfigurationWindow
                     ' The indoor capacity's UnitType must contain every bit of the outdoor
                     ' UnitType. For example, outdoor 2 and indoor 6 give 6 And 2 = 2, so they can
                     ' connect; indoor 4 gives 4 And 2 = 0, which is not 2, so this is an error.
-                    Dim isConnect As Boolean = (Parameter.EquipmentEntity.GetIndoorCapacity(oIndoorSetting.ModelType, oIndoorSetting.CapacityNo).UnitType And outdoor.UnitType) = outdoor.UnitType
+                    Dim indoorCapacity = Parameter.EquipmentEntity.GetIndoorCapacity(oIndoorSetting.ModelType, oIndoorSetting.CapacityNo)
+                    Dim isConnect As Boolean = indoorCapacity Is Nothing OrElse (indoorCapacity.UnitType And outdoor.UnitType) = outdoor.UnitType
                     If isConnect = False Then
                         SetZoneFocus(zone)
                         SetSheetFocus(7, row, Me.shtIndoor)
@@ -485,6 +486,7 @@ Partial Public Class SystemConfigurationWindow
 
                 ' A unit whose model type and capacity have no capacity entry is rejected.
                 If Parameter.EquipmentEntity.GetIndoorCapacity(oIndoorSetting.ModelType, oIndoorSetting.CapacityNo) Is Nothing Then
+                    SetZoneFocus(zone)
                     SetSheetFocus(7, row, Me.shtIndoor)
                     Throw New System.ApplicationException(Me.MessageManager.GetMessage(284))
                 End If
