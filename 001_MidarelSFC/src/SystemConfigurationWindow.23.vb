@@ -370,12 +370,14 @@ Partial Class SystemConfigurationWindow
             Next
         End If
 
-        Dim _zoneCom As ZoneComposite = CType(ZoneTreeView.SelectedNode.Tag, ZoneComposite)
-        Dim _shts As IndoorSheets = New IndoorSheets(shtIndoor, Settings, _zoneCom)
+        If ZoneTreeView.SelectedNode IsNot Nothing AndAlso TypeOf (ZoneTreeView.SelectedNode.Tag) Is ZoneComposite Then
+            Dim _zoneCom As ZoneComposite = CType(ZoneTreeView.SelectedNode.Tag, ZoneComposite)
+            Dim _shts As IndoorSheets = New IndoorSheets(shtIndoor, Settings, _zoneCom)
+            For i As Integer = 0 To shtIndoor.MaxRows - 1
+                _shts.ChangeChannelItem(i)
+            Next
+        End If
         Dim _digitalIO As DigitalIOEquipmentSheets = New DigitalIOEquipmentSheets(shtDigitalIOEquipment, Settings)
-        For i As Integer = 0 To shtIndoor.MaxRows - 1
-            _shts.ChangeChannelItem(i)
-        Next
         ' Touch screen mode also refreshes the digital IO equipment sheet, because its rows show
         ' the same channels.
         For i As Integer = 0 To shtDigitalIOEquipment.MaxRows - 1
@@ -428,11 +430,13 @@ Partial Class SystemConfigurationWindow
             End If
         Next
 
-        Dim _zoneCom As ZoneComposite = CType(ZoneTreeView.SelectedNode.Tag, ZoneComposite)
-        Dim _shts As IndoorSheets = New IndoorSheets(shtIndoor, Settings, _zoneCom)
-        For i As Integer = 0 To shtIndoor.MaxRows - 1
-            _shts.ChangeChannelItem(i)
-        Next
+        If ZoneTreeView.SelectedNode IsNot Nothing AndAlso TypeOf (ZoneTreeView.SelectedNode.Tag) Is ZoneComposite Then
+            Dim _zoneCom As ZoneComposite = CType(ZoneTreeView.SelectedNode.Tag, ZoneComposite)
+            Dim _shts As IndoorSheets = New IndoorSheets(shtIndoor, Settings, _zoneCom)
+            For i As Integer = 0 To shtIndoor.MaxRows - 1
+                _shts.ChangeChannelItem(i)
+            Next
+        End If
     End Sub
 
     ''' <summary>
