@@ -597,11 +597,12 @@ Partial Public Class SystemConfigurationWindow
             Cursor.Current = Cursors.WaitCursor
 
             Select Case Me.Settings.SystemType
-                Case SystemTypes.TouchScreen_A,
+                Case SystemTypes.TouchScreen,
+                    SystemTypes.TouchScreen_A,
                     SystemTypes.TouchScreen_B,
                     SystemTypes.TouchScreen_C
-                    ' Only the A, B and C touch screen types are listed here. Plain TouchScreen
-                    ' and any other unlisted type match no case, so nothing is added and no
+                    ' Plain TouchScreen and the A, B and C touch screen types are listed here.
+                    ' Any other unlisted type matches no case, so nothing is added and no
                     ' message is shown, but menu states are still refreshed below.
                     If Me.shtIndoor.MaxRows < ConstUtility.GetMaxIndoor(Me.Settings) Then     '上限追加
                         Dim sheets As New IndoorSheets(Me.shtIndoor, Me.Settings, Me.Settings.ZoneSetting)

@@ -641,7 +641,7 @@ Public Class SfcConfigurationWindowTests
         Assert.That({pulse.GetText(0, 2), pulse.GetText(1, 2), pulse.GetText(2, 2), pulse.Rows(8).Hidden.ToString()}, [Is].EqualTo({"Pulse", "12.5", "Meter A", "True"}))
     End Sub
 
-    ''' <summary>BACnet touch 080: indoor insert, up, down and clear numbers (asked) are saved.</summary>
+    ''' <summary>BACnet touch 080: indoor insert, up, down and clear numbers (asked) are saved; Touch screen adds a unit on its floor.</summary>
     <Test>
     Public Sub Indoor_InsertUpDownAndClearNumbers_AreSaved()
         Dim window As SystemConfigurationWindow = CreateNew(_main, SystemTypes.BACnet, "BACnet touch 080")
@@ -665,6 +665,13 @@ Public Class SfcConfigurationWindowTests
         Assert.That(messages, [Is].EqualTo({window.MessageManager.GetMessage(Midarel.MessageCodes.ClearSerialNo)}))
         Dim units As List(Of IndoorSetting) = SaveAs(window).ZoneSetting.GetIndoorList()
         Assert.That(units.Select(Function(u) u.UnitName & "/" & u.LocalSerialNo), [Is].EqualTo({"Office/0", "Hall/0", "/0", "Lab/0"}))
+        ' Touch screen adds its units too (on the floor that holds them).
+        Dim touch As SystemConfigurationWindow = OpenFile(SystemTypes.TouchScreen, 1, ServerTypes.None, Sub(settings) settings.ZoneSetting.Add(New ZoneComposite("1F")))
+        SelectTab(touch, "tabSetting", "IndoorTabPage")
+        Dim tree As TreeView = Find(Of TreeView)(touch, "ZoneTreeView")
+        tree.SelectedNode = tree.Nodes(0).Nodes(0)
+        Assert.That(CloseMessages(Sub() Click(touch, "OperationIndoorNewToolStripMenuItem"), DialogResult.OK), [Is].Empty)
+        Assert.That(Find(Of SettingSheet)(touch, "shtIndoor").MaxRows, [Is].EqualTo(1))
     End Sub
 
     ''' <summary>File > Upload opens the upload window on the file: its model and path.</summary>
