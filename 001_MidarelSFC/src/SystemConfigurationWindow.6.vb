@@ -350,6 +350,8 @@ Partial Public Class SystemConfigurationWindow
 												 CType(cmbZoneName.SelectedIndex, ZoneNameItems))
 				sheets.SetAutoTenantName()
 				ChangeZoneMenuEnabled()
+
+				IsEdited = True
 			End If
 		Catch ex As ApplicationException
 			ShowApplicationException(ex)
@@ -541,12 +543,12 @@ Partial Public Class SystemConfigurationWindow
 					sheetList.Add(shtSystem)
 				Case previoustabdata.Equals(ServerTabPage)
 					Select Case True
-						Case tabServer.Equals(ServerTabPage)
+						Case tabServer.SelectedTab Is ServerTabPage
 							sheetList.Add(shtServerSetting)
 							sheetList.Add(shtIOKitSetting)
-						Case tabServer.Equals(InterfaceAddressTabPage)
+						Case tabServer.SelectedTab Is InterfaceAddressTabPage
 							sheetList.Add(shtInterfaceAddress)
-						Case tabServer.Equals(InterfaceSettingTabPage)
+						Case tabServer.SelectedTab Is InterfaceSettingTabPage
 							sheetList.Add(shtInterfaceSettingDio)
 							sheetList.Add(shtInterfaceSettingPulse)
 							sheetList.Add(BuiltInIoChannelSheet)
@@ -561,37 +563,37 @@ Partial Public Class SystemConfigurationWindow
 					sheetList.Add(shtCustom)
 				Case previoustabdata.Equals(DemandTabPage)
 					Select Case True
-						Case DemandTabControl.Equals(DemandIndoorTabPage)
+						Case DemandTabControl.SelectedTab Is DemandIndoorTabPage
 							sheetList.Add(DemandIndoorSheet)
-						Case DemandTabControl.Equals(DemandOutdoorTabPage)
+						Case DemandTabControl.SelectedTab Is DemandOutdoorTabPage
 							sheetList.Add(DemandOutdoorSheet)
 					End Select
 				Case previoustabdata.Equals(ControlCommunicationTabPage)
 					Select Case True
-						Case ControlCommunicationTabControl.Equals(ControlLinkTabPage)
+						Case ControlCommunicationTabControl.SelectedTab Is ControlLinkTabPage
 							sheetList.Add(ControlLinkSheet)
-						Case ControlCommunicationTabControl.Equals(ControlObjectTabPage)
+						Case ControlCommunicationTabControl.SelectedTab Is ControlObjectTabPage
 							sheetList.Add(ControlObjectSheet)
-						Case ControlCommunicationTabControl.Equals(ControlPriorityTabPage)
+						Case ControlCommunicationTabControl.SelectedTab Is ControlPriorityTabPage
 							sheetList.Add(ControlPrioritySheet)
-						Case ControlCommunicationTabControl.Equals(ControlPartnerTabPage)
+						Case ControlCommunicationTabControl.SelectedTab Is ControlPartnerTabPage
 							sheetList.Add(ControlPartnerSheet)
 					End Select
 				Case previoustabdata.Equals(ControlIndoorTabPage)
 					Select Case True
-						Case ControlIndoorTabControl.Equals(ControlDemandTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlDemandTabPage
 							sheetList.Add(ControlDemandSheet)
-						Case ControlIndoorTabControl.Equals(ControlFireAlarmTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlFireAlarmTabPage
 							sheetList.Add(ControlFireAlarmSheet)
-						Case ControlIndoorTabControl.Equals(ControlPowerOutageTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlPowerOutageTabPage
 							sheetList.Add(ControlPowerOutageSheet)
-						Case ControlIndoorTabControl.Equals(ControlSecurityTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlSecurityTabPage
 							sheetList.Add(ControlSecuritySheet)
-						Case ControlIndoorTabControl.Equals(ControlPrivatePowerGenerationTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlPrivatePowerGenerationTabPage
 							sheetList.Add(ControlPrivatePowerGenerationSheet)
-						Case ControlIndoorTabControl.Equals(ControlGeneralTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlGeneralTabPage
 							sheetList.Add(ControlGeneralSheet)
-						Case ControlIndoorTabControl.Equals(ControlModeTabPage)
+						Case ControlIndoorTabControl.SelectedTab Is ControlModeTabPage
 							sheetList.Add(ControlModeSheet)
 					End Select
 			End Select
