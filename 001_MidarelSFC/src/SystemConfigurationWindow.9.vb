@@ -52,17 +52,17 @@ Partial Public Class SystemConfigurationWindow
                                 For i As Integer = 0 To Settings.ServerSettings.Count - 1
                                     Dim setting As ServerSetting = Settings.ServerSettings(i)
 
-                                    ' In Cmi each server occupies 24 rows, so server 1 starts at
-                                    ' row 24. Header column 0 shows the master name and column 1
+                                    ' In Cmi each server occupies 16 rows, so server 1 starts at
+                                    ' row 16. Header column 0 shows the master name and column 1
                                     ' shows the server name.
-                                    shtInterfaceAddress.RowHeaders(0, i * 24).Caption = setting.MasterName
+                                    shtInterfaceAddress.RowHeaders(0, i * 16).Caption = setting.MasterName
 
                                     If String.IsNullOrEmpty(setting.Name) Then
                                         ' When the server has no name, the fallback title is found
                                         ' by adding the server number to the message id.
-                                        shtInterfaceAddress.RowHeaders(1, i * 24).Caption = MessageManager.GetMessage(MessageId.Title_TitleForServerTabPage + setting.No)
+                                        shtInterfaceAddress.RowHeaders(1, i * 16).Caption = MessageManager.GetMessage(MessageId.Title_TitleForServerTabPage + setting.No)
                                     Else
-                                        shtInterfaceAddress.RowHeaders(1, i * 24).Caption = setting.Name
+                                        shtInterfaceAddress.RowHeaders(1, i * 16).Caption = setting.Name
                                     End If
                                 Next
                         End Select
