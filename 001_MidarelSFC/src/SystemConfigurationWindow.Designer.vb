@@ -683,7 +683,7 @@ Partial Class SystemConfigurationWindow
         'ToolStripSeparator8
         '
         Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
-        Me.ToolStripSeparator8.Size = New System.Drawing.Size(RelayInterfaceEndRowTsc, 6)
+        Me.ToolStripSeparator8.Size = New System.Drawing.Size(155, 6)
         '
         'OperationIndoorNewToolStripMenuItem
         '
@@ -1636,7 +1636,7 @@ Partial Class SystemConfigurationWindow
         Me.shtZoneNameSetting.Dock = System.Windows.Forms.DockStyle.Fill
         Me.shtZoneNameSetting.ExclusionString = "\/:;*?""'&<>|,#"
         Me.shtZoneNameSetting.IsRunning = False
-        Me.shtZoneNameSetting.Location = New System.Drawing.Point(3, OutdoorMaxMultiCopySecretMode)
+        Me.shtZoneNameSetting.Location = New System.Drawing.Point(3, 28)
         MessageManager11.Resource = Nothing
         Me.shtZoneNameSetting.MessageManager = MessageManager11
         Me.shtZoneNameSetting.Name = "shtZoneNameSetting"
