@@ -114,6 +114,7 @@ Partial Public Class SystemSelectDialog
 
         Catch ex As Exception
             ShowException(ex)
+            Me.DialogResult = System.Windows.Forms.DialogResult.None
 
         End Try
     End Sub
