@@ -418,24 +418,30 @@ Public Class TenantSettingDialog
     ''' <param name="demand">対象の請求先</param>
     ''' <param name="node">検索対象ノード</param>
     Private Sub ClearDemandInfomation(demand As Midarel.Entity.DemandEntity, node As System.Windows.Forms.TreeNode)
-        ' This walks the tree nodes, not the zone model, so only zones that have a node are
-        ' visited.
+        ' This walks the zone model, so zones and units without a node are visited too.
         If TypeOf node.Tag Is Midarel.Entity.ZoneComposite Then
 
-            Dim zone As Midarel.Entity.ZoneComposite = node.Tag
-
-            If zone.DemandNo = demand.No Then
-                zone.DemandNo = 0
-                ' Zones that are released get no tally category and subtotal level 1.
-                zone.TallyClassification = Midarel.TallyClassifications.なし
-                zone.SubTotalZoneLevel = 1
-            ElseIf zone.DemandNo > demand.No Then
-                zone.DemandNo -= 1
-            End If
-
-            For Each item As System.Windows.Forms.TreeNode In node.Nodes
-                Me.ClearDemandInfomation(demand, item)
+            For Each zone As Midarel.Entity.ZoneComposite In Me.EditSettings.ZoneSetting.GetZoneList
+                Me.ClearZoneDemand(demand, zone)
             Next
+
+            For Each indoor As Midarel.Entity.IndoorSetting In Me.EditSettings.ZoneSetting.GetIndoorList
+                Me.ClearZoneDemand(demand, indoor)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>ゾーン設定の請求先情報をクリアします</summary>
+    ''' <param name="demand">対象の請求先</param>
+    ''' <param name="zone">対象のゾーン設定</param>
+    Private Sub ClearZoneDemand(demand As Midarel.Entity.DemandEntity, zone As Midarel.Entity.ZoneComponent)
+        If zone.DemandNo = demand.No Then
+            zone.DemandNo = 0
+            ' Zones that are released get no tally category and subtotal level 1.
+            zone.TallyClassification = Midarel.TallyClassifications.なし
+            zone.SubTotalZoneLevel = 1
+        ElseIf zone.DemandNo > demand.No Then
+            zone.DemandNo -= 1
         End If
     End Sub
 
@@ -500,7 +506,7 @@ Public Class TenantSettingDialog
             If parent IsNot Nothing Then
 
                 Dim isMixDemand As Boolean = False
-                Dim frontChild As Midarel.Entity.ZoneComposite = Nothing
+                Dim frontChild As Midarel.Entity.ZoneComponent = Nothing
 
                 ' frontChild is the first child that has an owner. isMixDemand becomes True as
                 ' soon as another owned child has a different owner.

@@ -23,7 +23,9 @@ Public Class SfcConfigurationDialogTests
         Dim settings As New Settings(SystemTypes.Picoss_GX) With {.SystemModelNo = 1}
         settings.ZoneSetting.Name = "Main building"
         settings.ZoneSetting.Add(New ZoneComposite("Floor 1"))
-        settings.ZoneSetting.Add(New ZoneComposite("Floor 2"))
+        Dim floor2 As New ZoneComposite("Floor 2")
+        floor2.Add(New IndoorSetting())
+        settings.ZoneSetting.Add(floor2)
         Dim shown As New List(Of String)
         WithWindow(settings, messages,
             Sub(window)
@@ -54,6 +56,19 @@ Public Class SfcConfigurationDialogTests
         Assert.That(settings.DemandCollection.Demands.Single().Name, [Is].EqualTo("Shop B"))
         Assert.That(settings.ZoneSetting.GetZoneList().Single(Function(z) z.Name = "Floor 2").DemandNo, [Is].EqualTo(1))
         Assert.That(settings.ZoneSetting.GetZoneList().Single(Function(z) z.Name = "Floor 1").DemandNo, [Is].EqualTo(0))
+        Assert.That(floor2.GetIndoorList().Single().DemandNo, [Is].EqualTo(1))
+        ' Deleting the recipient (asked, OK) frees its zone and the zone's unit.
+        WithWindow(settings, messages,
+            Sub(window) OnDialog(Of TenantSettingDialog)(messages,
+                Sub() Click(window, "OperationFilteringToolStripMenuItem"),
+                Sub(tenant)
+                    Click(tenant, "tsbDelete")
+                    Click(tenant, "tsbSave")
+                    tenant.Close()
+                End Sub))
+        Assert.That(settings.DemandCollection.Demands, [Is].Empty)
+        Assert.That(floor2.DemandNo, [Is].EqualTo(0))
+        Assert.That(floor2.GetIndoorList().Single().DemandNo, [Is].EqualTo(0))
     End Sub
 
     <Test>
