@@ -402,8 +402,10 @@ Public Class UploadWindow
         Dim pingTimes As Int32 = 4
         Dim successCount As Int32 = 0
         For i As Int32 = 1 To pingTimes
-            Dim sendPing As New System.Net.NetworkInformation.Ping()
-            Dim reply As PingReply = sendPing.Send(address)
+            Dim reply As PingReply
+            Using sendPing As New System.Net.NetworkInformation.Ping()
+                reply = sendPing.Send(address)
+            End Using
             If reply.Status = IPStatus.Success Then
                 sb.AppendLine(String.Format(MessageManager.GetMessage(MessageID.PingSuccess), reply.Address, reply.RoundtripTime, reply.Options.Ttl))
                 successCount += 1
@@ -610,7 +612,7 @@ Public Class UploadWindow
             AddHandler operation.StatusChanged, AddressOf StatusChanged
             If Me.IsSecretMode Then
                 ' Created here when Initialize did not already open a debug window.
-                If _debug Is Nothing Then
+                If _debug Is Nothing OrElse _debug.IsDisposed Then
                     _debug = New DebugWindow()
                     _debug.Show()
                 End If
@@ -650,7 +652,8 @@ Public Class UploadWindow
                             settingManager.Write(Me.DataFileTextBox.Text, setting)
                             server.SetParameter("IsDetailSettingMode", setting.SystemSetting.DetailSettingMode = CType(1, SettingModeType))
                         Case CType(7, ServerTypes), CType(8, ServerTypes)
-                            _addFileList.Add(New IO.FileInfo(Me.DataFileTextBox.Text))
+                            Dim settingInfo As New IO.FileInfo(Me.DataFileTextBox.Text)
+                            If Not _addFileList.Exists(Function(target) target.FullName = settingInfo.FullName) Then _addFileList.Add(settingInfo)
                     End Select
                 End If
 
@@ -870,9 +873,10 @@ Public Class UploadWindow
 
             Dim model As SFC.Entity.CorrespondenceModel = CType(Me.TargetSystemModelComboBox.SelectedValue, SFC.Entity.CorrespondenceModel)
             Dim processEntity As SFC.Entity.ProcessEntity = GetMatchProcess(model)
-            ' Returning here leaves the sheet empty, but _allExists keeps its previous value.
+            ' Returning here leaves the sheet empty and _allExists False.
             ' Finally still runs EndOperation.
             If processEntity Is Nothing Then
+                _allExists = False
                 Exit Sub
             End If
 
@@ -886,7 +890,7 @@ Public Class UploadWindow
                 For Each order As Midarel.Entity.OrderEntity In GetMatchOrders(processEntity, model)
                     If order.ObjectType = CType(0, ObjectTypes) Then
                         Dim files As New List(Of String)
-                        If Not String.IsNullOrEmpty(Me.FileFolderTextBox.Text) Then
+                        If IO.Directory.Exists(Me.FileFolderTextBox.Text) Then
                             files.AddRange(IO.Directory.GetFiles(Me.FileFolderTextBox.Text, order.Name))
                         End If
 
@@ -927,7 +931,7 @@ Public Class UploadWindow
                         Me.FileListSheet.SetValue(0, row, IO.Path.GetFileNameWithoutExtension(order.Name))
 
                         Dim files As New List(Of String)
-                        If Not String.IsNullOrEmpty(Me.FileFolderTextBox.Text) Then
+                        If IO.Directory.Exists(Me.FileFolderTextBox.Text) Then
                             files.AddRange(IO.Directory.GetFiles(Me.FileFolderTextBox.Text, order.Name))
                         End If
 
