@@ -11,6 +11,11 @@ Partial Public Module WindowDriver
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>Presses a key on the control as the user does.</summary>
+    Public Sub PressKey(ByVal control As Control, ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {New KeyEventArgs(key)})
+    End Sub
+
     ''' <summary>A member the designer made (a Friend WithEvents field) of the window.</summary>
     Public Function Member(Of T)(ByVal window As Form, ByVal name As String) As T
         Return DirectCast(window.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(window), T)

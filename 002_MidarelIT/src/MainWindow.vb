@@ -472,7 +472,7 @@ Public Class MainWindow
     End Sub
     Private Sub IpAddressNetworkBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles IpAddressNetworkBox.KeyDown
         Try
-            If (e.KeyCode And Keys.Enter) = Keys.Enter Then
+            If e.KeyCode = Keys.Enter Then
                 If PingButton.Enabled Then
                     PingButton.PerformClick()
                 End If
@@ -557,8 +557,10 @@ Public Class MainWindow
         ' Sends exactly four echo requests and pauses 500 ms only after a successful reply. An
         ' exception thrown by Send ends DoWork and reaches RunWorkerCompleted as e.Error.
         For i As Integer = 1 To LoopCounter
-            Dim pinger As New System.Net.NetworkInformation.Ping
-            Dim result As PingReply = pinger.Send(address)
+            Dim result As PingReply
+            Using pinger As New System.Net.NetworkInformation.Ping
+                result = pinger.Send(address)
+            End Using
             If result.Status = IPStatus.Success Then
                 info.AppendLine(String.Format(MessageManager.GetMessage(MessageID.M202), result.Address, result.RoundtripTime, result.Options.Ttl))
                 okCount += 1
@@ -644,9 +646,9 @@ Public Class MainWindow
                 If boolString IsNot Nothing AndAlso boolString.Value IsNot Nothing Then
                     Dim value As String = boolString.Value
                     Dim result As Boolean = False
-                    ' Any Default value that parses as a Boolean, "True" or "False", selects that
-                    ' entry. A later matching entry overrides an earlier one.
-                    If Boolean.TryParse(value, result) Then
+                    ' A Default value that parses as True selects that entry. A later matching
+                    ' entry overrides an earlier one.
+                    If Boolean.TryParse(value, result) AndAlso result Then
                         ' Setting SelectedValue raises SelectedIndexChanged, which returns early
                         ' while _isInitialize is True, so _targetSystem is assigned here directly.
                         TargetSystemComboBox.SelectedValue = Convert.ToInt32(item.SystemType)

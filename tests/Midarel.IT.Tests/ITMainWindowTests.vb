@@ -92,9 +92,13 @@ Public Class ITMainWindowTests
 
     <Test>
     Public Sub Ping_ShowsFourRepliesAndStatistics()
+        Dim address As Control = Find(Of Control)(_window, "IpAddressNetworkBox")
+        ' Insert in the address box starts no ping; Enter does.
+        PressKey(address, Keys.Insert)
+        Assert.That(_window.Enabled, [Is].True)
         Dim messages As List(Of String) = CloseMessages(
             Sub()
-                Find(Of Button)(_window, "PingButton").PerformClick()
+                PressKey(address, Keys.Enter)
                 Do Until _window.Enabled
                     Application.DoEvents()
                     Thread.Sleep(50)

@@ -134,11 +134,6 @@ Partial Public Module WindowDriver
         GetType(Sheet).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sheet, {New ClickEventArgs(column, row)})
     End Sub
 
-    ''' <summary>Presses a key on the control as the user does.</summary>
-    Public Sub PressKey(ByVal control As Control, ByVal key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {New KeyEventArgs(key)})
-    End Sub
-
 End Module
 
 ''' <summary>The user's data folder (Parameter.xml) is a temporary one for the whole run.</summary>
