@@ -68,6 +68,7 @@ Partial Public Class ProgressDialog
     ''' </summary>
     Private Sub ProgressTimer_Tick(sender As Object, e As System.EventArgs) Handles ProgressTimer.Tick
         Static index As Integer = 0
+        Static shown As String = Nothing
 
         Try
             Me.ProgressTimer.Stop()
@@ -75,7 +76,8 @@ Partial Public Class ProgressDialog
 
             Dim tmp As String = MessageLabel.Text
             ' Strips the dots added on the previous tick before adding the next count. Index is
-            ' Static, so the count carries over between ticks and messages.
+            ' Static, so the count carries over between ticks and restarts for a new message.
+            If tmp <> shown Then index = 0
             If tmp.Substring(tmp.Length - index).Contains(".") Then
                 tmp = tmp.Substring(0, tmp.Length - index)
             End If
@@ -83,6 +85,7 @@ Partial Public Class ProgressDialog
 
             If 3 < index Then index = 0
             MessageLabel.Text = (tmp + (New String("."c, index)))
+            shown = MessageLabel.Text
         Catch ex As Exception
             ShowException(ex)
         Finally
@@ -132,7 +135,7 @@ Partial Public Class ProgressDialog
         Try
             Select Case e.State
                 Case ProcessState.Restoring
-                    Me.TransferLabel.Text = String.Format(MessageManager.GetMessage(410, e.Message))
+                    Me.TransferLabel.Text = MessageManager.GetMessage(410, e.Message)
                 Case ProcessState.Canceled
                     Me._canceled = True
                 Case ProcessState.Failed
