@@ -51,6 +51,7 @@ Public Class RestoreConfirmDialog
                     ' stays disabled, as set in Initialize.
                     If Me.IsSecretMode AndAlso Me._systemType = SystemTypes.OV Then
                         Me.TrendCheckBox.Enabled = Me.HasTrendFile(selectedPath)
+                        If Not Me.TrendCheckBox.Enabled Then Me.TrendCheckBox.Checked = False
                     End If
                     Me.FolderTextBox.Text = fbd.SelectedPath
                     Me.OkActionButton.Enabled = True
