@@ -18,7 +18,7 @@ Public Enum MessageCodes
     E00116 = 116
 #End Region
 
-#Region "SystemConfigurationWindow.13（MessageConstants）"
+#Region "SystemConfigurationWindow.ZoneDemandAndControlSheets（MessageConstants）"
     SFC00201 = 201
     SFC00286 = 286
 #End Region

@@ -125,7 +125,7 @@ Public Enum SystemTypes
 
     ' Other names of the systems above: the setting window's files name one system differently
     ' from file to file; each such name takes the value of the system it stands for.
-    CBSC = BACnet                   ' SCW.24: "Only CBSC (BACnet)"
+    CBSC = BACnet                   ' SystemConfigurationWindow.SheetHeaders: "Only CBSC (BACnet)"
     PQ_CT = BACnet                  ' CheckBACnet before DEF output, as BACnet before the tree display
     EP_Set = BACnet                 ' adds indoor units against BACnetSetting's count type and both limits, as BACnet does
     Rush = Chiller                  ' CheckWebBased, as Chiller before DEF output
