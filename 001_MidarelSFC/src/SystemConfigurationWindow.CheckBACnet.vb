@@ -303,7 +303,8 @@ Partial Public Class SystemConfigurationWindow
                         End If
 
                         'チェック2.6
-                        If Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo) IsNot Nothing AndAlso (Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo).UnitType And parentOutdoor.UnitType) <> parentOutdoor.UnitType Then
+                        Dim indoorCapacity As Midarel.Entity.Capacity = Parameter.EquipmentEntity.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo)
+                        If indoorCapacity IsNot Nothing AndAlso (indoorCapacity.UnitType And parentOutdoor.UnitType) <> parentOutdoor.UnitType Then
                             Me.SetZoneFocus(zone)
                             Me.SetSheetFocus(7, currentIndoorIndex, Me.shtIndoor)
                             Dim indoorModel As Midarel.Entity.IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(indoor.ModelType)

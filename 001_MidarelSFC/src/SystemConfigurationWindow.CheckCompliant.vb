@@ -420,7 +420,8 @@ Partial Public Class SystemConfigurationWindow
                     ' UnitType is tested as bit flags: the indoor capacity must carry every bit of
                     ' the outdoor type. Indoor 6 with outdoor 4 gives 6 And 4 = 4 and passes;
                     ' indoor 6 with outdoor 1 gives 0 and fails.
-                    If Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo) IsNot Nothing AndAlso Not (Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo).UnitType And outdoor.UnitType) = outdoor.UnitType Then
+                    Dim indoorCapacity As Midarel.Entity.Capacity = Parameter.EquipmentEntity.GetIndoorCapacity(CInt(indoor.ModelType), indoor.CapacityNo)
+                    If indoorCapacity IsNot Nothing AndAlso Not (indoorCapacity.UnitType And outdoor.UnitType) = outdoor.UnitType Then
                         SetZoneFocus(zone)
                         SetSheetFocus(7, indoorIndex, shtIndoor)
                         Dim indoorModel As IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(CInt(indoor.ModelType))

@@ -528,12 +528,12 @@ Partial Public Class SystemConfigurationWindow
                 ' setting mode is disabled.
                 If indoor.IsMulti AndAlso Me.Settings.SystemSetting.SimpleSettingMode = Permissions.Disable Then
                     Dim connectedOutdoor As OutdoorSetting = Me.Settings.OutdoorSettings.GetConnectedOutdoorSetting(indoor)
+                    Dim indoorCapacity As Midarel.Entity.Capacity = Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo)
                     If connectedOutdoor Is Nothing Then
                         Me.SetZoneFocus(zoneComposite)
                         Me.SetSheetFocus(1, indoorIndex, Me.shtIndoor)
                         Throw New ApplicationException(Me.MessageManager.GetMessage(219))
-                    ElseIf Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo) IsNot Nothing _
-                            AndAlso (Parameter.EquipmentEntity.GetIndoorCapacity(CType(indoor.ModelType, Integer), indoor.CapacityNo).UnitType And connectedOutdoor.UnitType) <> connectedOutdoor.UnitType Then
+                    ElseIf indoorCapacity IsNot Nothing AndAlso (indoorCapacity.UnitType And connectedOutdoor.UnitType) <> connectedOutdoor.UnitType Then
                         Me.SetZoneFocus(zoneComposite)
                         Me.SetSheetFocus(7, indoorIndex, Me.shtIndoor)
                         Dim indoorModelInfo As IndoorModel = Parameter.EquipmentEntity.GetIndoorModel(CType(indoor.ModelType, Integer))
